@@ -1,0 +1,52 @@
+Partial Class f77CadBenefPrevid
+    Inherits VBLibrary.VB6Form
+
+    Public WithEvents Picture1 As VBLibrary.VB6PictureBox
+    Public WithEvents Label7 As VBLibrary.VB6Label
+    Public WithEvents Label3 As VBLibrary.VB6Label
+    Public WithEvents Frame3 As VBLibrary.VB6Frame
+    Public WithEvents cmdBusca As VBLibrary.VB6CommandButton
+    Public WithEvents Frame2 As VBLibrary.VB6Frame
+    Public WithEvents Frame1 As VBLibrary.VB6Frame
+    Public WithEvents Frame4 As VBLibrary.VB6Frame
+    Public WithEvents txeDataSelInicio As VBLibrary.VB6MaskEdBox
+    Public WithEvents txeDataSelFinal As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label4 As VBLibrary.VB6Label
+    Public WithEvents cbFilial As VBLibrary.VB6ComboBox
+    Public WithEvents LWMatr As VBLibrary.VB6TreeView
+    Public WithEvents PL1 As CRPLst80.PL
+    Public WithEvents CRTBAR1 As CRToolBar80.CRTBAR
+    Public WithEvents frBenef As VBLibrary.VB6Frame
+    Public WithEvents SSTab1 As VBLibrary.VB6SSTab
+    Public WithEvents SSTab1_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents Frame8 As VBLibrary.VB6Frame
+    Public WithEvents txMotivoFim As VBLibrary.VB6TextBox
+    Public WithEvents txeDataFim As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label8 As VBLibrary.VB6Label
+    Public WithEvents Label9 As VBLibrary.VB6Label
+    Public WithEvents lblMotivoCessacao As VBLibrary.VB6Label
+    Public WithEvents Frame7 As VBLibrary.VB6Frame
+    Public WithEvents txeDataAlteracao As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label6 As VBLibrary.VB6Label
+    Public WithEvents txTipoBenef As VBLibrary.VB6TextBox
+    Public WithEvents Frame6 As VBLibrary.VB6Frame
+    Public WithEvents txMatrESocial As VBLibrary.VB6TextBox
+    Public WithEvents txeCNPJOrigem As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label14 As VBLibrary.VB6Label
+    Public WithEvents Label12 As VBLibrary.VB6Label
+    Public WithEvents txVlrBenef As VBLibrary.VB6TextBox
+    Public WithEvents txNroSeq As VBLibrary.VB6TextBox
+    Public WithEvents txNroBenef As VBLibrary.VB6TextBox
+    Public WithEvents CRMATR1 As CRSelMat80.CRMATR
+    Public WithEvents txeDataInicio As VBLibrary.VB6MaskEdBox
+    Public WithEvents Label15 As VBLibrary.VB6Label
+    Public WithEvents Label16 As VBLibrary.VB6Label
+    Public WithEvents lblNomeBenef As VBLibrary.VB6Label
+    Public WithEvents Label13 As VBLibrary.VB6Label
+    Public WithEvents Label5 As VBLibrary.VB6Label
+    Public WithEvents SSTab1_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents Frame11 As VBLibrary.VB6Frame
+    Public WithEvents chkIndDecJud As VBLibrary.VB6CheckBox
+    Public WithEvents txDescrSuspensao As VBLibrary.VB6TextBox
+    Public WithEvents frSuspBenef As VBLibrary.VB6Frame
+End Class

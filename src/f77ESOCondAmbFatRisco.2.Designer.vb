@@ -1,0 +1,67 @@
+Partial Class f77ESOCondAmbFatRisco
+#Region "Código gerado pelo Windows Form Designer "
+  Inherits VBLibrary.VB6Form
+  Public WithEvents Picture1 As VBLibrary.VB6PictureBox
+  Public WithEvents lblDescrTitulo As VBLibrary.VB6Label
+  Public WithEvents lblTitulo As VBLibrary.VB6Label
+  Public WithEvents CRTBAR1 As CRToolBar80.CRTBAR
+  Public WithEvents picOk As VBLibrary.VB6PictureBox
+  Public WithEvents cmdExportacao As VBLibrary.VB6CommandButton
+  Public WithEvents lstLista As VBLibrary.VB6ListBox
+  Public WithEvents CmdBusca As VBLibrary.VB6CommandButton
+  Public WithEvents frCompetencia As VBLibrary.VB6Frame
+  Public WithEvents txeCompet As VBLibrary.VB6MaskEdBox
+  Public WithEvents Label3 As VBLibrary.VB6Label
+  Public WithEvents SSTab1 As VBLibrary.VB6SSTab
+  Public WithEvents SSTab1_TabPage0 As System.Windows.Forms.TabPage
+  Public WithEvents cmdAtividades As VBLibrary.VB6CommandButton
+  Public WithEvents cmdGeraExclEvento As VBLibrary.VB6CommandButton
+  Public WithEvents cmdDesmarcaTodos As VBLibrary.VB6CommandButton
+  Public WithEvents cmdSelecionaTodos As VBLibrary.VB6CommandButton
+  Public WithEvents cmdExcluiEvento As VBLibrary.VB6CommandButton
+  Public WithEvents cmdRespRegAmb As VBLibrary.VB6CommandButton
+  Public WithEvents cmdFatRisco As VBLibrary.VB6CommandButton
+  Public WithEvents GridHeader As VBLibrary.VB6MSFlexGrid
+  Public WithEvents cmdFatRiscoInsPer As VBLibrary.VB6CommandButton
+  Public WithEvents cmdFatRiscoAposEsp As VBLibrary.VB6CommandButton
+  Public WithEvents SSTab1_TabPage1 As System.Windows.Forms.TabPage
+  Public WithEvents frGeracao As VBLibrary.VB6Frame
+  Public WithEvents txCampo_000 As VBLibrary.VB6TextBox
+  Public WithEvents txCampo_001 As VBLibrary.VB6TextBox
+  Public WithEvents txCampo_008 As VBLibrary.VB6TextBox
+  Public WithEvents txCampo_009 As VBLibrary.VB6TextBox
+  Public WithEvents Label10 As VBLibrary.VB6Label
+  Public WithEvents Label9 As VBLibrary.VB6Label
+  Public WithEvents Label79 As VBLibrary.VB6Label
+  Public WithEvents Label80 As VBLibrary.VB6Label
+  Public WithEvents Label11 As VBLibrary.VB6Label
+  Public WithEvents Label6 As VBLibrary.VB6Label
+  Public WithEvents Label8 As VBLibrary.VB6Label
+  Public WithEvents Frame2 As VBLibrary.VB6Frame
+  Public WithEvents Frame4 As VBLibrary.VB6Frame
+  Public WithEvents opRet_000 As VBLibrary.VB6OptionButton
+  Public WithEvents opRet_001 As VBLibrary.VB6OptionButton
+  Public WithEvents frIntervaloGeracao As VBLibrary.VB6Frame
+  Public WithEvents txeDataInicial As VBLibrary.VB6MaskEdBox
+  Public WithEvents txeDataFinal As VBLibrary.VB6MaskEdBox
+  Public WithEvents Label5 As VBLibrary.VB6Label
+  Public WithEvents Label2 As VBLibrary.VB6Label
+  Public WithEvents cmdAtualizacao As VBLibrary.VB6CommandButton
+  Public WithEvents SSTab2 As VBLibrary.VB6SSTab
+  Public WithEvents SSTab2_TabPage0 As System.Windows.Forms.TabPage
+  Public WithEvents lstDados_000 As VBLibrary.VB6CheckedListBox
+  Public WithEvents cmdTodSel_000 As VBLibrary.VB6CommandButton
+  Public WithEvents cmdTodDes_000 As VBLibrary.VB6CommandButton
+  Public WithEvents SSTab2_TabPage1 As System.Windows.Forms.TabPage
+  Public WithEvents cmdTodDes_001 As VBLibrary.VB6CommandButton
+  Public WithEvents cmdTodSel_001 As VBLibrary.VB6CommandButton
+  Public WithEvents lstDados_001 As VBLibrary.VB6CheckedListBox
+  Public WithEvents SSTab2_TabPage2 As System.Windows.Forms.TabPage
+  Public WithEvents cmdTodSel_002 As VBLibrary.VB6CommandButton
+  Public WithEvents cmdTodDes_002 As VBLibrary.VB6CommandButton
+  Public WithEvents lstDados_002 As VBLibrary.VB6CheckedListBox
+  Public WithEvents SSTab2_TabPage3 As System.Windows.Forms.TabPage
+  Public WithEvents lstDados_003 As VBLibrary.VB6CheckedListBox
+  Public WithEvents cmdTodDes_003 As VBLibrary.VB6CommandButton
+#End Region
+End Class

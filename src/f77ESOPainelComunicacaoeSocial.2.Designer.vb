@@ -1,0 +1,67 @@
+Partial Class f77ESOPainelComunicacaoeSocial
+	Inherits VBLibrary.VB6Form
+#Region "Windows Form Designer generated code "
+	Public WithEvents CRTBAR1 As CRToolBar80.CRTBAR
+	Public WithEvents Picture1 As VBLibrary.VB6PictureBox
+	Public WithEvents Timer1 As VBLibrary.VB6Timer
+	Public WithEvents lblPainel As VBLibrary.VB6Label
+	Public WithEvents lblDescrTitulo As VBLibrary.VB6Label
+	Public WithEvents lblTitulo As VBLibrary.VB6Label
+	Public WithEvents SSTab1 As VBLibrary.VB6SSTab
+	Public WithEvents SSTab1_TabPage0 As System.Windows.Forms.TabPage
+	Public WithEvents Frame2 As VBLibrary.VB6Frame
+	Public WithEvents Frame27 As VBLibrary.VB6Frame
+	Public WithEvents optAmbiente_001 As VBLibrary.VB6OptionButton
+	Public WithEvents optAmbiente_000 As VBLibrary.VB6OptionButton
+	Public WithEvents Frame26 As VBLibrary.VB6Frame
+	Public WithEvents txeDataInicialRecep As VBLibrary.VB6MaskEdBox
+	Public WithEvents txeDataFinalRecep As VBLibrary.VB6MaskEdBox
+	Public WithEvents Label16 As VBLibrary.VB6Label
+	Public WithEvents Label17 As VBLibrary.VB6Label
+	Public WithEvents Label18 As VBLibrary.VB6Label
+	Public WithEvents Frame17 As VBLibrary.VB6Frame
+	Public WithEvents chkRemovidos As VBLibrary.VB6CheckBox
+	Public WithEvents cmdRemove As VBLibrary.VB6CommandButton
+	Public WithEvents Frame14 As VBLibrary.VB6Frame
+	Public WithEvents cmdAtualiza As VBLibrary.VB6CommandButton
+	Public WithEvents Frame4 As VBLibrary.VB6Frame
+	Public WithEvents optAuto As VBLibrary.VB6OptionButton
+	Public WithEvents optManual As VBLibrary.VB6OptionButton
+	Public WithEvents frmEnvio As VBLibrary.VB6Frame
+	Public WithEvents cmdEnvioManual As VBLibrary.VB6CommandButton
+	Public WithEvents Frame5 As VBLibrary.VB6Frame
+	Public WithEvents txCampo_001 As VBLibrary.VB6TextBox
+	Public WithEvents txCampo_000 As VBLibrary.VB6TextBox
+	Public WithEvents txCampo_003 As VBLibrary.VB6TextBox
+	Public WithEvents Label3 As VBLibrary.VB6Label
+	Public WithEvents Label2 As VBLibrary.VB6Label
+	Public WithEvents Label1 As VBLibrary.VB6Label
+	Public WithEvents Frame3 As VBLibrary.VB6Frame
+	Public WithEvents grdEmProcessamento As VBLibrary.VB6MSFlexGrid
+	Public WithEvents SSTab2 As VBLibrary.VB6SSTab
+	Public WithEvents SSTab2_TabPage0 As System.Windows.Forms.TabPage
+	Public WithEvents Frame7 As VBLibrary.VB6Frame
+	Public WithEvents Frame9 As VBLibrary.VB6Frame
+	Public WithEvents grdLoteProcessamento As VBLibrary.VB6MSFlexGrid
+	Public WithEvents lblOcorrenciaProcesLote As VBLibrary.VB6Label
+	Public WithEvents Frame8 As VBLibrary.VB6Frame
+	Public WithEvents grdLoteEnvio As VBLibrary.VB6MSFlexGrid
+	Public WithEvents lblOcorrenciaEnvioLote As VBLibrary.VB6Label
+	Public WithEvents SSTab2_TabPage1 As System.Windows.Forms.TabPage
+	Public WithEvents Frame13 As VBLibrary.VB6Frame
+	Public WithEvents Frame6 As VBLibrary.VB6Frame
+	Public WithEvents grdEventosLote As VBLibrary.VB6MSFlexGrid
+	Public WithEvents lblEvtExib1 As VBLibrary.VB6Label
+	Public WithEvents lblTotalEvento As VBLibrary.VB6Label
+	Public WithEvents Frame15 As VBLibrary.VB6Frame
+	Public WithEvents grdDetEvento As VBLibrary.VB6MSFlexGrid
+	Public WithEvents lblOcrEvt As VBLibrary.VB6Label
+	Public WithEvents SSTab1_TabPage1 As System.Windows.Forms.TabPage
+	Public WithEvents Frame1 As VBLibrary.VB6Frame
+	Public WithEvents Frame12 As VBLibrary.VB6Frame
+	Public WithEvents grdEventoProcessado As VBLibrary.VB6MSFlexGrid
+	Public WithEvents lblEvtExib2 As VBLibrary.VB6Label
+	Public WithEvents lblTotEventoProcessado As VBLibrary.VB6Label
+	Public WithEvents Frame11 As VBLibrary.VB6Frame
+#End Region 
+End Class
