@@ -1,0 +1,55 @@
+#!/usr/bin/env bash
+# DraneRio: one script for a new machine.
+#   bash run.sh test    installs what is needed, starts MariaDB, loads the schema into a test database,
+#                       builds everything and runs the tests (what CI runs)
+#   bash run.sh start   starts MariaDB (and the stand-in services), builds and starts the program
+set -euo pipefail
+cd "$(dirname "$0")"
+root=$(pwd)
+
+install() {
+  local need=()
+  command -v mono >/dev/null || need+=(mono-devel)
+  [ -d /usr/lib/mono/4.5/System.Windows.Forms.dll ] || [ -f /usr/lib/mono/4.5/System.Windows.Forms.dll ] || need+=(libmono-system-windows-forms4.0-cil)
+  command -v xvfb-run >/dev/null || need+=(xvfb xauth)
+  command -v mariadbd >/dev/null || command -v mysqld >/dev/null || need+=(mariadb-server)
+  command -v openssl >/dev/null || need+=(openssl)
+  if [ ${#need[@]} -gt 0 ]; then
+    apt-get update -qq
+    DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
+  fi
+}
+
+database() {
+  cp db/mariadb.cnf /etc/mysql/mariadb.conf.d/99-dranerio.cnf
+  if ! mariadb-admin -uroot status >/dev/null 2>&1; then
+    service mariadb start >/dev/null 2>&1 || (mysqld_safe >/dev/null 2>&1 &)
+    for _ in $(seq 1 60); do mariadb-admin -uroot status >/dev/null 2>&1 && break; sleep 1; done
+  fi
+}
+
+build() {
+  dotnet build -nologo -v q -clp:ErrorsOnly "$1"
+}
+
+case "${1:-}" in
+  test)
+    install
+    database
+    db/create.sh dranerio_test
+    build tests/DraneRio.Tests/DraneRio.Tests.vbproj
+    runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+    rm -f /tmp/dranerio-tests.xml
+    MONO_IOMAP=all xvfb-run -a mono "$runner" tests/DraneRio.Tests/bin/Debug/net48/DraneRio.Tests.dll \
+      -noshadow -parallel none -xml /tmp/dranerio-tests.xml "${@:2}"
+    ;;
+  start)
+    install
+    database
+    mariadb -uroot -e "USE dranerio" 2>/dev/null || db/create.sh dranerio
+    build src/DraneRio.vbproj
+    MONO_IOMAP=all mono src/bin/Debug/net48/DraneRio.exe
+    ;;
+  *)
+    echo "usage: bash run.sh test | start" >&2; exit 2 ;;
+esac
