@@ -22,12 +22,25 @@ Namespace VBLibrary
         ''' <summary>The VB6 display format; kept for the program, the mask does the formatting here.</summary>
         Public Property Format As String = ""
 
+        Private mTextMaskFormat As MaskFormat = MaskFormat.IncludeLiterals
+
+        ''' <summary>What Text includes; kept here as well, since a new Mask may reset the box's own setting.</summary>
+        Public Shadows Property TextMaskFormat As MaskFormat
+            Get
+                Return mTextMaskFormat
+            End Get
+            Set(ByVal Value As MaskFormat)
+                mTextMaskFormat = Value
+                MyBase.TextMaskFormat = Value
+            End Set
+        End Property
+
         ''' <summary>The text as TextMaskFormat asks: with or without the literals and prompts.</summary>
         Public Shadows Property Text As String
             Get
                 If Mask = "" Then Return MyBase.Text
-                Dim withPrompt As Boolean = (TextMaskFormat And MaskFormat.IncludePrompt) <> 0
-                Dim withLiterals As Boolean = (TextMaskFormat And MaskFormat.IncludeLiterals) <> 0
+                Dim withPrompt As Boolean = (mTextMaskFormat And MaskFormat.IncludePrompt) <> 0
+                Dim withLiterals As Boolean = (mTextMaskFormat And MaskFormat.IncludeLiterals) <> 0
                 Return MaskedTextProvider.ToString(withPrompt, withLiterals)
             End Get
             Set(ByVal Value As String)

@@ -39,6 +39,8 @@ Namespace VBLibrary
             Set(ByVal Value As Boolean)
                 Dim page As TabPage = PageAt(Index)
                 If Value = TabPages.Contains(page) Then Return
+                ' Showing or hiding another tab leaves the selected one selected.
+                Dim selected As TabPage = SelectedTab
                 If Value Then
                     Dim position As Integer = 0
                     For i As Integer = 0 To Index - 1
@@ -47,6 +49,14 @@ Namespace VBLibrary
                     TabPages.Insert(position, page)
                 Else
                     TabPages.Remove(page)
+                End If
+                If selected IsNot Nothing AndAlso selected IsNot page AndAlso SelectedTab IsNot selected Then
+                    mSelectingByCode = True
+                    Try
+                        SelectedTab = selected
+                    Finally
+                        mSelectingByCode = False
+                    End Try
                 End If
                 TabsChanged()
             End Set
