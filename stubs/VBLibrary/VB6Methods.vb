@@ -154,10 +154,18 @@ Namespace VBLibrary
             Return IsNumeric(Expression)
         End Function
 
-        ''' <summary>VB6 Unload: closes a shown form (its Unload events run); one never shown is released.</summary>
+        ''' <summary>
+        ''' VB6 Unload: closes a shown form (its Unload events run), through the form's own Close
+        ''' where it has one, as code would call it; a form never shown is released.
+        ''' </summary>
         Public Sub Unload6(ByVal Target As Form)
             If Target Is Nothing OrElse Target.IsDisposed Then Return
-            If Target.IsHandleCreated Then Target.Close() Else Target.Dispose()
+            If Not Target.IsHandleCreated Then
+                Target.Dispose()
+                Return
+            End If
+            Dim lateBound As Object = Target
+            lateBound.Close()
         End Sub
 
         ''' <summary>
