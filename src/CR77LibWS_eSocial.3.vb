@@ -61,8 +61,8 @@ Partial Module CR77LibWS_eSocial
         ' the fixed cut-off date below. Before that date it carries on without a licence.
         If Not CR_f77VerificaLicenca(32, 120100032) Then
 
-            i = BuscaDataHoraBanco(sData)
-            If DateDiff("d", Format(sData, "yyyy/mm/dd"), Format(CDate("30/11/2017"), "yyyy/mm/dd")) <= 0 Then
+            i = BuscaDataHoraBanco(sData, "")
+            If DateDiff6("d", Format6(sData, "yyyy/mm/dd"), Format6(CDate6("30/11/2017"), "yyyy/mm/dd")) <= 0 Then
                 MsgBox("Licença de uso do Painel de Comunicação do eSocial inválida!", vbCritical, "Aviso")
                 Exit Sub
             End If
@@ -71,7 +71,7 @@ Partial Module CR77LibWS_eSocial
 
         ' Replaces the instance created in the declaration with a late-bound
         ' Scripting.FileSystemObject used for the size checks.
-        DGlobalFSO = CreateObject("Scripting.FileSystemObject")
+        DGlobalFSO = CreateObject6("Scripting.FileSystemObject", "")
         oGeraXML = New ClsGeraXML
         oGeraXML.CaminhoArquivo = gCaminhoGeraLOTEeSocial & "Lotes\"
 
@@ -300,7 +300,7 @@ Partial Module CR77LibWS_eSocial
 
                         End If
 
-                        DoEvents
+                        DoEvents6()
                         If Timer > z + 60 Then
                             If pExibe Then
                                 MsgBox("ATENÇÃO - Não foi possível gerar lote do arquivo " & (oNomeArquivoXML), vbInformation)
@@ -324,7 +324,7 @@ Partial Module CR77LibWS_eSocial
                     End If
 
                     If pExibe Then
-                        DoEvents
+                        DoEvents6()
                     End If
 
                 Loop
@@ -681,7 +681,7 @@ Partial Module CR77LibWS_eSocial
 3:          oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", 100)
             oProgresso.CR_Termina()
 
-            DoEvents
+            DoEvents6()
         End If
 
 L0:
