@@ -28,6 +28,18 @@ database() {
   fi
 }
 
+# A throw-away A1 certificate for the tests and tries: a .pfx without password (packed with
+# 3DES/SHA1, which Mono reads) in a temp folder, named by DRANERIO_CERTIFICADO.
+certificate() {
+  local dir
+  dir=$(mktemp -d)
+  openssl req -x509 -newkey rsa:2048 -nodes -days 30 -subj "/CN=EMPRESA TESTE LTDA:11222333000181" \
+    -keyout "$dir/chave.pem" -out "$dir/certificado.pem" 2>/dev/null
+  openssl pkcs12 -export -in "$dir/certificado.pem" -inkey "$dir/chave.pem" -out "$dir/certificado.pfx" \
+    -passout pass: -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1
+  export DRANERIO_CERTIFICADO="$dir/certificado.pfx"
+}
+
 build() {
   dotnet build -nologo -v q -clp:ErrorsOnly "$1"
 }
@@ -37,6 +49,7 @@ case "${1:-}" in
     install
     database
     db/create.sh dranerio_test
+    certificate
     build tests/DraneRio.Tests/DraneRio.Tests.vbproj
     runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
     rm -f /tmp/dranerio-tests.xml
