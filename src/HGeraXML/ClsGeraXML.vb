@@ -109,7 +109,7 @@ Namespace Global.HGeraXML
                 Case "evtTSVInicio" : Return "S2300"
                 Case "evtTSVAltContr" : Return "S2306"
                 Case "evtTSVTermino" : Return "S2399"
-                Case "evtCdBenPrRP" : Return "S2410"
+                Case "evtCdBenPrRP" : Return "S2400"
             End Select
             Return ""
         End Function

@@ -59,9 +59,9 @@ Namespace Global.HGeraXML.ns_evtAdmissao
         Public cadIni As String
         Public infoRegimeTrab As New EvtAdmissaoVinculoInfoRegimeTrab
         Public infoContrato As New EvtAdmissaoVinculoInfoContrato
+        Public sucessaoVinc As New EvtAdmissaoVinculoSucessaoVinc
         Public transfDom As New EvtAdmissaoVinculoTransfDom
         Public mudancaCPF As New EvtAdmissaoVinculoMudancaCPF
-        Public sucessaoVinc As New EvtAdmissaoVinculoSucessaoVinc
         Public afastamento As New EvtAdmissaoVinculoAfastamento
         Public desligamento As New EvtAdmissaoVinculoDesligamento
     End Class

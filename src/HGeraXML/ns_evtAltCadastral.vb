@@ -44,11 +44,11 @@ Namespace Global.HGeraXML.ns_evtAltCadastral
         Public nmTrab As String
         Public sexo As String
         Public racaCor As String
-        Public nascimento As New EvtAltCadastralAlteracaoDadosTrabalhadorNascimento
         Public estCiv As String
         <XmlIgnore()> Public estCivSpecified As Boolean
         Public grauInstr As String
         Public nmSoc As String
+        Public nascimento As New EvtAltCadastralAlteracaoDadosTrabalhadorNascimento
         Public documentos As New EvtAltCadastralAlteracaoDadosTrabalhadorDocumentos
         Public endereco As New EvtAltCadastralAlteracaoDadosTrabalhadorEndereco
         Public trabEstrangeiro As New EvtAltCadastralAlteracaoDadosTrabalhadorTrabEstrangeiro

@@ -38,14 +38,12 @@ Namespace Global.HGeraXML.ns_evtAltContratual
 
     Public Class EvtAltContratualAltContratual
         Public dtAlteracao As String
-        Public dtEf As New EvtAltContratualAltContratualDtEf
+        Public dtEf As String
+        <XmlIgnore()> Public dtEfSpecified As Boolean
         Public dscAlt As String
         Public vinculo As New EvtAltContratualAltContratualVinculo
         Public infoRegimeTrab As New EvtAltContratualAltContratualInfoRegimeTrab
         Public infoContrato As New EvtAltContratualAltContratualInfoContrato
-    End Class
-
-    Public Class EvtAltContratualAltContratualDtEf
     End Class
 
     Public Class EvtAltContratualAltContratualVinculo

@@ -44,8 +44,8 @@ Namespace Global.HGeraXML.ns_evtAqProd
     Public Class EvtAqProdInfoAquisProdIdeEstabAdquirTpAquis
         Public indAquis As String
         Public vlrTotAquis As Decimal
-        <XmlElement("infoProcJ")> Public infoProcJ As EvtAqProdInfoAquisProdIdeEstabAdquirTpAquisInfoProcJ()
         <XmlElement("ideProdutor")> Public ideProdutor As EvtAqProdInfoAquisProdIdeEstabAdquirTpAquisIdeProdutor()
+        <XmlElement("infoProcJ")> Public infoProcJ As EvtAqProdInfoAquisProdIdeEstabAdquirTpAquisInfoProcJ()
     End Class
 
     Public Class EvtAqProdInfoAquisProdIdeEstabAdquirTpAquisInfoProcJ

@@ -1,6 +1,6 @@
 Imports System.Xml.Serialization
 
-' eSocial event S-2410 (evtCdBenPrRP): the classes its export writers fill, under the layout's element
+' eSocial event S-2400 (evtCdBenPrRP): the classes its export writers fill, under the layout's element
 ' names. Groups are made with their parent; groups and fields left empty, set to Nothing or with
 ' xxxSpecified False stay out of the file (ClsGeraXML.GerarArquivo).
 Namespace Global.HGeraXML.ns_evtCdBenPrRP

@@ -50,12 +50,12 @@ Namespace Global.HGeraXML.ns_evtDeslig
         Public nrCertObito As String
         Public nrProcTrab As String
         Public indCumprParc As String
+        Public qtdDiasInterm As String
+        <XmlIgnore()> Public qtdDiasIntermSpecified As Boolean
         <XmlElement("observacoes")> Public observacoes As EvtDesligInfoDesligObservacoes()
         Public sucessaoVinc As New EvtDesligInfoDesligSucessaoVinc
         Public transfTit As New EvtDesligInfoDesligTransfTit
         Public mudancaCPF As New EvtDesligInfoDesligMudancaCPF
-        Public qtdDiasInterm As String
-        <XmlIgnore()> Public qtdDiasIntermSpecified As Boolean
         Public verbasResc As New EvtDesligInfoDesligVerbasResc
         Public quarentena As New EvtDesligInfoDesligQuarentena
         <XmlElement("consigFGTS")> Public consigFGTS As EvtDesligInfoDesligConsigFGTS()
@@ -116,10 +116,10 @@ Namespace Global.HGeraXML.ns_evtDeslig
         Public tpInsc As String
         Public nrInsc As String
         Public codLotacao As String
-        Public infoAgNocivo As New EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoAgNocivo
-        Public infoSimples As New EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSimples
         <XmlElement("detVerbas")> Public detVerbas As EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotDetVerbas()
         <XmlElement("infoSaudeColet")> Public infoSaudeColet As TSaudeColDetOper()
+        Public infoAgNocivo As New EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoAgNocivo
+        Public infoSimples As New EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSimples
     End Class
 
     Public Class EvtDesligInfoDesligVerbasRescDmDevIdeADC
@@ -147,14 +147,14 @@ Namespace Global.HGeraXML.ns_evtDeslig
     End Class
 
     Public Class EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotDetVerbas
+        Public codRubr As String
+        Public ideTabRubr As String
         Public qtdRubr As Decimal
         <XmlIgnore()> Public qtdRubrSpecified As Boolean
         Public fatorRubr As Decimal
         <XmlIgnore()> Public fatorRubrSpecified As Boolean
         Public vrUnit As Decimal
         <XmlIgnore()> Public vrUnitSpecified As Boolean
-        Public codRubr As String
-        Public ideTabRubr As String
         Public vrRubr As Decimal
     End Class
 
@@ -188,14 +188,14 @@ Namespace Global.HGeraXML.ns_evtDeslig
     End Class
 
     Public Class EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodoIdeEstabLotDetVerbas
+        Public codRubr As String
+        Public ideTabRubr As String
         Public qtdRubr As Decimal
         <XmlIgnore()> Public qtdRubrSpecified As Boolean
         Public fatorRubr As Decimal
         <XmlIgnore()> Public fatorRubrSpecified As Boolean
         Public vrUnit As Decimal
         <XmlIgnore()> Public vrUnitSpecified As Boolean
-        Public codRubr As String
-        Public ideTabRubr As String
         Public vrRubr As Decimal
     End Class
 

@@ -42,8 +42,8 @@ Namespace Global.HGeraXML.ns_evtExpRisco
         <XmlElement("infoAmb")> Public infoAmb As EvtExpRiscoInfoExpRiscoInfoAmb()
         Public infoAtiv As New EvtExpRiscoInfoExpRiscoInfoAtiv
         <XmlElement("fatRisco")> Public fatRisco As EvtExpRiscoInfoExpRiscoFatRisco()
-        Public obs As New EvtExpRiscoInfoExpRiscoObs
         <XmlElement("respReg")> Public respReg As EvtExpRiscoInfoExpRiscoRespReg()
+        Public obs As New EvtExpRiscoInfoExpRiscoObs
     End Class
 
     Public Class EvtExpRiscoInfoExpRiscoInfoAmb
@@ -57,6 +57,7 @@ Namespace Global.HGeraXML.ns_evtExpRisco
 
     Public Class EvtExpRiscoInfoExpRiscoFatRisco
         Public codFatRis As String
+        Public dscFatRisc As String
         Public tpAval As String
         Public intConc As String
         <XmlIgnore()> Public intConcSpecified As Boolean
@@ -67,7 +68,6 @@ Namespace Global.HGeraXML.ns_evtExpRisco
         Public insalubridade As String
         Public periculosidade As String
         Public aposentEsp As String
-        Public dscFatRisc As String
         Public epcEpi As New EvtExpRiscoInfoExpRiscoFatRiscoEpcEpi
     End Class
 

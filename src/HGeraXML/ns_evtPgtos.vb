@@ -45,8 +45,8 @@ Namespace Global.HGeraXML.ns_evtPgtos
         Public dtPgto As String
         Public tpPgto As String
         Public indResBr As String
-        Public detPgtoBenPr As New EvtPgtosIdeBenefInfoPgtoDetPgtoBenPr
         <XmlElement("detPgtoFl")> Public detPgtoFl As EvtPgtosIdeBenefInfoPgtoDetPgtoFl()
+        Public detPgtoBenPr As New EvtPgtosIdeBenefInfoPgtoDetPgtoBenPr
         <XmlElement("detPgtoFer")> Public detPgtoFer As EvtPgtosIdeBenefInfoPgtoDetPgtoFer()
         <XmlElement("detPgtoAnt")> Public detPgtoAnt As EvtPgtosIdeBenefInfoPgtoDetPgtoAnt()
         Public idePgtoExt As New TNaoResid
@@ -89,39 +89,39 @@ Namespace Global.HGeraXML.ns_evtPgtos
     End Class
 
     Public Class TRubrCaixa
+        Public codRubr As String
+        Public ideTabRubr As String
         Public qtdRubr As Decimal
         <XmlIgnore()> Public qtdRubrSpecified As Boolean
         Public fatorRubr As Decimal
         <XmlIgnore()> Public fatorRubrSpecified As Boolean
         Public vrUnit As Decimal
         <XmlIgnore()> Public vrUnitSpecified As Boolean
-        Public codRubr As String
-        Public ideTabRubr As String
         Public vrRubr As Decimal
     End Class
 
     Public Class EvtPgtosIdeBenefInfoPgtoDetPgtoFlRetPgtoTot
+        Public codRubr As String
+        Public ideTabRubr As String
         Public qtdRubr As Decimal
         <XmlIgnore()> Public qtdRubrSpecified As Boolean
         Public fatorRubr As Decimal
         <XmlIgnore()> Public fatorRubrSpecified As Boolean
         Public vrUnit As Decimal
         <XmlIgnore()> Public vrUnitSpecified As Boolean
-        Public codRubr As String
-        Public ideTabRubr As String
         Public vrRubr As Decimal
         <XmlElement("penAlim")> Public penAlim As TPensaoAlim()
     End Class
 
     Public Class EvtPgtosIdeBenefInfoPgtoDetPgtoFerDetRubrFer
+        Public codRubr As String
+        Public ideTabRubr As String
         Public qtdRubr As Decimal
         <XmlIgnore()> Public qtdRubrSpecified As Boolean
         Public fatorRubr As Decimal
         <XmlIgnore()> Public fatorRubrSpecified As Boolean
         Public vrUnit As Decimal
         <XmlIgnore()> Public vrUnitSpecified As Boolean
-        Public codRubr As String
-        Public ideTabRubr As String
         Public vrRubr As Decimal
         <XmlElement("penAlim")> Public penAlim As TPensaoAlim()
     End Class

@@ -78,11 +78,11 @@ Namespace Global.HGeraXML.ns_evtRemun
     End Class
 
     Public Class EvtRemunDmDevIdeEstabLot
-        Public qtdDiasAv As String
-        <XmlIgnore()> Public qtdDiasAvSpecified As Boolean
         Public tpInsc As String
         Public nrInsc As String
         Public codLotacao As String
+        Public qtdDiasAv As String
+        <XmlIgnore()> Public qtdDiasAvSpecified As Boolean
         <XmlElement("remunPerApur")> Public remunPerApur As EvtRemunDmDevIdeEstabLotRemunPerApur()
     End Class
 
@@ -129,14 +129,14 @@ Namespace Global.HGeraXML.ns_evtRemun
     End Class
 
     Public Class TItemRemuneracao
+        Public codRubr As String
+        Public ideTabRubr As String
         Public qtdRubr As Decimal
         <XmlIgnore()> Public qtdRubrSpecified As Boolean
         Public fatorRubr As Decimal
         <XmlIgnore()> Public fatorRubrSpecified As Boolean
         Public vrUnit As Decimal
         <XmlIgnore()> Public vrUnitSpecified As Boolean
-        Public codRubr As String
-        Public ideTabRubr As String
         Public vrRubr As Decimal
     End Class
 
@@ -174,8 +174,8 @@ Namespace Global.HGeraXML.ns_evtRemun
         Public matricula As String
         Public indSimples As String
         <XmlIgnore()> Public indSimplesSpecified As Boolean
-        Public infoAgNocivo As New EvtRemunDmDevIdeADCIdePeriodoIdeEstabLotRemunPerAntInfoAgNocivo
         <XmlElement("itensRemun")> Public itensRemun As TItemRemuneracao()
+        Public infoAgNocivo As New EvtRemunDmDevIdeADCIdePeriodoIdeEstabLotRemunPerAntInfoAgNocivo
     End Class
 
     Public Class EvtRemunDmDevIdeADCIdePeriodoIdeEstabLotRemunPerAntInfoAgNocivo

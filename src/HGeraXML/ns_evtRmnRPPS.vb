@@ -77,14 +77,14 @@ Namespace Global.HGeraXML.ns_evtRmnRPPS
     End Class
 
     Public Class TItemRemunRPPS
+        Public codRubr As String
+        Public ideTabRubr As String
         Public qtdRubr As Decimal
         <XmlIgnore()> Public qtdRubrSpecified As Boolean
         Public fatorRubr As Decimal
         <XmlIgnore()> Public fatorRubrSpecified As Boolean
         Public vrUnit As Decimal
         <XmlIgnore()> Public vrUnitSpecified As Boolean
-        Public codRubr As String
-        Public ideTabRubr As String
         Public vrRubr As Decimal
     End Class
 

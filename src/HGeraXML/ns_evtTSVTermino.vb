@@ -55,9 +55,9 @@ Namespace Global.HGeraXML.ns_evtTSVTermino
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTerminoVerbasResc
+        <XmlElement("dmDev")> Public dmDev As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDev()
         <XmlElement("procJudTrab")> Public procJudTrab As EvtTSVTerminoInfoTSVTerminoVerbasRescProcJudTrab()
         Public infoMV As New EvtTSVTerminoInfoTSVTerminoVerbasRescInfoMV
-        <XmlElement("dmDev")> Public dmDev As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDev()
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTerminoQuarentena
@@ -92,20 +92,20 @@ Namespace Global.HGeraXML.ns_evtTSVTermino
         Public nrInsc As String
         Public codLotacao As String
         <XmlElement("detVerbas")> Public detVerbas As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotDetVerbas()
+        <XmlElement("infoSaudeColet")> Public infoSaudeColet As TSaudeColDetOper()
         Public infoAgNocivo As New EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoAgNocivo
         Public infoSimples As New EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSimples
-        <XmlElement("infoSaudeColet")> Public infoSaudeColet As TSaudeColDetOper()
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotDetVerbas
+        Public codRubr As String
+        Public ideTabRubr As String
         Public qtdRubr As Decimal
         <XmlIgnore()> Public qtdRubrSpecified As Boolean
         Public fatorRubr As Decimal
         <XmlIgnore()> Public fatorRubrSpecified As Boolean
         Public vrUnit As Decimal
         <XmlIgnore()> Public vrUnitSpecified As Boolean
-        Public codRubr As String
-        Public ideTabRubr As String
         Public vrRubr As Decimal
     End Class
 
