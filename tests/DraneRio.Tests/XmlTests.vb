@@ -1,14 +1,13 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Security.Cryptography.Xml
-Imports System.Windows.Forms
 Imports System.Xml
 Imports Xunit
+Imports DraneRio
 
-' The eSocial XML part: an event export writes one signed file per event into the XML folder,
-' the batch builder stays behind the licence check, and the signer refuses a certificate that is
-' not the branch's.
+' The eSocial XML part: an event export writes one signed file per event into the XML folder of
+' company parameter 4, and the signer refuses a certificate that is not the branch's. (The batch
+' builder's refusal without a licence is StartupTests.LoteSemLicencaERecusado.)
 Public Class XmlTests
 
     ' The throw-away A1 certificate (no password) that run.sh makes for the tests.
@@ -20,30 +19,34 @@ Public Class XmlTests
         Dim oDoc As New XmlDocument
         Dim oNs As XmlNamespaceManager
         Dim oAssinatura As SignedXml
-        Dim asJanelas As List(Of String)
 
-        sIniciaSessao()
-        sExecuta("DELETE FROM ESO_MONIT_SAU_TRAB WHERE CodEmpresa = ?", "1")
-        sExecuta("DELETE FROM ESO_MONIT_SAU_TRAB_EXAMES WHERE CodEmpresa = ?", "1")
+        Mdi()
+        sExecuta("DELETE FROM ESO_MONIT_SAU_TRAB WHERE CodEmpresa = ?", HSIS.CodEmpresa)
+        sExecuta("DELETE FROM ESO_MONIT_SAU_TRAB_EXAMES WHERE CodEmpresa = ?", HSIS.CodEmpresa)
         For Each sId As String In New String() {"ID1112223330001812024011510000000001", "ID1112223330001812024011510000000002"}
             sExecuta("INSERT INTO ESO_MONIT_SAU_TRAB (CodEmpresa, DataGeracao, HoraGeracao, Evento, idEvento, indRetificacao, tpAmb, procEmi, verProc, " &
                      "tpInscricao, nrInscricao, cpfTrab, ESTipoVinculo, matricula, tpASO, dtASO, resultadoASO, nomeMedico, nrCRM, ufCRM) " &
                      "VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
-                     "1", "2024-01-15", "10:00:00", "S-2220", sId, "1", "2", "1", "8.0", "1", "11222333", "12345678909", "1", "MAT01",
+                     HSIS.CodEmpresa, "2024-01-15", "10:00:00", "S-2220", sId, "1", "2", "1", "8.0", "1", "11222333", "12345678909", "1", "MAT01",
                      "0", "2024-01-10", "1", "ANA MEDICA", "12345", "SP")
         Next
         sExecuta("INSERT INTO ESO_MONIT_SAU_TRAB_EXAMES (CodEmpresa, DataGeracao, HoraGeracao, dtExame, procRealizado, ordemExame, indResultado) " &
-                 "VALUES (?, ?, ?, ?, ?, ?, ?)", "1", "2024-01-15", "10:00:00", "2024-01-10", "295", "1", "0")
+                 "VALUES (?, ?, ?, ?, ?, ?, ?)", HSIS.CodEmpresa, "2024-01-15", "10:00:00", "2024-01-10", "295", "1", "0")
+        sExecuta("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = ? AND EmpNroSequencial = 4", HSIS.CodEmpresa)
+        sExecuta("INSERT INTO ESO_PARAMETRO_EMPRESA (EmpCodEmpresa, EmpNroSequencial, EmpConteudoParam) VALUES (?, 4, ?)", HSIS.CodEmpresa, sPasta)
 
-        ' What the program loads on the company choice: company parameter 4 and the branch's certificate.
-        CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = sPasta
-        CR77LibWS_eSocial.gTipoAmbAtualeSocial = 2
-        CR77LibWS_eSocial.vSerialCertificado = ""
-        CR77LibWS_eSocial.vCaminhoCertificado = mCertificado
+        Mensagens.Clear()
+        NaTela(Sub()
+                   ' As the company choice loads them: the XML folder of company parameter 4 and the
+                   ' branch's certificate; then what the S-2220 screen's export runs.
+                   CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = CR77Lib.oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 4)
+                   CR77LibWS_eSocial.gTipoAmbAtualeSocial = 2
+                   CR77LibWS_eSocial.vSerialCertificado = ""
+                   CR77LibWS_eSocial.vCaminhoCertificado = mCertificado
+                   CR77LibWS_eSocial.pGeraXML2220("15/01/2024", "10:00:00", True)
+               End Sub)
 
-        asJanelas = fJanelas(Sub() CR77LibWS_eSocial.pGeraXML2220("15/01/2024", "10:00:00", False))
-
-        Assert.Empty(asJanelas)
+        Assert.Contains(Mensagens, Function(m) m.EndsWith("Arquivos XML gerados com sucesso em " & sPasta & " "))
         Assert.Equal(2, Directory.GetFiles(sPasta, "S2220_*.xml").Length)
         oDoc.PreserveWhitespace = True
         oDoc.Load(sPasta & "S2220_ID1112223330001812024011510000000001.xml")
@@ -64,24 +67,6 @@ Public Class XmlTests
     End Sub
 
     <Fact>
-    Public Sub GeracaoDeLote_SemLicenca_Recusa()
-        Dim sPastaXML As String = fPastaNova()
-        Dim sPastaLote As String = fPastaNova()
-        Dim asJanelas As List(Of String)
-
-        sIniciaSessao()
-        File.WriteAllText(sPastaXML & "S2220_ID1112223330001812024011510000000001.xml", "<eSocial/>")
-        CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = sPastaXML
-        CR77LibWS_eSocial.gCaminhoGeraLOTEeSocial = sPastaLote
-
-        asJanelas = fJanelas(Sub() CR77LibWS_eSocial.CR_77GeraLoteXML(False, ""))
-
-        Assert.Contains("Aviso: Licença de uso do Painel de Comunicação do eSocial inválida!", asJanelas)
-        Assert.True(File.Exists(sPastaXML & "S2220_ID1112223330001812024011510000000001.xml"))
-        Assert.Empty(Directory.GetFileSystemEntries(sPastaLote))
-    End Sub
-
-    <Fact>
     Public Sub Assinatura_ComSerialDeOutroCertificado_Recusa()
         Dim sArquivo As String = fPastaNova() & "S2220_ID1.xml"
         Dim oAssina As New HAssinaXML.ClsAssinaXML
@@ -90,15 +75,6 @@ Public Class XmlTests
 
         Assert.Equal(2S, oAssina.AssinarArquivo(sArquivo, "0A0B0C", mCertificado))
         Assert.Equal("<eSocial><evtMonit Id=""ID1""/></eSocial>", File.ReadAllText(sArquivo))
-    End Sub
-
-    Private Sub sIniciaSessao()
-        If HSIS.BDConexao Is Nothing Then
-            HSIS.BDConexao = New ADODB.Connection
-            HSIS.BDConexao.Open(Global.DraneRio.My.MySettings.Default.BDCnxString)
-        End If
-        HSIS.BDClasse = 3
-        HSIS.CodEmpresa = "1"
     End Sub
 
     Private Sub sExecuta(ByVal pSQL As String, ParamArray pValores() As String)
@@ -117,32 +93,6 @@ Public Class XmlTests
 
         Directory.CreateDirectory(sPasta)
         Return sPasta & Path.DirectorySeparatorChar
-    End Function
-
-    ' Runs pAcao, closing every message box it shows; returns them as "title: text".
-    Private Function fJanelas(ByVal pAcao As Action) As List(Of String)
-        Dim asVistas As New List(Of String)
-        Dim oRelogio As New Timer
-
-        oRelogio.Interval = 200
-        AddHandler oRelogio.Tick,
-            Sub()
-                For Each oForm As Form In Application.OpenForms
-                    If oForm.GetType().Name = "MessageBoxForm" Then
-                        Dim oTexto As FieldInfo = oForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                        asVistas.Add(oForm.Text & ": " & CStr(oTexto.GetValue(oForm)))
-                        oForm.Close()
-                        Exit For
-                    End If
-                Next
-            End Sub
-        oRelogio.Start()
-        Try
-            pAcao()
-        Finally
-            oRelogio.Stop()
-        End Try
-        Return asVistas
     End Function
 
 End Class
