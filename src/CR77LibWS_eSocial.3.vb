@@ -286,7 +286,7 @@ Partial Module CR77LibWS_eSocial
                     ' the source. DoEvents keeps the form responsive during the wait. On timeout a
                     ' message appears only when pExibe is set. In both cases the loop ends and the
                     ' source file is still deleted.
-                    z = Timer
+                    z = Timer6()
                     Do
 
                         If Dir(gCaminhoGeraLOTEeSocial & oNomeArquivoXML) <> "" Then
@@ -301,7 +301,7 @@ Partial Module CR77LibWS_eSocial
                         End If
 
                         DoEvents6()
-                        If Timer > z + 60 Then
+                        If Timer6() > z + 60 Then
                             If pExibe Then
                                 MsgBox("ATENÇÃO - Não foi possível gerar lote do arquivo " & (oNomeArquivoXML), vbInformation)
                                 Exit Do
