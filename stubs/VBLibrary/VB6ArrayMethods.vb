@@ -2,7 +2,8 @@
 ' VB6ArrayMethods: VB6 array statements. Arrays are 0-based underneath, so ReDim x(l To u)
 ' makes u + 1 elements and indexes l to u work; ReDim x(0 To -1) makes an empty array (UBound
 ' -1). Typed arrays keep their element type; an Object variable gets an array of the element
-' type it held before, or of Object.
+' type it held before, or of Object. As with VB6 arrays of a Type, new slots of a class with a public
+' parameterless constructor hold a new object, so arr(i).field = x works right after a ReDim.
 Namespace VBLibrary
 
     Public Module VB6ArrayMethods
@@ -14,14 +15,18 @@ Namespace VBLibrary
 
         Public Sub Redim6(Of T)(ByRef Arr As T(), ParamArray Bounds() As Integer)
             Arr = New T(UpperBound(Bounds)) {}
+            FillNew(Arr, 0)
         End Sub
 
         Public Sub Redim6(ByRef Arr As Object, ParamArray Bounds() As Integer)
             Arr = NewArray(ElementType(Arr), Bounds)
+            FillNew(Arr, 0)
         End Sub
 
         Public Sub RedimPreserve6(Of T)(ByRef Arr As T(), ParamArray Bounds() As Integer)
+            Dim n As Integer = If(Arr Is Nothing, 0, Arr.Length)
             Array.Resize(Arr, UpperBound(Bounds) + 1)
+            FillNew(Arr, n)
         End Sub
 
         Public Sub RedimPreserve6(ByRef Arr As Object, ParamArray Bounds() As Integer)
@@ -29,6 +34,7 @@ Namespace VBLibrary
             Dim fresh As Array = NewArray(ElementType(Arr), Bounds)
             If old IsNot Nothing AndAlso old.Rank = 1 AndAlso fresh.Rank = 1 Then Array.Copy(old, fresh, Math.Min(old.Length, fresh.Length))
             Arr = fresh
+            FillNew(fresh, If(old Is Nothing, 0, old.Length))
         End Sub
 
         ''' <summary>VB6 Erase of a fixed array: every element back to its empty value.</summary>
@@ -46,6 +52,17 @@ Namespace VBLibrary
             If Bounds Is Nothing OrElse Bounds.Length = 0 Then Err.Raise(5, "ReDim", "Invalid procedure call or argument")
             Return Math.Max(-1, If(Bounds.Length = 1, Bounds(0), Bounds(1)))
         End Function
+
+        ''' <summary>New objects in the one-dimensional slots from First on, for class elements.</summary>
+        Private Sub FillNew(ByVal Arr As Array, ByVal First As Integer)
+            If Arr Is Nothing OrElse Arr.Rank <> 1 Then Exit Sub
+            Dim t As Type = Arr.GetType().GetElementType()
+            If Not t.IsClass OrElse t Is GetType(String) OrElse t Is GetType(Object) OrElse t.IsArray OrElse t.IsAbstract OrElse GetType(System.ComponentModel.Component).IsAssignableFrom(t) Then Exit Sub
+            If t.GetConstructor(Type.EmptyTypes) Is Nothing Then Exit Sub
+            For i As Integer = First To Arr.Length - 1
+                If Arr.GetValue(i) Is Nothing Then Arr.SetValue(Activator.CreateInstance(t), i)
+            Next
+        End Sub
 
         Private Function ElementType(ByVal Arr As Object) As Type
             Dim old As Array = TryCast(Arr, Array)
