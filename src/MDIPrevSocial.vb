@@ -37,6 +37,7 @@ Partial Friend Class MDIPrevSocial
     Public mnueSocTabelas As VBLibrary.VB6ControlArray(Of VBLibrary.VB6Menu)
     Public mnueSocEventos As VBLibrary.VB6ControlArray(Of VBLibrary.VB6Menu)
     Public mnueSocMensal As VBLibrary.VB6ControlArray(Of VBLibrary.VB6Menu)
+    Public mnueSocBnfPrev As VBLibrary.VB6ControlArray(Of VBLibrary.VB6Menu)
     Public mnueSocialTipoEventosCadINI As VBLibrary.VB6ControlArray(Of VBLibrary.VB6Menu)
     Public mnuHistOpc As VBLibrary.VB6ControlArray(Of VBLibrary.VB6Menu)
     Public mnuRelatOpc As VBLibrary.VB6ControlArray(Of VBLibrary.VB6Menu)
