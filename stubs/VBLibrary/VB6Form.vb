@@ -68,6 +68,10 @@ Namespace VBLibrary
         Public Shadows Sub Show(ByVal Modal As Object, Optional ByVal OwnerForm As Object = Nothing)
             Dim dono As Form = TryCast(OwnerForm, Form)
             If Modal IsNot Nothing AndAlso CInt(Modal) <> 0 Then
+                ' The MDI child that was active gets its Activate back when the dialog is done, as
+                ' in VB6 (WinForms reactivates only the MDI form itself).
+                Dim mdiAtivo As VB6MdiForm = VB6MdiForm.Ativo
+                Dim filhoAtivo As VB6Form = If(mdiAtivo Is Nothing, Nothing, TryCast(mdiAtivo.ActiveMdiChild, VB6Form))
                 mDescarregado = False
                 If dono IsNot Nothing Then
                     MyBase.ShowDialog(dono)
@@ -76,6 +80,9 @@ Namespace VBLibrary
                 End If
                 ' Closed (not just hidden): like a VB6 Unload, the next use loads it anew.
                 If mDescarregado AndAlso Not IsDisposed Then Dispose()
+                If filhoAtivo IsNot Nothing AndAlso Not filhoAtivo.IsDisposed AndAlso filhoAtivo Is mdiAtivo.ActiveMdiChild Then
+                    filhoAtivo.DisparaActivate()
+                End If
                 Exit Sub
             End If
 

@@ -22,12 +22,18 @@ Namespace VBLibrary
             mButtons = New VB6Buttons(Me)
         End Sub
 
+        ' The Designer hands the ToolStrip over before it fills it: each button's Click is taken as
+        ' it is added.
         Public Property ToolStrip As ToolStrip
             Get
                 Return mToolStrip
             End Get
             Set(ByVal value As ToolStrip)
                 mToolStrip = value
+                If value Is Nothing Then Exit Property
+                For Each it As ToolStripItem In value.Items
+                    OuveBotao(it)
+                Next
             End Set
         End Property
 
@@ -43,9 +49,18 @@ Namespace VBLibrary
             End Get
         End Property
 
-        Private Sub mToolStrip_ItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs) Handles mToolStrip.ItemClicked
-            If TypeOf e.ClickedItem Is ToolStripSeparator Then Exit Sub
-            RaiseEvent ButtonClick(New VB6Button(e.ClickedItem))
+        Private Sub mToolStrip_ItemAdded(ByVal sender As Object, ByVal e As ToolStripItemEventArgs) Handles mToolStrip.ItemAdded
+            OuveBotao(e.Item)
+        End Sub
+
+        Private Sub OuveBotao(ByVal item As ToolStripItem)
+            If TypeOf item Is ToolStripSeparator Then Exit Sub
+            RemoveHandler item.Click, AddressOf Botao_Click
+            AddHandler item.Click, AddressOf Botao_Click
+        End Sub
+
+        Private Sub Botao_Click(ByVal sender As Object, ByVal e As EventArgs)
+            RaiseEvent ButtonClick(New VB6Button(DirectCast(sender, ToolStripItem)))
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
