@@ -18,6 +18,7 @@ Namespace VBLibrary
         Private mFechando As Boolean
         Private mFechaPorCodigo As Boolean
         Private mDescarregado As Boolean
+        Private mCarregado As Boolean
 
         ' The Designer of each form calls Me.ToolTip1.SetToolTip, so it exists before that runs.
         Protected ToolTip1 As ToolTip
@@ -27,6 +28,9 @@ Namespace VBLibrary
         Public Shadows Event Activate()
         Public Shadows Event KeyPress(ByRef KeyAscii As Short)
         Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
+        ' VB6 raises Resize only once the form is loaded: first right after Load, then on each
+        ' change of size (not while the Designer sizes the form).
+        Public Shadows Event Resize As EventHandler
 
         ' The form's own Sub New calls InitializeComponents; the base does not.
         Public Sub New()
@@ -142,6 +146,17 @@ Namespace VBLibrary
                 Case Else : Return 1
             End Select
         End Function
+
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            MyBase.OnLoad(e)
+            mCarregado = True
+            If Not IsDisposed Then RaiseEvent Resize(Me, EventArgs.Empty)
+        End Sub
+
+        Protected Overrides Sub OnResize(ByVal e As EventArgs)
+            MyBase.OnResize(e)
+            If mCarregado Then RaiseEvent Resize(Me, EventArgs.Empty)
+        End Sub
 
         Protected Overrides Sub OnActivated(ByVal e As EventArgs)
             MyBase.OnActivated(e)
