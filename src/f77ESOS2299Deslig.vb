@@ -107,7 +107,7 @@ Partial Class f77ESOS2299Deslig
     ''' subgroup, limited to the payrolls loaded in the vt arrays. The total is returned in pVlrSG
     ''' and True means the query ran.
     ''' </summary>
-    Private Function fBuscaVlrSubGrupo(pCodPessoa As Integer, pCompet As Integer, pGrupo As Integer, pSubGrupo As Integer, ByRef pVlrSG) As Boolean
+    Private Function fBuscaVlrSubGrupo(pCodPessoa As Integer, pCompet As Integer, pGrupo As Integer, pSubGrupo As Integer, ByRef pVlrSG As Object) As Boolean
 
         Dim SQL As String = ""
 
