@@ -19,88 +19,88 @@ Partial Friend Class f77Gfip8
 
         ' Every field is first set to its fixed width of blanks or zeros, so any field skipped by
         ' a later branch still has the right length.
-        Me.TD_Sefip410.sfp10TpReg.Value = "10"
-        Me.TD_Sefip410.sfp10TpInscr.Value = Space(1)
-        Me.TD_Sefip410.sfp10NrInscr.Value = Space(14)
-        Me.TD_Sefip410.sfp10Fill1.Value = Space(36)
-        Me.TD_Sefip410.sfp10NoEmp.Value = Space(40)
-        Me.TD_Sefip410.sfp10Lograd.Value = Space(50)
-        Me.TD_Sefip410.sfp10Bairro.Value = Space(20)
-        Me.TD_Sefip410.sfp10CdCep.Value = Space(8)
-        Me.TD_Sefip410.sfp10Cidade.Value = Space(20)
-        Me.TD_Sefip410.sfp10UF.Value = Space(2)
-        Me.TD_Sefip410.sfp10Telef.Value = Space(12)
-        Me.TD_Sefip410.sfp10IdAltEnder.Value = Space(1)
-        Me.TD_Sefip410.sfp10AtvEc.Value = Space(7)
-        Me.TD_Sefip410.sfp10IdAltAtvEc.Value = Space(1)
-        Me.TD_Sefip410.sfp10AliqSAT.Value = Space(2)
-        Me.TD_Sefip410.sfp10CdCen.Value = Space(1)
-        Me.TD_Sefip410.sfp10Simples.Value = Space(1)
-        Me.TD_Sefip410.sfp10FPAS.Value = Space(3)
-        Me.TD_Sefip410.sfp10Terc.Value = Space(4)
-        Me.TD_Sefip410.sfp10CodGPS.Value = Space(4)
-        Me.TD_Sefip410.sfp10IsencaoFilantr.Value = Space(5)
-        Me.TD_Sefip410.sfp10SalFam.Value = String6(15, "0")
-        Me.TD_Sefip410.sfp10SalMater.Value = String6(15, "0")
-        Me.TD_Sefip410.sfp10ContrDesc.Value = String6(15, "0")
-        Me.TD_Sefip410.sfp10IdVlrNP.Value = "0"
-        Me.TD_Sefip410.sfp10VlrDevPrev.Value = String6(14, "0")
-        Me.TD_Sefip410.sfp10Banco.Value = Space(3)
-        Me.TD_Sefip410.sfp10Agencia.Value = Space(4)
-        Me.TD_Sefip410.sfp10CtaCorrente.Value = Space(9)
-        Me.TD_Sefip410.sfp10Fill2.Value = String6(45, "0")
-        Me.TD_Sefip410.sfp10Fill3.Value = Space(4)
-        Me.TD_Sefip410.sfp10FinalLin.Value = "*"
-        Me.TD_Sefip410.sfp10TpReg.Value = "10"
+        Me.Reg10.sfp10TpReg.Value = "10"
+        Me.Reg10.sfp10TpInscr.Value = Space(1)
+        Me.Reg10.sfp10NrInscr.Value = Space(14)
+        Me.Reg10.sfp10Fill1.Value = Space(36)
+        Me.Reg10.sfp10NoEmp.Value = Space(40)
+        Me.Reg10.sfp10Lograd.Value = Space(50)
+        Me.Reg10.sfp10Bairro.Value = Space(20)
+        Me.Reg10.sfp10CdCep.Value = Space(8)
+        Me.Reg10.sfp10Cidade.Value = Space(20)
+        Me.Reg10.sfp10UF.Value = Space(2)
+        Me.Reg10.sfp10Telef.Value = Space(12)
+        Me.Reg10.sfp10IdAltEnder.Value = Space(1)
+        Me.Reg10.sfp10AtvEc.Value = Space(7)
+        Me.Reg10.sfp10IdAltAtvEc.Value = Space(1)
+        Me.Reg10.sfp10AliqSAT.Value = Space(2)
+        Me.Reg10.sfp10CdCen.Value = Space(1)
+        Me.Reg10.sfp10Simples.Value = Space(1)
+        Me.Reg10.sfp10FPAS.Value = Space(3)
+        Me.Reg10.sfp10Terc.Value = Space(4)
+        Me.Reg10.sfp10CodGPS.Value = Space(4)
+        Me.Reg10.sfp10IsencaoFilantr.Value = Space(5)
+        Me.Reg10.sfp10SalFam.Value = String6(15, "0")
+        Me.Reg10.sfp10SalMater.Value = String6(15, "0")
+        Me.Reg10.sfp10ContrDesc.Value = String6(15, "0")
+        Me.Reg10.sfp10IdVlrNP.Value = "0"
+        Me.Reg10.sfp10VlrDevPrev.Value = String6(14, "0")
+        Me.Reg10.sfp10Banco.Value = Space(3)
+        Me.Reg10.sfp10Agencia.Value = Space(4)
+        Me.Reg10.sfp10CtaCorrente.Value = Space(9)
+        Me.Reg10.sfp10Fill2.Value = String6(45, "0")
+        Me.Reg10.sfp10Fill3.Value = Space(4)
+        Me.Reg10.sfp10FinalLin.Value = "*"
+        Me.Reg10.sfp10TpReg.Value = "10"
 
         If (Me.opTpProc.Item(0).Value = True) Then
 
-            Me.TD_Sefip410.sfp10TpInscr.Value = tipo_inscr
+            Me.Reg10.sfp10TpInscr.Value = tipo_inscr
 
             ' When unchecked, the logged-in company's name is used. When checked, the name is
             ' looked up by the rmtCodEmpresa of the current row.
             If Me.chkGlobal.Value = 0 Then
 
-                Me.TD_Sefip410.sfp10NoEmp.Value = fElimMaiEsp(CR77LibLogin.HSIS.NomeEmpresa)
+                Me.Reg10.sfp10NoEmp.Value = fElimMaiEsp(CR77LibLogin.HSIS.NomeEmpresa)
 
             Else
 
                 ' Concatenating with "" turns a Null field into an empty string.
                 sNomeEmp = CR77Lib.oModObj.CR_fBuscaEmpNome(CStr("" & dsetrmo.Fields("rmtCodEmpresa").Value))
 
-                Me.TD_Sefip410.sfp10NoEmp.Value = fElimMaiEsp(sNomeEmp)
+                Me.Reg10.sfp10NoEmp.Value = fElimMaiEsp(sNomeEmp)
 
             End If
 
         Else
 
-            Me.TD_Sefip410.sfp10TpInscr.Value = tipoFilial
-            Me.TD_Sefip410.sfp10NoEmp.Value = fElimMaiEsp(NomeFilial & "")
+            Me.Reg10.sfp10TpInscr.Value = tipoFilial
+            Me.Reg10.sfp10NoEmp.Value = fElimMaiEsp(NomeFilial & "")
 
         End If
 
 
         ' Left-pads with zeros to 14 characters. A longer value loses its leftmost characters, so
         ' "123" becomes "00000000000123".
-        Me.TD_Sefip410.sfp10NrInscr.Value = Microsoft.VisualBasic.Right("00000000000000" & inscr_empr, 14)
-        Me.TD_Sefip410.sfp10Fill1.Value = String6(36, "0")
-        Me.TD_Sefip410.sfp10Lograd.Value = fElimMaiEsp(rua & " " & numero & " " & complem)
-        Me.TD_Sefip410.sfp10Bairro.Value = fElimMaiEsp(bairro)
-        Me.TD_Sefip410.sfp10CdCep.Value = cep
-        Me.TD_Sefip410.sfp10Cidade.Value = fElimMaiEsp(cidade)
-        Me.TD_Sefip410.sfp10UF.Value = estado
-        Me.TD_Sefip410.sfp10Telef.Value = Telefone
+        Me.Reg10.sfp10NrInscr.Value = Microsoft.VisualBasic.Right("00000000000000" & inscr_empr, 14)
+        Me.Reg10.sfp10Fill1.Value = String6(36, "0")
+        Me.Reg10.sfp10Lograd.Value = fElimMaiEsp(rua & " " & numero & " " & complem)
+        Me.Reg10.sfp10Bairro.Value = fElimMaiEsp(bairro)
+        Me.Reg10.sfp10CdCep.Value = cep
+        Me.Reg10.sfp10Cidade.Value = fElimMaiEsp(cidade)
+        Me.Reg10.sfp10UF.Value = estado
+        Me.Reg10.sfp10Telef.Value = Telefone
 
         ' When checked, both change flags are forced to "N" and the stored flags are ignored.
         If Me.chkRec13Sal.Value = 1 Then
-            Me.TD_Sefip410.sfp10IdAltEnder.Value = "N"
-            Me.TD_Sefip410.sfp10IdAltAtvEc.Value = "N"
+            Me.Reg10.sfp10IdAltEnder.Value = "N"
+            Me.Reg10.sfp10IdAltAtvEc.Value = "N"
         Else
-            Me.TD_Sefip410.sfp10IdAltEnder.Value = alt_ender
-            Me.TD_Sefip410.sfp10IdAltAtvEc.Value = alt_CNAE
+            Me.Reg10.sfp10IdAltEnder.Value = alt_ender
+            Me.Reg10.sfp10IdAltAtvEc.Value = alt_CNAE
         End If
 
-        Me.TD_Sefip410.sfp10AtvEc.Value = Microsoft.VisualBasic.Right("       " & cod_ativ, 7)
+        Me.Reg10.sfp10AtvEc.Value = Microsoft.VisualBasic.Right("       " & cod_ativ, 7)
         ' For the listed codes, the rate keeps the two blanks set at the start.
         Select Case CStr(txCodRec.Text)
             Case "145", "307", "317", "327", "337", "345", "640", "660"
@@ -111,16 +111,16 @@ Partial Friend Class f77Gfip8
 
                     ' Takes the first and last character of the "0.0" format, dropping the point,
                     ' so a formatted "2.0" becomes "20".
-                    Me.TD_Sefip410.sfp10AliqSAT.Value = Microsoft.VisualBasic.Left(Format6(CR77Lib.oLib.CR_fFormataValor(CR77Lib.IsDBNullToDouble(dsetrmo.Fields("grpAliqSAT").Value)), "0.0"), 1) & Microsoft.VisualBasic.Right(Format6(CR77Lib.oLib.CR_fFormataValor(CR77Lib.IsDBNullToDouble(dsetrmo.Fields("grpAliqSAT").Value)), "0.0"), 1)
+                    Me.Reg10.sfp10AliqSAT.Value = Microsoft.VisualBasic.Left(Format6(CR77Lib.oLib.CR_fFormataValor(CR77Lib.IsDBNullToDouble(dsetrmo.Fields("grpAliqSAT").Value)), "0.0"), 1) & Microsoft.VisualBasic.Right(Format6(CR77Lib.oLib.CR_fFormataValor(CR77Lib.IsDBNullToDouble(dsetrmo.Fields("grpAliqSAT").Value)), "0.0"), 1)
 
                 End If
 
         End Select
 
-        Me.TD_Sefip410.sfp10CdCen.Value = cod_central
-        Me.TD_Sefip410.sfp10Simples.Value = simples
-        Me.TD_Sefip410.sfp10FPAS.Value = "" & dsetrmo.Fields("grpCodFPAS").Value
-        Me.TD_Sefip410.sfp10Terc.Value = "" & dsetrmo.Fields("grpCodTerceiros").Value
+        Me.Reg10.sfp10CdCen.Value = cod_central
+        Me.Reg10.sfp10Simples.Value = simples
+        Me.Reg10.sfp10FPAS.Value = "" & dsetrmo.Fields("grpCodFPAS").Value
+        Me.Reg10.sfp10Terc.Value = "" & dsetrmo.Fields("grpCodTerceiros").Value
 
         ' Only these codes get a payment code. It comes from the row if it is not blank, otherwise
         ' from the text box, and is right-aligned in 4 characters.
@@ -129,11 +129,11 @@ Partial Friend Class f77Gfip8
 
                 If Not IsDBNull(dsetrmo.Fields("grpCodPgGPS").Value) AndAlso Trim(dsetrmo.Fields("grpCodPgGPS").Value) <> "" Then
 
-                    Me.TD_Sefip410.sfp10CodGPS.Value = Microsoft.VisualBasic.Right("    " & Trim(dsetrmo.Fields("grpCodPgGPS").Value), 4)
+                    Me.Reg10.sfp10CodGPS.Value = Microsoft.VisualBasic.Right("    " & Trim(dsetrmo.Fields("grpCodPgGPS").Value), 4)
 
                 Else
 
-                    Me.TD_Sefip410.sfp10CodGPS.Value = Microsoft.VisualBasic.Right("    " & txCodPagto.Text, 4)
+                    Me.Reg10.sfp10CodGPS.Value = Microsoft.VisualBasic.Right("    " & txCodPagto.Text, 4)
 
                 End If
 
@@ -150,23 +150,23 @@ Partial Friend Class f77Gfip8
 
                 ' Takes three integer and two decimal digits without the point, so 12.5 gives
                 ' "012.50", which becomes "01250".
-                Me.TD_Sefip410.sfp10IsencaoFilantr.Value = Microsoft.VisualBasic.Left(Format6(valor, "000.00"), 3) & Microsoft.VisualBasic.Right(Format6(valor, "000.00"), 2)
+                Me.Reg10.sfp10IsencaoFilantr.Value = Microsoft.VisualBasic.Left(Format6(valor, "000.00"), 3) & Microsoft.VisualBasic.Right(Format6(valor, "000.00"), 2)
 
             End If
 
         End If
 
-        Me.TD_Sefip410.sfp10SalFam.Value = String6(15, "0")
-        Me.TD_Sefip410.sfp10SalMater.Value = String6(15, "0")
-        Me.TD_Sefip410.sfp10ContrDesc.Value = String6(15, "0")
-        Me.TD_Sefip410.sfp10IdVlrNP.Value = "0"
-        Me.TD_Sefip410.sfp10VlrDevPrev.Value = String6(14, "0")
-        Me.TD_Sefip410.sfp10Banco.Value = Space(3)
-        Me.TD_Sefip410.sfp10Agencia.Value = Space(4)
-        Me.TD_Sefip410.sfp10CtaCorrente.Value = Space(9)
-        Me.TD_Sefip410.sfp10Fill2.Value = String6(45, "0")
-        Me.TD_Sefip410.sfp10Fill3.Value = Space(4)
-        Me.TD_Sefip410.sfp10FinalLin.Value = "*"
+        Me.Reg10.sfp10SalFam.Value = String6(15, "0")
+        Me.Reg10.sfp10SalMater.Value = String6(15, "0")
+        Me.Reg10.sfp10ContrDesc.Value = String6(15, "0")
+        Me.Reg10.sfp10IdVlrNP.Value = "0"
+        Me.Reg10.sfp10VlrDevPrev.Value = String6(14, "0")
+        Me.Reg10.sfp10Banco.Value = Space(3)
+        Me.Reg10.sfp10Agencia.Value = Space(4)
+        Me.Reg10.sfp10CtaCorrente.Value = Space(9)
+        Me.Reg10.sfp10Fill2.Value = String6(45, "0")
+        Me.Reg10.sfp10Fill3.Value = Space(4)
+        Me.Reg10.sfp10FinalLin.Value = "*"
 
 
         fGeraReg10I = 0

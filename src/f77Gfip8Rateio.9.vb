@@ -21,94 +21,94 @@ Friend Partial Class f77Gfip8Rateio
 		On Error GoTo Trata_Erro
 
 		' Preenchendo o registro Tipo 10:
-		TD_Sefip410.sfp10TpReg.Value = "10" 'Literal "10" para identificar registro 10
+		Reg10.sfp10TpReg.Value = "10" 'Literal "10" para identificar registro 10
 		' Every field is first reset to blanks or zeros, because later steps fill some fields only
 		' under conditions. A field that is skipped then keeps this default instead of a value
 		' from an earlier record.
-		TD_Sefip410.sfp10TpInscr.Value = Space(1) 'Tipo de inscrição
-		TD_Sefip410.sfp10NrInscr.Value = Space(14) 'Raiz do CGC ou CPF titular
-		TD_Sefip410.sfp10Fill1.Value = Space(36) 'Zeros
-		TD_Sefip410.sfp10NoEmp.Value = Space(40) 'Nome da empresa
-		TD_Sefip410.sfp10Lograd.Value = Space(50) 'Logradouro
-		TD_Sefip410.sfp10Bairro.Value = Space(20) 'Bairro
-		TD_Sefip410.sfp10CdCep.Value = Space(8) 'Cep
-		TD_Sefip410.sfp10Cidade.Value = Space(20) 'Cidade
-		TD_Sefip410.sfp10UF.Value = Space(2) 'Estado
-		TD_Sefip410.sfp10Telef.Value = Space(12) 'Telefone
+		Reg10.sfp10TpInscr.Value = Space(1) 'Tipo de inscrição
+		Reg10.sfp10NrInscr.Value = Space(14) 'Raiz do CGC ou CPF titular
+		Reg10.sfp10Fill1.Value = Space(36) 'Zeros
+		Reg10.sfp10NoEmp.Value = Space(40) 'Nome da empresa
+		Reg10.sfp10Lograd.Value = Space(50) 'Logradouro
+		Reg10.sfp10Bairro.Value = Space(20) 'Bairro
+		Reg10.sfp10CdCep.Value = Space(8) 'Cep
+		Reg10.sfp10Cidade.Value = Space(20) 'Cidade
+		Reg10.sfp10UF.Value = Space(2) 'Estado
+		Reg10.sfp10Telef.Value = Space(12) 'Telefone
 
-		TD_Sefip410.sfp10IdAltEnder.Value = Space(1) 'Identificador de alteração do endereço
-		TD_Sefip410.sfp10AtvEc.Value = Space(7) 'Atividade econômica
-		TD_Sefip410.sfp10IdAltAtvEc.Value = Space(1) 'Indicador de alteração de CNAE
-		TD_Sefip410.sfp10AliqSAT.Value = Space(2) 'Aliquota SAT
-		TD_Sefip410.sfp10CdCen.Value = Space(1) 'Código centralizador
-		TD_Sefip410.sfp10Simples.Value = Space(1) 'Microempresa /Simples
-		TD_Sefip410.sfp10FPAS.Value = Space(3) 'Código FPAS
-		TD_Sefip410.sfp10Terc.Value = Space(4) 'Código terceiros
-		TD_Sefip410.sfp10CodGPS.Value = Space(4) 'Código GPS
-		TD_Sefip410.sfp10IsencaoFilantr.Value = Space(5) 'Isenção Filantropia
-		TD_Sefip410.sfp10SalFam.Value = String6(15, "0") 'Salário Família
-		TD_Sefip410.sfp10SalMater.Value = String6(15, "0") 'Salário Maternidade
-		TD_Sefip410.sfp10ContrDesc.Value = String6(15, "0") 'Contribuição descontada
-		TD_Sefip410.sfp10IdVlrNP.Value = "0" 'Identificador de valor a compensar na competência atual ou futura.
-		TD_Sefip410.sfp10VlrDevPrev.Value = String6(14, "0") 'Parcela valor da compensação/devolução ao FAT
-		TD_Sefip410.sfp10Banco.Value = Space(3) 'Código do banco
-		TD_Sefip410.sfp10Agencia.Value = Space(4) 'Código da agência
-		TD_Sefip410.sfp10CtaCorrente.Value = Space(9) 'Código da Conta Corrente
-		TD_Sefip410.sfp10Fill2.Value = String6(45, "0") 'Preenchimento com zeros
-		TD_Sefip410.sfp10Fill3.Value = Space(4) 'Preenchimento com brancos
-		TD_Sefip410.sfp10FinalLin.Value = "*" 'final da linha
+		Reg10.sfp10IdAltEnder.Value = Space(1) 'Identificador de alteração do endereço
+		Reg10.sfp10AtvEc.Value = Space(7) 'Atividade econômica
+		Reg10.sfp10IdAltAtvEc.Value = Space(1) 'Indicador de alteração de CNAE
+		Reg10.sfp10AliqSAT.Value = Space(2) 'Aliquota SAT
+		Reg10.sfp10CdCen.Value = Space(1) 'Código centralizador
+		Reg10.sfp10Simples.Value = Space(1) 'Microempresa /Simples
+		Reg10.sfp10FPAS.Value = Space(3) 'Código FPAS
+		Reg10.sfp10Terc.Value = Space(4) 'Código terceiros
+		Reg10.sfp10CodGPS.Value = Space(4) 'Código GPS
+		Reg10.sfp10IsencaoFilantr.Value = Space(5) 'Isenção Filantropia
+		Reg10.sfp10SalFam.Value = String6(15, "0") 'Salário Família
+		Reg10.sfp10SalMater.Value = String6(15, "0") 'Salário Maternidade
+		Reg10.sfp10ContrDesc.Value = String6(15, "0") 'Contribuição descontada
+		Reg10.sfp10IdVlrNP.Value = "0" 'Identificador de valor a compensar na competência atual ou futura.
+		Reg10.sfp10VlrDevPrev.Value = String6(14, "0") 'Parcela valor da compensação/devolução ao FAT
+		Reg10.sfp10Banco.Value = Space(3) 'Código do banco
+		Reg10.sfp10Agencia.Value = Space(4) 'Código da agência
+		Reg10.sfp10CtaCorrente.Value = Space(9) 'Código da Conta Corrente
+		Reg10.sfp10Fill2.Value = String6(45, "0") 'Preenchimento com zeros
+		Reg10.sfp10Fill3.Value = Space(4) 'Preenchimento com brancos
+		Reg10.sfp10FinalLin.Value = "*" 'final da linha
 
 		' Preenchendo o registro Tipo 10:
-		TD_Sefip410.sfp10TpReg.Value = "10" 'Literal "10" para identificar registro 10
+		Reg10.sfp10TpReg.Value = "10" 'Literal "10" para identificar registro 10
 
 		If opTpProc(0).Value Then
 
 			' Matriz
-			TD_Sefip410.sfp10TpInscr.Value = tipo_inscr 'Tipo de inscrição
+			Reg10.sfp10TpInscr.Value = tipo_inscr 'Tipo de inscrição
 
 			' With global processing off, the name comes from the logged-in company. With it on,
 			' the name comes from the company of the current row.
 			If chkGlobal.Value = VBRUN.CheckBoxConstants.vbUnchecked Then
 				' Processamento global OFF
-				TD_Sefip410.sfp10NoEmp.Value = fElimMaiEsp(CR77LibLogin.HSIS.NomeEmpresa) 'Nome da empresa
+				Reg10.sfp10NoEmp.Value = fElimMaiEsp(CR77LibLogin.HSIS.NomeEmpresa) 'Nome da empresa
 			Else
 				' Processamento global ON
 				nomeEmpresa = CR77Lib.oModObj.CR_fBuscaEmpNome("" & dsetrmo.Fields("rmtCodEmpresa").Value)
-				TD_Sefip410.sfp10NoEmp.Value = fElimMaiEsp(nomeEmpresa) 'Nome da empresa
+				Reg10.sfp10NoEmp.Value = fElimMaiEsp(nomeEmpresa) 'Nome da empresa
 			End If
 
 		Else
 
 			' Filial:
-			TD_Sefip410.sfp10TpInscr.Value = tipoFilial 'Tipo de inscrição
-			TD_Sefip410.sfp10NoEmp.Value = fElimMaiEsp(NomeFilial & "") 'Nome da empresa
+			Reg10.sfp10TpInscr.Value = tipoFilial 'Tipo de inscrição
+			Reg10.sfp10NoEmp.Value = fElimMaiEsp(NomeFilial & "") 'Nome da empresa
 		End If
 
 		' This pads with zeros on the left to 14 characters, so "123" becomes "00000000000123". A
 		' longer value keeps only its last 14 characters.
-		TD_Sefip410.sfp10NrInscr.Value = Right("00000000000000" & inscr_empr, 14) 'Raiz do CGC ou CPF titular
-		TD_Sefip410.sfp10Fill1.Value = String6(36, "0") 'Zeros
-		TD_Sefip410.sfp10Lograd.Value = fElimMaiEsp(rua & " " & numero & " " & complem) 'Logradouro
-		TD_Sefip410.sfp10Bairro.Value = fElimMaiEsp(bairro) 'Bairro
-		TD_Sefip410.sfp10CdCep.Value = cep 'Cep
-		TD_Sefip410.sfp10Cidade.Value = fElimMaiEsp(cidade) 'Cidade
-		TD_Sefip410.sfp10UF.Value = estado 'Estado
-		TD_Sefip410.sfp10Telef.Value = telefone 'Telefone
+		Reg10.sfp10NrInscr.Value = Right("00000000000000" & inscr_empr, 14) 'Raiz do CGC ou CPF titular
+		Reg10.sfp10Fill1.Value = String6(36, "0") 'Zeros
+		Reg10.sfp10Lograd.Value = fElimMaiEsp(rua & " " & numero & " " & complem) 'Logradouro
+		Reg10.sfp10Bairro.Value = fElimMaiEsp(bairro) 'Bairro
+		Reg10.sfp10CdCep.Value = cep 'Cep
+		Reg10.sfp10Cidade.Value = fElimMaiEsp(cidade) 'Cidade
+		Reg10.sfp10UF.Value = estado 'Estado
+		Reg10.sfp10Telef.Value = telefone 'Telefone
 
 		' Rateio Ferias 13 Salario
 		If chkRec13Sal.Value = VBRUN.CheckBoxConstants.vbChecked Then
 			' With holiday and 13th-salary apportionment checked, both change flags are always
 			' "N", whatever was loaded.
-			TD_Sefip410.sfp10IdAltEnder.Value = "N" 'Identificador de alteração do endereço
-			TD_Sefip410.sfp10IdAltAtvEc.Value = "N" 'Indicador de alteração de CNAE
+			Reg10.sfp10IdAltEnder.Value = "N" 'Identificador de alteração do endereço
+			Reg10.sfp10IdAltAtvEc.Value = "N" 'Indicador de alteração de CNAE
 		Else
-			TD_Sefip410.sfp10IdAltEnder.Value = alt_ender 'Identificador de alteração do endereço
-			TD_Sefip410.sfp10IdAltAtvEc.Value = alt_CNAE 'Indicador de alteração de CNAE
+			Reg10.sfp10IdAltEnder.Value = alt_ender 'Identificador de alteração do endereço
+			Reg10.sfp10IdAltAtvEc.Value = alt_CNAE 'Indicador de alteração de CNAE
 		End If
 
 		' The code is right-justified in seven characters with spaces. A longer code keeps only
 		' its last seven.
-		TD_Sefip410.sfp10AtvEc.Value = Right("       " & cod_ativ, 7) 'Atividade econômica
+		Reg10.sfp10AtvEc.Value = Right("       " & cod_ativ, 7) 'Atividade econômica
 
 		' These collection codes leave the SAT rate blank. A null rate also leaves it blank.
 		Select Case Me.txCodRec.Text
@@ -118,14 +118,14 @@ Friend Partial Class f77Gfip8Rateio
 				If Not IsDBNull(dsetrmo.Fields("grpAliqSAT").Value) Then
 					' The rate is formatted with one decimal, and its first and last characters
 					' are joined without the point. For example, 3 gives "3.0" and then "30".
-					TD_Sefip410.sfp10AliqSAT.Value = String.Concat(Left(Format6(CR77Lib.oLib.CR_fFormataValor(CR77Lib.IsDBNullToDouble(dsetrmo.Fields("grpAliqSAT").Value)), "0.0", 0, 0), 1), Right(Format6(CR77Lib.oLib.CR_fFormataValor(CR77Lib.IsDBNullToDouble(dsetrmo.Fields("grpAliqSAT").Value)), "0.0", 0, 0), 1))  'Aliquota SAt
+					Reg10.sfp10AliqSAT.Value = String.Concat(Left(Format6(CR77Lib.oLib.CR_fFormataValor(CR77Lib.IsDBNullToDouble(dsetrmo.Fields("grpAliqSAT").Value)), "0.0", 0, 0), 1), Right(Format6(CR77Lib.oLib.CR_fFormataValor(CR77Lib.IsDBNullToDouble(dsetrmo.Fields("grpAliqSAT").Value)), "0.0", 0, 0), 1))  'Aliquota SAt
 				End If
 		End Select
 
-		TD_Sefip410.sfp10CdCen.Value = cod_central 'Código centralizador
-		TD_Sefip410.sfp10Simples.Value = simples 'Microempresa /Simples
-		TD_Sefip410.sfp10FPAS.Value = "" & dsetrmo.Fields("grpCodFPAS").Value 'Código FPAS
-		TD_Sefip410.sfp10Terc.Value = "" & dsetrmo.Fields("grpCodTerceiros").Value 'Código terceiros
+		Reg10.sfp10CdCen.Value = cod_central 'Código centralizador
+		Reg10.sfp10Simples.Value = simples 'Microempresa /Simples
+		Reg10.sfp10FPAS.Value = "" & dsetrmo.Fields("grpCodFPAS").Value 'Código FPAS
+		Reg10.sfp10Terc.Value = "" & dsetrmo.Fields("grpCodTerceiros").Value 'Código terceiros
 
 		' Only these collection codes carry a GPS payment code. Any other code keeps four blanks.
 		Select Case Me.txCodRec.Text
@@ -134,12 +134,12 @@ Friend Partial Class f77Gfip8Rateio
 					If Trim(dsetrmo.Fields("grpCodPgGPS").Value) <> "" Then
 						' The stored code is right-justified to four characters. When it is null
 						' or blank, the typed payment code is used instead.
-						TD_Sefip410.sfp10CodGPS.Value = Right("    " & Trim(dsetrmo.Fields("grpCodPgGPS").Value), 4) 'Código de Pagamento
+						Reg10.sfp10CodGPS.Value = Right("    " & Trim(dsetrmo.Fields("grpCodPgGPS").Value), 4) 'Código de Pagamento
 					Else
-						TD_Sefip410.sfp10CodGPS.Value = Right("    " & Me.txCodPagto.Text, 4) 'Código de Pagamento
+						Reg10.sfp10CodGPS.Value = Right("    " & Me.txCodPagto.Text, 4) 'Código de Pagamento
 					End If
 				Else
-					TD_Sefip410.sfp10CodGPS.Value = Right("    " & Me.txCodPagto.Text, 4) 'Código de Pagamento
+					Reg10.sfp10CodGPS.Value = Right("    " & Me.txCodPagto.Text, 4) 'Código de Pagamento
 				End If
 		End Select
 
@@ -149,23 +149,23 @@ Friend Partial Class f77Gfip8Rateio
 				' The value is formatted as "000.00", and the point is dropped to fit the
 				' five-character field. For example, 12.5 gives "012.50" and then "01250". A null
 				' or zero value leaves five blanks.
-				TD_Sefip410.sfp10IsencaoFilantr.Value = String.Concat(Left(Format6(valor, "000.00", 0, 0), 3), Right(Format6(valor, "000.00", 0, 0), 2)) 'Isenção Filantropia
+				Reg10.sfp10IsencaoFilantr.Value = String.Concat(Left(Format6(valor, "000.00", 0, 0), 3), Right(Format6(valor, "000.00", 0, 0), 2)) 'Isenção Filantropia
 			End If
 		End If
 
 
 		' These fields are never taken from data and always carry these defaults.
-		TD_Sefip410.sfp10SalFam.Value = String6(15, "0") 'Salário Família
-		TD_Sefip410.sfp10SalMater.Value = String6(15, "0") 'Salário Maternidade
-		TD_Sefip410.sfp10ContrDesc.Value = String6(15, "0") 'Contribuição descontada
-		TD_Sefip410.sfp10IdVlrNP.Value = "0" 'Identificador de valor a compensar na competência atual ou futura.
-		TD_Sefip410.sfp10VlrDevPrev.Value = String6(14, "0") 'Parcela valor da compensação/devolução ao FAT
-		TD_Sefip410.sfp10Banco.Value = Space(3) 'Código do banco
-		TD_Sefip410.sfp10Agencia.Value = Space(4) 'Código da agência
-		TD_Sefip410.sfp10CtaCorrente.Value = Space(9) 'Código da Conta Corrente
-		TD_Sefip410.sfp10Fill2.Value = String6(45, "0") 'Preenchimento com zeros
-		TD_Sefip410.sfp10Fill3.Value = Space(4) 'Preenchimento com brancos
-		TD_Sefip410.sfp10FinalLin.Value = "*" 'final da linha
+		Reg10.sfp10SalFam.Value = String6(15, "0") 'Salário Família
+		Reg10.sfp10SalMater.Value = String6(15, "0") 'Salário Maternidade
+		Reg10.sfp10ContrDesc.Value = String6(15, "0") 'Contribuição descontada
+		Reg10.sfp10IdVlrNP.Value = "0" 'Identificador de valor a compensar na competência atual ou futura.
+		Reg10.sfp10VlrDevPrev.Value = String6(14, "0") 'Parcela valor da compensação/devolução ao FAT
+		Reg10.sfp10Banco.Value = Space(3) 'Código do banco
+		Reg10.sfp10Agencia.Value = Space(4) 'Código da agência
+		Reg10.sfp10CtaCorrente.Value = Space(9) 'Código da Conta Corrente
+		Reg10.sfp10Fill2.Value = String6(45, "0") 'Preenchimento com zeros
+		Reg10.sfp10Fill3.Value = Space(4) 'Preenchimento com brancos
+		Reg10.sfp10FinalLin.Value = "*" 'final da linha
 
 		fGeraReg10I = 0
 
