@@ -26,7 +26,7 @@ Partial Friend Class f77Gfip8Rateio
 		' Every field is first reset to its blank or zero-filled width. Fields the branches below
 		' skip, such as the FGTS option date for other categories or a null registration number,
 		' then keep the layout width instead of the previous worker's value.
-		With TD_Sefip430
+		With Reg30
 			'Tipo de registro
 			.sfp30TpReg.Value = "30"
 			'Tipo inscrição
@@ -110,7 +110,7 @@ Partial Friend Class f77Gfip8Rateio
 		
 		
 		
-		With TD_Sefip430
+		With Reg30
 			
 			
 			'Tipo de registro
