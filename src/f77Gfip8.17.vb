@@ -10,8 +10,9 @@ Partial Friend Class f77Gfip8
 
 	''' <summary>
 	''' Generates the SEFIP file of the competence. Phase 1 gathers, per company, the workers of the
-	''' marked payrolls into REMAG_TRAB (dsetmte: registrations and the month's movements), with the
-	''' GPS group, service taker and employer registration of each. Phase 2 reads them back joined
+	''' marked payrolls in the branches of the chosen SEFIP branch group into REMAG_TRAB (dsetmte:
+	''' registrations and the month's movements), with the GPS group, service taker and employer
+	''' registration of each. Phase 2 reads them back joined
 	''' with the personnel register (dsetrmo) by branch and service taker, with each worker's last
 	''' reported data (dsetrml, REMAG_LOG) and employment data (dsetpff), and runs the record
 	''' builders, which save the lines through oSefip. The lines are then written to the file the
@@ -194,6 +195,9 @@ LoopEmp:
 
 		iRet = fPesqPrRmgEmp()
 		If iRet = -1 Then GoTo FimProc
+		' The branches of the SEFIP branch group chosen (branch parameter 6) go into the file.
+		iRet = fPesqFilGrp(cbGrpFil.Text)
+		If iRet = -1 Then GoTo FimProc
 		If chkProcUnif.Value = VBRUN.CheckBoxConstants.vbChecked Then
 			iRet = fMontaProcUnif()
 			If iRet = -1 Then GoTo FimProc
@@ -266,6 +270,11 @@ LoopEmp:
 				If iRet = -1 Then GoTo FimProc
 				If iRet = -2 Then GoTo ProxTrab
 
+				bSeleciona = False
+				For iLoop = 1 To VB6ArrayMethods.UBound6(vtFilial, 1)
+					If CShort(vtFilial(iLoop)) = gpaNroFilial Then bSeleciona = True
+				Next iLoop
+				If Not bSeleciona Then GoTo ProxTrab
 				bSeleciona = (VB6ArrayMethods.UBound6(vFilial, 1) = 0)
 				For iLoop = 1 To VB6ArrayMethods.UBound6(vFilial, 1)
 					If vFilial(iLoop) = gpaNroFilial Then bSeleciona = True

@@ -9,15 +9,15 @@ Partial Friend Class f77Gfip8Rateio
 	Inherits VBLibrary.VB6Form
 
 	''' <summary>
-	''' Generates the SEFIP file of the competence with each worker's pay apportioned. Phase 1 takes
-	''' the company's workers (dsetmteI) and, per worker, the branches and lotações of the
-	''' apportionment of the competence (dsetext, RATEIO_LOTAC) with the GPS group of each lotação
-	''' (dsetmteG): by lotação (module option 6/8 = 1) the worker gets one REMAG_TRAB_RATEIO row per
-	''' service taker and REMAG_TRAB_LOTAC keeps which taker each lotação goes to; by GPS, one row
-	''' per GPS group. Phase 2 reads the rows back joined with the personnel register (dsetrmo) by
-	''' branch and service taker, with the worker's last reported data (dsetrml) and employment data
-	''' (dsetpff), and runs the record builders, which save the lines through oSefip. The lines are
-	''' then written to the file the save dialog names, in the order of their key.
+	''' Generates the SEFIP file of the competence with each worker's pay apportioned. Phase 1 takes the
+	''' company's workers (dsetmteI) and, per worker, the branches (of the chosen SEFIP branch group)
+	''' and lotações of the apportionment of the competence (dsetext, RATEIO_LOTAC) with the GPS group
+	''' of each lotação (dsetmteG): by lotação (module option 6/8 = 1) the worker gets one
+	''' REMAG_TRAB_RATEIO row per service taker and REMAG_TRAB_LOTAC keeps which taker each lotação goes
+	''' to; by GPS, one row per GPS group. Phase 2 reads the rows back joined with the personnel
+	''' register (dsetrmo) by branch and service taker, with the worker's last reported data (dsetrml)
+	''' and employment data (dsetpff), and runs the record builders, which save the lines through
+	''' oSefip. The lines are then written to the file the save dialog names, in the order of their key.
 	''' </summary>
 	Private Sub cmdGeraSefip_Click() Handles cmdGeraSefip.Click
 		Dim vrArqSefip As String = ""
@@ -186,6 +186,9 @@ LoopEmp:
 
 		iRet = fPesqPrRmgEmp()
 		If iRet = -1 Then GoTo FimProc
+		' The branches of the SEFIP branch group chosen (branch parameter 6) go into the file.
+		iRet = fPesqFilGrp(cbGrpFil.Text)
+		If iRet = -1 Then GoTo FimProc
 
 		' The header goes out once, from the first company and its responsible branch.
 		If iPrimEmp = 1 Then
@@ -239,6 +242,11 @@ LoopEmp:
 				If fGravaOccor(2) = -1 Then GoTo FimProc
 			End If
 			While Not dsetext.EOF
+				bSeleciona = False
+				For iLoop = 1 To VBLibrary.VB6ArrayMethods.UBound6(vtFilial, 1)
+					If CShort(vtFilial(iLoop)) = dsetext.Fields("rtlNroFilial").Value Then bSeleciona = True
+				Next iLoop
+				If Not bSeleciona Then GoTo ProxLotac
 				bSeleciona = (VBLibrary.VB6ArrayMethods.UBound6(vFilial, 1) = 0)
 				For iLoop = 1 To VBLibrary.VB6ArrayMethods.UBound6(vFilial, 1)
 					If vFilial(iLoop) = dsetext.Fields("rtlNroFilial").Value Then bSeleciona = True
