@@ -8,6 +8,12 @@ Friend Class o77ESOCadBeneficiario : Implements IDisposable
 
   Private Const ctObj As String = "o77ESOCadBeneficiario"
 
+  ' The modes of Salva, as the S-2400 screen passes them: 1 inserts, any other value updates.
+  Public Enum enumTipoSalvamento As Short
+    Insert = 1
+    Update = 2
+  End Enum
+
   Private mChaveExiste As Boolean = False
   Private mBuscaChave As Boolean = False
   Private mCnx As ADODB.Connection = Nothing

@@ -1,0 +1,267 @@
+''' <summary>
+''' The eSocial parameters of the installation, the same for every company
+''' (ESO_PARAMETRO_GLOBAL): one row a parameter number (GloNroSequencial) with its name and
+''' content. Set BD and TipoBanco. With TotalSet False, MontaSet reads the parameter of
+''' GloNroSequencial; with TotalSet True it opens all of them in number order, and LeProximo walks
+''' them. Retorno 0 means a row was read into GloNomeParam and GloConteudoParam, 1 that there is
+''' none, 2 an error. BuscaChave followed by Salva(1) inserts the number, Salva(2) updates it;
+''' Exclui deletes it. Errors are shown through oErr.CR_ExibeErros and reported by Retorno.
+''' </summary>
+Friend Class o77ParametroGlobalESocial
+    Implements IDisposable
+
+    Private mChaveExiste As Boolean
+    Private mBuscaChave As Boolean
+    Private mCnx As ADODB.Connection
+    Private mDset As ADODB.Recordset
+    Private mRetorno As Short
+    Private mTotalSet As Boolean
+    Private mTipoBanco As Short
+
+    Private mGloNroSequencial As Short
+    Private mGloNomeParam As String
+    Private mGloConteudoParam As String
+
+    Public Sub New()
+        MyBase.New()
+        mCnx = Nothing
+        mDset = Nothing
+        ' -1 until BDClasse is set: the query methods refuse to run before that.
+        mTipoBanco = -1
+        mGloNomeParam = ""
+        mGloConteudoParam = ""
+    End Sub
+
+    Public WriteOnly Property BD() As ADODB.Connection
+        Set(ByVal Value As ADODB.Connection)
+            mCnx = Value
+        End Set
+    End Property
+
+    Public WriteOnly Property TipoBanco() As Short
+        Set(ByVal Value As Short)
+            mTipoBanco = Value
+        End Set
+    End Property
+
+    Public WriteOnly Property TotalSet() As Boolean
+        Set(ByVal Value As Boolean)
+            mTotalSet = Value
+        End Set
+    End Property
+
+    Public ReadOnly Property Retorno() As Short
+        Get
+            Retorno = mRetorno
+        End Get
+    End Property
+
+    Public Property GloNroSequencial() As Short
+        Get
+            GloNroSequencial = mGloNroSequencial
+        End Get
+        Set(ByVal Value As Short)
+            mGloNroSequencial = Value
+        End Set
+    End Property
+
+    Public Property GloNomeParam() As String
+        Get
+            GloNomeParam = mGloNomeParam
+        End Get
+        Set(ByVal Value As String)
+            mGloNomeParam = Value
+        End Set
+    End Property
+
+    Public Property GloConteudoParam() As String
+        Get
+            GloConteudoParam = mGloConteudoParam
+        End Get
+        Set(ByVal Value As String)
+            mGloConteudoParam = Value
+        End Set
+    End Property
+
+    Public Sub MontaSet()
+        Dim lSQL As String
+
+        On Error GoTo Err_
+        If Not fConectado("MontaSet") Then
+            mRetorno = 2
+            Exit Sub
+        End If
+
+        mDset = Nothing
+        lSQL = "SELECT * FROM ESO_PARAMETRO_GLOBAL"
+        If Not mTotalSet Then
+            lSQL = lSQL & " WHERE GloNroSequencial = %" & mGloNroSequencial
+        End If
+        lSQL = lSQL & " ORDER BY GloNroSequencial ASC"
+
+        With oSQL
+            If Not .CR_Traduz(lSQL, False) Then
+                Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                mRetorno = 2
+                Exit Sub
+            End If
+            mDset = mCnx.Execute(.CR_SQLGerado, , 0)
+        End With
+
+        If mDset.EOF Then
+            mRetorno = 1
+            Exit Sub
+        End If
+        Call sMoveDados()
+        Exit Sub
+Err_:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: MontaSet", 0)
+        mRetorno = 2
+    End Sub
+
+    ''' <summary>Loads the next row of the set MontaSet opened; Retorno 1 at its end.</summary>
+    Public Sub LeProximo()
+        On Error GoTo Err_
+        If mDset Is Nothing Then
+            mRetorno = 1
+            Exit Sub
+        End If
+        mDset.MoveNext()
+        If mDset.EOF Then
+            mRetorno = 1
+            Exit Sub
+        End If
+        Call sMoveDados()
+        Exit Sub
+Err_:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: LeProximo", 0)
+        mRetorno = 2
+    End Sub
+
+    ''' <summary>True when the number's row exists. Salva needs this search first.</summary>
+    Public Function BuscaChave() As Boolean
+        Dim lSQL As String
+        Dim uSet As ADODB.Recordset
+
+        On Error GoTo Err_
+        mBuscaChave = False
+        BuscaChave = False
+        If Not fConectado("BuscaChave") Then Exit Function
+
+        lSQL = "SELECT GloNroSequencial FROM ESO_PARAMETRO_GLOBAL WHERE GloNroSequencial = %" & mGloNroSequencial
+        With oSQL
+            If Not .CR_Traduz(lSQL, False) Then
+                Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: BuscaChave", 0)
+                Exit Function
+            End If
+            uSet = mCnx.Execute(.CR_SQLGerado, , 0)
+        End With
+
+        mChaveExiste = Not uSet.EOF
+        mBuscaChave = True
+        BuscaChave = mChaveExiste
+        uSet = Nothing
+        Exit Function
+Err_:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: BuscaChave", 0)
+    End Function
+
+    ''' <summary>pModo 1 inserts the number (refused when it exists); any other value updates it.</summary>
+    Public Sub Salva(ByVal pModo As Short)
+        Dim lSQL As String
+
+        On Error GoTo Err_
+        If Not mBuscaChave Then
+            Call oErr.CR_ExibeErros(1024, "", vbCritical, "Método: Salva", 1)
+            mRetorno = 2
+            Exit Sub
+        End If
+        If pModo = 1 And mChaveExiste Then
+            Call oErr.CR_ExibeErros(15, "", vbCritical, "Método: Salva", 0)
+            mRetorno = 2
+            Exit Sub
+        End If
+        If pModo <> 1 And Not mChaveExiste Then
+            Call oErr.CR_ExibeErros(45, "", vbCritical, "Método: Salva", 0)
+            mRetorno = 2
+            Exit Sub
+        End If
+
+        If pModo = 1 Then
+            lSQL = "INSERT INTO ESO_PARAMETRO_GLOBAL (GloNroSequencial, GloNomeParam, GloConteudoParam)"
+            lSQL = lSQL & " VALUES (%" & mGloNroSequencial & ", $[" & mGloNomeParam & "], $[" & mGloConteudoParam & "])"
+        Else
+            lSQL = "UPDATE ESO_PARAMETRO_GLOBAL SET"
+            lSQL = lSQL & " GloNomeParam =$[" & mGloNomeParam & "],"
+            lSQL = lSQL & " GloConteudoParam =$[" & mGloConteudoParam & "]"
+            lSQL = lSQL & " WHERE GloNroSequencial = %" & mGloNroSequencial
+        End If
+
+        With oSQL
+            If Not .CR_Traduz(lSQL, False) Then
+                Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                mRetorno = 2
+                Exit Sub
+            End If
+            mCnx.Execute(.CR_SQLGerado)
+        End With
+        ' The next Salva needs a new search.
+        mBuscaChave = False
+        mRetorno = 0
+        Exit Sub
+Err_:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0)
+        mRetorno = 2
+    End Sub
+
+    Public Sub Exclui()
+        Dim lSQL As String
+
+        On Error GoTo Err_
+        If Not fConectado("Exclui") Then
+            mRetorno = 2
+            Exit Sub
+        End If
+        lSQL = "DELETE FROM ESO_PARAMETRO_GLOBAL WHERE GloNroSequencial = %" & mGloNroSequencial
+        With oSQL
+            If Not .CR_Traduz(lSQL, False) Then
+                Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", 0)
+                mRetorno = 2
+                Exit Sub
+            End If
+            mCnx.Execute(.CR_SQLGerado)
+        End With
+        mRetorno = 0
+        Exit Sub
+Err_:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
+        mRetorno = 2
+    End Sub
+
+    ' A connection and a database class must be set before any query.
+    Private Function fConectado(ByVal pMetodo As String) As Boolean
+        If mCnx Is Nothing Then
+            Call oErr.CR_ExibeErros(1002, "", vbCritical, "Método: " & pMetodo, 1)
+            Return False
+        End If
+        If mTipoBanco = -1 Then
+            Call oErr.CR_ExibeErros(1020, "", vbCritical, "Método: " & pMetodo, 1)
+            Return False
+        End If
+        Return True
+    End Function
+
+    Private Sub sMoveDados()
+        mGloNroSequencial = mDset.Fields("GloNroSequencial").Value
+        mGloNomeParam = IIf(IsDBNull(mDset.Fields("GloNomeParam").Value), "", mDset.Fields("GloNomeParam").Value)
+        mGloConteudoParam = IIf(IsDBNull(mDset.Fields("GloConteudoParam").Value), "", mDset.Fields("GloConteudoParam").Value)
+        mRetorno = 0
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' Only this object's references are dropped; the connection belongs to the caller.
+        mDset = Nothing
+        mCnx = Nothing
+    End Sub
+
+End Class
