@@ -49,15 +49,15 @@ Public Class ParametrosTests
                End Sub)
     End Sub
 
-    ' An S-3000 exclusion written as the S-2400 screen writes it (CRDLL77 names, Insert); the same
-    ' receipt again in the same generation is refused; read back and deleted.
+    ' An S-3000 exclusion written as the S-2400 screen writes it (BuscaChave, then Salva(Insert));
+    ' the same receipt again in the same generation is refused; read back and deleted.
     <Fact>
     Public Sub ExclusaoDeEventoGravadaLidaEExcluida()
         Dim dHoje As Date = Today
         Mdi()
         Mensagens.Clear()
         NaTela(Sub()
-                   Dim ObjExclEventos As CRDLL77.o77EsoExclEventos = New o77EsoExclEventos
+                   Dim ObjExclEventos As New o77EsoExclEventos
 
                    With ObjExclEventos
                        .BDConexao = CR77LibLogin.HSIS.BDConexao
@@ -73,11 +73,11 @@ Public Class ParametrosTests
                        Assert.False(.BuscaChave())
                        .idEvento = "ID1112223330000002026121410203000001"
                        .nrReciboRetorno = ""
-                       .Salva(CRDLL77.o77EsoExclEventos.enumTipoSalvamento.Insert)
+                       .Salva(o77EsoExclEventos.enumTipoSalvamento.Insert)
                        Assert.Equal(0, .Retorno)
 
                        Assert.True(.BuscaChave())
-                       .Salva(CRDLL77.o77EsoExclEventos.enumTipoSalvamento.Insert)
+                       .Salva(o77EsoExclEventos.enumTipoSalvamento.Insert)
                        Assert.Equal(2, .Retorno)
                    End With
 
