@@ -112,17 +112,17 @@ Public Class ParametrosTests
                    Try
                        Assert.Equal("1", oLista.grCot.TextMatrix(1, 0))
 
-                       oLista.BeginInvoke(New Action(Sub()
-                                                         Dim d As f77ParametroGlobalESocialEdita = Aberta(Of f77ParametroGlobalESocialEdita)()
-                                                         d.txNroParam.Text = "9"
-                                                         d.txDenom.Text = "eSocial(Não Informação Atestado S-2230-Afast. Temporário)"
-                                                         d.txContParam.Text = "X"
-                                                         Clica(d.CRTBAR1, "SALVA")
-                                                         Assert.False(d.IsDisposed)
-                                                         d.txContParam.Text = "S"
-                                                         Clica(d.CRTBAR1, "SALVA")
-                                                     End Sub))
+                       NoDialogo(Of f77ParametroGlobalESocialEdita)(oLista, Sub(d)
+                           d.txNroParam.Text = "9"
+                           d.txDenom.Text = "eSocial(Não Informação Atestado S-2230-Afast. Temporário)"
+                           d.txContParam.Text = "X"
+                           Clica(d.CRTBAR1, "SALVA")
+                           Assert.False(d.IsDisposed)
+                           d.txContParam.Text = "S"
+                           Clica(d.CRTBAR1, "SALVA")
+                       End Sub)
                        Clica(oLista.CRTBAR1, "INCLUI")
+                       Falhou()
                        Assert.Equal("S", Valor("SELECT GloConteudoParam FROM ESO_PARAMETRO_GLOBAL WHERE GloNroSequencial = 9"))
 
                        ClicaLinha(oLista.grCot, Linha(oLista.grCot, "9"))
@@ -148,13 +148,13 @@ Public Class ParametrosTests
                    Dim oLista As f77ParametroEmpresaESocial = Aberta(Of f77ParametroEmpresaESocial)()
                    Try
                        ClicaLinha(oLista.grCot, Linha(oLista.grCot, "6"))
-                       oLista.BeginInvoke(New Action(Sub()
-                                                         Dim d As f77ParametroEmpresaESocialEdita = Aberta(Of f77ParametroEmpresaESocialEdita)()
-                                                         Assert.False(d.txNroParam.Enabled)
-                                                         d.txContParam.Text = "S"
-                                                         Clica(d.CRTBAR1, "SALVA")
-                                                     End Sub))
+                       NoDialogo(Of f77ParametroEmpresaESocialEdita)(oLista, Sub(d)
+                           Assert.False(d.txNroParam.Enabled)
+                           d.txContParam.Text = "S"
+                           Clica(d.CRTBAR1, "SALVA")
+                       End Sub)
                        Clica(oLista.CRTBAR1, "EDITA")
+                       Falhou()
                        Assert.Equal("S", Valor("SELECT EmpConteudoParam FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 6"))
                        Assert.Equal("S", oLista.grCot.TextMatrix(Linha(oLista.grCot, "6"), 2))
                    Finally
@@ -178,17 +178,17 @@ Public Class ParametrosTests
                        Assert.StartsWith("0001 - ", oLista.cbFilial.Text)
                        Assert.NotEqual(0, Linha(oLista.grCot, "630"))
 
-                       oLista.BeginInvoke(New Action(Sub()
-                                                         Dim d As f77ParametroFilialESocialEdita = Aberta(Of f77ParametroFilialESocialEdita)()
-                                                         d.txNroParam.Text = "650"
-                                                         d.txDenom.Text = "Eventos de Remuneração baseados no Rateio por Lotação"
-                                                         d.txContParam.Text = "3"
-                                                         Clica(d.CRTBAR1, "SALVA")
-                                                         Assert.False(d.IsDisposed)
-                                                         d.txContParam.Text = "2"
-                                                         Clica(d.CRTBAR1, "SALVA")
-                                                     End Sub))
+                       NoDialogo(Of f77ParametroFilialESocialEdita)(oLista, Sub(d)
+                           d.txNroParam.Text = "650"
+                           d.txDenom.Text = "Eventos de Remuneração baseados no Rateio por Lotação"
+                           d.txContParam.Text = "3"
+                           Clica(d.CRTBAR1, "SALVA")
+                           Assert.False(d.IsDisposed)
+                           d.txContParam.Text = "2"
+                           Clica(d.CRTBAR1, "SALVA")
+                       End Sub)
                        Clica(oLista.CRTBAR1, "INCLUI")
+                       Falhou()
                        Assert.Equal("2", Valor("SELECT FilConteudoParam FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 650"))
                        Assert.NotEqual(0, Linha(oLista.grCot, "650"))
                    Finally
@@ -209,28 +209,49 @@ Public Class ParametrosTests
                    f.mnuCadOpcParam_002.PerformClick()
                    Dim oLista As f77ParametroFilialESocial = Aberta(Of f77ParametroFilialESocial)()
                    Try
-                       oLista.BeginInvoke(New Action(Sub()
-                                                         Dim d As f77ParametroFilESocialCertificado = Aberta(Of f77ParametroFilESocialCertificado)()
-                                                         Clica(d.CRTBAR1, "INCLUI")
-                                                         d.txtRazao.Text = "EMPRESA MODELO LTDA"
-                                                         d.txtCNPJ.Text = "11222333000181"
-                                                         d.txtData.Text = "31/12/2099"
-                                                         Clica(d.CRTBAR1, "SALVA")
-                                                     End Sub))
+                       NoDialogo(Of f77ParametroFilESocialCertificado)(oLista, Sub(d)
+                           Clica(d.CRTBAR1, "INCLUI")
+                           d.txtRazao.Text = "EMPRESA MODELO LTDA"
+                           d.txtCNPJ.Text = "11222333000181"
+                           d.txtData.Text = "31/12/2099"
+                           Clica(d.CRTBAR1, "SALVA")
+                       End Sub)
                        oLista.cmdCertificado.PerformClick()
+                       Falhou()
                        Assert.Equal("11222333000181", Valor("SELECT CNPJ FROM ESO_CERTIFICADO_DIGITAL WHERE CodEmpresa = '0001' AND NroFilial = 1"))
 
-                       oLista.BeginInvoke(New Action(Sub()
-                                                         Dim d As f77ParametroFilESocialCertificado = Aberta(Of f77ParametroFilESocialCertificado)()
-                                                         Assert.Equal("EMPRESA MODELO LTDA", d.txtRazao.Text)
-                                                         Clica(d.CRTBAR1, "EXCLUI")
-                                                     End Sub))
+                       NoDialogo(Of f77ParametroFilESocialCertificado)(oLista, Sub(d)
+                           Assert.Equal("EMPRESA MODELO LTDA", d.txtRazao.Text)
+                           Clica(d.CRTBAR1, "EXCLUI")
+                       End Sub)
                        oLista.cmdCertificado.PerformClick()
+                       Falhou()
                        Assert.Null(Valor("SELECT CNPJ FROM ESO_CERTIFICADO_DIGITAL WHERE CodEmpresa = '0001' AND NroFilial = 1"))
                    Finally
                        oLista.Close()
                    End Try
                End Sub)
+    End Sub
+
+    Private Shared mFalha As Exception
+
+    ' Runs pAcao on the modal dialog that the next click opens: posted to the screen's thread, it
+    ' runs once the dialog is up. A failure is kept for Falhou and closes the dialog.
+    Private Shared Sub NoDialogo(Of T As Form)(ByVal oTela As Form, ByVal pAcao As Action(Of T))
+        mFalha = Nothing
+        oTela.BeginInvoke(New Action(Sub()
+                                         Dim d As T = Aberta(Of T)()
+                                         Try
+                                             pAcao(d)
+                                         Catch ex As Exception
+                                             mFalha = ex
+                                             If Not d.IsDisposed Then d.DialogResult = DialogResult.Cancel
+                                         End Try
+                                     End Sub))
+    End Sub
+
+    Private Shared Sub Falhou()
+        If mFalha IsNot Nothing Then Throw New Exception("No diálogo: " & mFalha.Message, mFalha)
     End Sub
 
     Private Shared Function Aberta(Of T As Form)() As T
