@@ -3,6 +3,225 @@
 
 -- == Session, users, companies, options, parameters, audit (core and start-up) ==
 
+-- Companies (read by oEmp, oModObj and the start-up's company picker).
+CREATE TABLE EMPRESA (
+  empCodEmpresa VARCHAR(15) NOT NULL PRIMARY KEY,
+  empRazaoSocial VARCHAR(100) NULL,
+  empTipoEmpresa VARCHAR(1) NULL
+);
+
+-- eSocial parameters of the installation, the companies and their branches (oModObj and the
+-- o77Parametro*ESocial classes; the parameter screens edit them).
+CREATE TABLE ESO_PARAMETRO_GLOBAL (
+  GloNroSequencial INT NOT NULL PRIMARY KEY,
+  GloNomeParam VARCHAR(100) NULL,
+  GloConteudoParam VARCHAR(255) NULL
+);
+
+CREATE TABLE ESO_PARAMETRO_EMPRESA (
+  EmpCodEmpresa VARCHAR(15) NOT NULL,
+  EmpNroSequencial INT NOT NULL,
+  EmpNomeParam VARCHAR(100) NULL,
+  EmpConteudoParam VARCHAR(255) NULL,
+  PRIMARY KEY (EmpCodEmpresa, EmpNroSequencial)
+);
+
+CREATE TABLE ESO_PARAMETRO_FILIAL (
+  FilCodEmpresa VARCHAR(15) NOT NULL,
+  FilNroFilial SMALLINT NOT NULL,
+  FilNroSequencial INT NOT NULL,
+  FilNomeParam VARCHAR(100) NULL,
+  FilConteudoParam VARCHAR(255) NULL,
+  PRIMARY KEY (FilCodEmpresa, FilNroFilial, FilNroSequencial)
+);
+
+-- General parameters of the installation (oModObj.CR_fGetParamGlobal, oFAD.CR_fGetParamGEF level 0).
+CREATE TABLE PARAMETRO_GLOBAL (
+  parGloNroSequencial INT NOT NULL PRIMARY KEY,
+  parGloConteudoParam VARCHAR(255) NULL
+);
+
+-- Module options (oFAD.CR_fGetOpcaoModulo; the options screen edits them).
+CREATE TABLE OPCAO_MODULO (
+  opmNroModulo SMALLINT NOT NULL,
+  opmNroOpcao SMALLINT NOT NULL,
+  opmDescricao VARCHAR(100) NULL,
+  opmConteudo VARCHAR(255) NULL,
+  PRIMARY KEY (opmNroModulo, opmNroOpcao)
+);
+
+-- Audit trail (oAudit.CR_Registra).
+CREATE TABLE AUDITORIA (
+  audDataHora DATETIME NOT NULL,
+  audCodUsuario VARCHAR(30) NULL,
+  audCodEmpresa VARCHAR(15) NULL,
+  audNroModulo SMALLINT NULL,
+  audNroEstacao INT NULL,
+  audTexto VARCHAR(500) NULL
+);
+
+-- Users' privileges over the module's resources (CRSegMgr80.RecursoSistema): one character per
+-- privilege, 1 access, 2 include/alter, 3 delete, 4 execute ("1" or "S" grants).
+CREATE TABLE RECURSO_USUARIO (
+  rcuCodUsuario VARCHAR(30) NOT NULL,
+  rcuNroModulo SMALLINT NOT NULL,
+  rcuTipoRecurso SMALLINT NOT NULL,
+  rcuCustomID VARCHAR(10) NOT NULL DEFAULT '',
+  rcuItemID VARCHAR(20) NOT NULL,
+  rcuPrivilegio VARCHAR(10) NULL,
+  PRIMARY KEY (rcuCodUsuario, rcuNroModulo, rcuTipoRecurso, rcuCustomID, rcuItemID)
+);
+
+-- The companies a user is restricted to (oSegMgr); no row means every company.
+CREATE TABLE USUARIO_EMPRESA (
+  uemCodUsuario VARCHAR(30) NOT NULL,
+  uemCodEmpresa VARCHAR(15) NOT NULL,
+  uemTipoRestricao SMALLINT NULL,
+  PRIMARY KEY (uemCodUsuario, uemCodEmpresa)
+);
+
+-- The hours a user may work, by weekday 1 (Sunday) to 7 (oModObj.CR_f77VerificaRestrHorario).
+CREATE TABLE USUARIO_HORARIO (
+  uhoCodUsuario VARCHAR(30) NOT NULL,
+  uhoDiaSemana SMALLINT NOT NULL,
+  uhoHoraInicio VARCHAR(5) NOT NULL,
+  uhoHoraFim VARCHAR(5) NOT NULL
+);
+
+-- Event ids and their events (oModObj.CR_f77GetIdEvento; the panel joins it on Idchave).
+CREATE TABLE ESO_EVENTO_CONTROLE (
+  Idchave VARCHAR(40) NOT NULL PRIMARY KEY,
+  Evento VARCHAR(10) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  DataGeracao DATETIME NULL,
+  Exportado VARCHAR(1) NULL,
+  ProtocoloControle VARCHAR(40) NULL,
+  nroRecibo VARCHAR(40) NULL
+);
+
+-- Generation control of the events by company (oModObj.CR_f77CtrGerEvento*).
+CREATE TABLE ESO_CTR_GER_EVENTO (
+  cgeCodEmpresa VARCHAR(15) NOT NULL,
+  cgeEvento VARCHAR(10) NOT NULL,
+  cgeDataGeracao DATETIME NULL,
+  cgeAlterado SMALLINT NULL,
+  PRIMARY KEY (cgeCodEmpresa, cgeEvento)
+);
+
+-- Planned activities and their execution (oModObj.CR_f77VerifAtiv*).
+CREATE TABLE ATIVIDADE_CONTROLE (
+  atcCodEmpresa VARCHAR(15) NOT NULL,
+  atcNroModulo SMALLINT NOT NULL,
+  atcCodAtividade INT NOT NULL,
+  atcCompetencia INT NULL,
+  atcDataPrevista DATE NOT NULL,
+  atcDataRealizada DATE NULL
+);
+
+-- Payroll codes of a characteristic and their eSocial codes (oModObj.CR_fGetCodPteCarac/DescrCarac).
+CREATE TABLE CARACTERISTICA (
+  carCodCarac VARCHAR(10) NOT NULL,
+  carCodigo VARCHAR(10) NOT NULL,
+  carDescricao VARCHAR(100) NULL,
+  carCodPTE VARCHAR(10) NULL,
+  carCodPTE2 VARCHAR(10) NULL,
+  PRIMARY KEY (carCodCarac, carCodigo)
+);
+
+-- Edit masks (oModObj.CR_fGetMascEdicao).
+CREATE TABLE MASCARA_EDICAO (
+  masNroMascara SMALLINT NOT NULL,
+  masEscopo VARCHAR(10) NOT NULL,
+  masMascara VARCHAR(30) NULL,
+  masFormato VARCHAR(30) NULL,
+  PRIMARY KEY (masNroMascara, masEscopo)
+);
+
+-- User-defined fields of a person (oModObj.CR_fGetCampoUsuario).
+CREATE TABLE CAMPO_USUARIO (
+  cmuCodPessoa INT NOT NULL,
+  cmuNroCampo INT NOT NULL,
+  cmuConteudo VARCHAR(255) NULL,
+  PRIMARY KEY (cmuCodPessoa, cmuNroCampo)
+);
+
+-- Payrolls marked as part of a process (oModObj.CR_f77GetFolhaProcesso).
+CREATE TABLE FOLHA_PROCESSO (
+  fprNroProcesso SMALLINT NOT NULL,
+  fprCodigo VARCHAR(3) NOT NULL,
+  fprCodFolha INT NOT NULL,
+  PRIMARY KEY (fprNroProcesso, fprCodigo, fprCodFolha)
+);
+
+-- Functions and the function of a cargo in a lotação (CR77Lib.CR_fGetFuncao, oModObj.CR_fGetDescrFuncao).
+CREATE TABLE FUNCAO (
+  fncCodEmpresa VARCHAR(15) NOT NULL,
+  fncCodFuncao VARCHAR(30) NOT NULL,
+  fncDescricao VARCHAR(100) NULL,
+  PRIMARY KEY (fncCodEmpresa, fncCodFuncao)
+);
+
+CREATE TABLE FUNCAO_LOTACAO_CARGO (
+  flcCodEmpresa VARCHAR(15) NOT NULL,
+  flcCodLotacao VARCHAR(30) NOT NULL,
+  flcCodCargo VARCHAR(30) NOT NULL,
+  flcCodFuncao VARCHAR(30) NULL,
+  PRIMARY KEY (flcCodEmpresa, flcCodLotacao, flcCodCargo)
+);
+
+-- Doctors and other health professionals (oModObj's doctor lookups).
+CREATE TABLE MEDICO (
+  medCodEmpresa VARCHAR(15) NOT NULL,
+  medCodMedico INT NOT NULL,
+  medNome VARCHAR(70) NULL,
+  medCPF VARCHAR(11) NULL,
+  medNIS VARCHAR(11) NULL,
+  medNrCRM VARCHAR(14) NULL,
+  medUFCRM VARCHAR(2) NULL,
+  medTpProfissional SMALLINT NULL,
+  medNroFilialResp SMALLINT NULL,
+  PRIMARY KEY (medCodEmpresa, medCodMedico)
+);
+
+-- Medical consultations (oModObj.CR_f77GetCodCid).
+CREATE TABLE SAU_CONSULTA (
+  sacCodEmpresa VARCHAR(15) NOT NULL,
+  sacCodPessoa INT NOT NULL,
+  sacDataConsulta DATETIME NOT NULL,
+  sacHoraConsulta VARCHAR(8) NOT NULL,
+  sacCodCID VARCHAR(5) NULL
+);
+
+-- Unions (oModObj.CR_fGetCNPJSind, CR_f77GetMesDataBase).
+CREATE TABLE SINDICATO (
+  sinCodSindicato INT NOT NULL PRIMARY KEY,
+  sinCNPJ VARCHAR(14) NULL,
+  sinMesDataBase SMALLINT NULL
+);
+
+-- Protection equipment (oModObj.CR_f77GetEquipamentoEpiEpc): 1 EPC, 2 EPI.
+CREATE TABLE EQUIPAMENTO (
+  eqpCodEmpresa VARCHAR(15) NOT NULL,
+  eqpCodEquipamento INT NOT NULL,
+  eqpTpEpiEpc SMALLINT NULL,
+  PRIMARY KEY (eqpCodEmpresa, eqpCodEquipamento)
+);
+
+-- Rubric groups (oModObj.CR_fGetNomeGrupo).
+CREATE TABLE GRUPO_RUBRICA (
+  gruCodEmpresa VARCHAR(15) NOT NULL,
+  gruCodGrupo INT NOT NULL,
+  gruDenominacao VARCHAR(60) NULL,
+  PRIMARY KEY (gruCodEmpresa, gruCodGrupo)
+);
+
+-- Regimes of workers ceded by another employer (oModObj.CR_f77BuscaComplTrabCed).
+CREATE TABLE TRAB_CEDIDO (
+  tceCodPessoa INT NOT NULL PRIMARY KEY,
+  tceTpRegTrab SMALLINT NULL,
+  tceTpRegPrev SMALLINT NULL
+);
+
 
 -- == Personnel register (CRCadPes80, o76*) ==
 
