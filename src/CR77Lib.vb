@@ -4,7 +4,7 @@
 ''' globals of the session, the privilege check and the eSocial value helpers the screens and the
 ''' XML generation call.
 ''' </summary>
-Module CR77Lib
+Partial Module CR77Lib
 
     Public oErr As New CRErro80.CRErro
     Public oSQL As New CRSql80.CRSql
@@ -160,16 +160,6 @@ Module CR77Lib
         CR_RESUME_NEXT = MsgBoxResult.Ignore
     End Enum
 
-    ' Toolbar buttons under the names single screens give them (see CRToolBar80.crEnumTBBotoes).
-    Public Const CRTB_CANCELAR As CRToolBar80.crEnumTBBotoes = CRToolBar80.crEnumTBBotoes.crTBCancelar
-    Public Const crToolbarChamaFiltro As CRToolBar80.crEnumTBBotoes = CRToolBar80.crEnumTBBotoes.crtbLocaliza
-    Public Const CR_TBAR_BUSCA_PROXIMO As CRToolBar80.crEnumTBBotoes = CRToolBar80.crEnumTBBotoes.crProximo
-    Public Const redSair As CRToolBar80.crEnumTBBotoes = CRToolBar80.crEnumTBBotoes.crTBSai
-
-    Public Enum crTBBotoes
-        TBBotaoRefresh = CRToolBar80.crEnumTBBotoes.crTBAcao
-    End Enum
-
     ''' <summary>
     ''' Module and option numbers of oFAD.CR_fGetOpcaoModulo read under a name: module 6
     ''' (Remuneração), option 36, the rubric group of the payments of earlier periods.
@@ -185,10 +175,6 @@ Module CR77Lib
     Public Enum enumRetorno
         Normal = 0
         Interromper = 1
-    End Enum
-
-    Public Enum eStatus
-        Todos = 9
     End Enum
 
     Public Enum CR_Enumeracoes
@@ -300,7 +286,7 @@ Module CR77Lib
             If Char.IsControl(c) OrElse Char.IsWhiteSpace(c) Then c = " "c
             If Not (c = " "c AndAlso sTexto.Length > 0 AndAlso sTexto(sTexto.Length - 1) = " "c) Then sTexto.Append(c)
         Next
-        Return Left(Trim(sTexto.ToString()), pTamanho)
+        Return Trim(Left(Trim(sTexto.ToString()), pTamanho))
     End Function
 
     ''' <summary>

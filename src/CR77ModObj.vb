@@ -128,9 +128,9 @@ Public Class CR77ModObj
     Public Function CR_f77ExisteColunaTabela(ByVal pTabela As String, ByVal pColuna As String) As Boolean
         Dim sSql As String
         If Trim(pColuna) = "" OrElse Trim(pColuna) = "*" Then
-            sSql = "SELECT COUNT(*) FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = $[" & pTabela & "]"
+            sSql = "SELECT COUNT(*) AS Valor FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = $[" & pTabela & "]"
         Else
-            sSql = "SELECT COUNT(*) FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = $[" & pTabela & "] AND COLUMN_NAME = $[" & pColuna & "]"
+            sSql = "SELECT COUNT(*) AS Valor FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = $[" & pTabela & "] AND COLUMN_NAME = $[" & pColuna & "]"
         End If
         Return Val(fValor(sSql)) > 0
     End Function
@@ -377,7 +377,7 @@ TrataErro:
     ''' undone in ATIVIDADE_CONTROLE.
     ''' </summary>
     Public Function CR_f77VerifAtivExecCompet(ByVal pCodEmpresa As String, ByVal pNroModulo As Integer) As Boolean
-        Dim sSql As String = "SELECT COUNT(*) FROM ATIVIDADE_CONTROLE WHERE atcCodEmpresa = $[" & pCodEmpresa & "] AND atcDataPrevista < CURRENT_DATE AND atcDataRealizada IS NULL"
+        Dim sSql As String = "SELECT COUNT(*) AS Valor FROM ATIVIDADE_CONTROLE WHERE atcCodEmpresa = $[" & pCodEmpresa & "] AND atcDataPrevista < CURRENT_DATE AND atcDataRealizada IS NULL"
         If pNroModulo <> 0 Then sSql = sSql & " AND atcNroModulo = %" & pNroModulo
         Return Val(fValor(sSql)) = 0
     End Function
@@ -387,7 +387,7 @@ TrataErro:
     ''' pNroModulo and pCodAtividade narrow the activities (0 for all).
     ''' </summary>
     Public Function CR_f77VerifAtivExecutada(ByVal pCodEmpresa As String, ByVal pCompetencia As Object, ByVal pNroModulo As Integer, ByVal pCodAtividade As Integer) As Boolean
-        Dim sSql As String = "SELECT COUNT(*) FROM ATIVIDADE_CONTROLE WHERE atcCodEmpresa = $[" & pCodEmpresa & "] AND atcCompetencia = %" & CLng(Val(pCompetencia)) &
+        Dim sSql As String = "SELECT COUNT(*) AS Valor FROM ATIVIDADE_CONTROLE WHERE atcCodEmpresa = $[" & pCodEmpresa & "] AND atcCompetencia = %" & CLng(Val(pCompetencia)) &
                              " AND atcDataPrevista < CURRENT_DATE AND atcDataRealizada IS NULL"
         If pNroModulo <> 0 Then sSql = sSql & " AND atcNroModulo = %" & pNroModulo
         If pCodAtividade <> 0 Then sSql = sSql & " AND atcCodAtividade = %" & pCodAtividade

@@ -7,7 +7,6 @@ Namespace Global.CRLib80
     Public Enum crEnumValCompetencia
         CR_CompetenciaValida = 0
         crCOMPETValida = 0
-        crCompetValida = 0
         ceCompOK = 0
         Competencia_Valida = 0
         CR_CMP_OK = 0

@@ -48,7 +48,6 @@ Namespace Global.CRSegMgr80
         crPrvExc = 3
         Exclusao = 3
         PrivExclui = 3
-        privEXCLUI = 3
         exclui = 3
         crExcluir = 3
         crEnumPriv_Exclui = 3
