@@ -222,6 +222,24 @@ CREATE TABLE TRAB_CEDIDO (
   tceTpRegPrev SMALLINT NULL
 );
 
+-- The event whose eSocial return a station is looking at (CR77Lib.pCarregaTempRetorno); the
+-- periodic events' menu needs the table.
+CREATE TABLE ESO_TEMP_RETORNO_5000 (
+  NroEstacao INT NOT NULL,
+  Evento VARCHAR(10) NULL,
+  EventoRetorno VARCHAR(10) NULL,
+  nrRecibo VARCHAR(40) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia VARCHAR(10) NULL,
+  NroFilial VARCHAR(6) NULL,
+  cpfTrab VARCHAR(14) NULL,
+  NomeTrab VARCHAR(70) NULL,
+  indApuracao VARCHAR(2) NULL,
+  perApuracao VARCHAR(10) NULL,
+  tpInscricao VARCHAR(2) NULL,
+  nrInscricao VARCHAR(20) NULL
+);
+
 
 -- == Personnel register (CRCadPes80, o76*) ==
 

@@ -457,6 +457,85 @@ Partial Module CR77Lib
     End Function
 
     ''' <summary>
+    ''' Shows the eSocial return (pRetorno, such as S-5001) of the event on the grid's current row:
+    ''' the row's receipt and identification, read from the given columns, are kept for the
+    ''' station in ESO_TEMP_RETORNO_5000, and the return rows the eSocial sent for that receipt
+    ''' (nrRecArqBase) are listed in a summary window.
+    ''' </summary>
+    Public Sub pCarregaTempRetorno(ByVal pEvento As String, ByVal pRetorno As String, ByVal pGrid As Object, ByVal pColRecibo As Integer, ByVal pColEmpresa As Integer, ByVal pColCompetencia As Integer, ByVal pColFilial As Integer, ByVal pColCpf As Integer, ByVal pColNome As Integer, ByVal pColIndApuracao As Integer, ByVal pColPerApuracao As Integer, ByVal pColTpInscricao As Integer, ByVal pColNrInscricao As Integer)
+        Dim iLinha As Integer = CInt(pGrid.Row)
+        Dim sRecibo As String
+        Dim sTabela As String
+        Dim rs As ADODB.Recordset
+        Dim oResumo As New CRResMgr80.CRGerenciadorResumos
+        Dim iQtde As Integer
+
+        On Error GoTo TrataErro
+
+        sRecibo = If(iLinha > 0, Trim(CStr(pGrid.TextMatrix(iLinha, pColRecibo))), "")
+        If sRecibo = "" Then
+            VBLibrary.VB6Methods.MsgBox6("Selecione um evento já recebido pelo eSocial (com número de recibo) para ver o retorno " & pRetorno & "!", MsgBoxStyle.Information, "Retorno " & pRetorno)
+            Exit Sub
+        End If
+
+        CR_fExecuta("DELETE FROM ESO_TEMP_RETORNO_5000 WHERE NroEstacao = %" & CR77LibLogin.HSIS.NroEstacao, "pCarregaTempRetorno")
+        CR_sExecutaParam("INSERT INTO ESO_TEMP_RETORNO_5000 (NroEstacao, Evento, EventoRetorno, nrRecibo, CodEmpresa, Competencia, NroFilial, cpfTrab, NomeTrab, indApuracao, perApuracao, tpInscricao, nrInscricao)" &
+                         " VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", "pCarregaTempRetorno",
+                         CStr(CR77LibLogin.HSIS.NroEstacao), pEvento, pRetorno, sRecibo,
+                         fCelula(pGrid, iLinha, pColEmpresa), fCelula(pGrid, iLinha, pColCompetencia), fCelula(pGrid, iLinha, pColFilial),
+                         fCelula(pGrid, iLinha, pColCpf), fCelula(pGrid, iLinha, pColNome), fCelula(pGrid, iLinha, pColIndApuracao),
+                         fCelula(pGrid, iLinha, pColPerApuracao), fCelula(pGrid, iLinha, pColTpInscricao), fCelula(pGrid, iLinha, pColNrInscricao))
+
+        With oResumo
+            .CR_DirTemp = CR77LibLogin.HSIS.DiretorioTemp
+            .CR_NomeArquivo = "Ret_" & Replace(pRetorno, "-", "") & "_"
+            .CR_NroEstacao = CR77LibLogin.HSIS.NroEstacao
+            .CR_Titulo = "Retorno " & pRetorno & " do Evento " & pEvento
+            .CR_GravaTexto("Retorno " & pRetorno & " do evento " & pEvento & " - Recibo: " & sRecibo)
+            .CR_GravaTexto("Empresa/Filial: " & fCelula(pGrid, iLinha, pColEmpresa) & "/" & fCelula(pGrid, iLinha, pColFilial) & "   Competência: " & fCelula(pGrid, iLinha, pColCompetencia))
+            .CR_GravaTexto("Trabalhador: " & fCelula(pGrid, iLinha, pColCpf) & " " & fCelula(pGrid, iLinha, pColNome))
+            .CR_GravaTexto("Inscrição: " & fCelula(pGrid, iLinha, pColTpInscricao) & " - " & fCelula(pGrid, iLinha, pColNrInscricao) & "   Apuração: " & fCelula(pGrid, iLinha, pColIndApuracao) & " " & fCelula(pGrid, iLinha, pColPerApuracao))
+            .CR_GravaTexto(" ")
+        End With
+
+        Select Case pRetorno
+            Case "S-5001" : sTabela = "ESO_S5001_BASETRAB"
+            Case "S-5002" : sTabela = "ESO_S5002_IRRF"
+            Case "S-5003" : sTabela = "ESO_S5003_FGTS"
+            Case "S-5011" : sTabela = "ESO_S5011_CSCC"
+            Case "S-5012" : sTabela = "ESO_S5012_IRRF_CC"
+            Case "S-5013" : sTabela = "ESO_S5013_FGTS"
+            Case Else : sTabela = ""
+        End Select
+
+        If sTabela <> "" AndAlso oModObj.CR_f77ExisteColunaTabela(sTabela, "nrRecArqBase") Then
+            rs = CR_fConsulta("SELECT * FROM " & sTabela & " WHERE nrRecArqBase = $[" & sRecibo & "]", "pCarregaTempRetorno")
+            If rs IsNot Nothing Then
+                Do While Not rs.EOF
+                    iQtde += 1
+                    If pRetorno = "S-5001" Then
+                        oResumo.CR_GravaTexto("Matrícula: " & rs.Fields("matricula").Value & "  Lotação: " & rs.Fields("CodLotacao").Value & "  Tipo do valor: " & rs.Fields("tpValor").Value & "  Valor: " & Format(oLib.CR_fFormataValor(rs.Fields("Valor").Value), "#,##0.00"))
+                    Else
+                        oResumo.CR_GravaTexto("Id do evento: " & rs.Fields("idEvento").Value & "  CPF: " & rs.Fields("cpfTrab").Value & "  Matrícula: " & rs.Fields("matricula").Value)
+                    End If
+                    rs.MoveNext()
+                Loop
+                rs.Close()
+            End If
+        End If
+        If iQtde = 0 Then oResumo.CR_GravaTexto("O eSocial ainda não enviou o retorno " & pRetorno & " deste recibo.")
+        oResumo.CR_ExibeResumo(True)
+        Exit Sub
+
+TrataErro:
+        oErr.CR_ExibeErros(Err.Number, Err.Description, MsgBoxStyle.Critical, "Retorno " & pRetorno, 0)
+    End Sub
+
+    Private Function fCelula(ByVal pGrid As Object, ByVal pLinha As Integer, ByVal pColuna As Integer) As String
+        Return Trim(CStr(pGrid.TextMatrix(pLinha, pColuna)))
+    End Function
+
+    ''' <summary>
     ''' Closes the progress window of CR77LibView.CR_fSetProgresso.
     ''' </summary>
     Public Sub CR_sResetProgresso()

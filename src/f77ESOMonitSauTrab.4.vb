@@ -33,7 +33,7 @@ Partial Friend Class f77ESOMonitSauTrab
 		
         On Error GoTo L0
 		
-		If CR_f76ChecaUsrPriv(lsUsrPrivInd, crEnumPrivilegios.crPrivIncluir, 0) = False Then
+		If CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrivIncluir, 0) = False Then
 			Exit Sub
 		End If
 		

@@ -98,7 +98,7 @@ Namespace Global.CRLib80
         ''' Right-aligns a value in pTamanho characters, filling on the left with pCaracter (a space
         ''' when empty): (7, 4, "0") gives "0007".
         ''' </summary>
-        Public Function CR_fAjustaDireita(ByVal pValor As Object, ByVal pTamanho As Integer, ByVal pCaracter As String) As String
+        Public Function CR_fAjustaDireita(ByVal pValor As Object, ByVal pTamanho As Integer, Optional ByVal pCaracter As String = "") As String
             Dim sPreenche As String = If(pCaracter = "", " ", Left(pCaracter, 1))
             Dim sValor As String = If(IsDBNull(pValor) OrElse pValor Is Nothing, "", CStr(pValor))
             Return Right(New String(CChar(sPreenche), pTamanho) & sValor, pTamanho)
