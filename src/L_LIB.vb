@@ -959,7 +959,7 @@ Module L_LIB
                 Case "RELGPS"
                     If FL_Flag = False Then
                         If Not CR77Lib.CR_f76ChecaUsrPriv(P_Rec(i).Privilegio, 1, 1) Then
-                            CR77LibView.FMDI.mnuRelOpc(0).Enabled = False
+                            CR77LibView.FMDI.mnuRelatOpc(0).Enabled = False
                         End If
                     End If
             End Select
