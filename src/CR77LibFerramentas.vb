@@ -47,27 +47,36 @@ Module CR77LibFerramentas
     End Function
 
     ''' <summary>
-    ''' Lists the module's customisations in the Customizações menu (caption = description, Tag = code).
-    ''' Returns how many there are; with none the menu keeps its empty-list item, disabled.
+    ''' Lists the module's customisations in the Customizações menu (caption = description, Tag = code):
+    ''' they become the elements of the menu array mnuCustomOpc. Returns how many there are; with none
+    ''' the menu keeps its empty-list item, disabled.
     ''' </summary>
     Public Function CR_f77CarregaCustomizacoes() As Short
         Dim rs As ADODB.Recordset
-        Dim iQtde As Short
+        Dim oItens As New List(Of VB6Menu)
+        Dim oItem As VB6Menu
 
         On Error GoTo TrataErro
-        rs = CR_fConsulta("SELECT cusCodigo, cusDescricao FROM CUSTOMIZACAO WHERE cusNroModulo = ? ORDER BY cusCodigo", HSIS.NroModulo)
+        rs = CR_f77Consulta("SELECT cusCodigo, cusDescricao FROM CUSTOMIZACAO WHERE cusNroModulo = ? ORDER BY cusCodigo", HSIS.NroModulo)
         Do While Not rs.EOF
-            If iQtde > 0 Then FMDI.mnuCustomOpc.Load(iQtde)
-            FMDI.mnuCustomOpc(iQtde).Caption = Trim(rs("cusDescricao").Value)
-            FMDI.mnuCustomOpc(iQtde).Tag = Trim(rs("cusCodigo").Value)
-            iQtde += 1
+            oItem = New VB6Menu
+            oItem.Name = "mnuCustomOpc_" & Format(oItens.Count, "000")
+            oItem.Text = Trim(rs("cusDescricao").Value)
+            oItem.Tag = Trim(rs("cusCodigo").Value)
+            oItens.Add(oItem)
             rs.MoveNext()
         Loop
-        FMDI.mnuCustomOpc(0).Enabled = iQtde > 0
-        Return iQtde
+        If oItens.Count = 0 Then
+            FMDI.mnuCustomOpc(0).Enabled = False
+        Else
+            FMDI.mnuCustom.DropDownItems.Clear()
+            FMDI.mnuCustom.DropDownItems.AddRange(oItens.ToArray())
+            FMDI.mnuCustomOpc = New VB6ControlArray(Of VB6Menu)(oItens.ToArray())
+        End If
+        Return oItens.Count
 TrataErro:
         CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Customizações", 0)
-        Return iQtde
+        Return 0
     End Function
 
     ''' <summary>Runs the program of customisation pCodigo of module pModulo.</summary>
@@ -75,7 +84,7 @@ TrataErro:
         Dim rs As ADODB.Recordset
 
         On Error GoTo TrataErro
-        rs = CR_fConsulta("SELECT cusPrograma FROM CUSTOMIZACAO WHERE cusNroModulo = ? AND cusCodigo = ?", pModulo, pCodigo)
+        rs = CR_f77Consulta("SELECT cusPrograma FROM CUSTOMIZACAO WHERE cusNroModulo = ? AND cusCodigo = ?", pModulo, pCodigo)
         If rs.EOF Then Exit Sub
         moCustomizacoes.Add(Process.Start(Trim(rs("cusPrograma").Value)))
         Exit Sub

@@ -76,10 +76,10 @@ Module CR77LibLogin
         CR77Lib.oAudit.CR_aUserID = UCase(HSIS.UsrNome)
 
         '-->Estação: um número por máquina, dado na primeira entrada
-        rs = CR_fConsulta("SELECT estNroEstacao FROM ESTACAO WHERE estNomeMaquina = ?", Environment.MachineName)
+        rs = CR_f77Consulta("SELECT estNroEstacao FROM ESTACAO WHERE estNomeMaquina = ?", Environment.MachineName)
         If rs.EOF Then
-            CR_fConsulta("INSERT INTO ESTACAO (estNomeMaquina) VALUES (?)", Environment.MachineName)
-            rs = CR_fConsulta("SELECT estNroEstacao FROM ESTACAO WHERE estNomeMaquina = ?", Environment.MachineName)
+            CR_f77Consulta("INSERT INTO ESTACAO (estNomeMaquina) VALUES (?)", Environment.MachineName)
+            rs = CR_f77Consulta("SELECT estNroEstacao FROM ESTACAO WHERE estNomeMaquina = ?", Environment.MachineName)
         End If
         HSIS.NroEstacao = rs("estNroEstacao").Value
 
@@ -112,7 +112,7 @@ TrataErro:
         Dim iComp As Integer
 
         On Error GoTo TrataErro
-        rs = CR_fConsulta("SELECT vrsVersao FROM VERSAO_MODULO WHERE vrsNroModulo = ?", HSIS.NroModulo)
+        rs = CR_f77Consulta("SELECT vrsVersao FROM VERSAO_MODULO WHERE vrsNroModulo = ?", HSIS.NroModulo)
         If Not rs.EOF Then
             iComp = New Version(Trim(rs("vrsVersao").Value)).CompareTo(New Version(HSIS.VERSAO))
             If iComp = 0 Then Return 0
@@ -190,9 +190,9 @@ TrataErro:
         Dim sSql As String
         sSql = "SELECT empCodEmpresa, empNomeEmpresa FROM EMPRESA WHERE (? = 0 OR empCodEmpresa IN (SELECT uemCodEmpresa FROM USUARIO_EMPRESA WHERE uemCodUsuario = ?))"
         If pEmpresa <> "" Then
-            Return CR_fConsulta(sSql & " AND empCodEmpresa = ?", HSIS.UsrNivel, HSIS.UsrNome, pEmpresa)
+            Return CR_f77Consulta(sSql & " AND empCodEmpresa = ?", HSIS.UsrNivel, HSIS.UsrNome, pEmpresa)
         End If
-        Return CR_fConsulta(sSql & " ORDER BY empCodEmpresa", HSIS.UsrNivel, HSIS.UsrNome)
+        Return CR_f77Consulta(sSql & " ORDER BY empCodEmpresa", HSIS.UsrNivel, HSIS.UsrNome)
     End Function
 
     ''' <summary>
@@ -203,7 +203,7 @@ TrataErro:
         Dim rs As ADODB.Recordset
 
         On Error GoTo TrataErro
-        rs = CR_fConsulta("SELECT usrTempoInatividade, usrRestricaoHorario FROM USUARIO WHERE usrCodUsuario = ?", HSIS.UsrNome)
+        rs = CR_f77Consulta("SELECT usrTempoInatividade, usrRestricaoHorario FROM USUARIO WHERE usrCodUsuario = ?", HSIS.UsrNome)
         I_TempoMaxInatividade = 0
         I_RestricaoHorario = 0
         If Not rs.EOF Then
@@ -228,7 +228,7 @@ TrataErro:
     ''' <summary>
     ''' Runs SQL on the session's connection with its ? markers bound, in order, to pValores.
     ''' </summary>
-    Public Function CR_fConsulta(ByVal pSql As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
+    Public Function CR_f77Consulta(ByVal pSql As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
         Dim oCmd As New ADODB.Command
         Dim vValor As Object
         oCmd.ActiveConnection = HSIS.BDConexao

@@ -45,7 +45,7 @@ Namespace Global.CRLgnMgr80
             End Try
             If sUsuario = "" Then Return Nothing
 
-            rs = DraneRio.CR77LibLogin.CR_fConsulta("SELECT usrCodUsuario, usrNivel, usrNomeNivel, usrPrivilegioNivel FROM USUARIO WHERE usrCodUsuario = ?", sUsuario)
+            rs = DraneRio.CR77LibLogin.CR_f77Consulta("SELECT usrCodUsuario, usrNivel, usrNomeNivel, usrPrivilegioNivel FROM USUARIO WHERE usrCodUsuario = ?", sUsuario)
             If rs.EOF Then Return Nothing
             oPerfil.CR_UserID = "" & rs("usrCodUsuario").Value
             oPerfil.CR_UserNivel = rs("usrNivel").Value
