@@ -1,0 +1,142 @@
+Imports System.Linq
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+Imports DraneRio
+
+''' <summary>
+''' What the tests share: one thread for everything the program shows (NaTela), an answerer for the
+''' program's modal dialogs (message boxes and the sign-in dialog), and a signed-in session on the
+''' test database, opened as the program opens it: MDIPrevSocial's Load signs in through
+''' CR_f77Inicializa and opens a company through the picker (cbEmpresa_Click).
+''' </summary>
+Public Module Sessao
+
+    Public Const UsuarioTeste As String = "ADMIN"
+    Public Const SenhaTeste As String = "dranerio"
+
+    ''' <summary>How the next sign-in dialogs are answered: user, password and, to change the
+    ''' password, the new one. Nothing cancels the dialog.</summary>
+    Public Acesso As String() = {UsuarioTeste, SenhaTeste}
+
+    ''' <summary>Answers a message box from its text; by default its first button (OK, Yes).</summary>
+    Public Responde As Func(Of String, DialogResult) = Nothing
+
+    ''' <summary>The texts of the message boxes answered, as "title: text".</summary>
+    Public ReadOnly Mensagens As New List(Of String)
+
+    Private mControle As Control
+    Private WithEvents tmrResponde As System.Windows.Forms.Timer
+    Private ReadOnly mRespondidos As New HashSet(Of Form)
+
+    ''' <summary>Runs f on the program's thread and gives its result.</summary>
+    Public Function NaTela(Of T)(ByVal f As Func(Of T)) As T
+        If mControle Is Nothing Then sIniciaTela()
+        Return CType(mControle.Invoke(f), T)
+    End Function
+
+    Public Sub NaTela(ByVal a As Action)
+        NaTela(Function()
+                   a()
+                   Return True
+               End Function)
+    End Sub
+
+    ''' <summary>The main window, signed in with the test user and with the first company open.
+    ''' Opened on first use and kept open for the tests that follow.</summary>
+    Public Function Mdi() As MDIPrevSocial
+        Return NaTela(Function()
+                          Dim f As MDIPrevSocial = My.MyProject.Forms.MDIPrevSocial
+                          If Not f.Visible Then
+                              Acesso = {UsuarioTeste, SenhaTeste}
+                              f.Show()
+                              f = My.MyProject.Forms.MDIPrevSocial
+                          End If
+                          Return f
+                      End Function)
+    End Function
+
+    ''' <summary>Chooses the company pCodigo in the main window's picker, as a user does: its Click
+    ''' (cbEmpresa_Click) opens it. False when the picker doesn't list it.</summary>
+    Public Function EscolheEmpresa(ByVal pCodigo As String) As Boolean
+        Dim f As MDIPrevSocial = Mdi()
+        Return NaTela(Function()
+                          Dim i As Integer
+                          For i = 0 To f.cbEmpresa.ListCount - 1
+                              If f.cbEmpresa.List(i).StartsWith(pCodigo & " - ") Then
+                                  f.cbEmpresa.ListIndex = i
+                                  Return True
+                              End If
+                          Next
+                          Return False
+                      End Function)
+    End Function
+
+    Private Sub sIniciaTela()
+        Dim oPronto As New ManualResetEvent(False)
+        Dim oTela As New Thread(Sub()
+                                    mControle = New Control
+                                    mControle.CreateControl()
+                                    Dim h As IntPtr = mControle.Handle
+                                    tmrResponde = New System.Windows.Forms.Timer
+                                    tmrResponde.Interval = 100
+                                    tmrResponde.Start()
+                                    oPronto.Set()
+                                    Application.Run()
+                                End Sub)
+        oTela.SetApartmentState(ApartmentState.STA)
+        oTela.IsBackground = True
+        oTela.Start()
+        oPronto.WaitOne()
+    End Sub
+
+    ' Answers each modal dialog once, after the tick: answering may open the next dialog.
+    Private Sub tmrResponde_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrResponde.Tick
+        Dim f As Form
+        Dim oTexto As FieldInfo
+        Dim sTexto As String
+
+        For Each f In Application.OpenForms.Cast(Of Form)().ToArray()
+            If Not f.Modal OrElse mRespondidos.Contains(f) Then Continue For
+            oTexto = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            If oTexto IsNot Nothing Then
+                mRespondidos.Add(f)
+                sTexto = CStr(oTexto.GetValue(f))
+                Mensagens.Add(f.Text & ": " & sTexto)
+                If Responde Is Nothing Then
+                    sClicaPrimeiro(f)
+                Else
+                    f.DialogResult = Responde(sTexto)
+                End If
+            ElseIf f.Name = "DialogoAcesso" Then
+                mRespondidos.Add(f)
+                sRespondeAcesso(f)
+            End If
+        Next
+    End Sub
+
+    Private Sub sClicaPrimeiro(ByVal f As Form)
+        Dim oBotao As Button = f.Controls.OfType(Of Button)().OrderBy(Function(b) b.Left).First()
+        f.BeginInvoke(New Action(Sub() oBotao.PerformClick()))
+    End Sub
+
+    Private Sub sRespondeAcesso(ByVal f As Form)
+        If Acesso Is Nothing Then
+            f.BeginInvoke(New Action(Sub() f.DialogResult = DialogResult.Cancel))
+            Exit Sub
+        End If
+        sPreenche(f, "txtUsuario", Acesso(0))
+        sPreenche(f, "txtSenha", Acesso(1))
+        If Acesso.Length > 2 Then
+            sPreenche(f, "txtNovaSenha", Acesso(2))
+            sPreenche(f, "txtConfirma", Acesso(2))
+        End If
+        f.BeginInvoke(New Action(Sub() CType(f.Controls("cmdOk"), Button).PerformClick()))
+    End Sub
+
+    Private Sub sPreenche(ByVal f As Form, ByVal pCampo As String, ByVal pTexto As String)
+        Dim txt As TextBox = CType(f.Controls(pCampo), TextBox)
+        If Not txt.ReadOnly Then txt.Text = pTexto
+    End Sub
+
+End Module
