@@ -48,7 +48,7 @@ case "${1:-}" in
     database
     mariadb -uroot -e "USE dranerio" 2>/dev/null || db/create.sh dranerio
     build src/DraneRio.vbproj
-    MONO_IOMAP=all mono src/bin/Debug/net48/DraneRio.exe
+    PATH="$root/src/bin/Debug/net48:$PATH" MONO_IOMAP=all mono src/bin/Debug/net48/DraneRio.exe
     ;;
   *)
     echo "usage: bash run.sh test | start" >&2; exit 2 ;;
