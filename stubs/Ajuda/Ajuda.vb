@@ -1,5 +1,5 @@
 ' Stand-in for the help viewer (the compiled-help viewer of the system, which this machine doesn't have).
-' Started as: ajuda.exe <help file> [topic number]. It shows the help file's text when the file is
+' Started as: ajuda.exe <help file>. It shows the help file's text when the file is
 ' there and readable as text, and otherwise says that the file can't be found.
 Imports System.Drawing
 Imports System.IO
@@ -9,12 +9,12 @@ Public Class Ajuda
     Inherits Form
 
     Public Shared Sub Main(ByVal args() As String)
-        Application.Run(New Ajuda(If(args.Length > 0, args(0), ""), If(args.Length > 1, args(1), "")))
+        Application.Run(New Ajuda(If(args.Length > 0, args(0), "")))
     End Sub
 
-    Public Sub New(ByVal pArquivo As String, ByVal pTopico As String)
+    Public Sub New(ByVal pArquivo As String)
         Dim txtTexto As New TextBox
-        Text = "Ajuda - " & Path.GetFileName(pArquivo) & If(pTopico <> "" And pTopico <> "0", " (tópico " & pTopico & ")", "")
+        Text = "Ajuda - " & Path.GetFileName(pArquivo)
         txtTexto.Multiline = True : txtTexto.ReadOnly = True : txtTexto.ScrollBars = ScrollBars.Both
         txtTexto.Dock = DockStyle.Fill
         If pArquivo <> "" AndAlso File.Exists(pArquivo) Then
