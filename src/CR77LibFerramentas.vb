@@ -8,7 +8,6 @@ Imports VBLibrary
 Module CR77LibFerramentas
 
     Public oCalend As New CRCalendario
-    Public I_dArgRet As Object = ""
 
     Private moCustomizacoes As New List(Of Process)
 

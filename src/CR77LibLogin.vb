@@ -34,13 +34,6 @@ Module CR77LibLogin
     Public oLogin As New CRLgnMgr80.CRGerenciadorLogin
     Public oRegistry As New CRRegMgr80.CRGerenciadorRegistro
 
-    '-->Bloqueio do módulo por inatividade ou horário (Timer1 da MDI)
-    Public I_TempoMaxInatividade As Short     'Minutos sem uso até bloquear (0 = sem limite)
-    Public I_RestricaoHorario As Short        '1 = horário de acesso do usuário é verificado
-    Public I_ModBloqInatRestAcesso As Boolean 'Módulo bloqueado pelo Timer1
-    Public I_TempoAnterior As Short           'Segundos de ociosidade na última verificação
-    Public FMDINroTela As Short               'Monitor em que está a MDI
-
     ''' <summary>
     ''' Starts the module: refuses a second copy, connects to the database of the setting BDCnxString,
     ''' signs the user in and fills the session. False when the module must not go on.
