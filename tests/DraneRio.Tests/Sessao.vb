@@ -1,5 +1,6 @@
 Imports System.Linq
 Imports System.Reflection
+Imports System.Runtime.ExceptionServices
 Imports System.Threading
 Imports System.Windows.Forms
 Imports DraneRio
@@ -32,7 +33,12 @@ Public Module Sessao
     ''' <summary>Runs f on the program's thread and gives its result.</summary>
     Public Function NaTela(Of T)(ByVal f As Func(Of T)) As T
         If mControle Is Nothing Then sIniciaTela()
-        Return CType(mControle.Invoke(f), T)
+        Try
+            Return CType(mControle.Invoke(f), T)
+        Catch ex As TargetInvocationException When ex.InnerException IsNot Nothing
+            ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+            Throw
+        End Try
     End Function
 
     Public Sub NaTela(ByVal a As Action)
