@@ -3,9 +3,9 @@
 
 -- == Session, users, companies, options, parameters, audit (core and start-up) ==
 
--- start-up: users, stations, companies and branches, module version, customisations
+-- start-up: users, stations, branches, module version, customisations (EMPRESA and USUARIO_EMPRESA above)
 CREATE TABLE USUARIO (
-  usrCodUsuario VARCHAR(20) NOT NULL PRIMARY KEY,
+  usrCodUsuario VARCHAR(30) NOT NULL PRIMARY KEY,
   usrNome VARCHAR(60) NULL,
   usrSenha CHAR(64) NOT NULL,
   usrNivel SMALLINT NOT NULL DEFAULT 1,
@@ -13,12 +13,6 @@ CREATE TABLE USUARIO (
   usrPrivilegioNivel VARCHAR(20) NULL,
   usrTempoInatividade SMALLINT NOT NULL DEFAULT 0,
   usrRestricaoHorario SMALLINT NOT NULL DEFAULT 0
-);
-
-CREATE TABLE USUARIO_EMPRESA (
-  uemCodUsuario VARCHAR(20) NOT NULL,
-  uemCodEmpresa VARCHAR(15) NOT NULL,
-  PRIMARY KEY (uemCodUsuario, uemCodEmpresa)
 );
 
 CREATE TABLE ESTACAO (
@@ -37,11 +31,6 @@ CREATE TABLE CUSTOMIZACAO (
   cusDescricao VARCHAR(60) NOT NULL,
   cusPrograma VARCHAR(255) NOT NULL,
   PRIMARY KEY (cusNroModulo, cusCodigo)
-);
-
-CREATE TABLE EMPRESA (
-  empCodEmpresa VARCHAR(15) NOT NULL PRIMARY KEY,
-  empNomeEmpresa VARCHAR(60) NOT NULL
 );
 
 CREATE TABLE FILIAL (

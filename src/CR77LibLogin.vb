@@ -122,8 +122,8 @@ TrataErro:
     End Function
 
     ''' <summary>
-    ''' Fills the main window's company picker with the user's companies as "code - name" (every company
-    ''' for the master level 0, else those in USUARIO_EMPRESA) and chooses the last one chosen on this
+    ''' Fills the main window's company picker with the user's companies as "code - name" (those of
+    ''' USUARIO_EMPRESA, or every company for a user with none there) and chooses the last one chosen on this
     ''' machine, or the first: the choice raises the picker's Click, which opens the company.
     ''' </summary>
     Public Function CR_f76CarregaEmpresasUsuario() As Boolean
@@ -143,7 +143,7 @@ TrataErro:
         FMDI.cbEmpresa.Clear()
         iEscolha = 0
         Do While Not rs.EOF
-            FMDI.cbEmpresa.AddItem(Trim(rs("empCodEmpresa").Value) & " - " & Trim(rs("empNomeEmpresa").Value))
+            FMDI.cbEmpresa.AddItem(Trim(rs("empCodEmpresa").Value) & " - " & Trim(rs("empRazaoSocial").Value))
             If Trim(rs("empCodEmpresa").Value) = sUltima Then iEscolha = FMDI.cbEmpresa.NewIndex
             rs.MoveNext()
         Loop
@@ -171,7 +171,7 @@ TrataErro:
             VB6Methods.MsgBox6("A empresa " & HSIS.CodEmpresa & " não está liberada para o usuário " & HSIS.UsrNome & "!", MsgBoxStyle.Critical, "Seleção de Empresa")
             Return False
         End If
-        HSIS.NomeEmpresa = Trim(rs("empNomeEmpresa").Value)
+        HSIS.NomeEmpresa = Trim(rs("empRazaoSocial").Value)
         Return True
 TrataErro:
         CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Seleção de Empresa", 0)
@@ -181,11 +181,12 @@ TrataErro:
     ' The user's companies, or only pEmpresa among them when given.
     Private Function fEmpresasUsuario(ByVal pEmpresa As String) As ADODB.Recordset
         Dim sSql As String
-        sSql = "SELECT empCodEmpresa, empNomeEmpresa FROM EMPRESA WHERE (? = 0 OR empCodEmpresa IN (SELECT uemCodEmpresa FROM USUARIO_EMPRESA WHERE uemCodUsuario = ?))"
+        sSql = "SELECT empCodEmpresa, empRazaoSocial FROM EMPRESA WHERE (empCodEmpresa IN (SELECT uemCodEmpresa FROM USUARIO_EMPRESA WHERE uemCodUsuario = ?)" &
+               " OR NOT EXISTS (SELECT * FROM USUARIO_EMPRESA WHERE uemCodUsuario = ?))"
         If pEmpresa <> "" Then
-            Return CR_f77Consulta(sSql & " AND empCodEmpresa = ?", HSIS.UsrNivel, HSIS.UsrNome, pEmpresa)
+            Return CR_f77Consulta(sSql & " AND empCodEmpresa = ?", HSIS.UsrNome, HSIS.UsrNome, pEmpresa)
         End If
-        Return CR_f77Consulta(sSql & " ORDER BY empCodEmpresa", HSIS.UsrNivel, HSIS.UsrNome)
+        Return CR_f77Consulta(sSql & " ORDER BY empCodEmpresa", HSIS.UsrNome, HSIS.UsrNome)
     End Function
 
     ''' <summary>
