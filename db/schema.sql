@@ -3,7 +3,8 @@
 
 -- == Session, users, companies, options, parameters, audit (core and start-up) ==
 
--- start-up: users, stations, branches, module version, customisations (EMPRESA and USUARIO_EMPRESA above)
+-- start-up: users, stations, module version, customisations, the company's certificate
+-- (EMPRESA and USUARIO_EMPRESA above; FILIAL, MATRICULA_EXTERNA, PESSOA_FIS_FUNC in the personnel section)
 CREATE TABLE USUARIO (
   usrCodUsuario VARCHAR(30) NOT NULL PRIMARY KEY,
   usrNome VARCHAR(60) NULL,
@@ -33,27 +34,6 @@ CREATE TABLE CUSTOMIZACAO (
   PRIMARY KEY (cusNroModulo, cusCodigo)
 );
 
-CREATE TABLE FILIAL (
-  filCodEmpresa VARCHAR(15) NOT NULL,
-  filNroFilial SMALLINT NOT NULL,
-  filNomeFilial VARCHAR(60) NULL,
-  filHabilitado VARCHAR(1) NULL,
-  filCGCCompleto VARCHAR(14) NULL,
-  filCEINumero VARCHAR(14) NULL,
-  filCPFNumero VARCHAR(11) NULL,
-  filCodTipoLogradouro INT NULL,
-  filEndRua VARCHAR(80) NULL,
-  filEndNumero VARCHAR(10) NULL,
-  filEndComplem VARCHAR(30) NULL,
-  filEndBairro VARCHAR(60) NULL,
-  filEndCidade VARCHAR(60) NULL,
-  filEndEstado VARCHAR(2) NULL,
-  filEndCEP VARCHAR(8) NULL,
-  filTelefone VARCHAR(15) NULL,
-  filRamal VARCHAR(10) NULL,
-  PRIMARY KEY (filCodEmpresa, filNroFilial)
-);
-
 CREATE TABLE ESO_CERTIFICADO_DIGITAL (
   CodEmpresa VARCHAR(15) NOT NULL,
   NroFilial SMALLINT NOT NULL,
@@ -62,41 +42,6 @@ CREATE TABLE ESO_CERTIFICADO_DIGITAL (
   ChaveCript VARCHAR(100) NULL,
   Validade DATE NULL,
   PRIMARY KEY (CodEmpresa, NroFilial)
-);
-
-CREATE TABLE MATRICULA_EXTERNA (
-  mteCodEmpresa VARCHAR(15) NOT NULL,
-  mteNroFilial SMALLINT NULL,
-  mteCodPessoa INT NOT NULL,
-  mteNroMatrExterno INT NULL,
-  mteNomeExtenso VARCHAR(70) NULL,
-  mteCandidato SMALLINT NULL,
-  mteUltSituacao VARCHAR(2) NULL,
-  PRIMARY KEY (mteCodEmpresa, mteCodPessoa)
-);
-
-CREATE TABLE PESSOA_FIS_FUNC (
-  pffCodPessoa INT NOT NULL PRIMARY KEY,
-  pffNroRegistro INT NULL,
-  pffCodCargo INT NULL,
-  pffCodHorario INT NULL,
-  pffValorSalario DECIMAL(15,2) NULL,
-  pffDtRescisao DATE NULL,
-  pffRacaCor VARCHAR(2) NULL,
-  pffRAISTpVinculo VARCHAR(2) NULL,
-  pffCAGEDCausaResc SMALLINT NULL,
-  pffCAGEDDtRegistro DATE NULL,
-  pffCAGEDSegDesemprego SMALLINT NULL,
-  pffCAGEDTpAdmissao SMALLINT NULL,
-  pffFGTSCausaResc VARCHAR(3) NULL,
-  pffFGTSContaVinc VARCHAR(20) NULL,
-  pffFGTSDtOpcao DATE NULL,
-  pffESMatrESocial VARCHAR(30) NULL,
-  pffESTpRegimeJor SMALLINT NULL,
-  pffEScpfAntMdCpf VARCHAR(11) NULL,
-  pffESdtAltCPFMdCpf DATE NULL,
-  pffESmatricAntMdCpf VARCHAR(30) NULL,
-  pffESobservacaoMdCpf VARCHAR(255) NULL
 );
 
 

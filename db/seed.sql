@@ -6,7 +6,7 @@
 -- version, the eSocial parameters and module options the start reads
 INSERT INTO EMPRESA (empCodEmpresa, empRazaoSocial, empTipoEmpresa) VALUES ('0001', 'EMPRESA MODELO LTDA', '1');
 INSERT INTO FILIAL (filCodEmpresa, filNroFilial, filNomeFilial, filHabilitado, filCGCCompleto, filEndCidade, filEndEstado)
-  VALUES ('0001', 1, 'MATRIZ', 'S', '11222333000181', 'RIO DE JANEIRO', 'RJ');
+  VALUES ('0001', 1, 'MATRIZ', 1, '11222333000181', 'RIO DE JANEIRO', 'RJ');
 INSERT INTO USUARIO (usrCodUsuario, usrNome, usrSenha, usrNivel, usrNomeNivel, usrPrivilegioNivel)
   VALUES ('ADMIN', 'Administrador', SHA2('dranerio', 256), 0, 'Master', '');
 INSERT INTO VERSAO_MODULO (vrsNroModulo, vrsVersao) VALUES (6, '8.0');
