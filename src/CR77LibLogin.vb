@@ -52,6 +52,11 @@ Module CR77LibLogin
             Exit Function
         End If
 
+        ' The module works with Brazilian dates and numbers (dd/mm/yyyy, 1.234,56) whatever the
+        ' system's settings.
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("pt-BR")
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.DefaultThreadCurrentCulture
+
         HSIS.BDClasse = 3
         HSIS.BDCnxString = My.Settings.BDCnxString
         HSIS.BDConexao = New ADODB.Connection

@@ -62,7 +62,7 @@ Partial Module CR77LibWS_eSocial
         If Not CR_f77VerificaLicenca(32, 120100032) Then
 
             i = BuscaDataHoraBanco(sData)
-            If DateDiff("d", Format(sData, "yyyy/mm/dd"), Format(CDate("30/11/2017"), "yyyy/mm/dd")) <= 0 Then
+            If DateDiff("d", Format(sData, "yyyy/MM/dd"), Format(CDate("30/11/2017"), "yyyy/MM/dd")) <= 0 Then
                 MsgBox("Licença de uso do Painel de Comunicação do eSocial inválida!", vbCritical, "Aviso")
                 Exit Sub
             End If

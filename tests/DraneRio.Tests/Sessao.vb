@@ -1,3 +1,4 @@
+Imports System.Configuration
 Imports System.Linq
 Imports System.Reflection
 Imports System.Runtime.ExceptionServices
@@ -11,7 +12,7 @@ Imports DraneRio
 ''' test database, opened as the program opens it: MDIPrevSocial's Load signs in through
 ''' CR_f77Inicializa and opens a company through the picker (cbEmpresa_Click).
 ''' </summary>
-Public Module Sessao
+Module Sessao
 
     Public Const UsuarioTeste As String = "ADMIN"
     Public Const SenhaTeste As String = "dranerio"
@@ -52,11 +53,11 @@ Public Module Sessao
     ''' Opened on first use and kept open for the tests that follow.</summary>
     Public Function Mdi() As MDIPrevSocial
         Return NaTela(Function()
-                          Dim f As MDIPrevSocial = My.MyProject.Forms.MDIPrevSocial
+                          Dim f As MDIPrevSocial = Global.DraneRio.My.MyProject.Forms.MDIPrevSocial
                           If Not f.Visible Then
                               Acesso = {UsuarioTeste, SenhaTeste}
                               f.Show()
-                              f = My.MyProject.Forms.MDIPrevSocial
+                              f = Global.DraneRio.My.MyProject.Forms.MDIPrevSocial
                           End If
                           Return f
                       End Function)
@@ -80,6 +81,11 @@ Public Module Sessao
 
     Private Sub sIniciaTela()
         Dim oPronto As New ManualResetEvent(False)
+        Dim oSecao As ClientSettingsSection
+        ' Mono's settings provider reads the runner's configuration, not this one: the program is
+        ' given the test database of tests/DraneRio.Tests/app.config here.
+        oSecao = CType(ConfigurationManager.GetSection("applicationSettings/DraneRio.My.MySettings"), ClientSettingsSection)
+        Global.DraneRio.My.MySettings.Default("BDCnxString") = oSecao.Settings.Get("BDCnxString").Value.ValueXml.InnerText
         Dim oTela As New Thread(Sub()
                                     mControle = New Control
                                     mControle.CreateControl()
@@ -123,12 +129,12 @@ Public Module Sessao
 
     Private Sub sClicaPrimeiro(ByVal f As Form)
         Dim oBotao As Button = f.Controls.OfType(Of Button)().OrderBy(Function(b) b.Left).First()
-        f.BeginInvoke(New Action(Sub() oBotao.PerformClick()))
+        sDepois(Sub() oBotao.PerformClick())
     End Sub
 
     Private Sub sRespondeAcesso(ByVal f As Form)
         If Acesso Is Nothing Then
-            f.BeginInvoke(New Action(Sub() f.DialogResult = DialogResult.Cancel))
+            sDepois(Sub() f.DialogResult = DialogResult.Cancel)
             Exit Sub
         End If
         sPreenche(f, "txtUsuario", Acesso(0))
@@ -137,7 +143,19 @@ Public Module Sessao
             sPreenche(f, "txtNovaSenha", Acesso(2))
             sPreenche(f, "txtConfirma", Acesso(2))
         End If
-        f.BeginInvoke(New Action(Sub() CType(f.Controls("cmdOk"), Button).PerformClick()))
+        sDepois(Sub() CType(f.Controls("cmdOk"), Button).PerformClick())
+    End Sub
+
+    ' Runs a right after this tick (a timer, since the program's code may be running inside NaTela).
+    Private Sub sDepois(ByVal a As Action)
+        Dim tmr As New System.Windows.Forms.Timer
+        tmr.Interval = 1
+        AddHandler tmr.Tick, Sub()
+                                 tmr.Stop()
+                                 tmr.Dispose()
+                                 a()
+                             End Sub
+        tmr.Start()
     End Sub
 
     Private Sub sPreenche(ByVal f As Form, ByVal pCampo As String, ByVal pTexto As String)
