@@ -64,7 +64,7 @@ Module CR77LibLogin
         HSIS.BDConexao.Open()
         On Error GoTo TrataErro
 
-        '-->Usuário
+        ' The user
         oPerfil = oLogin.CR_LoginInternoFlexivel("")
         If oPerfil Is Nothing Then Exit Function
         HSIS.UsrNome = oPerfil.CR_UserID
@@ -73,7 +73,7 @@ Module CR77LibLogin
         HSIS.UsrPrivilegioNivel = oPerfil.CR_UserPrivilegioNivel
         CR77Lib.oAudit.CR_aUserID = UCase(HSIS.UsrNome)
 
-        '-->Estação: um número por máquina, dado na primeira entrada
+        ' The station: one number for each machine, given at its first sign-in
         rs = CR_f77Consulta("SELECT estNroEstacao FROM ESTACAO WHERE estNomeMaquina = ?", Environment.MachineName)
         If rs.EOF Then
             CR_f77Consulta("INSERT INTO ESTACAO (estNomeMaquina) VALUES (?)", Environment.MachineName)
@@ -212,7 +212,7 @@ TrataErro:
         I_ModBloqInatRestAcesso = False
         I_TempoAnterior = 0
         FMDI.Timer1.Interval = If(I_TempoMaxInatividade > 0 Or I_RestricaoHorario = 1, 60000, 0)
-        '-->Opções só aparecem se o módulo tiver opções
+        ' Options appear only when the module has options
         FMDI.mnuOpcoes.Visible = oOpcMgr.CR_QtdeOpcoes > 0
         Exit Sub
 TrataErro:
