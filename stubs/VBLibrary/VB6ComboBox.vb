@@ -71,6 +71,7 @@ Namespace VBLibrary
                 Return SelectedIndex
             End Get
             Set(ByVal value As Integer)
+                If value = SelectedIndex Then Exit Property
                 mSemClick = True
                 Try
                     SelectedIndex = value
