@@ -52,14 +52,13 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
 
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 
-        With CR77Lib
 
 
             ' Without the export privilege the routine returns silently before touching any data.
-            If Not .CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrivExportacao, 0) Then Exit Sub
+            If Not CR77Lib.CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrivExportacao, 0) Then Exit Sub
 
             '//Primeiro vamos buscar o número da filial, se ESocial estiver configurado para um número de filial separado do protheus, então utilizamos este parametro da filial
-            iFilialResp = Val(.oModObj.CR_f77GetParamEmpESocial(CR77LibLogin.HSIS.CodEmpresa, 1))
+            iFilialResp = Val(CR77Lib.oModObj.CR_f77GetParamEmpESocial(CR77LibLogin.HSIS.CodEmpresa, 1))
 
             oParFil.FilCodEmpresa = CR77LibLogin.HSIS.CodEmpresa
             oParFil.FilNroFilial = iFilialResp
@@ -84,7 +83,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
             ' lstLista.Text is read by position. The first 10 characters are the generation date
             ' and characters 14 to 21 are the 8-character time, so characters 11 to 13 are a
             ' separator. The same slices key the SELECT and the UPDATE below.
-            iRegistros = .ESO_ContaReg(VB.Left(lstLista.Text, 10), Mid(lstLista.Text, 14, 8), CR77LibLogin.HSIS.CodEmpresa, "ESO_S1000_TAB_EMPREGADOR", sConfigUsaLoteAssinaturaXML)
+            iRegistros = CR77Lib.ESO_ContaReg(VB.Left(lstLista.Text, 10), Mid(lstLista.Text, 14, 8), CR77LibLogin.HSIS.CodEmpresa, "ESO_S1000_TAB_EMPREGADOR", sConfigUsaLoteAssinaturaXML)
 
             If iRegistros <> 0 Then
                 ' Each row adds this share of the bar. With 4 rows the share is 25, giving 25, 50,
@@ -106,12 +105,12 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                 sMsg = sMsg & " AND (Exportado Is Null OR Exportado <> $[S]) "
             End If
 
-            If .oSQL.CR_Traduz(sMsg, False) Then ' O arquivo .oSQL será o componente de montagem do SQL, para o objeto. CR_Traduz é um método, para traduzir geral o SQL
-                rsTabelaeSocial = CR77LibLogin.HSIS.BDConexao.Execute(.oSQL.CR_SQLGerado, , 0)
+            If CR77Lib.oSQL.CR_Traduz(sMsg, False) Then ' O arquivo .oSQL será o componente de montagem do SQL, para o objeto. CR_Traduz é um método, para traduzir geral o SQL
+                rsTabelaeSocial = CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , 0)
             Else
                 ' A SQL translation failure shows error 1019 and leaves before any row is read or
                 ' marked.
-                iRetorno = .oErr.CR_ExibeErros(1019, .oSQL.CR_MsgErro & vbCrLf & .oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                iRetorno = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
                 Exit Sub
             End If
 
@@ -136,12 +135,12 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                     ' built.
                     sMsg = sMsg & " AND idEvento = $[" & rsTabelaeSocial("idEvento").Value & "]"
 
-                    If .oSQL.CR_Traduz(sMsg, False) Then ' O arquivo .oSQL será o componente de montagem do SQL, para o objeto. CR_Traduz é um método, para traduzir geral o SQL
-                        CR77LibLogin.HSIS.BDConexao.Execute(.oSQL.CR_SQLGerado)
+                    If CR77Lib.oSQL.CR_Traduz(sMsg, False) Then ' O arquivo .oSQL será o componente de montagem do SQL, para o objeto. CR_Traduz é um método, para traduzir geral o SQL
+                        CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
                     Else
                         ' Leaving here skips the progress shutdown and the final message. Rows
                         ' already marked and files already written by earlier iterations remain.
-                        iRetorno = .oErr.CR_ExibeErros(1019, .oSQL.CR_MsgErro & vbCrLf & .oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        iRetorno = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
                         Exit Sub
                     End If
 
@@ -263,15 +262,15 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                                 'Número do Certificado  
                                 TMensagemeSocial_Inclusao.infoCadastro.dadosIsencao.nrCertif = If(IsDBNull(rsTabelaeSocial("nrCertificado").Value), "", rsTabelaeSocial("nrCertificado").Value)
                                 'Data de Emissão do Certificado
-                                TMensagemeSocial_Inclusao.infoCadastro.dadosIsencao.dtEmisCertif = If(IsDBNull(rsTabelaeSocial("dtEmissaoCertificado").Value), VBLibrary.VB6VariantMethods.Empty6, .ESO_Valida_Data(CStr(rsTabelaeSocial("dtEmissaoCertificado").Value)))
+                                TMensagemeSocial_Inclusao.infoCadastro.dadosIsencao.dtEmisCertif = If(IsDBNull(rsTabelaeSocial("dtEmissaoCertificado").Value), VBLibrary.VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTabelaeSocial("dtEmissaoCertificado").Value)))
                                 'Data de Vencimento do Certificado
-                                TMensagemeSocial_Inclusao.infoCadastro.dadosIsencao.dtVencCertif = If(IsDBNull(rsTabelaeSocial("dtVenctoCertificado").Value), VBLibrary.VB6VariantMethods.Empty6, .ESO_Valida_Data(CStr(rsTabelaeSocial("dtVenctoCertificado").Value)))
+                                TMensagemeSocial_Inclusao.infoCadastro.dadosIsencao.dtVencCertif = If(IsDBNull(rsTabelaeSocial("dtVenctoCertificado").Value), VBLibrary.VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTabelaeSocial("dtVenctoCertificado").Value)))
                                 'Número do protocolo de renovação do certificado
                                 TMensagemeSocial_Inclusao.infoCadastro.dadosIsencao.nrProtRenov = If(IsDBNull(rsTabelaeSocial("nrProtRenovacao").Value), "", rsTabelaeSocial("nrProtRenovacao").Value)
                                 'Data do protocolo de renovação
-                                TMensagemeSocial_Inclusao.infoCadastro.dadosIsencao.dtProtRenov = If(IsDBNull(rsTabelaeSocial("dtProtRenovacao").Value), VBLibrary.VB6VariantMethods.Empty6, .ESO_Valida_Data(CStr(rsTabelaeSocial("dtProtRenovacao").Value)))
+                                TMensagemeSocial_Inclusao.infoCadastro.dadosIsencao.dtProtRenov = If(IsDBNull(rsTabelaeSocial("dtProtRenovacao").Value), VBLibrary.VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTabelaeSocial("dtProtRenovacao").Value)))
                                 'Data de publicação do ato de concessão ou de renovação do benefício no Diário Oficial da União
-                                TMensagemeSocial_Inclusao.infoCadastro.dadosIsencao.dtDou = If(IsDBNull(rsTabelaeSocial("dtDou").Value), VBLibrary.VB6VariantMethods.Empty6, .ESO_Valida_Data(CStr(rsTabelaeSocial("dtDou").Value)))
+                                TMensagemeSocial_Inclusao.infoCadastro.dadosIsencao.dtDou = If(IsDBNull(rsTabelaeSocial("dtDou").Value), VBLibrary.VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTabelaeSocial("dtDou").Value)))
                                 'Número da página em que o extrato do ato de concessão ou de renovação do benefício foi publicado no Diário Oficial da União
                                 TMensagemeSocial_Inclusao.infoCadastro.dadosIsencao.pagDou = If(IsDBNull(rsTabelaeSocial("pagDou").Value), 0, rsTabelaeSocial("pagDou").Value)
                             Else
@@ -309,7 +308,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                                                 TMensagemeSocial_Inclusao.infoCadastro.infoOP.infoEnte.nmEnte = If(IsDBNull(rsTabelaeSocial("nmEnte").Value), "", rsTabelaeSocial("nmEnte").Value)
                                                 ' "" & forces the UF column to a string before
                                                 ' CR_f77GetUFeSocial converts it.
-                                                TMensagemeSocial_Inclusao.infoCadastro.infoOP.infoEnte.uf = If(IsDBNull(rsTabelaeSocial("ufEnteFed").Value), "", .CR_f77GetUFeSocial("" & rsTabelaeSocial("ufEnteFed").Value))
+                                                TMensagemeSocial_Inclusao.infoCadastro.infoOP.infoEnte.uf = If(IsDBNull(rsTabelaeSocial("ufEnteFed").Value), "", CR77Lib.CR_f77GetUFeSocial("" & rsTabelaeSocial("ufEnteFed").Value))
                                                 TMensagemeSocial_Inclusao.infoCadastro.infoOP.infoEnte.codMunic = If(IsDBNull(rsTabelaeSocial("codMunic").Value), VBLibrary.VB6VariantMethods.Empty6, rsTabelaeSocial("codMunic").Value)
                                                 TMensagemeSocial_Inclusao.infoCadastro.infoOP.infoEnte.indRPPS = If(IsDBNull(rsTabelaeSocial("indRPPS").Value), "", rsTabelaeSocial("indRPPS").Value)
                                                 TMensagemeSocial_Inclusao.infoCadastro.infoOP.infoEnte.subteto = If(IsDBNull(rsTabelaeSocial("subteto").Value), 0, rsTabelaeSocial("subteto").Value)
@@ -435,15 +434,15 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                                 'Número do Certificado  
                                 TMensagemeSocial_Alteracao.infoCadastro.dadosIsencao.nrCertif = If(IsDBNull(rsTabelaeSocial("nrCertificado").Value), "", rsTabelaeSocial("nrCertificado").Value)
                                 'Data de Emissão do Certificado
-                                TMensagemeSocial_Alteracao.infoCadastro.dadosIsencao.dtEmisCertif = If(IsDBNull(rsTabelaeSocial("dtEmissaoCertificado").Value), VBLibrary.VB6VariantMethods.Empty6, .ESO_Valida_Data(CStr(rsTabelaeSocial("dtEmissaoCertificado").Value)))
+                                TMensagemeSocial_Alteracao.infoCadastro.dadosIsencao.dtEmisCertif = If(IsDBNull(rsTabelaeSocial("dtEmissaoCertificado").Value), VBLibrary.VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTabelaeSocial("dtEmissaoCertificado").Value)))
                                 'Data de Vencimento do Certificado
-                                TMensagemeSocial_Alteracao.infoCadastro.dadosIsencao.dtVencCertif = If(IsDBNull(rsTabelaeSocial("dtVenctoCertificado").Value), VBLibrary.VB6VariantMethods.Empty6, .ESO_Valida_Data(CStr(rsTabelaeSocial("dtVenctoCertificado").Value)))
+                                TMensagemeSocial_Alteracao.infoCadastro.dadosIsencao.dtVencCertif = If(IsDBNull(rsTabelaeSocial("dtVenctoCertificado").Value), VBLibrary.VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTabelaeSocial("dtVenctoCertificado").Value)))
                                 'Número do protocolo de renovação do certificado
                                 TMensagemeSocial_Alteracao.infoCadastro.dadosIsencao.nrProtRenov = If(IsDBNull(rsTabelaeSocial("nrProtRenovacao").Value), "", rsTabelaeSocial("nrProtRenovacao").Value)
                                 'Data do protocolo de renovação
-                                TMensagemeSocial_Alteracao.infoCadastro.dadosIsencao.dtProtRenov = If(IsDBNull(rsTabelaeSocial("dtProtRenovacao").Value), VBLibrary.VB6VariantMethods.Empty6, .ESO_Valida_Data(CStr(rsTabelaeSocial("dtProtRenovacao").Value)))
+                                TMensagemeSocial_Alteracao.infoCadastro.dadosIsencao.dtProtRenov = If(IsDBNull(rsTabelaeSocial("dtProtRenovacao").Value), VBLibrary.VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTabelaeSocial("dtProtRenovacao").Value)))
                                 'Data de publicação do ato de concessão ou de renovação do benefício no Diário Oficial da União
-                                TMensagemeSocial_Alteracao.infoCadastro.dadosIsencao.dtDou = If(IsDBNull(rsTabelaeSocial("dtDou").Value), VBLibrary.VB6VariantMethods.Empty6, .ESO_Valida_Data(CStr(rsTabelaeSocial("dtDou").Value)))
+                                TMensagemeSocial_Alteracao.infoCadastro.dadosIsencao.dtDou = If(IsDBNull(rsTabelaeSocial("dtDou").Value), VBLibrary.VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(CStr(rsTabelaeSocial("dtDou").Value)))
                                 'Número da página em que o extrato do ato de concessão ou de renovação do benefício foi publicado no Diário Oficial da União
                                 TMensagemeSocial_Alteracao.infoCadastro.dadosIsencao.pagDou = If(IsDBNull(rsTabelaeSocial("pagDou").Value), 0, rsTabelaeSocial("pagDou").Value)
                             Else
@@ -474,7 +473,7 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                                         If Not IsDBNull(rsTabelaeSocial("nmEnte").Value) Then
                                             If rsTabelaeSocial("nmEnte").Value <> "" Then
                                                 TMensagemeSocial_Alteracao.infoCadastro.infoOP.infoEnte.nmEnte = If(IsDBNull(rsTabelaeSocial("nmEnte").Value), "", rsTabelaeSocial("nmEnte").Value)
-                                                TMensagemeSocial_Alteracao.infoCadastro.infoOP.infoEnte.uf = If(IsDBNull(rsTabelaeSocial("ufEnteFed").Value), "", .CR_f77GetUFeSocial("" & rsTabelaeSocial("ufEnteFed").Value))
+                                                TMensagemeSocial_Alteracao.infoCadastro.infoOP.infoEnte.uf = If(IsDBNull(rsTabelaeSocial("ufEnteFed").Value), "", CR77Lib.CR_f77GetUFeSocial("" & rsTabelaeSocial("ufEnteFed").Value))
                                                 TMensagemeSocial_Alteracao.infoCadastro.infoOP.infoEnte.codMunic = If(IsDBNull(rsTabelaeSocial("codMunic").Value), VBLibrary.VB6VariantMethods.Empty6, rsTabelaeSocial("codMunic").Value)
                                                 TMensagemeSocial_Alteracao.infoCadastro.infoOP.infoEnte.indRPPS = If(IsDBNull(rsTabelaeSocial("indRPPS").Value), "", rsTabelaeSocial("indRPPS").Value)
                                                 TMensagemeSocial_Alteracao.infoCadastro.infoOP.infoEnte.subteto = If(IsDBNull(rsTabelaeSocial("subteto").Value), 0, rsTabelaeSocial("subteto").Value)
@@ -548,10 +547,10 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                     sMsg = sMsg & " AND HoraGeracao = $[" & rsTabelaeSocial.Fields("HoraGeracao").Value & "]"
                     sMsg = sMsg & " AND CodEmpresa = $[" & rsTabelaeSocial.Fields("CodEmpresa").Value & "]"
 
-                    If .oSQL.CR_Traduz(sMsg, False) Then ' O arquivo .oSQL será o componente de montagem do SQL, para o objeto. CR_Traduz é um método, para traduzir geral o SQL
-                        rsTabelaSH = CR77LibLogin.HSIS.BDConexao.Execute(.oSQL.CR_SQLGerado, , 0)
+                    If CR77Lib.oSQL.CR_Traduz(sMsg, False) Then ' O arquivo .oSQL será o componente de montagem do SQL, para o objeto. CR_Traduz é um método, para traduzir geral o SQL
+                        rsTabelaSH = CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , 0)
                     Else
-                        iRetorno = .oErr.CR_ExibeErros(1019, .oSQL.CR_MsgErro & vbCrLf & .oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        iRetorno = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
                         Exit Sub
                     End If
 
@@ -589,11 +588,11 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                     End If
 
 
-                    .oProgresso.CR_iTituloProcesso = "Processando... "
-                    .oProgresso.CR_iTituloJanela = "Gerando Dados para Emissão do XML"
+                    CR77Lib.oProgresso.CR_iTituloProcesso = "Processando... "
+                    CR77Lib.oProgresso.CR_iTituloJanela = "Gerando Dados para Emissão do XML"
                     ' The progress value is the running row count times the per-row share,
                     ' converted to Short.
-                    .oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", CShort(iContador * iPercPorEvento))
+                    CR77Lib.oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", CShort(iContador * iPercPorEvento))
 
                     ' An empty output path stops the export inside the loop. Rows before this one
                     ' are already marked and their files written, and the progress window is not
@@ -646,8 +645,8 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
             End If
 
             ' The bar is forced to 100 whether or not the per-row shares added up to it.
-            .oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", 100)
-            .oProgresso.CR_Termina()
+            CR77Lib.oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", 100)
+            CR77Lib.oProgresso.CR_Termina()
             VBLibrary.VB6Methods.DoEvents6()
 
             ' Success requires at least one row read and every row generated and signed. Only then
@@ -655,13 +654,12 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
             If bExportadoOk Then
                 VBLibrary.VB6Methods.MsgBox6("Arquivos XML gerados com sucesso em " & CR77LibWS_eSocial.gCaminhoGeraXMLeSocial & " ", MsgBoxStyle.Information, Nothing)
 
-                .oModObj.CR_f77CtrGerEventoSet("S-1000")
+                CR77Lib.oModObj.CR_f77CtrGerEventoSet("S-1000")
             Else
                 ' sHint lists each failed idEvento with the component and its return code.
                 VBLibrary.VB6Methods.MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sHint, MsgBoxStyle.Exclamation, Nothing)
             End If
 
-        End With
 
         ' Both recordsets are released only on the normal path. The early exits and the error
         ' handler leave without this.
