@@ -724,7 +724,7 @@ Friend Class o77ESOS1000EMPRESA
 		If Not mTotalSet Then
 			mSQLStr = mSQLStr & " AND NroFilial = %" & CStr(mNroFilial)
 		Else
-			mSQLStr = mSQLStr & "Order By NroFilial ASC"
+			mSQLStr = mSQLStr & " Order By NroFilial ASC"
 		End If
 		
 		With CR77Lib.oSQL

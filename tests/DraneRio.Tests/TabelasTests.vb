@@ -1,0 +1,289 @@
+Imports System.IO
+Imports System.Linq
+Imports System.Windows.Forms
+Imports Xunit
+Imports DraneRio
+
+''' <summary>
+''' The eSocial table events (S-1000 .. S-1080), opened from the main window's menu eSocial,
+''' Tabelas (mnueSocTabelas), on data the tests enter for company 0001: its branch 1 with the
+''' employer's parameters and a software house, payroll rubrics and event rows of each table.
+''' </summary>
+Public Class TabelasTests
+
+    ' The branch's parameters (the S-1000 reads them all), entered once for the test database.
+    Private Shared mDados As Boolean
+
+    Private Shared ReadOnly aDados As String() = {
+        "DELETE FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial IN (1, 3, 10, 20, 40, 50, 210, 220, 230, 260, 540, 550, 630)",
+        "INSERT INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES ('0001', 1, 1, 'Início', '2024-01'), " &
+            "('0001', 1, 3, 'Início da obrigação', '2024-01'), ('0001', 1, 10, 'Classificação tributária', '99'), ('0001', 1, 20, 'Natureza Jurídica', '2062'), " &
+            "('0001', 1, 40, 'Cooperativa', '0'), ('0001', 1, 50, 'Construtora', '0'), ('0001', 1, 210, 'Nome', 'MARIA RESPONSAVEL'), " &
+            "('0001', 1, 220, 'CPF', '52998224725'), ('0001', 1, 230, 'Telefone', '2133334444'), ('0001', 1, 260, 'Email', 'rh@modelo.com.br'), " &
+            "('0001', 1, 540, 'Desoneração', '0'), ('0001', 1, 550, 'Regime eletrônico', '0'), ('0001', 1, 630, 'Ambiente', '2')",
+        "DELETE FROM PARAMETRO_ESOCIAL_FIL_SHOUSE WHERE parFilCodEmpresa = '0001'",
+        "INSERT INTO PARAMETRO_ESOCIAL_FIL_SHOUSE (parFilCodEmpresa, parFilNroFilial, parFilNroDetalhe, parFilNroSequencial, parFilConteudoParam) VALUES " &
+            "('0001', 1, 1, 10, '44555666000177'), ('0001', 1, 1, 20, 'SISTEMAS FOLHA LTDA'), ('0001', 1, 1, 30, 'JOAO SUPORTE'), " &
+            "('0001', 1, 1, 40, '2122223333'), ('0001', 1, 1, 50, 'SUPORTE@FOLHA.COM.BR')",
+        "DELETE FROM ESO_CTR_GER_EVENTO WHERE cgeCodEmpresa = '0001'"}
+
+    ' The main window with company 0001 open and the branch's parameters entered, in the
+    ' production-restricted environment (branch parameter 630 = 2).
+    Private Shared Function fMdi() As MDIPrevSocial
+        Dim f As MDIPrevSocial = Mdi()
+        Assert.True(EscolheEmpresa("0001"))
+        If Not mDados Then
+            NaTela(Sub()
+                       For Each sSQL As String In aDados
+                           HSIS.BDConexao.Execute(sSQL)
+                       Next
+                   End Sub)
+            mDados = True
+        End If
+        NaTela(Sub() CR77LibWS_eSocial.gTipoAmbAtualeSocial = 2)
+        Return f
+    End Function
+
+    ' S-1000 from the menu: the employer's row of the branch built from the company, the branch and
+    ' its parameters, with the software house of the branch's parameters.
+    <Fact>
+    Public Sub S1000_Geracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1000TabInfEmpregador = fAbre1000()
+                   Try
+                       sGera1000(o)
+                       Assert.Equal("I", Valor("SELECT Operacao FROM ESO_S1000_TAB_EMPREGADOR WHERE " & fGeracao(o.lstLista.Text)))
+                       Assert.Equal("EMPRESA MODELO LTDA", Valor("SELECT nomeRazao FROM ESO_S1000_TAB_EMPREGADOR WHERE " & fGeracao(o.lstLista.Text)))
+                       Assert.Equal("MARIA RESPONSAVEL", Valor("SELECT nomeContato FROM ESO_S1000_TAB_EMPREGADOR WHERE " & fGeracao(o.lstLista.Text)))
+                       Assert.Equal("SISTEMAS FOLHA LTDA", Valor("SELECT nomeRazaoSH FROM ESO_S1000_TAB_EMPR_SHOUSE WHERE " & fGeracao(o.lstLista.Text)))
+                       ' The generation shown: its fields and its software house in the grid.
+                       Assert.Equal("EMPRESA MODELO LTDA", o.txcampo(17).Text)
+                       Assert.Equal("SISTEMAS FOLHA LTDA", o.grdSHouseS1000.TextMatrix(1, 0))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The generation chosen in the list, its return receipt typed and saved.
+    <Fact>
+    Public Sub S1000_Edicao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1000TabInfEmpregador = fAbre1000()
+                   Try
+                       sGera1000(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.txcampo(49).Text = "1.1.0000000000000000001"
+                       Clica(o.CRTBAR1, "SALVA")
+                       Assert.Equal("1.1.0000000000000000001", Valor("SELECT nroRecibo FROM ESO_S1000_TAB_EMPREGADOR WHERE " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The whole generation chosen in the list deleted, after the confirmation.
+    <Fact>
+    Public Sub S1000_ExclusaoDaGeracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1000TabInfEmpregador = fAbre1000()
+                   Try
+                       sGera1000(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1000_TAB_EMPREGADOR WHERE " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Export: a signed S1000_<id>.xml in the folder of company parameter 4, with the software
+    ' house, and the row marked as sent.
+    <Fact>
+    Public Sub S1000_Exportacao()
+        Dim sPasta As String = fPastaXml()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1000TabInfEmpregador = fAbre1000()
+                   Try
+                       sGera1000(o)
+                       o.cmdExportacao.PerformClick()
+                       Assert.Equal("S", Valor("SELECT Exportado FROM ESO_S1000_TAB_EMPREGADOR WHERE " & fGeracao(o.lstLista.Text)))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Dim aArquivos As String() = Directory.GetFiles(sPasta, "S1000_*.xml")
+        Assert.Single(aArquivos)
+        Dim sXml As String = File.ReadAllText(aArquivos(0))
+        Assert.Contains("<nmRazao>EMPRESA MODELO LTDA</nmRazao>", sXml)
+        Assert.Contains("<Signature", sXml)
+    End Sub
+
+    ' The special S-1000 of the production-restricted environment: with "exclui" ticked, saving
+    ' adds the event that wipes the employer's data there, after two confirmations.
+    <Fact>
+    Public Sub S1000_EspecialProducaoRestrita()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1000TabInfEmpregador = fAbre1000()
+                   Try
+                       sGera1000(o)
+                       Assert.True(o.frmExclui.Visible)
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.chkExclui.Value = 1
+                       Clica(o.CRTBAR1, "SALVA")
+                       Assert.Equal("2", Valor("SELECT tpAmb FROM ESO_S1000_TAB_EMPREGADOR WHERE CodEmpresa = '0001' AND nomeRazao = 'RemoverEmpregadorDaBaseDeDadosDaProducaoRestrita' AND Operacao = 'I'"))
+                       Assert.Equal(0, CInt(o.chkExclui.Value))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' A generation after an accepted one (exported with receipt) whose classification changed: the
+    ' new inclusion carries the change key with position 18 (classTrib) set.
+    <Fact>
+    Public Sub S1000_AlteracaoMarcaOCampo()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1000TabInfEmpregador = fAbre1000()
+                   Try
+                       sGera1000(o)
+                       HSIS.BDConexao.Execute("UPDATE ESO_S1000_TAB_EMPREGADOR SET Exportado = 'S', nroRecibo = '1.1.0000000000000000001' WHERE " & fGeracao(o.lstLista.Text))
+                       HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '1' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 10")
+                       sGeraDeNovo(o)
+                       Dim sChave As String = Valor("SELECT ChaveAlteracao FROM ESO_S1000_TAB_EMPREGADOR WHERE Operacao = 'I' AND " & fGeracao(o.lstLista.Text))
+                       Assert.Equal("1", Mid(sChave, 18, 1))
+                       Assert.Equal("1", Valor("SELECT classTrib FROM ESO_S1000_TAB_EMPREGADOR WHERE Operacao = 'I' AND " & fGeracao(o.lstLista.Text)))
+                   Finally
+                       HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '99' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 10")
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Nothing changed since the accepted generation: no new generation, and the summary says so.
+    <Fact>
+    Public Sub S1000_SemAlteracaoNaoGera()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1000TabInfEmpregador = fAbre1000()
+                   Try
+                       sGera1000(o)
+                       HSIS.BDConexao.Execute("UPDATE ESO_S1000_TAB_EMPREGADOR SET Exportado = 'S', nroRecibo = '1.1.0000000000000000001' WHERE " & fGeracao(o.lstLista.Text))
+                       sGeraDeNovo(o)
+                       Assert.Equal("1", Valor("SELECT COUNT(DISTINCT HoraGeracao) FROM ESO_S1000_TAB_EMPREGADOR WHERE CodEmpresa = '0001'"))
+                       Assert.Contains("NÃO foi gerado", File.ReadAllText(HSIS.DiretorioTemp & "Log_S1000_" & Right("0000" & HSIS.NroEstacao, 4) & ".txt"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Without the employer's branch (company parameter 1) the generation stops with the message and
+    ' writes nothing.
+    <Fact>
+    Public Sub S1000_SemFilialDoEmpregador()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1000TabInfEmpregador = fAbre1000()
+                   Try
+                       sLimpa("ESO_S1000_TAB_EMPREGADOR", "ESO_S1000_TAB_EMPR_SHOUSE")
+                       HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = '' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 1")
+                       Mensagens.Clear()
+                       o.cmdAtualizacao.PerformClick()
+                       Assert.Contains(Mensagens, Function(m) m.Contains("Defina a filial matriz/empregador"))
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1000_TAB_EMPREGADOR WHERE CodEmpresa = '0001'"))
+                   Finally
+                       HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = '1' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 1")
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    Private Shared Function fAbre1000() As f77ESOS1000TabInfEmpregador
+        Mdi().mnueSocTabelas_000.PerformClick()
+        Return Aberta(Of f77ESOS1000TabInfEmpregador)()
+    End Function
+
+    ' Generates the S-1000 of the current month; the new generation is the first of the list, chosen.
+    Private Shared Sub sGera1000(ByVal o As f77ESOS1000TabInfEmpregador)
+        sLimpa("ESO_S1000_TAB_EMPREGADOR", "ESO_S1000_TAB_EMPR_SHOUSE")
+        o.txeCompet.Text = ""
+        o.txeCompet.Text = Today.ToString("yyyyMM")
+        o.cmdAtualizacao.PerformClick()
+        o.lstLista.ListIndex = 0
+    End Sub
+
+    ' A later generation, a second after the last: it is then the first of the list, chosen.
+    Private Shared Sub sGeraDeNovo(ByVal o As Object)
+        o.cmdAtualizacao.PerformClick()
+        o.lstLista.ListIndex = -1
+        o.lstLista.ListIndex = 0
+    End Sub
+
+    ' A new folder for the XML files, as company parameter 4 gives it, and the test certificate.
+    Private Shared Function fPastaXml() As String
+        Dim sPasta As String = Path.Combine(Path.GetTempPath(), "dranerio-tabelas-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(sPasta)
+        NaTela(Sub()
+                   CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = sPasta
+                   CR77LibWS_eSocial.vSerialCertificado = ""
+                   CR77LibWS_eSocial.vCaminhoCertificado = Environment.GetEnvironmentVariable("DRANERIO_CERTIFICADO")
+               End Sub)
+        Return sPasta
+    End Function
+
+    ' Empties the event's tables for the company, so that each test starts from the data alone.
+    Private Shared Sub sLimpa(ByVal ParamArray aTabelas() As String)
+        For Each sTabela As String In aTabelas
+            HSIS.BDConexao.Execute("DELETE FROM " & sTabela & " WHERE CodEmpresa = '0001'")
+        Next
+    End Sub
+
+    ' The condition of a generation listed as "dd/mm/yyyy - hh:mm:ss - ...".
+    Private Shared Function fGeracao(ByVal sLinha As String) As String
+        Return "CodEmpresa = '0001' AND DataGeracao = '" & CDate(Left(sLinha, 10)).ToString("yyyy-MM-dd") & "' AND HoraGeracao = '" & Mid(sLinha, 14, 8) & "'"
+    End Function
+
+    ' Clicks a toolbar button as a user does: nothing happens when it is hidden or disabled.
+    Private Shared Sub Clica(ByVal oBarra As CRToolBar80.CRTBAR, ByVal sChave As String)
+        oBarra.Controls.OfType(Of ToolStrip)().Single().Items(sChave).PerformClick()
+    End Sub
+
+    ' Raises a control's Click as a user's click does.
+    Private Shared Sub Clique(ByVal oControle As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oControle, New Object() {EventArgs.Empty})
+    End Sub
+
+    ' Clicks a grid row: the row becomes current and the grid raises Click.
+    Private Shared Sub ClicaLinha(ByVal oGrade As VBLibrary.VB6MSFlexGrid, ByVal iLinha As Integer)
+        oGrade.Row = iLinha
+        Clique(oGrade)
+    End Sub
+
+    ' The grid row whose column iCol holds sTexto, or 0.
+    Private Shared Function Linha(ByVal oGrade As VBLibrary.VB6MSFlexGrid, ByVal iCol As Integer, ByVal sTexto As String) As Integer
+        For i As Integer = 1 To oGrade.Rows - 1
+            If oGrade.TextMatrix(i, iCol) = sTexto Then Return i
+        Next
+        Return 0
+    End Function
+
+    Private Shared Function Aberta(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().Single()
+    End Function
+
+    Private Shared Function Valor(ByVal sSQL As String) As String
+        Dim rs As ADODB.Recordset = HSIS.BDConexao.Execute(sSQL)
+        If rs.EOF Then Return Nothing
+        Return CStr(rs.Fields(0).Value)
+    End Function
+
+End Class
