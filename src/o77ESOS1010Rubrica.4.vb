@@ -35,11 +35,7 @@ Partial Class o77ESOS1010Rubrica
         If IsDBNull(mDset.Fields("DataGeracao").Value) Then
             mDataGeracao = ""
         Else
-            ' The stored value is read as eight characters split 2, 2 and 4 with slashes between
-            ' them. For example, "12345678" becomes "12/34/5678". A non-null empty value gives
-            ' "//", not an empty string. Trim only removes spaces at the outer ends, so a leading
-            ' space in the source shifts nothing but is dropped from the result.
-            mDataGeracao = Trim(Mid(mDset.Fields("DataGeracao").Value, 1, 2) & "/" & Mid(mDset.Fields("DataGeracao").Value, 3, 2) & "/" & Mid(mDset.Fields("DataGeracao").Value, 5, 4))
+            mDataGeracao = mDset.Fields("DataGeracao").Value
         End If
 
         If IsDBNull(mDset.Fields("HoraGeracao").Value) Then

@@ -11,36 +11,42 @@ Imports DraneRio
 ''' </summary>
 Public Class TabelasTests
 
-    ' The branch's parameters (the S-1000 reads them all), entered once for the test database.
+    ' The data of the tests, entered once for the test database: the branch's parameters (the
+    ' S-1000 reads them all), a software house, rubrics of the payroll with a judicial process, and
+    ' the control row saying the S-1000 was generated (the other tables require it).
     Private Shared mDados As Boolean
 
     Private Shared ReadOnly aDados As String() = {
-        "DELETE FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial IN (1, 3, 10, 20, 40, 50, 210, 220, 230, 260, 540, 550, 630)",
+        "DELETE FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial IN (1, 3, 10, 20, 40, 50, 210, 220, 230, 260, 540, 550)",
         "INSERT INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES ('0001', 1, 1, 'Início', '2024-01'), " &
             "('0001', 1, 3, 'Início da obrigação', '2024-01'), ('0001', 1, 10, 'Classificação tributária', '99'), ('0001', 1, 20, 'Natureza Jurídica', '2062'), " &
             "('0001', 1, 40, 'Cooperativa', '0'), ('0001', 1, 50, 'Construtora', '0'), ('0001', 1, 210, 'Nome', 'MARIA RESPONSAVEL'), " &
             "('0001', 1, 220, 'CPF', '52998224725'), ('0001', 1, 230, 'Telefone', '2133334444'), ('0001', 1, 260, 'Email', 'rh@modelo.com.br'), " &
-            "('0001', 1, 540, 'Desoneração', '0'), ('0001', 1, 550, 'Regime eletrônico', '0'), ('0001', 1, 630, 'Ambiente', '2')",
+            "('0001', 1, 540, 'Desoneração', '0'), ('0001', 1, 550, 'Regime eletrônico', '0')",
         "DELETE FROM PARAMETRO_ESOCIAL_FIL_SHOUSE WHERE parFilCodEmpresa = '0001'",
         "INSERT INTO PARAMETRO_ESOCIAL_FIL_SHOUSE (parFilCodEmpresa, parFilNroFilial, parFilNroDetalhe, parFilNroSequencial, parFilConteudoParam) VALUES " &
             "('0001', 1, 1, 10, '44555666000177'), ('0001', 1, 1, 20, 'SISTEMAS FOLHA LTDA'), ('0001', 1, 1, 30, 'JOAO SUPORTE'), " &
             "('0001', 1, 1, 40, '2122223333'), ('0001', 1, 1, 50, 'SUPORTE@FOLHA.COM.BR')",
-        "DELETE FROM ESO_CTR_GER_EVENTO WHERE cgeCodEmpresa = '0001'"}
+        "INSERT INTO RUBRICA (rubCodEmpresa, rubCodigoRubrica, rubDenominacao, rubTipo, rubESNatRub, rubESINSS, rubESIRRF, rubESFGTS, rubESContrSind, rubESNroProcessoINSS) VALUES " &
+            "('0001', 7001, 'SALARIO BASE', 'P', 1000, 11, 11, 11, 11, '00099988820244025101'), ('0001', 7050, 'INSS FOLHA', 'D', 9201, 31, 31, 0, 0, NULL), " &
+            "('0001', 7099, 'LIQUIDO FOLHA', 'I', 0, 0, 0, 0, 0, NULL)",
+        "INSERT IGNORE INTO ESO_PROCESSO_ESOCIAL (eprCodEmpresa, eprNrProcesso, eprTpProcesso, eprCodSusp) VALUES ('0001', '00099988820244025101', 2, '0000000000001')",
+        "INSERT IGNORE INTO ESO_CTR_GER_EVENTO (cgeCodEmpresa, cgeEvento, cgeDataGeracao, cgeAlterado) VALUES ('0001', 'S-1000', '2024-01-10', 0)"}
 
-    ' The main window with company 0001 open and the branch's parameters entered, in the
-    ' production-restricted environment (branch parameter 630 = 2).
+    ' The main window with company 0001 open and the test data entered, in the environment of
+    ' branch parameter 630.
     Private Shared Function fMdi() As MDIPrevSocial
         Dim f As MDIPrevSocial = Mdi()
         Assert.True(EscolheEmpresa("0001"))
-        If Not mDados Then
-            NaTela(Sub()
+        NaTela(Sub()
+                   If Not mDados Then
                        For Each sSQL As String In aDados
                            HSIS.BDConexao.Execute(sSQL)
                        Next
-                   End Sub)
-            mDados = True
-        End If
-        NaTela(Sub() CR77LibWS_eSocial.gTipoAmbAtualeSocial = 2)
+                       mDados = True
+                   End If
+                   CR77LibWS_eSocial.gTipoAmbAtualeSocial = Val(Valor("SELECT FilConteudoParam FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630"))
+               End Sub)
         Return f
     End Function
 
@@ -61,6 +67,7 @@ Public Class TabelasTests
                        Assert.Equal("EMPRESA MODELO LTDA", o.txcampo(17).Text)
                        Assert.Equal("SISTEMAS FOLHA LTDA", o.grdSHouseS1000.TextMatrix(1, 0))
                    Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -80,6 +87,7 @@ Public Class TabelasTests
                        Clica(o.CRTBAR1, "SALVA")
                        Assert.Equal("1.1.0000000000000000001", Valor("SELECT nroRecibo FROM ESO_S1000_TAB_EMPREGADOR WHERE " & sGeracao))
                    Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -97,6 +105,7 @@ Public Class TabelasTests
                        Clica(o.CRTBAR1, "EXCLUI")
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1000_TAB_EMPREGADOR WHERE " & sGeracao))
                    Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -115,6 +124,7 @@ Public Class TabelasTests
                        o.cmdExportacao.PerformClick()
                        Assert.Equal("S", Valor("SELECT Exportado FROM ESO_S1000_TAB_EMPREGADOR WHERE " & fGeracao(o.lstLista.Text)))
                    Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -131,17 +141,22 @@ Public Class TabelasTests
     Public Sub S1000_EspecialProducaoRestrita()
         fMdi()
         NaTela(Sub()
+                   Dim sAmbiente As String = fAmbiente("2")
                    Dim o As f77ESOS1000TabInfEmpregador = fAbre1000()
                    Try
                        sGera1000(o)
                        Assert.True(o.frmExclui.Visible)
                        Clica(o.CRTBAR1, "EDITA")
                        o.chkExclui.Value = 1
+                       ' The new event takes the time of the save: a second after the generation's.
+                       Threading.Thread.Sleep(1100)
                        Clica(o.CRTBAR1, "SALVA")
                        Assert.Equal("2", Valor("SELECT tpAmb FROM ESO_S1000_TAB_EMPREGADOR WHERE CodEmpresa = '0001' AND nomeRazao = 'RemoverEmpregadorDaBaseDeDadosDaProducaoRestrita' AND Operacao = 'I'"))
                        Assert.Equal(0, CInt(o.chkExclui.Value))
                    Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
+                       fAmbiente(sAmbiente)
                    End Try
                End Sub)
     End Sub
@@ -163,6 +178,7 @@ Public Class TabelasTests
                        Assert.Equal("1", Valor("SELECT classTrib FROM ESO_S1000_TAB_EMPREGADOR WHERE Operacao = 'I' AND " & fGeracao(o.lstLista.Text)))
                    Finally
                        HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '99' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 10")
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -181,6 +197,7 @@ Public Class TabelasTests
                        Assert.Equal("1", Valor("SELECT COUNT(DISTINCT HoraGeracao) FROM ESO_S1000_TAB_EMPREGADOR WHERE CodEmpresa = '0001'"))
                        Assert.Contains("NÃO foi gerado", File.ReadAllText(HSIS.DiretorioTemp & "Log_S1000_" & Right("0000" & HSIS.NroEstacao, 4) & ".txt"))
                    Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -202,9 +219,213 @@ Public Class TabelasTests
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1000_TAB_EMPREGADOR WHERE CodEmpresa = '0001'"))
                    Finally
                        HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = '1' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 1")
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
+    End Sub
+
+    ' S-1010 from the menu: one row a rubric of the payroll with a nature, with its incidences and
+    ' the judicial process of its contribution; the generation's rubrics listed in the grid.
+    <Fact>
+    Public Sub S1010_Geracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1010TabRubricas = fAbre1010()
+                   Try
+                       sGera1010(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Assert.Equal("I", Valor("SELECT Operacao FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7001 AND " & sGeracao))
+                       Assert.Equal("11", Valor("SELECT codIncidCP FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7001 AND " & sGeracao))
+                       Assert.Equal("J", Valor("SELECT tpProcessoCP0 FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7001 AND " & sGeracao))
+                       Assert.Equal("2", Valor("SELECT indProvDesc FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7050 AND " & sGeracao))
+                       ' A rubric without a nature is left out.
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7099 AND " & sGeracao))
+                       Dim iLinha As Integer = Linha(o.GridHeader, 5, "7001")
+                       Assert.NotEqual(0, iLinha)
+                       Assert.Equal("SALARIO BASE", o.GridHeader.TextMatrix(iLinha, 6))
+                       Assert.Equal("00099988820244025101", o.GridHeader.TextMatrix(iLinha, 31))
+                       Assert.True(o.cmdExportacao.Enabled)
+                   Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' A rubric of the grid, its return receipt typed and saved on the row.
+    <Fact>
+    Public Sub S1010_Edicao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1010TabRubricas = fAbre1010()
+                   Try
+                       sGera1010(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 5, "7050"))
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.txCampo(15).Text = "1.1.0000000000000001010"
+                       Clica(o.CRTBAR1, "SALVA")
+                       Assert.Equal("1.1.0000000000000001010", Valor("SELECT nroRecibo FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7050 AND " & sGeracao))
+                   Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Another operation typed on a row saves it, after the confirmation, as a new event of that
+    ' operation in a new generation; the original row stays.
+    <Fact>
+    Public Sub S1010_NovoEventoDaOperacao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1010TabRubricas = fAbre1010()
+                   Try
+                       sGera1010(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 5, "7050"))
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.txCampo(5).Text = "E"
+                       ' The new event takes the time of the save: a second after the generation's.
+                       Threading.Thread.Sleep(1100)
+                       Clica(o.CRTBAR1, "SALVA")
+                       Assert.Equal("1", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE CodEmpresa = '0001' AND CodRubrica = 7050 AND Operacao = 'E'"))
+                       Assert.Equal("I", Valor("SELECT Operacao FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7050 AND " & sGeracao))
+                   Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The whole generation chosen in the list deleted.
+    <Fact>
+    Public Sub S1010_ExclusaoDaGeracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1010TabRubricas = fAbre1010()
+                   Try
+                       sGera1010(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE " & sGeracao))
+                   Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Export: one signed S1010_<id>.xml a rubric in the folder of company parameter 4, the rows
+    ' marked as sent.
+    <Fact>
+    Public Sub S1010_Exportacao()
+        Dim sPasta As String = fPastaXml()
+        Dim iRubricas As Integer
+        fMdi()
+        NaTela(Sub()
+                   Dim sParam4 As String = Valor("SELECT EmpConteudoParam FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 4")
+                   HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = '" & sPasta & "' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 4")
+                   Dim o As f77ESOS1010TabRubricas = fAbre1010()
+                   Try
+                       sGera1010(o)
+                       o.cmdExportacao.PerformClick()
+                       iRubricas = CInt(Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE " & fGeracao(o.lstLista.Text)))
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE Exportado <> 'S' AND " & fGeracao(o.lstLista.Text)))
+                   Finally
+                       HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = '" & sParam4 & "' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 4")
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Equal(iRubricas, Directory.GetFiles(sPasta, "S1010_*.xml").Length)
+        Dim sXml As String = String.Join("", Directory.GetFiles(sPasta, "S1010_*.xml").Select(Function(f) File.ReadAllText(f)))
+        Assert.Contains("<dscRubr>SALARIO BASE</dscRubr>", sXml)
+        Assert.Contains("<nrProc>00099988820244025101</nrProc>", sXml)
+    End Sub
+
+    ' F4 on the grid: the spreadsheet "S1010" with the generation's rubrics.
+    <Fact>
+    Public Sub S1010_Planilha()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1010TabRubricas = fAbre1010()
+                   Try
+                       sGera1010(o)
+                       File.Delete(HSIS.DiretorioTemp & "S1010.xml")
+                       o.GridHeader.Row = 1
+                       o.GridHeader.Col = 0
+                       Tecla(o, Keys.F4)
+                       Assert.Contains("SALARIO BASE", File.ReadAllText(HSIS.DiretorioTemp & "S1010.xml"))
+                   Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' A rubric accepted by the eSocial (exported with receipt) whose name changed: the next
+    ' generation includes it again with position 6 of the change key set and ends the old one.
+    <Fact>
+    Public Sub S1010_AlteracaoDaRubrica()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1010TabRubricas = fAbre1010()
+                   Try
+                       sGera1010(o)
+                       HSIS.BDConexao.Execute("UPDATE ESO_S1010_TAB_RUBRICA SET Exportado = 'S', nroRecibo = '1.1.0000000000000001011' WHERE " & fGeracao(o.lstLista.Text))
+                       HSIS.BDConexao.Execute("UPDATE RUBRICA SET rubDenominacao = 'SALARIO MENSAL' WHERE rubCodEmpresa = '0001' AND rubCodigoRubrica = 7001")
+                       sGeraDeNovo(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Assert.Equal("SALARIO MENSAL", Valor("SELECT descRubrica FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7001 AND Operacao = 'I' AND " & sGeracao))
+                       Assert.Equal("1", Mid(Valor("SELECT ChaveAlteracao FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7001 AND Operacao = 'I' AND " & sGeracao), 6, 1))
+                       Assert.Equal("1", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7001 AND Operacao IN ('A', 'E') AND " & sGeracao))
+                       ' The unchanged rubric is not generated again.
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7050 AND " & sGeracao))
+                   Finally
+                       HSIS.BDConexao.Execute("UPDATE RUBRICA SET rubDenominacao = 'SALARIO BASE' WHERE rubCodEmpresa = '0001' AND rubCodigoRubrica = 7001")
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Without the environment (branch parameter 630) the generation stops with the message and
+    ' writes nothing.
+    <Fact>
+    Public Sub S1010_SemAmbiente()
+        fMdi()
+        NaTela(Sub()
+                   Dim sAmbiente As String = Valor("SELECT FilConteudoParam FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
+                   Dim o As f77ESOS1010TabRubricas = fAbre1010()
+                   Try
+                       sLimpa("ESO_S1010_TAB_RUBRICA")
+                       HSIS.BDConexao.Execute("DELETE FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
+                       Mensagens.Clear()
+                       o.cmdAtualizacao.PerformClick()
+                       Assert.Contains(Mensagens, Function(m) m.Contains("Informe o parametro de Filial nº 630"))
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE CodEmpresa = '0001'"))
+                   Finally
+                       HSIS.BDConexao.Execute("INSERT INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES ('0001', 1, 630, 'Ambiente', '" & sAmbiente & "')")
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    Private Shared Function fAbre1010() As f77ESOS1010TabRubricas
+        Mdi().mnueSocTabelas_002.PerformClick()
+        Return Aberta(Of f77ESOS1010TabRubricas)()
+    End Function
+
+    ' Generates the S-1010 of the current month; the new generation is the first of the list, chosen.
+    Private Shared Sub sGera1010(ByVal o As f77ESOS1010TabRubricas)
+        sLimpa("ESO_S1010_TAB_RUBRICA")
+        o.txeCompet.Text = ""
+        o.txeCompet.Text = Today.ToString("yyyyMM")
+        o.cmdAtualizacao.PerformClick()
+        o.lstLista.ListIndex = 0
     End Sub
 
     Private Shared Function fAbre1000() As f77ESOS1000TabInfEmpregador
@@ -220,6 +441,15 @@ Public Class TabelasTests
         o.cmdAtualizacao.PerformClick()
         o.lstLista.ListIndex = 0
     End Sub
+
+    ' Sets branch parameter 630 (the environment) and the session's environment to pAmbiente;
+    ' gives back the one it had.
+    Private Shared Function fAmbiente(ByVal pAmbiente As String) As String
+        Dim sAnterior As String = Valor("SELECT FilConteudoParam FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
+        HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '" & pAmbiente & "' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
+        CR77LibWS_eSocial.gTipoAmbAtualeSocial = Val(pAmbiente)
+        Return sAnterior
+    End Function
 
     ' A later generation, a second after the last: it is then the first of the list, chosen.
     Private Shared Sub sGeraDeNovo(ByVal o As Object)
@@ -255,6 +485,11 @@ Public Class TabelasTests
     ' Clicks a toolbar button as a user does: nothing happens when it is hidden or disabled.
     Private Shared Sub Clica(ByVal oBarra As CRToolBar80.CRTBAR, ByVal sChave As String)
         oBarra.Controls.OfType(Of ToolStrip)().Single().Items(sChave).PerformClick()
+    End Sub
+
+    ' A key pressed on the form, as the user presses it.
+    Private Shared Sub Tecla(ByVal f As Form, ByVal pTecla As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {New KeyEventArgs(pTecla)})
     End Sub
 
     ' Raises a control's Click as a user's click does.
