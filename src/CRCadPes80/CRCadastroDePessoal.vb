@@ -1249,8 +1249,9 @@ TrataErro:
         ''' <summary>
         ''' Reads the person CR_EEMCodPessoa of company CR_EEMCodEmpresa: the company's record of the
         ''' person (MATRICULA_EXTERNA), the person (PESSOA_PESS) and, for a natural person,
-        ''' PESSOA_FISICA and PESSOA_FIS_FUNC. The person is missing (CR_oRetorno 1) when any of the
-        ''' first three rows is; a natural person with no employee row keeps those fields empty.
+        ''' PESSOA_FISICA and PESSOA_FIS_FUNC. When any of the first three rows is missing the
+        ''' person is not in the register (CR_oRetorno 1) and every field is emptied; a natural
+        ''' person with no employee row keeps only those fields empty.
         ''' </summary>
         Public Sub CR_BuscaDadosPessoais()
 
@@ -1263,18 +1264,18 @@ TrataErro:
 
             oDset = fAbreSet("SELECT * FROM MATRICULA_EXTERNA WHERE mteCodEmpresa = $[" & mEEMCodEmpresa & "] AND mteCodPessoa = %" & CStr(mEEMCodPessoa), "CR_BuscaDadosPessoais")
             If mRetorno = 2 Then GoTo Limpa
-            If oDset.EOF Then mRetorno = 1
+            If oDset.EOF Then GoTo NaoExiste
             sMoveEEM(oDset)
 
             oDset = fAbreSet("SELECT * FROM PESSOA_PESS WHERE pesCodPessoa = %" & CStr(mEEMCodPessoa), "CR_BuscaDadosPessoais")
             If mRetorno = 2 Then GoTo Limpa
-            If oDset.EOF Then mRetorno = 1
+            If oDset.EOF Then GoTo NaoExiste
             sMovePES(oDset)
 
             If mPessoaFisica Then
                 oDset = fAbreSet("SELECT * FROM PESSOA_FISICA WHERE pfiCodPessoa = %" & CStr(mEEMCodPessoa), "CR_BuscaDadosPessoais")
                 If mRetorno = 2 Then GoTo Limpa
-                If oDset.EOF Then mRetorno = 1
+                If oDset.EOF Then GoTo NaoExiste
                 sMovePFI(oDset)
 
                 oDset = fAbreSet("SELECT * FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = %" & CStr(mEEMCodPessoa), "CR_BuscaDadosPessoais")
@@ -1287,11 +1288,15 @@ TrataErro:
 
             Exit Sub
 
+NaoExiste:
+            mRetorno = 1
+            GoTo Limpa
+
 TrataErro:
             lErrLib = DraneRio.CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: CR_BuscaDadosPessoais", 0)
             mRetorno = 2
 Limpa:
-            ' A failed read leaves no data of the previous person behind.
+            ' A person not found, or a failed read, leaves no data behind.
             sMoveEEM(Nothing)
             sMovePES(Nothing)
             sMovePFI(Nothing)
@@ -1300,8 +1305,9 @@ Limpa:
         End Sub
 
         ''' <summary>
-        ''' Reads the contract of the person CR_EEMCodPessoa (PESSOA_FUNC). A person with no contract
-        ''' row keeps the fields empty; CR_oRetorno only changes (to 2) when the read fails.
+        ''' Reads the contract (PESSOA_FUNC) of the person CR_EEMCodPessoa in company
+        ''' CR_EEMCodEmpresa. A person with no contract there keeps the fields empty; CR_oRetorno only
+        ''' changes (to 2) when the read fails.
         ''' </summary>
         Public Sub CR_BuscaDadosFuncionais()
 
@@ -1310,7 +1316,8 @@ Limpa:
 
             On Error GoTo TrataErro
 
-            oDset = fAbreSet("SELECT * FROM PESSOA_FUNC WHERE pfuCodPessoa = %" & CStr(mEEMCodPessoa), "CR_BuscaDadosFuncionais")
+            oDset = fAbreSet("SELECT PESSOA_FUNC.* FROM PESSOA_FUNC, MATRICULA_EXTERNA WHERE pfuCodPessoa = %" & CStr(mEEMCodPessoa) & _
+                             " AND mteCodPessoa = pfuCodPessoa AND mteCodEmpresa = $[" & mEEMCodEmpresa & "]", "CR_BuscaDadosFuncionais")
             If oDset Is Nothing Then
                 sMovePFU(Nothing)
             Else
