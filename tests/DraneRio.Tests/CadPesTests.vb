@@ -3,36 +3,16 @@ Imports DraneRio
 Imports DraneRio.CR77LibLogin
 
 ''' <summary>
-''' The personnel register (oCadPes) and its data classes, read the way the worker screens read
-''' them. Each test enters its own rows (persons 91xxx, company "T9").
+''' The personnel register (oCadPes, as MDIPrevSocial creates it) and its data classes, read the
+''' way the worker screens read them. Each test enters its own rows (persons 91xxx, company "T9").
 ''' </summary>
 Public Class CadPesTests
 
     Private Const Emp As String = "T9"
 
-    ' The test database named in this assembly's app.config. (Under Mono, My.Settings of the
-    ' program's assembly does not see a test assembly's config file.)
-    Private Shared Function CnxString() As String
-        Dim oSecao As System.Configuration.ClientSettingsSection
-        oSecao = System.Configuration.ConfigurationManager.GetSection("applicationSettings/DraneRio.My.MySettings")
-        Return oSecao.Settings.Get("BDCnxString").Value.ValueXml.InnerText
-    End Function
-
     Public Sub New()
-        If HSIS.BDConexao Is Nothing Then
-            HSIS.BDConexao = New ADODB.Connection
-            HSIS.BDConexao.Open(CnxString())
-        End If
-        HSIS.BDClasse = 3
-        If F_LEGAIS.oCadPes Is Nothing Then
-            ' As MDIPrevSocial's Load creates and connects it.
-            F_LEGAIS.oCadPes = New CRCadPes80.CRCadastroDePessoal
-            With F_LEGAIS.oCadPes
-                .CR_iDBClasse = HSIS.BDClasse
-                .CR_iDBConectStr = CnxString()
-                Assert.True(.CR_Conecta())
-            End With
-        End If
+        ' The main window's Load signs in and creates and connects oCadPes (Sessao).
+        Mdi()
     End Sub
 
     Private Sub Sql(ByVal pSql As String)
@@ -59,13 +39,15 @@ Public Class CadPesTests
 
     Private Sub LeTrabalhador(ByVal pCodPessoa As Integer)
         ' As f77ESOS2100CadInicialVinc reads each worker of the branch.
-        With F_LEGAIS.oCadPes
-            .CR_iPessoaFisica = True
-            .CR_EEMCodEmpresa = Emp
-            .CR_EEMCodPessoa = pCodPessoa
-            .CR_BuscaDadosPessoais()
-            .CR_BuscaDadosFuncionais()
-        End With
+        NaTela(Sub()
+                   With F_LEGAIS.oCadPes
+                       .CR_iPessoaFisica = True
+                       .CR_EEMCodEmpresa = Emp
+                       .CR_EEMCodPessoa = pCodPessoa
+                       .CR_BuscaDadosPessoais()
+                       .CR_BuscaDadosFuncionais()
+                   End With
+               End Sub)
     End Sub
 
     <Fact>
@@ -99,15 +81,17 @@ Public Class CadPesTests
         oDep.BD = HSIS.BDConexao
         oDep.TipoBanco = HSIS.BDClasse
         Dim lidos As New List(Of String)
-        With oDep
-            .CodPessoa = 91001
-            .TotalSet = True
-            .MontaSet()
-            Do While .Retorno = 0
-                lidos.Add(.NroDepend & "|" & .NomeDepend & "|" & .ESTpDepESocial & "|" & .CPFNumeroDigito & "|" & Format(CDate(.DataNascDep), "yyyy-MM-dd") & "|" & .SexoDepend & "|" & .ValidoIRRF & "|" & .IdadeLimiteIRRF & "|" & .ESDepPrevid & "|" & .ESDepPrevidIdadeLim)
-                .LeProximo()
-            Loop
-        End With
+        NaTela(Sub()
+                   With oDep
+                       .CodPessoa = 91001
+                       .TotalSet = True
+                       .MontaSet()
+                       Do While .Retorno = 0
+                           lidos.Add(.NroDepend & "|" & .NomeDepend & "|" & .ESTpDepESocial & "|" & .CPFNumeroDigito & "|" & Format(CDate(.DataNascDep), "yyyy-MM-dd") & "|" & .SexoDepend & "|" & .ValidoIRRF & "|" & .IdadeLimiteIRRF & "|" & .ESDepPrevid & "|" & .ESDepPrevidIdadeLim)
+                           .LeProximo()
+                       Loop
+                   End With
+               End Sub)
         Assert.Equal({"1|JOAO DA SILVA|03|11144477735|2012-02-10|0|True|21|1|21"}, lidos.ToArray())
     End Sub
 
@@ -137,18 +121,16 @@ Public Class CadPesTests
         Dim oDep As New o76Dependente
         oDep.BD = HSIS.BDConexao
         oDep.TipoBanco = HSIS.BDClasse
-        With oDep
-            .CodPessoa = 91004
-            .NroDepend = 1
-            .TotalSet = False
-            .MontaSet()
-            Assert.Equal("01", .ESTpDepESocial)
+        oDep.CodPessoa = 91004
+        oDep.NroDepend = 1
+        oDep.TotalSet = False
+        NaTela(Sub() oDep.MontaSet())
+        Assert.Equal("01", oDep.ESTpDepESocial)
 
-            .NroDepend = 3
-            .MontaSet()
-            Assert.Equal(1, CInt(.Retorno))
-            Assert.Equal("", .ESTpDepESocial)
-        End With
+        oDep.NroDepend = 3
+        NaTela(Sub() oDep.MontaSet())
+        Assert.Equal(1, CInt(oDep.Retorno))
+        Assert.Equal("", oDep.ESTpDepESocial)
     End Sub
 
     <Fact>
@@ -166,12 +148,14 @@ Public Class CadPesTests
         oHorarDia.CodHorario = "H1"
         oHorarDia.TotalSet = True
         oHorarDia.CtrFaseGer = 0
-        oHorarDia.BuscaJornadaseSocial()
         Dim jornadas As New List(Of String)
-        Do While oHorarDia.Retorno = 0
-            jornadas.Add(oHorarDia.CodJorESocial)
-            oHorarDia.BuscaJornadaseSocial()
-        Loop
+        NaTela(Sub()
+                   oHorarDia.BuscaJornadaseSocial()
+                   Do While oHorarDia.Retorno = 0
+                       jornadas.Add(oHorarDia.CodJorESocial)
+                       oHorarDia.BuscaJornadaseSocial()
+                   Loop
+               End Sub)
         Assert.Equal({"1234", "5", "6"}, jornadas.ToArray())
     End Sub
 
@@ -184,18 +168,20 @@ Public Class CadPesTests
         oFilial.BDConexao = HSIS.BDConexao
         oFilial.BDClasse = HSIS.BDClasse
         Dim lidas As New List(Of String)
-        For Each hab As Short In {9S, 0S}
-            With oFilial
-                .CodEmpresa = Emp
-                .Habilitado = hab
-                .TotalSet = True
-                .MontaSet()
-                Do While .Retorno = 0
-                    lidas.Add(hab & ":" & .NroFilial & "=" & .CGCCompleto)
-                    .LeProximo()
-                Loop
-            End With
-        Next
+        NaTela(Sub()
+                   For Each hab As Short In {9S, 0S}
+                       With oFilial
+                           .CodEmpresa = Emp
+                           .Habilitado = hab
+                           .TotalSet = True
+                           .MontaSet()
+                           Do While .Retorno = 0
+                               lidas.Add(hab & ":" & .NroFilial & "=" & .CGCCompleto)
+                               .LeProximo()
+                           Loop
+                       End With
+                   Next
+               End Sub)
         Assert.Equal({"9:1=11222333000181", "9:2=11222333000262", "9:3=11222333000343", "0:1=11222333000181", "0:3=11222333000343"}, lidas.ToArray())
     End Sub
 
