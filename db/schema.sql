@@ -43,6 +43,8 @@ CREATE TABLE PESSOA_PESS (
   pesTelCelular VARCHAR(13) NULL,
   pesTelefone VARCHAR(13) NULL,
   pesTipoPessoa VARCHAR(10) NULL,
+  pesESExtIndNIF SMALLINT NULL,
+  pesESExtNIF VARCHAR(20) NULL,
   PRIMARY KEY (pesCodPessoa)
 );
 
@@ -105,7 +107,7 @@ CREATE TABLE PESSOA_FIS_FUNC (
   pffCodPessoa INT NOT NULL,
   pffNroRegistro INT NULL,
   pffCodCargo VARCHAR(30) NULL,
-  pffCodHorario VARCHAR(10) NULL,
+  pffCodHorario INT NULL,
   pffCodSindicato VARCHAR(10) NULL,
   pffDtRescisao DATE NULL,
   pffFGTSDtOpcao DATE NULL,
@@ -277,7 +279,7 @@ CREATE TABLE TIPO_PESSOA (
 -- (DiaSemana 1 Monday .. 7 Sunday; hours as hh:mm).
 CREATE TABLE RGL_GRUPO_HORARIO (
   CodEmpresa VARCHAR(15) NOT NULL,
-  CodGrupo VARCHAR(10) NOT NULL,
+  CodGrupo INT NOT NULL,
   CHMensal DOUBLE NULL,
   CHSemanal DOUBLE NULL,
   PRIMARY KEY (CodEmpresa, CodGrupo)
@@ -285,8 +287,8 @@ CREATE TABLE RGL_GRUPO_HORARIO (
 
 CREATE TABLE RGL_HORARIO (
   CodEmpresa VARCHAR(15) NOT NULL,
-  CodHorario VARCHAR(10) NOT NULL,
-  CodGrupo VARCHAR(10) NULL,
+  CodHorario INT NOT NULL,
+  CodGrupo INT NULL,
   TipoJornada SMALLINT NULL,
   ESTipoJornada SMALLINT NULL,
   ESHorDiaVariavel SMALLINT NULL,
@@ -296,7 +298,7 @@ CREATE TABLE RGL_HORARIO (
 
 CREATE TABLE RGL_HORARIO_DIA (
   CodEmpresa VARCHAR(15) NOT NULL,
-  CodHorario VARCHAR(10) NOT NULL,
+  CodHorario INT NOT NULL,
   DiaSemana SMALLINT NOT NULL,
   HrEntrada VARCHAR(5) NULL,
   HrSaida VARCHAR(5) NULL,

@@ -161,7 +161,7 @@ Class o76HistoricoAfastamento
         uwsqlTxt = "SELECT * FROM HIST_AFASTAMENTO"
         uwsqlTxt = uwsqlTxt & " WHERE hafCodPessoa = %" & CStr(mCodPessoa)
         If mTotalSet = False Then
-            uwsqlTxt = uwsqlTxt & " AND hafDataInicioAfast = @" & Format(CDate(mDataInicioAfast), "dd/MM/yyyy")
+            uwsqlTxt = uwsqlTxt & " AND hafDataInicioAfast = @" & Format(CDate(mDataInicioAfast), "yyyy-MM-dd")
             uwsqlTxt = uwsqlTxt & " AND hafTipoAfastamento = $[" & mTipoAfastamento & "]"
         Else
             uwsqlTxt = uwsqlTxt & " ORDER BY hafDataInicioAfast ASC"

@@ -109,7 +109,7 @@ Class o76HorarioDia
 
         uwsqlTxt = "SELECT * FROM RGL_HORARIO_DIA"
         uwsqlTxt = uwsqlTxt & " WHERE CodEmpresa = $[" & mCodEmpresa & "]"
-        uwsqlTxt = uwsqlTxt & " AND CodHorario = $[" & mCodHorario & "]"
+        uwsqlTxt = uwsqlTxt & " AND CodHorario = %" & mCodHorario
         If mTotalSet = False Then
             uwsqlTxt = uwsqlTxt & " AND DiaSemana = %" & CStr(mDiaSemana)
         End If
@@ -149,7 +149,7 @@ Class o76HorarioDia
         If mCtrFaseGer = 0 Then
             uwsqlTxt = "SELECT * FROM RGL_HORARIO_DIA"
             uwsqlTxt = uwsqlTxt & " WHERE CodEmpresa = $[" & mCodEmpresa & "]"
-            uwsqlTxt = uwsqlTxt & " AND CodHorario = $[" & mCodHorario & "]"
+            uwsqlTxt = uwsqlTxt & " AND CodHorario = %" & mCodHorario
             uwsqlTxt = uwsqlTxt & " ORDER BY DiaSemana ASC"
 
             If Not fAbreSet(uwsqlTxt, "BuscaJornadaseSocial") Then Exit Sub

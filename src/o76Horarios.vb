@@ -133,10 +133,10 @@ Class o76Horarios
         uwsqlTxt = "SELECT * FROM RGL_HORARIO"
         uwsqlTxt = uwsqlTxt & " WHERE CodEmpresa = $[" & mCodEmpresa & "]"
         If Trim(mCodGrupo) <> "" Then
-            uwsqlTxt = uwsqlTxt & " AND CodGrupo = $[" & mCodGrupo & "]"
+            uwsqlTxt = uwsqlTxt & " AND CodGrupo = %" & mCodGrupo
         End If
         If mTotalSet = False Then
-            uwsqlTxt = uwsqlTxt & " AND CodHorario = $[" & mCodHorario & "]"
+            uwsqlTxt = uwsqlTxt & " AND CodHorario = %" & mCodHorario
         End If
         uwsqlTxt = uwsqlTxt & " ORDER BY CodHorario ASC"
 

@@ -97,7 +97,7 @@ Class o76SauAvaliacao
         uwsqlTxt = uwsqlTxt & " WHERE avlCodPessoa = %" & CStr(mCodPessoa)
         If mTotalSet = False Then
             uwsqlTxt = uwsqlTxt & " AND avlCodExameMedico = %" & CStr(mCodExameMedico)
-            uwsqlTxt = uwsqlTxt & " AND avlDataExame = @" & Format(CDate(mDataExame), "dd/MM/yyyy")
+            uwsqlTxt = uwsqlTxt & " AND avlDataExame = @" & Format(CDate(mDataExame), "yyyy-MM-dd")
         Else
             uwsqlTxt = uwsqlTxt & " ORDER BY avlDataExame ASC"
         End If

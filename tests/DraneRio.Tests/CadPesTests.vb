@@ -33,7 +33,7 @@ Public Class CadPesTests
         Sql("INSERT INTO MATRICULA_EXTERNA (mteCodEmpresa, mteCodPessoa, mteNomeExtenso, mteNroFilial, mteNroMatrExterno, mteCandidato, mteUltSituacao) VALUES ('" & pEmpresa & "', " & pCodPessoa & ", 'MARIA DA SILVA', 2, 7001, 0, '1')")
         Sql("INSERT INTO PESSOA_PESS (pesCodPessoa, pesNomeExtenso, pesNroFilial, pesTipoPessoa, pesEndRua, pesEndNumero, pesEndCEP, pesESResidExterior) VALUES (" & pCodPessoa & ", 'MARIA DA SILVA', 2, '01', 'RUA DAS FLORES', '12', '01001000', 0)")
         Sql("INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiPISNumeroDigito, pfiDataNascim, pfiSexo) VALUES (" & pCodPessoa & ", '" & pCPF & "', '12065893125', '1985-05-17', '0')")
-        Sql("INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffValorSalario, pffESTpRegimeJor, pffCodHorario) VALUES (" & pCodPessoa & ", 55, 3500.25, 1, 'H1')")
+        Sql("INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffValorSalario, pffESTpRegimeJor, pffCodHorario) VALUES (" & pCodPessoa & ", 55, 3500.25, 1, 10)")
         Sql("INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuESCodCateg, pfuDtInicioContrato, pfuCodLotacao) VALUES (" & pCodPessoa & ", '101', '2015-03-02', 'L01')")
     End Sub
 
@@ -68,7 +68,7 @@ Public Class CadPesTests
             Assert.Equal(55, .CR_PFFNroRegistro)
             Assert.Equal(3500.25, .CR_PFFValorSalario)
             Assert.Equal(1S, .CR_PFFESTpRegimeJor)
-            Assert.Equal("H1", .CR_PFFCodHorario)
+            Assert.Equal("10", .CR_PFFCodHorario)
             Assert.Equal(#3/2/2015#, CDate(.CR_PFUDtInicioContrato))
             Assert.Equal(#5/17/1985#, CDate(.CR_PFIDataNascimento))
             Assert.Equal("RUA DAS FLORES", .CR_PESEndRua)
@@ -137,15 +137,15 @@ Public Class CadPesTests
     Public Sub JornadasDoHorario_DiasComAsMesmasHorasFormamUmaJornada()
         Sql("DELETE FROM RGL_HORARIO_DIA WHERE CodEmpresa = '" & Emp & "'")
         Sql("INSERT INTO RGL_HORARIO_DIA (CodEmpresa, CodHorario, DiaSemana, HrEntrada, HrSaida, HrIniIntervalo, HrFimIntervalo) VALUES " &
-            "('T9','H1',1,'08:00','17:00','12:00','13:00'),('T9','H1',2,'08:00','17:00','12:00','13:00'),('T9','H1',3,'08:00','17:00','12:00','13:00')," &
-            "('T9','H1',4,'08:00','17:00','12:00','13:00'),('T9','H1',5,'08:00','16:00','12:00','13:00'),('T9','H1',6,'08:00','12:00',NULL,NULL)")
+            "('T9',10,1,'08:00','17:00','12:00','13:00'),('T9',10,2,'08:00','17:00','12:00','13:00'),('T9',10,3,'08:00','17:00','12:00','13:00')," &
+            "('T9',10,4,'08:00','17:00','12:00','13:00'),('T9',10,5,'08:00','16:00','12:00','13:00'),('T9',10,6,'08:00','12:00',NULL,NULL)")
 
         ' As f77ESOS2100CadInicialVinc walks the journeys of a fixed schedule.
         Dim oHorarDia As New o76HorarioDia
         oHorarDia.BDConexao = HSIS.BDConexao
         oHorarDia.BDClasse = HSIS.BDClasse
         oHorarDia.CodEmpresa = Emp
-        oHorarDia.CodHorario = "H1"
+        oHorarDia.CodHorario = "10"
         oHorarDia.TotalSet = True
         oHorarDia.CtrFaseGer = 0
         Dim jornadas As New List(Of String)
@@ -183,6 +183,33 @@ Public Class CadPesTests
                    Next
                End Sub)
         Assert.Equal({"9:1=11222333000181", "9:2=11222333000262", "9:3=11222333000343", "0:1=11222333000181", "0:3=11222333000343"}, lidas.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub Afastamento_AchadoPelaDataDeInicioETipo()
+        Sql("DELETE FROM HIST_AFASTAMENTO WHERE hafCodPessoa = 91005")
+        Sql("INSERT INTO HIST_AFASTAMENTO (hafCodPessoa, hafDataInicioAfast, hafTipoAfastamento, hafDataRetorno, hafESTpAcidenteTransito, hafObservacao) VALUES " &
+            "(91005, '2024-02-01', '03', '2024-03-10', 2, 'ACIDENTE'), (91005, '2024-01-02', '03', '2024-01-05', 0, 'OUTRO')")
+
+        ' As f77ESOSAfastLegais looks up each leave it sends (S-2230); a leave not found is
+        ' reported and skipped.
+        Dim oHstAfa As New o76HistoricoAfastamento
+        oHstAfa.BD = HSIS.BDConexao
+        oHstAfa.TipoBanco = HSIS.BDClasse
+        oHstAfa.CodPessoa = 91005
+        oHstAfa.DataInicioAfast = #2/1/2024#
+        oHstAfa.TipoAfastamento = "03"
+        oHstAfa.TotalSet = False
+        NaTela(Sub() oHstAfa.MontaSet())
+        Assert.Equal(0, CInt(oHstAfa.Retorno))
+        Assert.Equal(#3/10/2024#, CDate(oHstAfa.DataRetorno))
+        Assert.Equal(2S, oHstAfa.ESTpAcidenteTransito)
+        Assert.Equal("ACIDENTE", oHstAfa.Observacao)
+
+        oHstAfa.TipoAfastamento = "05"
+        NaTela(Sub() oHstAfa.MontaSet())
+        Assert.NotEqual(0, CInt(oHstAfa.Retorno))
+        Assert.Equal("", oHstAfa.Observacao)
     End Sub
 
 End Class
