@@ -1318,11 +1318,7 @@ Limpa:
 
             oDset = fAbreSet("SELECT PESSOA_FUNC.* FROM PESSOA_FUNC, MATRICULA_EXTERNA WHERE pfuCodPessoa = %" & CStr(mEEMCodPessoa) & _
                              " AND mteCodPessoa = pfuCodPessoa AND mteCodEmpresa = $[" & mEEMCodEmpresa & "]", "CR_BuscaDadosFuncionais")
-            If oDset Is Nothing Then
-                sMovePFU(Nothing)
-            Else
-                sMovePFU(oDset)
-            End If
+            sMovePFU(oDset)
 
             Exit Sub
 
