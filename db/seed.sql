@@ -13,7 +13,7 @@ INSERT INTO MASCARA_EDICAO (masNroMascara, masEscopo, masMascara, masFormato) VA
 -- version, the eSocial parameters and module options the start reads
 INSERT INTO EMPRESA (empCodEmpresa, empRazaoSocial, empTipoEmpresa) VALUES ('0001', 'EMPRESA MODELO LTDA', '1');
 INSERT INTO FILIAL (filCodEmpresa, filNroFilial, filNomeFilial, filHabilitado, filCGCCompleto, filEndCidade, filEndEstado)
-  VALUES ('0001', 1, 'MATRIZ', 1, '11222333000181', 'RIO DE JANEIRO', 'RJ');
+  VALUES ('0001', 1, 'MATRIZ', 0, '11222333000181', 'RIO DE JANEIRO', 'RJ');
 INSERT INTO USUARIO (usrCodUsuario, usrNome, usrSenha, usrNivel, usrNomeNivel, usrPrivilegioNivel)
   VALUES ('ADMIN', 'Administrador', SHA2('dranerio', 256), 0, 'Master', '');
 INSERT INTO VERSAO_MODULO (vrsNroModulo, vrsVersao) VALUES (6, '8.0');
@@ -22,11 +22,11 @@ INSERT INTO ESO_PARAMETRO_GLOBAL (GloNroSequencial, GloNomeParam, GloConteudoPar
   (3, 'Tipo de matrícula do eSocial (1 = gerada pelo módulo)', '2');
 INSERT INTO ESO_PARAMETRO_EMPRESA (EmpCodEmpresa, EmpNroSequencial, EmpNomeParam, EmpConteudoParam) VALUES
   ('0001', 1, 'Filial do eSocial', '1'),
-  ('0001', 4, 'Caminho de geração dos XML', '/var/lib/dranerio/eSocial/XML/'),
-  ('0001', 5, 'Caminho de geração dos lotes', '/var/lib/dranerio/eSocial/Lote/'),
+  ('0001', 4, 'Caminho de geração dos XML', '\var\lib\dranerio\eSocial\XML\'),
+  ('0001', 5, 'Caminho de geração dos lotes', '\var\lib\dranerio\eSocial\Lote\'),
   ('0001', 6, 'Envio automático dos lotes (S/N)', 'N'),
-  ('0001', 8, 'Caminho de importação dos XML', '/var/lib/dranerio/eSocial/Importa/'),
-  ('0001', 9, 'Caminho dos XML importados', '/var/lib/dranerio/eSocial/Importado/'),
+  ('0001', 8, 'Caminho de importação dos XML', '\var\lib\dranerio\eSocial\Importa\'),
+  ('0001', 9, 'Caminho dos XML importados', '\var\lib\dranerio\eSocial\Importado\'),
   ('0001', 10, 'Gera XML do evento automaticamente (S/N)', 'N'),
   ('0001', 11, 'Geração de XML em lote (S/N)', 'N');
 INSERT INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES
