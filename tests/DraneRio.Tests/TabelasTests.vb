@@ -115,8 +115,8 @@ Public Class TabelasTests
     ' house, and the row marked as sent.
     <Fact>
     Public Sub S1000_Exportacao()
-        Dim sPasta As String = fPastaXml()
         fMdi()
+        Dim sPasta As String = fPastaXml()
         NaTela(Sub()
                    Dim o As f77ESOS1000TabInfEmpregador = fAbre1000()
                    Try
@@ -321,9 +321,9 @@ Public Class TabelasTests
     ' marked as sent.
     <Fact>
     Public Sub S1010_Exportacao()
-        Dim sPasta As String = fPastaXml()
         Dim iRubricas As Integer
         fMdi()
+        Dim sPasta As String = fPastaXml()
         NaTela(Sub()
                    Dim sParam4 As String = Valor("SELECT EmpConteudoParam FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 4")
                    HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = '" & sPasta & "' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 4")
@@ -427,6 +427,122 @@ Public Class TabelasTests
         o.cmdAtualizacao.PerformClick()
         o.lstLista.ListIndex = 0
     End Sub
+
+    ' S-1060: the generation of two work environments chosen in the list, one of them edited on
+    ' the grid and its return receipt saved.
+    <Fact>
+    Public Sub S1060_Edicao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1060AmbTrabalho = fAbre1060()
+                   Try
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Assert.NotEqual(0, Linha(o.GridHeader, 18, "AMB02"))
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 18, "AMB01"))
+                       Assert.Equal("AMB01-ESCRITORIO ADMINISTRATIVO", o.txCampo(20).Text)
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.txCampo(14).Text = "1.1.0000000000000001060"
+                       Clica(o.CRTBAR1, "SALVA")
+                       Assert.Equal("1.1.0000000000000001060", Valor("SELECT nroRecibo FROM ESO_S1060_TAB_AMB_TRABALHO WHERE CodAmbiente = 'AMB01' AND " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The whole generation chosen in the list deleted.
+    <Fact>
+    Public Sub S1060_ExclusaoDaGeracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1060AmbTrabalho = fAbre1060()
+                   Try
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1060_TAB_AMB_TRABALHO WHERE " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Export through CR77LibWS_eSocial.pGeraXML1060: one signed S1060_<id>.xml an environment. The
+    ' screen exports only once the S-1000 has its receipt.
+    <Fact>
+    Public Sub S1060_Exportacao()
+        fMdi()
+        Dim sPasta As String = fPastaXml()
+        NaTela(Sub()
+                   HSIS.BDConexao.Execute("INSERT IGNORE INTO ESO_S1000_TAB_EMPREGADOR (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, Operacao, Exportado, nroRecibo) " &
+                                          "VALUES ('2024-01-10', '08:00:00', '0001', 1, 'I', 'S', '1.1.0000000000000001000')")
+                   Dim o As f77ESOS1060AmbTrabalho = fAbre1060()
+                   Try
+                       Assert.True(o.cmdExportacao.Enabled)
+                       o.cmdExportacao.PerformClick()
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1060_TAB_AMB_TRABALHO WHERE Exportado IS NULL AND " & fGeracao(o.lstLista.Text)))
+                   Finally
+                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Equal(2, Directory.GetFiles(sPasta, "S1060_*.xml").Length)
+        Dim sXml As String = String.Join("", Directory.GetFiles(sPasta, "S1060_*.xml").Select(Function(f) File.ReadAllText(f)))
+        Assert.Contains("<nmAmb>ESCRITORIO</nmAmb>", sXml)
+    End Sub
+
+    ' F4 on the grid: the spreadsheet "S1060" with the generation's environments.
+    <Fact>
+    Public Sub S1060_Planilha()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1060AmbTrabalho = fAbre1060()
+                   Try
+                       File.Delete(HSIS.DiretorioTemp & "S1060.xml")
+                       o.GridHeader.Row = 1
+                       o.GridHeader.Col = 0
+                       Tecla(o, Keys.F4)
+                       Assert.Contains("GALPAO DE PRODUCAO", File.ReadAllText(HSIS.DiretorioTemp & "S1060.xml"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The generation refuses an interval whose start is not a date: the message, and nothing read.
+    <Fact>
+    Public Sub S1060_IntervaloInvalido()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1060AmbTrabalho = fAbre1060()
+                   Try
+                       o.txeDataInicial.Text = ""
+                       Mensagens.Clear()
+                       o.cmdAtualizacao.PerformClick()
+                       Assert.Single(Mensagens)
+                       Assert.Equal("2", Valor("SELECT COUNT(*) FROM ESO_S1060_TAB_AMB_TRABALHO WHERE CodEmpresa = '0001'"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Opens the S-1060 screen on a generation of two work environments entered as the generation
+    ' writes them, today at 10:00:00, chosen in the list.
+    Private Shared Function fAbre1060() As f77ESOS1060AmbTrabalho
+        sLimpa("ESO_S1060_TAB_AMB_TRABALHO")
+        Dim sHoje As String = Today.ToString("yyyy-MM-dd")
+        Dim sAmb As Integer = CR77LibWS_eSocial.gTipoAmbAtualeSocial
+        HSIS.BDConexao.Execute("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, CodAmbiente, IdentAmbiente, Operacao, IndExportacao, " &
+            "Evento, idEvento, tpAmb, procEmi, verProc, tpInscricao, nrInscricao, dtIniValidade, tpInscAmbiente, nrInscAmbiente, LocalAmbiente, DescrAmbiente0, nmAmb, ChaveAlteracao) VALUES " &
+            "('" & sHoje & "', '10:00:00', '0001', 1, 'AMB01', '0', 'I', 'S', 'S-1060', 'ID1112223330000002024010110000000001', " & sAmb & ", 1, 'Humanus_8.0', 1, '11222333', '2024-01', 1, '11222333000181', 1, 'ESCRITORIO ADMINISTRATIVO', 'ESCRITORIO', REPEAT('0', 40)), " &
+            "('" & sHoje & "', '10:00:00', '0001', 1, 'AMB02', '0', 'I', 'S', 'S-1060', 'ID1112223330000002024010110000000002', " & sAmb & ", 1, 'Humanus_8.0', 1, '11222333', '2024-01', 1, '11222333000181', 1, 'GALPAO DE PRODUCAO', 'PRODUCAO', REPEAT('0', 40))")
+        Mdi().mnueSocTabelas_008.PerformClick()
+        Dim o As f77ESOS1060AmbTrabalho = Aberta(Of f77ESOS1060AmbTrabalho)()
+        o.txeCompet.Text = ""
+        o.txeCompet.Text = Today.ToString("yyyyMM")
+        o.lstLista.ListIndex = 0
+        Return o
+    End Function
 
     Private Shared Function fAbre1000() As f77ESOS1000TabInfEmpregador
         Mdi().mnueSocTabelas_000.PerformClick()
