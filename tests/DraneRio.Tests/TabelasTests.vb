@@ -67,7 +67,6 @@ Public Class TabelasTests
                        Assert.Equal("EMPRESA MODELO LTDA", o.txcampo(17).Text)
                        Assert.Equal("SISTEMAS FOLHA LTDA", o.grdSHouseS1000.TextMatrix(1, 0))
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -87,7 +86,6 @@ Public Class TabelasTests
                        Clica(o.CRTBAR1, "SALVA")
                        Assert.Equal("1.1.0000000000000000001", Valor("SELECT nroRecibo FROM ESO_S1000_TAB_EMPREGADOR WHERE " & sGeracao))
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -105,7 +103,6 @@ Public Class TabelasTests
                        Clica(o.CRTBAR1, "EXCLUI")
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1000_TAB_EMPREGADOR WHERE " & sGeracao))
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -124,7 +121,6 @@ Public Class TabelasTests
                        o.cmdExportacao.PerformClick()
                        Assert.Equal("S", Valor("SELECT Exportado FROM ESO_S1000_TAB_EMPREGADOR WHERE " & fGeracao(o.lstLista.Text)))
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -154,7 +150,6 @@ Public Class TabelasTests
                        Assert.Equal("2", Valor("SELECT tpAmb FROM ESO_S1000_TAB_EMPREGADOR WHERE CodEmpresa = '0001' AND nomeRazao = 'RemoverEmpregadorDaBaseDeDadosDaProducaoRestrita' AND Operacao = 'I'"))
                        Assert.Equal(0, CInt(o.chkExclui.Value))
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                        fAmbiente(sAmbiente)
                    End Try
@@ -178,7 +173,6 @@ Public Class TabelasTests
                        Assert.Equal("1", Valor("SELECT classTrib FROM ESO_S1000_TAB_EMPREGADOR WHERE Operacao = 'I' AND " & fGeracao(o.lstLista.Text)))
                    Finally
                        HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '99' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 10")
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -197,7 +191,6 @@ Public Class TabelasTests
                        Assert.Equal("1", Valor("SELECT COUNT(DISTINCT HoraGeracao) FROM ESO_S1000_TAB_EMPREGADOR WHERE CodEmpresa = '0001'"))
                        Assert.Contains("NÃO foi gerado", File.ReadAllText(HSIS.DiretorioTemp & "Log_S1000_" & Right("0000" & HSIS.NroEstacao, 4) & ".txt"))
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -219,7 +212,6 @@ Public Class TabelasTests
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1000_TAB_EMPREGADOR WHERE CodEmpresa = '0001'"))
                    Finally
                        HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = '1' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 1")
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -247,7 +239,6 @@ Public Class TabelasTests
                        Assert.Equal("00099988820244025101", o.GridHeader.TextMatrix(iLinha, 31))
                        Assert.True(o.cmdExportacao.Enabled)
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -268,7 +259,6 @@ Public Class TabelasTests
                        Clica(o.CRTBAR1, "SALVA")
                        Assert.Equal("1.1.0000000000000001010", Valor("SELECT nroRecibo FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7050 AND " & sGeracao))
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -293,7 +283,6 @@ Public Class TabelasTests
                        Assert.Equal("1", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE CodEmpresa = '0001' AND CodRubrica = 7050 AND Operacao = 'E'"))
                        Assert.Equal("I", Valor("SELECT Operacao FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7050 AND " & sGeracao))
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -311,7 +300,6 @@ Public Class TabelasTests
                        Clica(o.CRTBAR1, "EXCLUI")
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE " & sGeracao))
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -335,7 +323,6 @@ Public Class TabelasTests
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE Exportado <> 'S' AND " & fGeracao(o.lstLista.Text)))
                    Finally
                        HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = '" & sParam4 & "' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 4")
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -359,7 +346,6 @@ Public Class TabelasTests
                        Tecla(o, Keys.F4)
                        Assert.Contains("SALARIO BASE", File.ReadAllText(HSIS.DiretorioTemp & "S1010.xml"))
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -385,7 +371,6 @@ Public Class TabelasTests
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7050 AND " & sGeracao))
                    Finally
                        HSIS.BDConexao.Execute("UPDATE RUBRICA SET rubDenominacao = 'SALARIO BASE' WHERE rubCodEmpresa = '0001' AND rubCodigoRubrica = 7001")
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -408,7 +393,6 @@ Public Class TabelasTests
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE CodEmpresa = '0001'"))
                    Finally
                        HSIS.BDConexao.Execute("INSERT INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES ('0001', 1, 630, 'Ambiente', '" & sAmbiente & "')")
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -481,7 +465,6 @@ Public Class TabelasTests
                        o.cmdExportacao.PerformClick()
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1060_TAB_AMB_TRABALHO WHERE Exportado IS NULL AND " & fGeracao(o.lstLista.Text)))
                    Finally
-                       IO.File.AppendAllText("/tmp/tb/msgs.txt", "---" & vbLf & String.Join(vbLf, Mensagens) & vbLf) : Mensagens.Clear()
                        o.Close()
                    End Try
                End Sub)
@@ -541,6 +524,136 @@ Public Class TabelasTests
         o.txeCompet.Text = ""
         o.txeCompet.Text = Today.ToString("yyyyMM")
         o.lstLista.ListIndex = 0
+        Return o
+    End Function
+
+    ' S-1005 from the menu: the generation of two establishments listed, one edited and saved.
+    <Fact>
+    Public Sub S1005_Edicao()
+        sEdicao(1, "ESO_S1005_TAB_ESTABELECIMENTO", "IdentEstabelecimento", "idChvEstabelecimento", "nrInscEstab")
+    End Sub
+
+    ' S-1005: one establishment of the grid deleted; the other stays.
+    <Fact>
+    Public Sub S1005_Exclusao()
+        sExclusao(1, "ESO_S1005_TAB_ESTABELECIMENTO", "IdentEstabelecimento", "idChvEstabelecimento", "nrInscEstab")
+    End Sub
+
+    <Fact>
+    Public Sub S1020_Edicao()
+        sEdicao(3, "ESO_S1020_TAB_LOTACAO", "codLotacao", "idChvLotacao", "fpas")
+    End Sub
+
+    <Fact>
+    Public Sub S1020_Exclusao()
+        sExclusao(3, "ESO_S1020_TAB_LOTACAO", "codLotacao", "idChvLotacao", "fpas")
+    End Sub
+
+    <Fact>
+    Public Sub S1030_Edicao()
+        sEdicao(4, "ESO_S1030_TAB_CARGO", "codCargo", Nothing, "descCargo")
+    End Sub
+
+    <Fact>
+    Public Sub S1030_Exclusao()
+        sExclusao(4, "ESO_S1030_TAB_CARGO", "codCargo", Nothing, "descCargo")
+    End Sub
+
+    <Fact>
+    Public Sub S1050_Edicao()
+        sEdicao(7, "ESO_S1050_TAB_HORARIO", "codJornada", Nothing, "descJornada")
+    End Sub
+
+    <Fact>
+    Public Sub S1050_Exclusao()
+        sExclusao(7, "ESO_S1050_TAB_HORARIO", "codJornada", Nothing, "descJornada")
+    End Sub
+
+    <Fact>
+    Public Sub S1070_Edicao()
+        sEdicao(10, "ESO_S1070_TAB_PROCESSO", "IdentProcesso", "idChvProcesso", "nrProcesso")
+    End Sub
+
+    <Fact>
+    Public Sub S1070_Exclusao()
+        sExclusao(10, "ESO_S1070_TAB_PROCESSO", "IdentProcesso", "idChvProcesso", "nrProcesso")
+    End Sub
+
+    ' The menu items of the tables the program keeps nothing of open their windows.
+    <Fact>
+    Public Sub S1035_S1040_S1080_AbremDoMenu()
+        fMdi()
+        NaTela(Sub()
+                   Dim f As MDIPrevSocial = Mdi()
+                   f.mnueSocTabelas_005.PerformClick()
+                   f.mnueSocTabelas_006.PerformClick()
+                   f.mnueSocTabelas_011.PerformClick()
+                   Aberta(Of f77ESOS1035CarrPub)().Close()
+                   Aberta(Of f77ESOS1040TabFuncaoCC)().Close()
+                   Aberta(Of f77ESOS1080TabOperPortuarios)().Close()
+               End Sub)
+    End Sub
+
+    ' A table screen opened from menu item iMenu on two rows of sTabela (keys "A1" and "A2", field
+    ' sDescricao "D01" and "D02"); the row "A1" chosen on the grid, its field sDescricao and its
+    ' receipt typed and saved.
+    Private Shared Sub sEdicao(ByVal iMenu As Integer, ByVal sTabela As String, ByVal sChave As String, ByVal sChave2 As String, ByVal sDescricao As String)
+        fMdi()
+        NaTela(Sub()
+                   Dim o As Object = fAbreTabela(iMenu, sTabela, sChave, sChave2, sDescricao)
+                   Try
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Assert.NotEqual(0, Linha(o.GridHeader, 4, "A2"))
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 4, "A1"))
+                       Assert.Equal("D01", o.txCampo(8).Text)
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.txCampo(8).Text = "X99"
+                       o.txCampo(9).Text = "1.1.0000000000000000009"
+                       Clica(o.CRTBAR1, "SALVA")
+                       Assert.Equal("X99", Valor("SELECT " & sDescricao & " FROM " & sTabela & " WHERE " & sChave & " = 'A1' AND " & sGeracao))
+                       Assert.Equal("1.1.0000000000000000009", Valor("SELECT nroRecibo FROM " & sTabela & " WHERE " & sChave & " = 'A1' AND " & sGeracao))
+                       Assert.Equal("D02", Valor("SELECT " & sDescricao & " FROM " & sTabela & " WHERE " & sChave & " = 'A2' AND " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The row "A1" chosen on the grid and deleted after the confirmation; "A2" stays listed.
+    Private Shared Sub sExclusao(ByVal iMenu As Integer, ByVal sTabela As String, ByVal sChave As String, ByVal sChave2 As String, ByVal sDescricao As String)
+        fMdi()
+        NaTela(Sub()
+                   Dim o As Object = fAbreTabela(iMenu, sTabela, sChave, sChave2, sDescricao)
+                   Try
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 4, "A1"))
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM " & sTabela & " WHERE " & sChave & " = 'A1' AND " & sGeracao))
+                       Assert.Equal("1", Valor("SELECT COUNT(*) FROM " & sTabela & " WHERE " & sChave & " = 'A2' AND " & sGeracao))
+                       Assert.Equal(0, Linha(o.GridHeader, 4, "A1"))
+                       Assert.NotEqual(0, Linha(o.GridHeader, 4, "A2"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Enters two rows in sTabela, today at 09:00:00, opens the screen of menu item iMenu and chooses
+    ' the generation in the list.
+    Private Shared Function fAbreTabela(ByVal iMenu As Integer, ByVal sTabela As String, ByVal sChave As String, ByVal sChave2 As String, ByVal sDescricao As String) As Form
+        Dim i As Integer
+        Dim o As Form
+        sLimpa(sTabela)
+        For i = 1 To 2
+            HSIS.BDConexao.Execute("INSERT INTO " & sTabela & " (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, " & sChave & If(sChave2 Is Nothing, "", ", " & sChave2) &
+                ", Operacao, IndExportacao, Evento, idEvento, tpAmb, dtIniValidade, " & sDescricao & ") VALUES ('" & Today.ToString("yyyy-MM-dd") & "', '09:00:00', '0001', 1, 'A" & i & "'" &
+                If(sChave2 Is Nothing, "", ", 'C" & i & "'") & ", 'I', 'S', 'S-1000', 'ID10000000000000020240101090000000" & i & "', " & CR77LibWS_eSocial.gTipoAmbAtualeSocial & ", '2024-01', 'D0" & i & "')")
+        Next
+        CallByName(Mdi(), "mnueSocTabelas_" & Format(iMenu, "000"), CallType.Get).PerformClick()
+        o = Application.OpenForms.Cast(Of Form)().Last()
+        CallByName(o, "txeCompet", CallType.Get).Text = ""
+        CallByName(o, "txeCompet", CallType.Get).Text = Today.ToString("yyyyMM")
+        CallByName(o, "lstLista", CallType.Get).ListIndex = 0
         Return o
     End Function
 
