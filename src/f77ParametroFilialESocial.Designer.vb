@@ -22,6 +22,7 @@
     Public WithEvents lblFilial As VBLibrary.VB6Label
     Public WithEvents cbFilial As VBLibrary.VB6ComboBox
     Public WithEvents cmdCertificado As VBLibrary.VB6CommandButton
+    Public WithEvents cmdSoftwareHouse As VBLibrary.VB6CommandButton
 
     'NOTE: The following procedure is required by the Windows Form Designer
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -33,6 +34,7 @@
         Me.lblFilial = New VBLibrary.VB6Label()
         Me.cbFilial = New VBLibrary.VB6ComboBox()
         Me.cmdCertificado = New VBLibrary.VB6CommandButton()
+        Me.cmdSoftwareHouse = New VBLibrary.VB6CommandButton()
         CType(Me.picTitulo, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.picTitulo.SuspendLayout()
         CType(Me.CRTBAR1, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -115,6 +117,14 @@
         Me.cmdCertificado.TabIndex = 7
         Me.cmdCertificado.Text = "Certificado Digital..."
         '
+        'cmdSoftwareHouse
+        '
+        Me.cmdSoftwareHouse.Location = New System.Drawing.Point(382, 94)
+        Me.cmdSoftwareHouse.Name = "cmdSoftwareHouse"
+        Me.cmdSoftwareHouse.Size = New System.Drawing.Size(152, 24)
+        Me.cmdSoftwareHouse.TabIndex = 8
+        Me.cmdSoftwareHouse.Text = "Software House..."
+        '
         'f77ParametroFilialESocial
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
@@ -124,6 +134,7 @@
         Me.Controls.Add(Me.lblFilial)
         Me.Controls.Add(Me.cbFilial)
         Me.Controls.Add(Me.cmdCertificado)
+        Me.Controls.Add(Me.cmdSoftwareHouse)
         Me.Controls.Add(Me.CRTBAR1)
         Me.Controls.Add(Me.picTitulo)
         Me.MaxButton = False

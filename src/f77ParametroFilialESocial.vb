@@ -4,7 +4,8 @@
 ''' ESO_PARAMETRO_FILIAL, which are included, altered and deleted through
 ''' f77ParametroFilialESocialEdita (P_ModoOperacao 1 include, 0 alter with the row in P_FilES*;
 ''' P_CodRetorno = -1 hands back the values to save) and o77ParametroFilialEsocial.
-''' cmdCertificado opens the branch's digital certificate (f77ParametroFilESocialCertificado).
+''' cmdCertificado opens the branch's digital certificate (f77ParametroFilESocialCertificado),
+''' cmdSoftwareHouse its software houses (f77ParametroFilESocialSHouse).
 ''' </summary>
 Friend Class f77ParametroFilialESocial
     Inherits VBLibrary.VB6Form
@@ -186,6 +187,10 @@ TrataErro:
 
     Private Sub cmdCertificado_Click() Handles cmdCertificado.Click
         f77ParametroFilESocialCertificado.Show(1)
+    End Sub
+
+    Private Sub cmdSoftwareHouse_Click() Handles cmdSoftwareHouse.Click
+        f77ParametroFilESocialSHouse.Show(1)
     End Sub
 
     Private Sub grCot_Click() Handles grCot.Click

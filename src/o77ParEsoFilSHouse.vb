@@ -156,6 +156,114 @@ Err_:
         mRetorno = 2
     End Sub
 
+    ''' <summary>True when the row of FilNroDetalhe and FilNroSequencial exists. Salva needs this search first.</summary>
+    Public Function BuscaChave() As Boolean
+        Dim lSQL As String
+        Dim uSet As ADODB.Recordset
+
+        On Error GoTo Err_
+        mBuscaChave = False
+        BuscaChave = False
+        If Not fConectado("BuscaChave") Then Exit Function
+
+        lSQL = "SELECT parFilNroSequencial FROM PARAMETRO_ESOCIAL_FIL_SHOUSE"
+        lSQL = lSQL & sChave(True)
+        With oSQL
+            If Not .CR_Traduz(lSQL, False) Then
+                Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: BuscaChave", 0)
+                Exit Function
+            End If
+            uSet = mCnx.Execute(.CR_SQLGerado, , 0)
+        End With
+
+        mChaveExiste = Not uSet.EOF
+        mBuscaChave = True
+        BuscaChave = mChaveExiste
+        uSet = Nothing
+        Exit Function
+Err_:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: BuscaChave", 0)
+    End Function
+
+    ''' <summary>pModo 1 inserts the row (refused when it exists); any other value updates it.</summary>
+    Public Sub Salva(ByVal pModo As Short)
+        Dim lSQL As String
+
+        On Error GoTo Err_
+        If Not mBuscaChave Then
+            Call oErr.CR_ExibeErros(1024, "", vbCritical, "Método: Salva", 1)
+            mRetorno = 2
+            Exit Sub
+        End If
+        If pModo = 1 And mChaveExiste Then
+            Call oErr.CR_ExibeErros(15, "", vbCritical, "Método: Salva", 0)
+            mRetorno = 2
+            Exit Sub
+        End If
+        If pModo <> 1 And Not mChaveExiste Then
+            Call oErr.CR_ExibeErros(45, "", vbCritical, "Método: Salva", 0)
+            mRetorno = 2
+            Exit Sub
+        End If
+
+        If pModo = 1 Then
+            lSQL = "INSERT INTO PARAMETRO_ESOCIAL_FIL_SHOUSE (parFilCodEmpresa, parFilNroFilial, parFilNroDetalhe, parFilNroSequencial, parFilConteudoParam)"
+            lSQL = lSQL & " VALUES ($[" & mFilCodEmpresa & "], %" & mFilNroFilial & ", %" & mFilNroDetalhe & ", %" & mFilNroSequencial & ", $[" & mFilConteudoParam & "])"
+        Else
+            lSQL = "UPDATE PARAMETRO_ESOCIAL_FIL_SHOUSE SET parFilConteudoParam =$[" & mFilConteudoParam & "]"
+            lSQL = lSQL & sChave(True)
+        End If
+
+        With oSQL
+            If Not .CR_Traduz(lSQL, False) Then
+                Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                mRetorno = 2
+                Exit Sub
+            End If
+            mCnx.Execute(.CR_SQLGerado)
+        End With
+        ' The next Salva needs a new search.
+        mBuscaChave = False
+        mRetorno = 0
+        Exit Sub
+Err_:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Salva", 0)
+        mRetorno = 2
+    End Sub
+
+    ''' <summary>Deletes the software house of FilNroDetalhe, all its sequences.</summary>
+    Public Sub Exclui()
+        Dim lSQL As String
+
+        On Error GoTo Err_
+        If Not fConectado("Exclui") Then
+            mRetorno = 2
+            Exit Sub
+        End If
+        lSQL = "DELETE FROM PARAMETRO_ESOCIAL_FIL_SHOUSE" & sChave(False)
+        With oSQL
+            If Not .CR_Traduz(lSQL, False) Then
+                Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Exclui", 0)
+                mRetorno = 2
+                Exit Sub
+            End If
+            mCnx.Execute(.CR_SQLGerado)
+        End With
+        mRetorno = 0
+        Exit Sub
+Err_:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Método: Exclui", 0)
+        mRetorno = 2
+    End Sub
+
+    ' The WHERE of the detail's rows, or of its one row of FilNroSequencial.
+    Private Function sChave(ByVal pSequencial As Boolean) As String
+        sChave = " WHERE parFilCodEmpresa =$[" & mFilCodEmpresa & "]"
+        sChave = sChave & " AND parFilNroFilial = %" & mFilNroFilial
+        sChave = sChave & " AND parFilNroDetalhe = %" & mFilNroDetalhe
+        If pSequencial Then sChave = sChave & " AND parFilNroSequencial = %" & mFilNroSequencial
+    End Function
+
     ' A connection and a database class must be set before any query.
     Private Function fConectado(ByVal pMetodo As String) As Boolean
         If mCnx Is Nothing Then

@@ -657,6 +657,47 @@ Public Class TabelasTests
         Return o
     End Function
 
+    ' The branch's software houses from the branch parameter screen: one included under the next
+    ' detail number, its five sequences saved, then deleted.
+    <Fact>
+    Public Sub SoftwareHouseIncluidaEExcluida()
+        fMdi()
+        NaTela(Sub()
+                   Mdi().mnuCadOpcParam_002.PerformClick()
+                   Dim oLista As f77ParametroFilialESocial = Aberta(Of f77ParametroFilialESocial)()
+                   Try
+                       NoDialogo(Of f77ParametroFilESocialSHouse)(oLista, Sub(d)
+                           Assert.Equal("SISTEMAS FOLHA LTDA", d.grCot.TextMatrix(Linha(d.grCot, 0, "1"), 2))
+                           Clica(d.CRTBAR1, "INCLUI")
+                           d.txCampo(0).Text = "55666777000188"
+                           d.txCampo(1).Text = "OUTRA SOFTWARE HOUSE LTDA"
+                           d.txCampo(2).Text = "ANA CONTATO"
+                           d.txCampo(3).Text = "2144445555"
+                           d.txCampo(4).Text = "contato@outra.com.br"
+                           Clica(d.CRTBAR1, "SALVA")
+                           d.Close()
+                       End Sub)
+                       oLista.cmdSoftwareHouse.PerformClick()
+                       Falhou()
+                       Assert.Equal("OUTRA SOFTWARE HOUSE LTDA", Valor("SELECT parFilConteudoParam FROM PARAMETRO_ESOCIAL_FIL_SHOUSE WHERE parFilCodEmpresa = '0001' AND parFilNroFilial = 1 AND parFilNroDetalhe = 2 AND parFilNroSequencial = 20"))
+                       Assert.Equal("5", Valor("SELECT COUNT(*) FROM PARAMETRO_ESOCIAL_FIL_SHOUSE WHERE parFilCodEmpresa = '0001' AND parFilNroDetalhe = 2"))
+
+                       NoDialogo(Of f77ParametroFilESocialSHouse)(oLista, Sub(d)
+                           ClicaLinha(d.grCot, Linha(d.grCot, 0, "2"))
+                           Assert.Equal("ANA CONTATO", d.txCampo(2).Text)
+                           Clica(d.CRTBAR1, "EXCLUI")
+                           d.Close()
+                       End Sub)
+                       oLista.cmdSoftwareHouse.PerformClick()
+                       Falhou()
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM PARAMETRO_ESOCIAL_FIL_SHOUSE WHERE parFilCodEmpresa = '0001' AND parFilNroDetalhe = 2"))
+                       Assert.Equal("5", Valor("SELECT COUNT(*) FROM PARAMETRO_ESOCIAL_FIL_SHOUSE WHERE parFilCodEmpresa = '0001' AND parFilNroDetalhe = 1"))
+                   Finally
+                       oLista.Close()
+                   End Try
+               End Sub)
+    End Sub
+
     Private Shared Function fAbre1000() As f77ESOS1000TabInfEmpregador
         Mdi().mnueSocTabelas_000.PerformClick()
         Return Aberta(Of f77ESOS1000TabInfEmpregador)()
@@ -714,6 +755,27 @@ Public Class TabelasTests
     ' Clicks a toolbar button as a user does: nothing happens when it is hidden or disabled.
     Private Shared Sub Clica(ByVal oBarra As CRToolBar80.CRTBAR, ByVal sChave As String)
         oBarra.Controls.OfType(Of ToolStrip)().Single().Items(sChave).PerformClick()
+    End Sub
+
+    Private Shared mFalha As Exception
+
+    ' Runs pAcao on the modal dialog that the next click opens: posted to the screen's thread, it
+    ' runs once the dialog is up. A failure is kept for Falhou and closes the dialog.
+    Private Shared Sub NoDialogo(Of T As Form)(ByVal oTela As Form, ByVal pAcao As Action(Of T))
+        mFalha = Nothing
+        oTela.BeginInvoke(New Action(Sub()
+                                         Dim d As T = Aberta(Of T)()
+                                         Try
+                                             pAcao(d)
+                                         Catch ex As Exception
+                                             mFalha = ex
+                                             If Not d.IsDisposed Then d.DialogResult = DialogResult.Cancel
+                                         End Try
+                                     End Sub))
+    End Sub
+
+    Private Shared Sub Falhou()
+        If mFalha IsNot Nothing Then Throw New Exception("No diálogo: " & mFalha.Message, mFalha)
     End Sub
 
     ' A key pressed on the form, as the user presses it.
