@@ -412,6 +412,49 @@ Public Class TabelasTests
         o.lstLista.ListIndex = 0
     End Sub
 
+    ' S-1060 from the menu: the risk map of the health register (two lotações with a risk each)
+    ' built for the month and turned into one work environment a lotação, named after it, in the
+    ' branch's inscription.
+    <Fact>
+    Public Sub S1060_Geracao()
+        fMdi()
+        NaTela(Sub()
+                   HSIS.BDConexao.Execute("INSERT IGNORE INTO LOTACAO (lotCodEmpresa, lotCodLotacao, lotDenominacao, lotHabilitado) VALUES ('0001', 'L71', 'ESCRITORIO CENTRAL', 0), ('0001', 'L72', 'OFICINA', 0)")
+                   HSIS.BDConexao.Execute("INSERT IGNORE INTO SAU_LOT_CARGO_RISCO (lcrCodEmpresa, lcrNroFilial, lcrCodLotacao, lcrCodCargo, lcrCodGrupoRisco, lcrCodRisco, lcrDataRegistro, lcrCodFtRiscoAmb, lcrDscFatRisc) VALUES " &
+                                          "('0001', 1, 'L71', 'C1', 1, 1, '2024-01-15', '09.01.001', 'AUSENCIA DE RISCO'), ('0001', 1, 'L72', 'C1', 2, 5, '2024-01-15', '02.01.001', 'RUIDO CONTINUO')")
+                   Dim o As f77ESOS1060AmbTrabalho = fAbre1060(False)
+                   Try
+                       o.cmdAtualizacao.PerformClick()
+                       o.lstLista.ListIndex = 0
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Assert.Equal("OFICINA", Valor("SELECT nmAmb FROM ESO_S1060_TAB_AMB_TRABALHO WHERE CodAmbiente = '0001L72' AND Operacao = 'I' AND " & sGeracao))
+                       Assert.Equal("11222333000181", Valor("SELECT nrInscAmbiente FROM ESO_S1060_TAB_AMB_TRABALHO WHERE CodAmbiente = '0001L71' AND Operacao = 'I' AND " & sGeracao))
+                       Assert.NotEqual(0, Linha(o.GridHeader, 18, "0001L71"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' With company parameter 10 (automatic XML of the events) the generation is left to the SST
+    ' integration screen, opened on the S-1060 events; nothing is generated here.
+    <Fact>
+    Public Sub S1060_GeracaoPelaIntegracaoSST()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS1060AmbTrabalho = fAbre1060(False)
+                   Try
+                       HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = 'S' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 10")
+                       o.cmdAtualizacao.PerformClick()
+                       Aberta(Of f77ESOIntegraSST)().Close()
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1060_TAB_AMB_TRABALHO WHERE CodEmpresa = '0001'"))
+                   Finally
+                       HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = 'N' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 10")
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
     ' S-1060: the generation of two work environments chosen in the list, one of them edited on
     ' the grid and its return receipt saved.
     <Fact>
@@ -510,12 +553,12 @@ Public Class TabelasTests
     End Sub
 
     ' Opens the S-1060 screen on a generation of two work environments entered as the generation
-    ' writes them, today at 10:00:00, chosen in the list.
-    Private Shared Function fAbre1060() As f77ESOS1060AmbTrabalho
+    ' writes them, today at 10:00:00, chosen in the list (with pEntra; else on none).
+    Private Shared Function fAbre1060(Optional ByVal pEntra As Boolean = True) As f77ESOS1060AmbTrabalho
         sLimpa("ESO_S1060_TAB_AMB_TRABALHO")
         Dim sHoje As String = Today.ToString("yyyy-MM-dd")
         Dim sAmb As Integer = CR77LibWS_eSocial.gTipoAmbAtualeSocial
-        HSIS.BDConexao.Execute("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, CodAmbiente, IdentAmbiente, Operacao, IndExportacao, " &
+        If pEntra Then HSIS.BDConexao.Execute("INSERT INTO ESO_S1060_TAB_AMB_TRABALHO (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, CodAmbiente, IdentAmbiente, Operacao, IndExportacao, " &
             "Evento, idEvento, tpAmb, procEmi, verProc, tpInscricao, nrInscricao, dtIniValidade, tpInscAmbiente, nrInscAmbiente, LocalAmbiente, DescrAmbiente0, nmAmb, ChaveAlteracao) VALUES " &
             "('" & sHoje & "', '10:00:00', '0001', 1, 'AMB01', '0', 'I', 'S', 'S-1060', 'ID1112223330000002024010110000000001', " & sAmb & ", 1, 'Humanus_8.0', 1, '11222333', '2024-01', 1, '11222333000181', 1, 'ESCRITORIO ADMINISTRATIVO', 'ESCRITORIO', REPEAT('0', 40)), " &
             "('" & sHoje & "', '10:00:00', '0001', 1, 'AMB02', '0', 'I', 'S', 'S-1060', 'ID1112223330000002024010110000000002', " & sAmb & ", 1, 'Humanus_8.0', 1, '11222333', '2024-01', 1, '11222333000181', 1, 'GALPAO DE PRODUCAO', 'PRODUCAO', REPEAT('0', 40))")
@@ -523,7 +566,7 @@ Public Class TabelasTests
         Dim o As f77ESOS1060AmbTrabalho = Aberta(Of f77ESOS1060AmbTrabalho)()
         o.txeCompet.Text = ""
         o.txeCompet.Text = Today.ToString("yyyyMM")
-        o.lstLista.ListIndex = 0
+        If pEntra Then o.lstLista.ListIndex = 0
         Return o
     End Function
 
