@@ -28,20 +28,9 @@ Namespace ADODB
             Return Microsoft.VisualBasic.CompilerServices.Conversions.ToString(f.Value)
         End Operator
 
-        Public Shared Narrowing Operator CType(ByVal f As Field) As Integer
-            Return Microsoft.VisualBasic.CompilerServices.Conversions.ToInteger(f.Value)
-        End Operator
-
-        Public Shared Narrowing Operator CType(ByVal f As Field) As Short
-            Return Microsoft.VisualBasic.CompilerServices.Conversions.ToShort(f.Value)
-        End Operator
-
-        Public Shared Narrowing Operator CType(ByVal f As Field) As Double
-            Return Microsoft.VisualBasic.CompilerServices.Conversions.ToDouble(f.Value)
-        End Operator
-
-        Public Shared Narrowing Operator CType(ByVal f As Field) As Date
-            Return Microsoft.VisualBasic.CompilerServices.Conversions.ToDate(f.Value)
+        ' "text" & rs!x, as VB6 joins a field's value (a Null adds nothing).
+        Public Shared Operator &(ByVal a As Object, ByVal f As Field) As Object
+            Return a & f.Value
         End Operator
 
 #Region "IConvertible: the field as its value"
