@@ -1,4 +1,5 @@
 Imports Xunit
+Imports DraneRio
 
 ''' <summary>
 ''' Data on MariaDB through ADODB: a data class of the program (o77ESOS1020Lotacao) saves, finds,
@@ -7,16 +8,6 @@ Imports Xunit
 Public Class AdodbTests
 
     Private Const ctEmpresa As String = "T20"
-
-    ' The setting BDCnxString of the tests' app.config (dranerio_test). It is read from the section,
-    ' since My.Settings under Mono reads the runner's own config instead.
-    Private Shared Function Conecta() As ADODB.Connection
-        Dim lSecao As System.Configuration.ClientSettingsSection = System.Configuration.ConfigurationManager.GetSection("applicationSettings/DraneRio.My.MySettings")
-        Dim cn As New ADODB.Connection
-        cn.Open(lSecao.Settings.Get("BDCnxString").Value.ValueXml.InnerText)
-        cn.Execute("DELETE FROM ESO_S1020_TAB_LOTACAO WHERE CodEmpresa = '" & ctEmpresa & "'")
-        Return cn
-    End Function
 
     Private Shared Function Lotacao(ByVal cn As ADODB.Connection, ByVal pCod As String) As o77ESOS1020Lotacao
         Dim o As New o77ESOS1020Lotacao
@@ -34,7 +25,12 @@ Public Class AdodbTests
 
     <Fact>
     Public Sub Lotacao_SalvaBuscaLeEmOrdemAlteraExclui()
-        Dim cn As ADODB.Connection = Conecta()
+        Mdi()
+        NaTela(Sub() sSalvaBuscaLeEmOrdemAlteraExclui(CR77LibLogin.HSIS.BDConexao))
+    End Sub
+
+    Private Shared Sub sSalvaBuscaLeEmOrdemAlteraExclui(ByVal cn As ADODB.Connection)
+        cn.Execute("DELETE FROM ESO_S1020_TAB_LOTACAO WHERE CodEmpresa = '" & ctEmpresa & "'")
         Try
             For Each lCod As String In New String() {"L2", "L'1 [a]", "L3"}
                 Dim o As o77ESOS1020Lotacao = Lotacao(cn, lCod)
@@ -86,7 +82,6 @@ Public Class AdodbTests
             Assert.True(Lotacao(cn, "L3").BuscaChave())
         Finally
             cn.Execute("DELETE FROM ESO_S1020_TAB_LOTACAO WHERE CodEmpresa = '" & ctEmpresa & "'")
-            cn.Close()
         End Try
     End Sub
 
