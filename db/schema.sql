@@ -27,3 +27,24 @@
 
 -- == Other screens ==
 
+-- Code tables the pick lists (CRPLst80.PL) open by name: code and denomination, the layout of TABCDREC.
+CREATE TABLE CATEGTRA (
+  cadCodDetAssunto VARCHAR(10) NOT NULL PRIMARY KEY,
+  cadDenominacao VARCHAR(120) NULL
+);
+
+CREATE TABLE TABOCOR (
+  cadCodDetAssunto VARCHAR(10) NOT NULL PRIMARY KEY,
+  cadDenominacao VARCHAR(120) NULL
+);
+
+CREATE TABLE TPBNPRPP (
+  cadCodDetAssunto VARCHAR(10) NOT NULL PRIMARY KEY,
+  cadDenominacao VARCHAR(120) NULL
+);
+
+CREATE TABLE TPCEBNPR (
+  cadCodDetAssunto VARCHAR(10) NOT NULL PRIMARY KEY,
+  cadDenominacao VARCHAR(120) NULL
+);
+

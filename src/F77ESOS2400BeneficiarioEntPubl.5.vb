@@ -214,13 +214,13 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
 		sMarcaDesmarcaTodos(lstDados.Item(Index), True)
 	End Sub
 
-	Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+	Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
 		Dim lshError As Short
 
 		lshError = oErr.CR_ExibeErros(CodErro, Descricao, 16, "Seleção de Matrícula", Tipo)
 	End Sub
 
-	Private Sub CRMATR1_Resposta(ByVal Status As Boolean)
+	Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
 		Dim i As Short
         Dim lsTpPessOk As Boolean
 

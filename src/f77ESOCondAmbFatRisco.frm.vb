@@ -133,12 +133,12 @@ Erro_Renamed:
 		sMarcaDesmarcaTodos((lstDados(Index)), True)
 	End Sub
 	
-	Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+	Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
 		Dim X As Short
 		X = oErr.CR_ExibeErros(CodErro, Descricao, 16, "Seleção de Matrícula", Tipo)
 	End Sub
 	
-	Private Sub CRMATR1_Resposta(ByVal Status As Boolean)
+	Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
 		'========================================================================================
 		'== Tratamento de dados da resposta do objeto
 		Dim I As Short

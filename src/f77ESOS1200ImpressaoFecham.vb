@@ -1195,7 +1195,7 @@ L2:
         Exit Function
 
     End Function
-    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
         Dim i As Short
         i = oErr.CR_ExibeErros(CodErro, Descricao, vbCritical + vbOKOnly, "Seleção de Matrícula", Tipo)
     End Sub
@@ -1203,7 +1203,7 @@ L2:
     ''' A confirmed selection stores the worker's CPF and switches to the individual option, so
     ''' printing next uses it.
     ''' </summary>
-    Private Sub CRMATR1_Resposta(ByVal Status As Boolean)
+    Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
         ' Errors here are ignored. A failed CPF lookup leaves the previous sCodCPF in place.
         On Error Resume Next
         DoEvents6()

@@ -525,7 +525,7 @@ Trata_Erro:
 		
 	End Sub
 
-    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
         Dim iRetorno As Short
 
         iRetorno = oErr.CR_ExibeErros(CodErro, Descricao, CRErro80.eTipoErro.Erro, "Seleção de Matrícula", Tipo)

@@ -74,12 +74,12 @@ Partial Friend Class f77ESOS2245TreiCap
 		sMarcaDesmarcaTodos(lstDados(Index), 1)
 	End Sub
 	
-	Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+	Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
 		Dim x As Short
 		x = CShort(oErr.CR_ExibeErros(CodErro, Descricao, 16, "Seleção de Matrícula", Tipo))
 	End Sub
 	
-	Private Sub CRMATR1_Resposta(ByVal Status As Boolean)
+	Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
 
 
         Dim i As Short

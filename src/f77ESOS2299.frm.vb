@@ -1183,7 +1183,7 @@ L2:
         Resume
     End Function
 
-    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
         Call CR77Lib.oErr.CR_ExibeErros(CodErro, Descricao, enumTipoErro.crErro, "Seleção de Matrícula", Tipo)
     End Sub
 
@@ -1192,7 +1192,7 @@ L2:
     ''' option is switched on. That option filters the report by sCodCPF and skips the re-marking
     ''' pass.
     ''' </summary>
-    Private Sub CRMATR1_Resposta(ByVal Status As Boolean)
+    Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
         ' A failed lookup leaves sCodCPF and the option as they were.
         On Error Resume Next
         ' Lets pending window messages run before the CPF lookup.

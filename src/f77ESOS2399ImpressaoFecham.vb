@@ -1115,7 +1115,7 @@ L2:
       Resume
 
    End Function
-   Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+   Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
       Dim nR As Short
       nR = oErr.CR_ExibeErros(CodErro, Descricao, 16, "Seleção de Matrícula", Tipo)
    End Sub
@@ -1124,7 +1124,7 @@ L2:
    ''' print filters on that worker. Under Resume Next, a failed lookup leaves the previous CPF in
    ''' place.
    ''' </summary>
-   Private Sub CRMATR1_Resposta(ByVal Status As Boolean)
+   Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
 
       On Error Resume Next
 

@@ -310,13 +310,13 @@ Partial Class f77EsoS2410BeneficiosPrevid
         sMarcaDesmarcaTodos(lstDados(Index), True)
     End Sub
 
-    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
         Dim X As Short
 
         X = oErr.CR_ExibeErros(CodErro, Descricao, 16, "Seleção de Matrícula", Tipo)
     End Sub
 
-    Private Sub CRMATR1_Resposta(ByVal Status As Boolean)
+    Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
         Dim Cont As Short
         ' Any runtime error in this handler moves on to the next statement instead of being
         ' raised.
