@@ -23,7 +23,7 @@ Namespace Global.CRSelMat80
             Public Matricula As Integer
             Public Nome As String
             Public NroFilial As Short
-            Public TpPessoa As Integer
+            Public TpPessoa As String
 
             Public Overrides Function ToString() As String
                 Return Nome & "  (Matr. " & Matricula & " - Filial " & NroFilial & ")"
@@ -94,9 +94,9 @@ Namespace Global.CRSelMat80
             End Get
         End Property
 
-        Public ReadOnly Property CR_oTpPessoaCodigo As Integer
+        Public ReadOnly Property CR_oTpPessoaCodigo As String
             Get
-                If mEscolhida Is Nothing Then Return 0
+                If mEscolhida Is Nothing Then Return ""
                 Return mEscolhida.TpPessoa
             End Get
         End Property
@@ -204,7 +204,7 @@ Namespace Global.CRSelMat80
                 oPessoa.Matricula = CInt(Val("" & oRs.Fields("mteNroMatrExterno").Value))
                 oPessoa.Nome = Trim("" & oRs.Fields("mteNomeExtenso").Value)
                 oPessoa.NroFilial = CShort(Val("" & oRs.Fields("mteNroFilial").Value))
-                oPessoa.TpPessoa = CInt(Val("" & oRs.Fields("pesTipoPessoa").Value))
+                oPessoa.TpPessoa = Trim("" & oRs.Fields("pesTipoPessoa").Value)
                 aLidas.Add(oPessoa)
                 oRs.MoveNext()
             Loop
