@@ -18,6 +18,8 @@ Public Class ControlsTests
         NaTela(Sub()
                    Dim f As f77ParametroGlobalESocialEdita
                    Dim oBarra As ToolStrip
+                   Dim iModo As Short = L_LIB.P_ModoOperacao
+                   Dim iRetorno As Short = L_LIB.P_CodRetorno
 
                    L_LIB.P_ModoOperacao = 1
                    L_LIB.P_CodRetorno = 99
@@ -37,6 +39,8 @@ Public Class ControlsTests
                    oBarra.Items("CANCELA").PerformClick()
                    Assert.True(f.IsDisposed)
                    Assert.Equal(0, L_LIB.P_CodRetorno)
+                   L_LIB.P_ModoOperacao = iModo
+                   L_LIB.P_CodRetorno = iRetorno
                End Sub)
         Assert.Single(Mensagens)
     End Sub
