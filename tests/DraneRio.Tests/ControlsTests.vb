@@ -95,6 +95,27 @@ Public Class ControlsTests
         End Try
     End Sub
 
+    ' The CAGED screen's mirror report goes to the report engine with the company's selection and
+    ' name (the engine's stand-in writes the job to rrescg.txt in the temporary folder).
+    <Fact>
+    Public Sub ImpressaoDoEspelhoDoCaged()
+        Dim sArquivo As String
+
+        Mdi()
+        Assert.True(EscolheEmpresa("0001"))
+        sArquivo = CR77LibLogin.HSIS.DiretorioTemp & "rrescg.txt"
+        File.Delete(sArquivo)
+        NaTela(Sub()
+                   Dim f As New f77Caged40Port768
+                   f.Show()
+                   f.chkGlobal.Value = VBLibrary.VBRUN.CheckBoxConstants.vbUnchecked
+                   f.cmdRelEsp.PerformClick()
+                   f.Close()
+               End Sub)
+        Assert.Contains("Selection formula: {CAGED_ESPELHO.cgeCodEmpresa} = '0001'", File.ReadAllLines(sArquivo))
+        Assert.Contains("Formula 0: NomEmpr= 'EMPRESA MODELO LTDA'", File.ReadAllLines(sArquivo))
+    End Sub
+
     ' A summary is written to <temp folder><name><station in four digits>.txt, and each new
     ' summary starts its file again.
     <Fact>
