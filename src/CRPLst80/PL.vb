@@ -59,6 +59,7 @@ Namespace Global.CRPLst80
             Dim sTitulo1 As String
             Dim sTitulo2 As String
             Dim sSQL As String
+            Dim sChave As String = Nothing
             Dim aPorCodigo As List(Of String())
             Dim aPorNome As List(Of String())
             Dim aEscolhida() As String
@@ -75,6 +76,14 @@ Namespace Global.CRPLst80
                     sOrdAlfa = "ORDER BY cadDenominacao"
                     sTitulo1 = "Código"
                     sTitulo2 = "Denominação"
+                Case crEnumTipoPickList.crPLCaracteristica
+                    sCampo1 = "carCodigo"
+                    sCampo2 = "carDescricao"
+                    sOrdCod = "ORDER BY carCodigo"
+                    sOrdAlfa = "ORDER BY carDescricao"
+                    sTitulo1 = "Código"
+                    sTitulo2 = "Descrição"
+                    sChave = Sql
                 Case crEnumTipoPickList.crPLConsulta
                     sCampo1 = Campo1
                     sCampo2 = Campo2
@@ -87,9 +96,13 @@ Namespace Global.CRPLst80
                     Exit Sub
             End Select
 
-            sSQL = "SELECT " & sCampo1 & ", " & sCampo2 & " FROM " & Sql
-            aPorCodigo = fLeLinhas(sSQL & " " & sOrdCod, sCampo1, sCampo2)
-            aPorNome = fLeLinhas(sSQL & " " & sOrdAlfa, sCampo1, sCampo2)
+            If sChave Is Nothing Then
+                sSQL = "SELECT " & sCampo1 & ", " & sCampo2 & " FROM " & Sql
+            Else
+                sSQL = "SELECT carCodigo, carDescricao FROM CARACTERISTICA WHERE carCodCarac = ?"
+            End If
+            aPorCodigo = fLeLinhas(sSQL & " " & sOrdCod, sCampo1, sCampo2, sChave)
+            aPorNome = fLeLinhas(sSQL & " " & sOrdAlfa, sCampo1, sCampo2, sChave)
 
             Using oLista As New fPickList(Titulo, sTitulo1, sTitulo2, aPorCodigo, aPorNome)
                 oLista.KeyPreview = mKeyPreview
@@ -109,11 +122,22 @@ TrataErro:
             RaiseEvent TrapError(16, Err.Number, Err.Description, "PL.Ativa - " & Titulo)
         End Sub
 
-        Private Function fLeLinhas(ByVal pSQL As String, ByVal pCampo1 As String, ByVal pCampo2 As String) As List(Of String())
+        ''' <summary>The rows of the list; pChave, when given, is the characteristic for the ? of the query.</summary>
+        Private Function fLeLinhas(ByVal pSQL As String, ByVal pCampo1 As String, ByVal pCampo2 As String, ByVal pChave As String) As List(Of String())
+            Dim oCmd As ADODB.Command
             Dim oRs As ADODB.Recordset
             Dim aLinhas As New List(Of String())
 
-            oRs = DBConexao.Execute(pSQL)
+            If pChave Is Nothing Then
+                oRs = DBConexao.Execute(pSQL)
+            Else
+                oCmd = New ADODB.Command
+                oCmd.ActiveConnection = DBConexao
+                oCmd.CommandText = pSQL
+                oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
+                oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(pChave)), pChave))
+                oRs = oCmd.Execute()
+            End If
             Do While Not oRs.EOF
                 aLinhas.Add(New String() {Trim("" & oRs.Fields(pCampo1).Value), Trim("" & oRs.Fields(pCampo2).Value)})
                 oRs.MoveNext()
