@@ -91,7 +91,7 @@ Public Class TabelasTests
                End Sub)
     End Sub
 
-    ' The whole generation chosen in the list deleted, after the confirmation.
+    ' The generation chosen in the list, opened to edit, deleted after the confirmation.
     <Fact>
     Public Sub S1000_ExclusaoDaGeracao()
         fMdi()
@@ -100,6 +100,7 @@ Public Class TabelasTests
                    Try
                        sGera1000(o)
                        Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Clica(o.CRTBAR1, "EDITA")
                        Clica(o.CRTBAR1, "EXCLUI")
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S1000_TAB_EMPREGADOR WHERE " & sGeracao))
                    Finally
@@ -662,7 +663,8 @@ Public Class TabelasTests
                End Sub)
     End Sub
 
-    ' The row "A1" chosen on the grid and deleted after the confirmation; "A2" stays listed.
+    ' The row "A1" chosen on the grid, opened to edit and deleted after the confirmation; "A2"
+    ' stays listed.
     Private Shared Sub sExclusao(ByVal iMenu As Integer, ByVal sTabela As String, ByVal sChave As String, ByVal sChave2 As String, ByVal sDescricao As String)
         fMdi()
         NaTela(Sub()
@@ -670,6 +672,7 @@ Public Class TabelasTests
                    Try
                        Dim sGeracao As String = fGeracao(o.lstLista.Text)
                        ClicaLinha(o.GridHeader, Linha(o.GridHeader, 4, "A1"))
+                       Clica(o.CRTBAR1, "EDITA")
                        Clica(o.CRTBAR1, "EXCLUI")
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM " & sTabela & " WHERE " & sChave & " = 'A1' AND " & sGeracao))
                        Assert.Equal("1", Valor("SELECT COUNT(*) FROM " & sTabela & " WHERE " & sChave & " = 'A2' AND " & sGeracao))
@@ -795,9 +798,11 @@ Public Class TabelasTests
         Return "CodEmpresa = '0001' AND DataGeracao = '" & CDate(Left(sLinha, 10)).ToString("yyyy-MM-dd") & "' AND HoraGeracao = '" & Mid(sLinha, 14, 8) & "'"
     End Function
 
-    ' Clicks a toolbar button as a user does: nothing happens when it is hidden or disabled.
+    ' Clicks a toolbar button as a user does, who can click it only while it is shown and enabled.
     Private Shared Sub Clica(ByVal oBarra As CRToolBar80.CRTBAR, ByVal sChave As String)
-        oBarra.Controls.OfType(Of ToolStrip)().Single().Items(sChave).PerformClick()
+        Dim oBotao As ToolStripItem = oBarra.Controls.OfType(Of ToolStrip)().Single().Items(sChave)
+        Assert.True(oBotao.Available And oBotao.Enabled, sChave & " não está habilitado")
+        oBotao.PerformClick()
     End Sub
 
     Private Shared mFalha As Exception
