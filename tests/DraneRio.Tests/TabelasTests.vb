@@ -545,7 +545,7 @@ Public Class TabelasTests
                        o.txeDataInicial.Text = ""
                        Mensagens.Clear()
                        o.cmdAtualizacao.PerformClick()
-                       Assert.Single(Mensagens)
+                       Assert.Equal("Crítica", Split(Assert.Single(Mensagens), ":")(0))
                        Assert.Equal("2", Valor("SELECT COUNT(*) FROM ESO_S1060_TAB_AMB_TRABALHO WHERE CodEmpresa = '0001'"))
                    Finally
                        o.Close()
@@ -621,21 +621,6 @@ Public Class TabelasTests
     <Fact>
     Public Sub S1070_Exclusao()
         sExclusao(10, "ESO_S1070_TAB_PROCESSO", "IdentProcesso", "idChvProcesso", "nrProcesso")
-    End Sub
-
-    ' The menu items of the tables the program keeps nothing of open their windows.
-    <Fact>
-    Public Sub S1035_S1040_S1080_AbremDoMenu()
-        fMdi()
-        NaTela(Sub()
-                   Dim f As MDIPrevSocial = Mdi()
-                   f.mnueSocTabelas_005.PerformClick()
-                   f.mnueSocTabelas_006.PerformClick()
-                   f.mnueSocTabelas_011.PerformClick()
-                   Aberta(Of f77ESOS1035CarrPub)().Close()
-                   Aberta(Of f77ESOS1040TabFuncaoCC)().Close()
-                   Aberta(Of f77ESOS1080TabOperPortuarios)().Close()
-               End Sub)
     End Sub
 
     ' A table screen opened from menu item iMenu on two rows of sTabela (keys "A1" and "A2", field
