@@ -311,7 +311,8 @@ L1:
                     'Registro B - Identificação do Estabelecimento
                     .NroFilial = filial_ant
                     .Parte1 = VB.Left(RegBtx, 16)
-                    ' Keeps characters 22-31 and 37-213, so 17-21, 32-36 and the closing filler are not stored.
+                    ' Keeps characters 22-31 and 37-213, so 17-21, 32-36 and the closing filler are
+                    ' not stored.
                     .Parte2 = Mid(RegBtx, 22, 10) & Mid(RegBtx, 37, 177)
                     ' These counts become the B and C totals written into record A by fGeraRegSA.
                     vr_TpB_Tot = vr_TpB_Tot + 1
