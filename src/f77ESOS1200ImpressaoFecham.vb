@@ -1263,7 +1263,7 @@ L1:
 
     End Sub
     Private Sub Form_Unload(ByRef Cancel As Short) Handles MyBase.Unload
-        My.Forms.f77ESOS1200Impressao = Nothing
+        My.Forms.f77ESOS1200ImpressaoFecham = Nothing
     End Sub
     ''' <summary>
     ''' Index 3 sets month 13 and index 2 sets the current month. For example, in July 202413
