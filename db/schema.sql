@@ -15,6 +15,994 @@
 
 -- == eSocial periodic events (S-1200 .. S-1299) ==
 
+-- The payroll the periodic events are generated from (read only here). A payroll run is
+-- identified by its competence (yyyyMM), run code (TIPOFOLHA), start of validity and
+-- characteristic; FICHAFINANC_HEADER holds one person in a run, FICHAFINANC_DETALHE its rubrics.
+CREATE TABLE TIPOFOLHA (
+  tflCodEmpresa VARCHAR(15) NOT NULL,
+  tflCodFolha SMALLINT NOT NULL,
+  tflDenominacao VARCHAR(60) NULL,
+  tflTipoFolha SMALLINT NULL,
+  tflESTpRegPrev SMALLINT NULL,
+  tflESTpFolhaESocial SMALLINT NULL,
+  tflFolhaConsolidadora SMALLINT NULL,
+  tflTipoBenPrev VARCHAR(4) NULL,
+  PRIMARY KEY (tflCodEmpresa, tflCodFolha)
+);
+
+CREATE TABLE FICHAFINANC_HEADER (
+  fihCodEmpresa VARCHAR(15) NOT NULL,
+  fihCodPessoa INT NOT NULL,
+  fihDataCompet INT NOT NULL,
+  fihTipoFolha SMALLINT NOT NULL,
+  fihTipoFolhaSecund SMALLINT NOT NULL,
+  fihDtInicVigencia DATE NOT NULL,
+  fihDtFimVigencia DATE NULL,
+  fihCaracFolha SMALLINT NOT NULL,
+  fihNroFilial SMALLINT NULL,
+  fihCodLotacao VARCHAR(17) NULL,
+  fihCodGRPS SMALLINT NULL,
+  fihTipoPessoa VARCHAR(10) NULL,
+  fihNroMatrExterno INT NULL,
+  fihNroRegistro INT NULL,
+  fihNomeExtenso VARCHAR(70) NULL,
+  fihDataPagto DATE NULL,
+  fihHorasDia DECIMAL(7,2) NULL,
+  fihDepIRRF SMALLINT NULL,
+  fihESCodCateg SMALLINT NULL,
+  fihESIndMV SMALLINT NULL,
+  fihESGrauExp SMALLINT NULL,
+  fihESIndSimples SMALLINT NULL,
+  fihDtInicVigenciaOrig DATE NULL,
+  fihDiaInicVigenciaOrig SMALLINT NULL,
+  fihDataCompetOrig INT NULL,
+  fihCodGPSOrig SMALLINT NULL,
+  fihCodLotacaoOrig VARCHAR(17) NULL,
+  fihESCodCategOrig SMALLINT NULL,
+  fihESDtAcordo DATE NULL,
+  fihESTpAcordo SMALLINT NULL,
+  fihESDtEfAcConv DATE NULL,
+  fihESDscAcConv VARCHAR(255) NULL,
+  fihEScompacconv VARCHAR(7) NULL,
+  PRIMARY KEY (fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund, fihDtInicVigencia, fihCaracFolha)
+);
+
+CREATE TABLE FICHAFINANC_DETALHE (
+  finCodPessoa INT NOT NULL,
+  finDataCompet INT NOT NULL,
+  finTipoFolha SMALLINT NOT NULL,
+  finTipoFolhaSecund SMALLINT NOT NULL,
+  finDtInicVigencia DATE NOT NULL,
+  finDtFimVigencia DATE NULL,
+  finCaracFolha SMALLINT NOT NULL,
+  finCodigoRubrica SMALLINT NOT NULL,
+  finValorReferencia DECIMAL(15,4) NULL,
+  finValorMonetario DECIMAL(15,2) NULL,
+  PRIMARY KEY (finCodPessoa, finDataCompet, finTipoFolha, finTipoFolhaSecund, finDtInicVigencia, finCaracFolha, finCodigoRubrica)
+);
+
+-- Health-plan details of a run: one row an operator (finCodFornecedor) and a dependant
+-- (finNroDependente 0 is the holder).
+CREATE TABLE FICHAFINANC_DETALHE_BENEF (
+  finCodPessoa INT NOT NULL,
+  finDataCompet INT NOT NULL,
+  finTipoFolha SMALLINT NOT NULL,
+  finTipoFolhaSecund SMALLINT NOT NULL,
+  finDtInicVigencia DATE NOT NULL,
+  finCaracFolha SMALLINT NOT NULL,
+  finCodFornecedor SMALLINT NOT NULL,
+  finNroDependente SMALLINT NOT NULL,
+  finValorMonetario DECIMAL(15,2) NULL,
+  finVlrCoParticipacao DECIMAL(15,2) NULL,
+  PRIMARY KEY (finCodPessoa, finDataCompet, finTipoFolha, finTipoFolhaSecund, finDtInicVigencia, finCaracFolha, finCodFornecedor, finNroDependente)
+);
+
+-- The run's rubrics apportioned by branch and lotação (branch parameter 650 other than 1).
+CREATE TABLE RATEIO_LOTAC (
+  rtlCodEmpresa VARCHAR(15) NOT NULL,
+  rtlCodPessoa INT NOT NULL,
+  rtlNroFilial SMALLINT NOT NULL,
+  rtlCodLotacao VARCHAR(17) NOT NULL,
+  rtlDataCompet INT NOT NULL,
+  rtlTipoFolha SMALLINT NOT NULL,
+  rtlTipoFolhaSecund SMALLINT NOT NULL,
+  rtlDtInicVigencia DATE NOT NULL,
+  rtlDtFimVigencia DATE NULL,
+  rtlCaracFolha SMALLINT NOT NULL,
+  rtlCodigoRubrica SMALLINT NOT NULL,
+  rtlValorReferencia DECIMAL(15,4) NULL,
+  rtlValorMonetario DECIMAL(15,2) NULL,
+  PRIMARY KEY (rtlCodPessoa, rtlNroFilial, rtlCodLotacao, rtlDataCompet, rtlTipoFolha, rtlTipoFolhaSecund, rtlDtInicVigencia, rtlCaracFolha, rtlCodigoRubrica)
+);
+
+-- The GPS of a branch and lotação (apportionment method 1, module option 6/8).
+CREATE TABLE GPS_MAPA (
+  CodEmpresa VARCHAR(15) NOT NULL,
+  NroFilial SMALLINT NOT NULL,
+  CodLotacao VARCHAR(17) NOT NULL,
+  CodGps SMALLINT NULL,
+  PRIMARY KEY (CodEmpresa, NroFilial, CodLotacao)
+);
+
+-- Rubric groups and subgroups (the other bonds' amounts, option 6/33).
+CREATE TABLE GRUPAMENTO_RUBRICA (
+  grrCodGrupo INT NOT NULL,
+  grrCodSubGrupo INT NOT NULL,
+  grrCodigoRubrica SMALLINT NOT NULL,
+  grrFatorMultipl DECIMAL(9,4) NULL,
+  grrFatorDivisao DECIMAL(9,4) NULL,
+  PRIMARY KEY (grrCodGrupo, grrCodSubGrupo, grrCodigoRubrica)
+);
+
+-- The lotações of the payroll (filter tab of the event screens).
+CREATE TABLE LOTACAO (
+  lotCodEmpresa VARCHAR(15) NOT NULL,
+  lotCodLotacao VARCHAR(17) NOT NULL,
+  lotDenominacao VARCHAR(60) NULL,
+  lotHabilitado SMALLINT NULL,
+  PRIMARY KEY (lotCodEmpresa, lotCodLotacao)
+);
+
+-- Health-plan operators and the company that holds them for another (EMPRESA_DESCRITOR).
+CREATE TABLE PRESTADOR_BENEFICIO (
+  prsCodEmpresa VARCHAR(15) NOT NULL,
+  prsCodPrestador SMALLINT NOT NULL,
+  prsCGCCompleto VARCHAR(14) NULL,
+  prsRegistroANS VARCHAR(6) NULL,
+  PRIMARY KEY (prsCodEmpresa, prsCodPrestador)
+);
+
+CREATE TABLE EMPRESA_DESCRITOR (
+  dcrCodEmpresa VARCHAR(15) NOT NULL PRIMARY KEY,
+  dcrCodEmpPrest VARCHAR(15) NULL
+);
+
+-- Intermittent calls of a worker (codConv of S-1200, days of CR_f77NroDiasTrabInterm).
+CREATE TABLE RGL_HIST_CONV_INTERM (
+  hciCodPessoa INT NOT NULL,
+  hciCodConv VARCHAR(30) NOT NULL,
+  hciDataInicial DATE NULL,
+  hciDataFinal DATE NULL,
+  PRIMARY KEY (hciCodPessoa, hciCodConv)
+);
+
+-- The staging tables of the periodic events: one generation (DataGeracao, HoraGeracao) of a
+-- company and competence, a header row a worker and the child rows of its payments. The columns
+-- are those the o77 classes write and the XML writers read; keys are plain indexes, as empty key
+-- texts are written as NULL.
+-- ESO_S1200_REMUN (o77EsoS1200Rem).
+CREATE TABLE ESO_S1200_REMUN (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  nisTrab VARCHAR(11) NULL,
+  CodPessoa INT NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nomeTrab VARCHAR(70) NULL,
+  infQtdDiasTrabInterm SMALLINT NULL,
+  indMV SMALLINT NULL,
+  infComplNmTrab VARCHAR(70) NULL,
+  infComplDtNascto DATE NULL,
+  infComplCodCBO VARCHAR(6) NULL,
+  infComplNatAtividade SMALLINT NULL,
+  infComplQtdDiasTrab SMALLINT NULL,
+  tpInscAnt SMALLINT NULL,
+  cnpjEmpregAnt VARCHAR(14) NULL,
+  matricAnt VARCHAR(30) NULL,
+  dtAdm DATE NULL,
+  obsInfoCompl VARCHAR(255) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  UltEvtCompet SMALLINT NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_PROC_JUDICIAL (o77EsoS1200RemPJ).
+CREATE TABLE ESO_S1200_REMUN_PROC_JUDICIAL (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ProcJudTpTrib SMALLINT NULL,
+  ProcJudNrProcJud VARCHAR(21) NULL,
+  ProcJudCodSusp VARCHAR(14) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_OUTR_REM_MV (o77EsoS1200RemMV).
+CREATE TABLE ESO_S1200_REMUN_OUTR_REM_MV (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  OutrRemTpInsc SMALLINT NULL,
+  OutrRemNrInsc VARCHAR(15) NULL,
+  codCateg VARCHAR(3) NULL,
+  OutrRemVlrRemunOE DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC (o77EsoS1200RemRec).
+CREATE TABLE ESO_S1200_REMUN_REC (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  matrESocial VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  codCateg VARCHAR(3) NULL,
+  dtPgto DATE NULL,
+  vrRec DECIMAL(15,4) NULL,
+  infComplCodCBO VARCHAR(6) NULL,
+  infComplNatAtividade SMALLINT NULL,
+  infComplQtdDiasTrab SMALLINT NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC_PA (o77EsoS1200RemRecPAnt).
+CREATE TABLE ESO_S1200_REMUN_REC_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  MatrESocial VARCHAR(30) NULL,
+  codCateg VARCHAR(3) NULL,
+  dtAcConv DATE NULL,
+  tpAcConv VARCHAR(1) NULL,
+  compAcConv VARCHAR(7) NULL,
+  DtEfAcConv DATE NULL,
+  dsc VARCHAR(255) NULL,
+  remunSuc VARCHAR(1) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC_PLSAUOP (o77EsoS1200RemRecPlSauOp).
+CREATE TABLE ESO_S1200_REMUN_REC_PLSAUOP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideEstabLotCodLotacao VARCHAR(60) NULL,
+  cnpjOper VARCHAR(14) NULL,
+  regANS VARCHAR(6) NULL,
+  vrPgTit DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC_PLSAUOPDP (o77EsoS1200RemRecPlSauOpDep).
+CREATE TABLE ESO_S1200_REMUN_REC_PLSAUOPDP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideEstabLotCodLotacao VARCHAR(60) NULL,
+  cnpjOper VARCHAR(14) NULL,
+  NroSeq SMALLINT NULL,
+  tpDep VARCHAR(2) NULL,
+  cpfDep VARCHAR(11) NULL,
+  nmDep VARCHAR(70) NULL,
+  dtNasctoDep DATE NULL,
+  vlrPgDep DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS (o77EsoS1202Rem).
+CREATE TABLE ESO_S1202_RMRPPS (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  nisTrab VARCHAR(11) NULL,
+  CodPessoa INT NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nomeTrab VARCHAR(70) NULL,
+  qtdDepFP SMALLINT NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS_PROC_JUDICIAL (o77EsoS1202RemPJ).
+CREATE TABLE ESO_S1202_RMRPPS_PROC_JUDICIAL (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ProcJudTpTrib SMALLINT NULL,
+  ProcJudNrProcJud VARCHAR(21) NULL,
+  ProcJudCodSusp VARCHAR(14) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS_REC (o77EsoS1202RemRec).
+CREATE TABLE ESO_S1202_RMRPPS_REC (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  matrESocial VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  codCateg VARCHAR(3) NULL,
+  dtPgto DATE NULL,
+  vrRec DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS_REC_ITENS (o77EsoS1202RemRecIt).
+CREATE TABLE ESO_S1202_RMRPPS_REC_ITENS (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS_REC_PA (o77EsoS1202RemRecPAnt).
+CREATE TABLE ESO_S1202_RMRPPS_REC_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  MatrESocial VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  codCateg VARCHAR(3) NULL,
+  dtPgto DATE NULL,
+  vrRec DECIMAL(15,4) NULL,
+  dtLei DATE NULL,
+  tpAcConv VARCHAR(1) NULL,
+  compAcConv VARCHAR(7) NULL,
+  dtEfLei DATE NULL,
+  NrLei VARCHAR(255) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS_REC_ITENS_PA (o77EsoS1202RemRecItPAnt).
+CREATE TABLE ESO_S1202_RMRPPS_REC_ITENS_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  perRef VARCHAR(7) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV (o77EsoS1207BnPrv).
+CREATE TABLE ESO_S1207_BEN_PREV (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  nisTrab VARCHAR(11) NULL,
+  CodPessoa INT NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nomeTrab VARCHAR(70) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV_PROC_JUDICIAL (o77EsoS1207BnPrvPJ).
+CREATE TABLE ESO_S1207_BEN_PREV_PROC_JUDICIAL (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ProcJudTpTrib SMALLINT NULL,
+  ProcJudNrProcJud VARCHAR(21) NULL,
+  ProcJudCodSusp VARCHAR(14) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV_REC (o77EsoS1207BnPrvRec).
+CREATE TABLE ESO_S1207_BEN_PREV_REC (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  MatrESocial VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  tpBenef VARCHAR(2) NULL,
+  nrBenef VARCHAR(20) NULL,
+  dtPgto DATE NULL,
+  vrRec DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV_REC_ITENS (o77EsoS1207BnPrvRecI).
+CREATE TABLE ESO_S1207_BEN_PREV_REC_ITENS (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV_REC_ITENS_PA (o77EsoS1207BnPrvRecItPAnt).
+CREATE TABLE ESO_S1207_BEN_PREV_REC_ITENS_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  perRef VARCHAR(7) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1210_PAGTO_REND_TRAB (o77EsoS1210RendTrab).
+CREATE TABLE ESO_S1210_PAGTO_REND_TRAB (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  nisTrab VARCHAR(11) NULL,
+  CodPessoa INT NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nomeTrab VARCHAR(70) NULL,
+  VrDedDep DECIMAL(15,4) NULL,
+  NrEvento SMALLINT NULL,
+  MatrHumanus VARCHAR(30) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1210_PAGTO_REND_TRAB_PAGI (o77EsoS1210RendTrabPagI).
+CREATE TABLE ESO_S1210_PAGTO_REND_TRAB_PAGI (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  chvSegmento VARCHAR(120) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1210_PAGTO_REND_TRAB_PAGP (o77EsoS1210RendTrabPagP).
+CREATE TABLE ESO_S1210_PAGTO_REND_TRAB_PAGP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  chvSegmento VARCHAR(120) NULL,
+  codRubr VARCHAR(30) NULL,
+  cpfBenef VARCHAR(11) NULL,
+  dtNasctoBenef DATE NULL,
+  nmBenefic VARCHAR(70) NULL,
+  vlrPensao DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1210_PAGTO_REND_TRAB_PAGR (o77EsoS1210RendTrabPagR).
+CREATE TABLE ESO_S1210_PAGTO_REND_TRAB_PAGR (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  chvSegmento VARCHAR(120) NULL,
+  codCategAnt VARCHAR(3) NULL,
+  perRef VARCHAR(7) NULL,
+  tpBcIRRF SMALLINT NULL,
+  vrBcIRRF DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1295_SOL_TOT_PAG (o77EsoS1295SlTtPg).
+CREATE TABLE ESO_S1295_SOL_TOT_PAG (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nmResp VARCHAR(70) NULL,
+  cpfResp VARCHAR(11) NULL,
+  telefone VARCHAR(13) NULL,
+  email VARCHAR(60) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1299_FECHAMENTO_EVENTO (o77EsoS1299FechEvent).
+CREATE TABLE ESO_S1299_FECHAMENTO_EVENTO (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  versao VARCHAR(20) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nmResp VARCHAR(70) NULL,
+  cpfResp VARCHAR(11) NULL,
+  telefone VARCHAR(13) NULL,
+  email VARCHAR(60) NULL,
+  evtRemun VARCHAR(1) NULL,
+  evtPgtos VARCHAR(1) NULL,
+  evtAqProd VARCHAR(1) NULL,
+  evtComProd VARCHAR(1) NULL,
+  evtContratAvNP VARCHAR(1) NULL,
+  evtInfoComplPer VARCHAR(1) NULL,
+  compSemMovto VARCHAR(7) NULL,
+  movFinancSocios VARCHAR(1) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC_ITENS (o77EsoS1200RemRecIt).
+CREATE TABLE ESO_S1200_REMUN_REC_ITENS (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideEstabLotCodLotacao VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  indSimples SMALLINT NULL,
+  grauExp SMALLINT NULL,
+  codConv0 VARCHAR(30) NULL,
+  codConv1 VARCHAR(30) NULL,
+  codConv2 VARCHAR(30) NULL,
+  codConv3 VARCHAR(30) NULL,
+  codConv4 VARCHAR(30) NULL,
+  codConv5 VARCHAR(30) NULL,
+  codConv6 VARCHAR(30) NULL,
+  codConv7 VARCHAR(30) NULL,
+  codConv8 VARCHAR(30) NULL,
+  codConv9 VARCHAR(30) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  qtdDiasAv SMALLINT NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC_ITENS_PA (o77EsoS1200RemRecItPAnt).
+CREATE TABLE ESO_S1200_REMUN_REC_ITENS_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  perRef VARCHAR(7) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideEstabLotCodLotacao VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  indSimples SMALLINT NULL,
+  grauExp SMALLINT NULL,
+  codConv0 VARCHAR(30) NULL,
+  codConv1 VARCHAR(30) NULL,
+  codConv2 VARCHAR(30) NULL,
+  codConv3 VARCHAR(30) NULL,
+  codConv4 VARCHAR(30) NULL,
+  codConv5 VARCHAR(30) NULL,
+  codConv6 VARCHAR(30) NULL,
+  codConv7 VARCHAR(30) NULL,
+  codConv8 VARCHAR(30) NULL,
+  codConv9 VARCHAR(30) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV_REC_PA (o77EsoS1207BnPrvRecPAnt).
+CREATE TABLE ESO_S1207_BEN_PREV_REC_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  dtAcConv DATE NULL,
+  tpAcConv VARCHAR(1) NULL,
+  compAcConv VARCHAR(7) NULL,
+  DtEfAcConv DATE NULL,
+  dsc VARCHAR(255) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  vrRec DECIMAL(15,4) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  tpBenef VARCHAR(2) NULL,
+  nrBenef VARCHAR(20) NULL,
+  dtPgto DATE NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1210_PAGTO_REND_TRAB_PAG (o77EsoS1210RendTrabPag).
+CREATE TABLE ESO_S1210_PAGTO_REND_TRAB_PAG (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  CodPessoa INT NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  dtPgto DATE NULL,
+  indResBr VARCHAR(1) NULL,
+  tpPgto SMALLINT NULL,
+  chvSegmento VARCHAR(120) NULL,
+  perRefFol VARCHAR(60) NULL,
+  vlrPgtoFol DECIMAL(15,4) NULL,
+  ideRecPgtoFol VARCHAR(60) NULL,
+  nrReqArqRes VARCHAR(60) NULL,
+  indTpPgto SMALLINT NULL,
+  indPgtoTt SMALLINT NULL,
+  CodCategFer VARCHAR(60) NULL,
+  dtIniGozFer DATE NULL,
+  qtdiasFer SMALLINT NULL,
+  codPaisExt VARCHAR(60) NULL,
+  indNIFExt SMALLINT NULL,
+  nifBenefExt VARCHAR(60) NULL,
+  dscLogradExt VARCHAR(60) NULL,
+  nrLogradExt VARCHAR(60) NULL,
+  complemExt VARCHAR(60) NULL,
+  bairroExt VARCHAR(60) NULL,
+  nmCidExt VARCHAR(60) NULL,
+  codPostalExt VARCHAR(60) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1250_MENSAL_AQS_PRODUCAO (o77ESOS1250AqsProd).
+CREATE TABLE ESO_S1250_MENSAL_AQS_PRODUCAO (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  InscricaoEmp VARCHAR(60) NULL,
+  tpInscricaoAdq SMALLINT NULL,
+  nrInscricaoAdq VARCHAR(60) NULL,
+  InscricaoAdq VARCHAR(60) NULL,
+  tpInscProdutor SMALLINT NULL,
+  nrInscProdutor VARCHAR(60) NULL,
+  InscricaoProdutor VARCHAR(60) NULL,
+  nomeProdutor VARCHAR(60) NULL,
+  indAquisicao SMALLINT NULL,
+  vlrTotalAquisicaoAdq DECIMAL(15,4) NULL,
+  vlrBrutoProd DECIMAL(15,4) NULL,
+  vlrContribDescPRProd DECIMAL(15,4) NULL,
+  vlrGilratDescPRProd DECIMAL(15,4) NULL,
+  vlrSenarDescPRProd DECIMAL(15,4) NULL,
+  serieNF VARCHAR(60) NULL,
+  numDoctoNF VARCHAR(60) NULL,
+  dtEmissaoNF DATE NULL,
+  vlrBruto DECIMAL(15,4) NULL,
+  vlrContribDescPR DECIMAL(15,4) NULL,
+  vlrGilratDescPR DECIMAL(15,4) NULL,
+  vlrSenarDescPR DECIMAL(15,4) NULL,
+  nrProcJud VARCHAR(60) NULL,
+  codSuspProcJud VARCHAR(60) NULL,
+  vrCPnRet DECIMAL(15,4) NULL,
+  vrRatNRet DECIMAL(15,4) NULL,
+  vrSenarNRet DECIMAL(15,4) NULL,
+  indOpcCP SMALLINT NULL,
+  JnrProcJud VARCHAR(60) NULL,
+  JcodSusp VARCHAR(60) NULL,
+  JvrCPNRet DECIMAL(15,4) NULL,
+  JvrRatNRet DECIMAL(15,4) NULL,
+  JvrSenarNRet DECIMAL(15,4) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- Acquisitions of rural production per GPS group and competence, the source of S-1250 (o77EsoGpsAqsProducao).
+CREATE TABLE ESO_GPS_AQS_PRODUCAO (
+  espCodEmpresa VARCHAR(60) NULL,
+  espCodGPS SMALLINT NULL,
+  espCompet INT NULL,
+  espTpInscricao SMALLINT NULL,
+  espNrInscricao VARCHAR(60) NULL,
+  espNmContratante VARCHAR(60) NULL,
+  espSerie VARCHAR(60) NULL,
+  espNumDocto VARCHAR(60) NULL,
+  espDtEmissaoNF DATE NULL,
+  espIndAquisicao SMALLINT NULL,
+  espVlrBruto DECIMAL(15,4) NULL,
+  espVlrContribDescPR DECIMAL(15,4) NULL,
+  espVlrGilratDescPR DECIMAL(15,4) NULL,
+  espVlrSenarDescPR DECIMAL(15,4) NULL,
+  espNrProcJud VARCHAR(60) NULL,
+  espvrCPNRet DECIMAL(15,4) NULL,
+  espvrRatNRet DECIMAL(15,4) NULL,
+  espvrSenarNRet DECIMAL(15,4) NULL,
+  espIndOpcCP SMALLINT NULL,
+  espJNrProcJud VARCHAR(60) NULL,
+  espJvrCPNRet DECIMAL(15,4) NULL,
+  espJvrRatNRet DECIMAL(15,4) NULL,
+  espJvrSenarNRet DECIMAL(15,4) NULL,
+  KEY (espCodEmpresa, espCodGPS, espCompet)
+);
+
+-- Social security benefits of a person (o77CadBenefPrevid); S-1207 reads the benefit number.
+CREATE TABLE CAD_BENEF_PREVIDENCIA (
+  cbpCodPessoa INT NULL,
+  cbpNroSeqlBenef SMALLINT NULL,
+  cbpMatrESocial VARCHAR(60) NULL,
+  cbpCnpjOrigem VARCHAR(60) NULL,
+  cbpNroBenef VARCHAR(60) NULL,
+  cbpTipoBenef VARCHAR(60) NULL,
+  cbpDataInicio DATE NULL,
+  cbpVlrBenef DECIMAL(15,4) NULL,
+  cbpTpPlanRP SMALLINT NULL,
+  cbpDescrSitOrigem VARCHAR(60) NULL,
+  cbpIndDecJud SMALLINT NULL,
+  cbpIndHomologTC SMALLINT NULL,
+  cbpDtHomologTC DATE NULL,
+  cbpNrAtoLegal VARCHAR(60) NULL,
+  cbpTpPenMorte SMALLINT NULL,
+  cbpPenMorteCpfInst VARCHAR(60) NULL,
+  cbpPenMorteDtObito DATE NULL,
+  cbpPenMorteAposentado SMALLINT NULL,
+  cbpIndSuspensao SMALLINT NULL,
+  cbpMtvSuspensao SMALLINT NULL,
+  cbpDescrSuspensao VARCHAR(60) NULL,
+  cbpDataAlteracao DATE NULL,
+  cbpDataFim DATE NULL,
+  cbpMotivoFim VARCHAR(60) NULL,
+  KEY (cbpCodPessoa, cbpNroSeqlBenef)
+);
+
+-- Health plans of a payment of S-1202, read by its export.
+CREATE TABLE ESO_S1202_RMRPPS_REC_PLSAUOP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  CpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  cnpjOper VARCHAR(14) NULL,
+  regANS VARCHAR(6) NULL,
+  vrPgTit DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- Dependants of the health plans of S-1202, read by its export.
+CREATE TABLE ESO_S1202_RMRPPS_REC_PLSAUOPDP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  CpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  cnpjOper VARCHAR(14) NULL,
+  tpDep VARCHAR(2) NULL,
+  cpfDep VARCHAR(11) NULL,
+  nmDep VARCHAR(70) NULL,
+  dtNasctoDep DATE NULL,
+  vlrPgDep DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+
 
 -- == eSocial benefits (S-2400 .. S-2420) ==
 

@@ -4,8 +4,8 @@ Option Explicit On
 Imports VBLibrary.VB6Methods
 
 ''' <summary>
-''' One judicial process of a worker in a generation of S-1202 (ESO_S1202_RMRPPS_PROC_JUDICIAL). BuscaChave and Salva use the
-''' whole row as the key; MontaSet lists the worker's processes of the generation.
+''' One judicial process of a worker in a generation of S-1202 (ESO_S1202_RMRPPS_PROC_JUDICIAL). The tax and the process number
+''' complete the key; MontaSet lists the worker's processes of the generation.
 ''' </summary>
 Friend Class o77EsoS1202RemPJ
 	Implements System.IDisposable
@@ -151,7 +151,6 @@ Friend Class o77EsoS1202RemPJ
 		If Not mTotalSet Then
 			mSQLCmd = mSQLCmd & " AND ProcJudTpTrib = %" & CStr(mProcJudTpTrib)
 			mSQLCmd = mSQLCmd & " AND ProcJudNrProcJud =$[" & mProcJudNrProcJud & "]"
-			mSQLCmd = mSQLCmd & " AND ProcJudCodSusp =$[" & mProcJudCodSusp & "]"
 		Else
 			mSQLCmd = mSQLCmd & " Order By ProcJudTpTrib, ProcJudNrProcJud ASC"
 		End If
@@ -204,7 +203,6 @@ TrataErro:
 		mSQLCmd = mSQLCmd & " AND cpfTrab =$[" & mcpfTrab & "]"
 		mSQLCmd = mSQLCmd & " AND ProcJudTpTrib = %" & CStr(mProcJudTpTrib)
 		mSQLCmd = mSQLCmd & " AND ProcJudNrProcJud =$[" & mProcJudNrProcJud & "]"
-		mSQLCmd = mSQLCmd & " AND ProcJudCodSusp =$[" & mProcJudCodSusp & "]"
 
 		With oSQL
 			If .CR_Traduz(mSQLCmd) Then
@@ -292,6 +290,7 @@ MontaComando:
 			mSQLCmd = mSQLCmd & "$[" & mProcJudCodSusp & "])"
 		Else
 			mSQLCmd = "UPDATE ESO_S1202_RMRPPS_PROC_JUDICIAL SET "
+			mSQLCmd = mSQLCmd & "ProcJudCodSusp =" & "$[" & mProcJudCodSusp & "]"
 			mSQLCmd = mSQLCmd & " WHERE "
 			mSQLCmd = mSQLCmd & " DataGeracao = @" & mDataGeracao
 			mSQLCmd = mSQLCmd & " AND HoraGeracao =$[" & mHoraGeracao & "]"
@@ -300,7 +299,6 @@ MontaComando:
 			mSQLCmd = mSQLCmd & " AND cpfTrab =$[" & mcpfTrab & "]"
 			mSQLCmd = mSQLCmd & " AND ProcJudTpTrib = %" & CStr(mProcJudTpTrib)
 			mSQLCmd = mSQLCmd & " AND ProcJudNrProcJud =$[" & mProcJudNrProcJud & "]"
-			mSQLCmd = mSQLCmd & " AND ProcJudCodSusp =$[" & mProcJudCodSusp & "]"
 		End If
 
 		With oSQL
