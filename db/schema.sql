@@ -436,6 +436,26 @@ CREATE TABLE EMPRESA_DESCRITOR (
   dcrCodEmpPrest VARCHAR(15) NULL
 );
 
+-- The cargos of a company and their CBO (oModObj.CR_f76GetCodCBO: the CBO of infoComplCont).
+CREATE TABLE CES_CARGO (
+  CodEmpresa VARCHAR(15) NOT NULL,
+  CodCargo VARCHAR(10) NOT NULL,
+  Denominacao VARCHAR(60) NULL,
+  Sigla VARCHAR(20) NULL,
+  CodCBO VARCHAR(6) NULL,
+  PRIMARY KEY (CodEmpresa, CodCargo)
+);
+
+-- The company's judicial and administrative processes (oModObj.CR_f77GetCodSuspProcesso: the
+-- suspension code of a worker's process).
+CREATE TABLE ESO_PROCESSO_ESOCIAL (
+  eprCodEmpresa VARCHAR(15) NOT NULL,
+  eprNrProcesso VARCHAR(21) NOT NULL,
+  eprTpProcesso SMALLINT NULL,
+  eprCodSusp VARCHAR(14) NULL,
+  PRIMARY KEY (eprCodEmpresa, eprNrProcesso)
+);
+
 -- Intermittent calls of a worker (codConv of S-1200, days of CR_f77NroDiasTrabInterm).
 CREATE TABLE RGL_HIST_CONV_INTERM (
   hciCodPessoa INT NOT NULL,
