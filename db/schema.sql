@@ -295,11 +295,11 @@ CREATE TABLE ESO_CERTIFICADO_DIGITAL (
 -- == eSocial periodic events (S-1200 .. S-1299) ==
 
 -- The payroll the periodic events are generated from (read only here). A payroll run is
--- identified by its competence (yyyyMM), run code (TIPOFOLHA), start of validity and
--- characteristic; FICHAFINANC_HEADER holds one person in a run, FICHAFINANC_DETALHE its rubrics.
+-- identified by its competence (yyyyMM), run code (TIPOFOLHA, four digits: "0801", the screens
+-- show "08.01"), start of validity and characteristic; FICHAFINANC_HEADER holds one person in a run, FICHAFINANC_DETALHE its rubrics.
 CREATE TABLE TIPOFOLHA (
   tflCodEmpresa VARCHAR(15) NOT NULL,
-  tflCodFolha SMALLINT NOT NULL,
+  tflCodFolha VARCHAR(4) NOT NULL,
   tflDenominacao VARCHAR(60) NULL,
   tflTipoFolha SMALLINT NULL,
   tflESTpRegPrev SMALLINT NULL,
@@ -313,8 +313,8 @@ CREATE TABLE FICHAFINANC_HEADER (
   fihCodEmpresa VARCHAR(15) NOT NULL,
   fihCodPessoa INT NOT NULL,
   fihDataCompet INT NOT NULL,
-  fihTipoFolha SMALLINT NOT NULL,
-  fihTipoFolhaSecund SMALLINT NOT NULL,
+  fihTipoFolha VARCHAR(4) NOT NULL,
+  fihTipoFolhaSecund VARCHAR(4) NOT NULL,
   fihDtInicVigencia DATE NOT NULL,
   fihDtFimVigencia DATE NULL,
   fihCaracFolha SMALLINT NOT NULL,
@@ -349,8 +349,8 @@ CREATE TABLE FICHAFINANC_HEADER (
 CREATE TABLE FICHAFINANC_DETALHE (
   finCodPessoa INT NOT NULL,
   finDataCompet INT NOT NULL,
-  finTipoFolha SMALLINT NOT NULL,
-  finTipoFolhaSecund SMALLINT NOT NULL,
+  finTipoFolha VARCHAR(4) NOT NULL,
+  finTipoFolhaSecund VARCHAR(4) NOT NULL,
   finDtInicVigencia DATE NOT NULL,
   finDtFimVigencia DATE NULL,
   finCaracFolha SMALLINT NOT NULL,
@@ -365,8 +365,8 @@ CREATE TABLE FICHAFINANC_DETALHE (
 CREATE TABLE FICHAFINANC_DETALHE_BENEF (
   finCodPessoa INT NOT NULL,
   finDataCompet INT NOT NULL,
-  finTipoFolha SMALLINT NOT NULL,
-  finTipoFolhaSecund SMALLINT NOT NULL,
+  finTipoFolha VARCHAR(4) NOT NULL,
+  finTipoFolhaSecund VARCHAR(4) NOT NULL,
   finDtInicVigencia DATE NOT NULL,
   finCaracFolha SMALLINT NOT NULL,
   finCodFornecedor SMALLINT NOT NULL,
@@ -383,8 +383,8 @@ CREATE TABLE RATEIO_LOTAC (
   rtlNroFilial SMALLINT NOT NULL,
   rtlCodLotacao VARCHAR(17) NOT NULL,
   rtlDataCompet INT NOT NULL,
-  rtlTipoFolha SMALLINT NOT NULL,
-  rtlTipoFolhaSecund SMALLINT NOT NULL,
+  rtlTipoFolha VARCHAR(4) NOT NULL,
+  rtlTipoFolhaSecund VARCHAR(4) NOT NULL,
   rtlDtInicVigencia DATE NOT NULL,
   rtlDtFimVigencia DATE NULL,
   rtlCaracFolha SMALLINT NOT NULL,
