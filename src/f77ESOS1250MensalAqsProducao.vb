@@ -208,7 +208,6 @@ Option Explicit On
             .FilNroSequencial = 630
             .MontaSet()
             If .Retorno Then
-            Else
                 VBLibrary.VB6Methods.MsgBox6("Informe o parametro de Filial nº 630", MsgBoxStyle.Information, Nothing)
                 GoTo L4
             End If
