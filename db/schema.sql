@@ -1302,6 +1302,133 @@ CREATE TABLE ESO_S1202_RMRPPS_REC_PLSAUOPDP (
 );
 
 
+-- S-1260 (o77ESOS1260ComProd; its screen is not in this program). S-1299 asks whether the
+-- competence has a sent S-1260.
+CREATE TABLE ESO_S1260_MENSAL_COM_PRODUCAO (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  InscricaoEmp VARCHAR(21) NULL,
+  tpInscricaoProd SMALLINT NULL,
+  nrInscricaoProd VARCHAR(20) NULL,
+  InscricaoProd VARCHAR(21) NULL,
+  tpInscAdquirente SMALLINT NULL,
+  nrInscAdquirente VARCHAR(20) NULL,
+  InscricaoAdquirente VARCHAR(21) NULL,
+  nomeAdquirente VARCHAR(70) NULL,
+  indComercializacao SMALLINT NULL,
+  vlrTotalComercializacaoProd DECIMAL(15,4) NULL,
+  vlrComercializacao DECIMAL(15,4) NULL,
+  serieNF VARCHAR(5) NULL,
+  numDoctoNF VARCHAR(20) NULL,
+  dtEmissaoNF DATE NULL,
+  vlrBruto DECIMAL(15,4) NULL,
+  vlrContribDescPR DECIMAL(15,4) NULL,
+  vlrGilratDescPR DECIMAL(15,4) NULL,
+  vlrSenarDescPR DECIMAL(15,4) NULL,
+  TpProc SMALLINT NULL,
+  vrCPSusp DECIMAL(15,4) NULL,
+  vrRatSusp DECIMAL(15,4) NULL,
+  vrSenarSusp DECIMAL(15,4) NULL,
+  nrProcJud VARCHAR(21) NULL,
+  codSuspProcJud VARCHAR(14) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- S-1270, S-1280 and S-1298 (screens not in this program): S-1299 asks whether the competence
+-- has a sent S-1270 or S-1280; the communication panel lists their events.
+CREATE TABLE ESO_S1270_CAD_TRAB_AVUL_NP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  cpfTrab VARCHAR(11) NULL,
+  matricula VARCHAR(30) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+CREATE TABLE ESO_S1280_INFO_COMPL_PERIODIC (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  cpfTrab VARCHAR(11) NULL,
+  matricula VARCHAR(30) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+CREATE TABLE ESO_S1298_REABERTURA_EVENTO (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  cpfTrab VARCHAR(11) NULL,
+  matricula VARCHAR(30) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+
 
 -- == eSocial benefits (S-2400 .. S-2420) ==
 
