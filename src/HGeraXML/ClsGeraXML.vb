@@ -133,7 +133,7 @@ Namespace Global.HGeraXML
         End Function
 
         ' Leaves out the groups and fields the caller did not fill: elements with neither
-        ' attributes nor content, from the innermost up.
+        ' attributes nor content, and dates left at the Date default, from the innermost up.
         Private Sub sSemVazios(ByVal pElemento As XmlElement)
             Dim oFilho As XmlNode
 
@@ -141,7 +141,7 @@ Namespace Global.HGeraXML
                 oFilho = pElemento.ChildNodes(i)
                 If TypeOf oFilho Is XmlElement Then
                     sSemVazios(CType(oFilho, XmlElement))
-                    If Not oFilho.HasChildNodes AndAlso oFilho.Attributes.Count = 0 Then
+                    If (Not oFilho.HasChildNodes OrElse oFilho.InnerXml = "0001-01-01") AndAlso oFilho.Attributes.Count = 0 Then
                         pElemento.RemoveChild(oFilho)
                     End If
                 End If

@@ -29,8 +29,8 @@ Namespace Global.HGeraXML.ns_evtAdmPrelim
 
     Public Class EvtAdmPrelimInfoRegPrelim
         Public cpfTrab As String
-        Public dtNascto As String
-        Public dtAdm As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
+        <XmlElement(DataType:="date")> Public dtAdm As Date
     End Class
 
 End Namespace

@@ -67,7 +67,7 @@ Namespace Global.HGeraXML.ns_evtAdmissao
     End Class
 
     Public Class EvtAdmissaoTrabalhadorNascimento
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public codMunic As String
         Public uf As String
         <XmlIgnore()> Public ufSpecified As Boolean
@@ -91,7 +91,7 @@ Namespace Global.HGeraXML.ns_evtAdmissao
     End Class
 
     Public Class EvtAdmissaoTrabalhadorTrabEstrangeiro
-        Public dtChegada As String
+        <XmlElement(DataType:="date")> Public dtChegada As Date
         <XmlIgnore()> Public dtChegadaSpecified As Boolean
         Public classTrabEstrang As String
         Public casadoBr As String
@@ -112,7 +112,7 @@ Namespace Global.HGeraXML.ns_evtAdmissao
     Public Class TDependente
         Public tpDep As String
         Public nmDep As String
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public cpfDep As String
         Public depIRRF As String
         Public depSF As String
@@ -139,7 +139,7 @@ Namespace Global.HGeraXML.ns_evtAdmissao
         Public codFuncao As String
         Public codCateg As String
         Public codCarreira As String
-        Public dtIngrCarr As String
+        <XmlElement(DataType:="date")> Public dtIngrCarr As Date
         Public remuneracao As New EvtAdmissaoVinculoInfoContratoRemuneracao
         Public duracao As New EvtAdmissaoVinculoInfoContratoDuracao
         Public localTrabalho As New EvtAdmissaoVinculoInfoContratoLocalTrabalho
@@ -152,13 +152,13 @@ Namespace Global.HGeraXML.ns_evtAdmissao
     Public Class EvtAdmissaoVinculoTransfDom
         Public cpfSubstituido As String
         Public matricAnt As String
-        Public dtTransf As String
+        <XmlElement(DataType:="date")> Public dtTransf As Date
     End Class
 
     Public Class EvtAdmissaoVinculoMudancaCPF
         Public cpfAnt As String
         Public matricAnt As String
-        Public dtAltCPF As String
+        <XmlElement(DataType:="date")> Public dtAltCPF As Date
         Public observacao As String
     End Class
 
@@ -166,17 +166,17 @@ Namespace Global.HGeraXML.ns_evtAdmissao
         Public tpInscAnt As String
         Public cnpjEmpregAnt As String
         Public matricAnt As String
-        Public dtTransf As String
+        <XmlElement(DataType:="date")> Public dtTransf As Date
         Public observacao As String
     End Class
 
     Public Class EvtAdmissaoVinculoAfastamento
-        Public dtIniAfast As String
+        <XmlElement(DataType:="date")> Public dtIniAfast As Date
         Public codMotAfast As String
     End Class
 
     Public Class EvtAdmissaoVinculoDesligamento
-        Public dtDeslig As String
+        <XmlElement(DataType:="date")> Public dtDeslig As Date
     End Class
 
     Public Class EvtAdmissaoTrabalhadorDocumentosCTPS
@@ -188,35 +188,35 @@ Namespace Global.HGeraXML.ns_evtAdmissao
     Public Class EvtAdmissaoTrabalhadorDocumentosRIC
         Public nrRic As String
         Public orgaoEmissor As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
     End Class
 
     Public Class EvtAdmissaoTrabalhadorDocumentosRG
         Public nrRg As String
         Public orgaoEmissor As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
         <XmlIgnore()> Public dtExpedSpecified As Boolean
     End Class
 
     Public Class EvtAdmissaoTrabalhadorDocumentosRNE
         Public nrRne As String
         Public orgaoEmissor As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
     End Class
 
     Public Class EvtAdmissaoTrabalhadorDocumentosOC
         Public nrOc As String
         Public orgaoEmissor As String
-        Public dtExped As String
-        Public dtValid As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
+        <XmlElement(DataType:="date")> Public dtValid As Date
     End Class
 
     Public Class EvtAdmissaoTrabalhadorDocumentosCNH
         Public nrRegCnh As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
         Public ufCnh As String
-        Public dtValid As String
-        Public dtPriHab As String
+        <XmlElement(DataType:="date")> Public dtValid As Date
+        <XmlElement(DataType:="date")> Public dtPriHab As Date
         Public categoriaCnh As String
     End Class
 
@@ -242,7 +242,7 @@ Namespace Global.HGeraXML.ns_evtAdmissao
     End Class
 
     Public Class EvtAdmissaoVinculoInfoRegimeTrabInfoCeletista
-        Public dtAdm As String
+        <XmlElement(DataType:="date")> Public dtAdm As Date
         Public tpAdmissao As String
         Public indAdmissao As String
         Public tpRegJor As String
@@ -258,9 +258,9 @@ Namespace Global.HGeraXML.ns_evtAdmissao
     Public Class EvtAdmissaoVinculoInfoRegimeTrabInfoEstatutario
         Public indProvim As String
         Public tpProv As String
-        Public dtNomeacao As String
-        Public dtPosse As String
-        Public dtExercicio As String
+        <XmlElement(DataType:="date")> Public dtNomeacao As Date
+        <XmlElement(DataType:="date")> Public dtPosse As Date
+        <XmlElement(DataType:="date")> Public dtExercicio As Date
         Public tpPlanRP As String
         Public infoDecJud As New EvtAdmissaoVinculoInfoRegimeTrabInfoEstatutarioInfoDecJud
     End Class
@@ -273,7 +273,7 @@ Namespace Global.HGeraXML.ns_evtAdmissao
 
     Public Class EvtAdmissaoVinculoInfoContratoDuracao
         Public tpContr As String
-        Public dtTerm As String
+        <XmlElement(DataType:="date")> Public dtTerm As Date
         <XmlIgnore()> Public dtTermSpecified As Boolean
         Public clauAssec As String
         Public objDet As String
@@ -307,7 +307,7 @@ Namespace Global.HGeraXML.ns_evtAdmissao
 
     Public Class EvtAdmissaoVinculoInfoRegimeTrabInfoCeletistaFGTS
         Public opcFGTS As String
-        Public dtOpcFGTS As String
+        <XmlElement(DataType:="date")> Public dtOpcFGTS As Date
         <XmlIgnore()> Public dtOpcFGTSSpecified As Boolean
     End Class
 

@@ -44,7 +44,7 @@ Namespace Global.HGeraXML.ns_evtAfastTemp
     End Class
 
     Public Class EvtAfastTempInfoAfastamentoIniAfastamento
-        Public dtIniAfast As String
+        <XmlElement(DataType:="date")> Public dtIniAfast As Date
         Public codMotAfast As String
         Public infoMesmoMtv As String
         Public tpAcidTransito As String
@@ -62,7 +62,7 @@ Namespace Global.HGeraXML.ns_evtAfastTemp
     End Class
 
     Public Class EvtAfastTempInfoAfastamentoFimAfastamento
-        Public dtTermAfast As String
+        <XmlElement(DataType:="date")> Public dtTermAfast As Date
     End Class
 
     Public Class EvtAfastTempInfoAfastamentoIniAfastamentoInfoAtestado

@@ -35,7 +35,7 @@ Namespace Global.HGeraXML.ns_evtAltCadastral
     End Class
 
     Public Class EvtAltCadastralAlteracao
-        Public dtAlteracao As String
+        <XmlElement(DataType:="date")> Public dtAlteracao As Date
         Public dadosTrabalhador As New EvtAltCadastralAlteracaoDadosTrabalhador
     End Class
 
@@ -59,7 +59,7 @@ Namespace Global.HGeraXML.ns_evtAltCadastral
     End Class
 
     Public Class EvtAltCadastralAlteracaoDadosTrabalhadorNascimento
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public codMunic As String
         Public uf As String
         <XmlIgnore()> Public ufSpecified As Boolean
@@ -83,7 +83,7 @@ Namespace Global.HGeraXML.ns_evtAltCadastral
     End Class
 
     Public Class EvtAltCadastralAlteracaoDadosTrabalhadorTrabEstrangeiro
-        Public dtChegada As String
+        <XmlElement(DataType:="date")> Public dtChegada As Date
         <XmlIgnore()> Public dtChegadaSpecified As Boolean
         Public classTrabEstrang As String
         Public casadoBr As String
@@ -104,7 +104,7 @@ Namespace Global.HGeraXML.ns_evtAltCadastral
     Public Class TDependente
         Public tpDep As String
         Public nmDep As String
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public cpfDep As String
         Public depIRRF As String
         Public depSF As String
@@ -131,35 +131,35 @@ Namespace Global.HGeraXML.ns_evtAltCadastral
     Public Class EvtAltCadastralAlteracaoDadosTrabalhadorDocumentosRIC
         Public nrRic As String
         Public orgaoEmissor As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
     End Class
 
     Public Class EvtAltCadastralAlteracaoDadosTrabalhadorDocumentosRG
         Public nrRg As String
         Public orgaoEmissor As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
         <XmlIgnore()> Public dtExpedSpecified As Boolean
     End Class
 
     Public Class EvtAltCadastralAlteracaoDadosTrabalhadorDocumentosRNE
         Public nrRne As String
         Public orgaoEmissor As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
     End Class
 
     Public Class EvtAltCadastralAlteracaoDadosTrabalhadorDocumentosOC
         Public nrOc As String
         Public orgaoEmissor As String
-        Public dtExped As String
-        Public dtValid As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
+        <XmlElement(DataType:="date")> Public dtValid As Date
     End Class
 
     Public Class EvtAltCadastralAlteracaoDadosTrabalhadorDocumentosCNH
         Public nrRegCnh As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
         Public ufCnh As String
-        Public dtValid As String
-        Public dtPriHab As String
+        <XmlElement(DataType:="date")> Public dtValid As Date
+        <XmlElement(DataType:="date")> Public dtPriHab As Date
         Public categoriaCnh As String
     End Class
 

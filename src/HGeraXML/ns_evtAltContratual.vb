@@ -37,8 +37,8 @@ Namespace Global.HGeraXML.ns_evtAltContratual
     End Class
 
     Public Class EvtAltContratualAltContratual
-        Public dtAlteracao As String
-        Public dtEf As String
+        <XmlElement(DataType:="date")> Public dtAlteracao As Date
+        <XmlElement(DataType:="date")> Public dtEf As Date
         <XmlIgnore()> Public dtEfSpecified As Boolean
         Public dscAlt As String
         Public vinculo As New EvtAltContratualAltContratualVinculo
@@ -60,7 +60,7 @@ Namespace Global.HGeraXML.ns_evtAltContratual
         Public codFuncao As String
         Public codCateg As String
         Public codCarreira As String
-        Public dtIngrCarr As String
+        <XmlElement(DataType:="date")> Public dtIngrCarr As Date
         Public remuneracao As New EvtAltContratualAltContratualInfoContratoRemuneracao
         Public duracao As New EvtAltContratualAltContratualInfoContratoDuracao
         Public localTrabalho As New EvtAltContratualAltContratualInfoContratoLocalTrabalho
@@ -93,7 +93,7 @@ Namespace Global.HGeraXML.ns_evtAltContratual
 
     Public Class EvtAltContratualAltContratualInfoContratoDuracao
         Public tpContr As String
-        Public dtTerm As String
+        <XmlElement(DataType:="date")> Public dtTerm As Date
         <XmlIgnore()> Public dtTermSpecified As Boolean
         Public objDet As String
     End Class

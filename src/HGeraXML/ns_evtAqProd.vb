@@ -71,7 +71,7 @@ Namespace Global.HGeraXML.ns_evtAqProd
     Public Class EvtAqProdInfoAquisProdIdeEstabAdquirTpAquisIdeProdutorNfs
         Public serie As String
         Public nrDocto As String
-        Public dtEmisNF As String
+        <XmlElement(DataType:="date")> Public dtEmisNF As Date
         Public vlrBruto As Decimal
         Public vrCPDescPR As Decimal
         Public vrRatDescPR As Decimal

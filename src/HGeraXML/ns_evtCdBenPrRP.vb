@@ -50,7 +50,7 @@ Namespace Global.HGeraXML.ns_evtCdBenPrRP
     Public Class EvtCdBenPrRPInfoBeneficioAltBeneficio
         Public tpBenef As String
         Public nrBenefic As String
-        Public dtIniBenef As String
+        <XmlElement(DataType:="date")> Public dtIniBenef As Date
         Public vrBenef As Decimal
         Public infoPenMorte As New EvtCdBenPrRPInfoBeneficioAltBeneficioInfoPenMorte
     End Class
@@ -58,12 +58,12 @@ Namespace Global.HGeraXML.ns_evtCdBenPrRP
     Public Class EvtCdBenPrRPInfoBeneficioFimBeneficio
         Public tpBenef As String
         Public nrBenefic As String
-        Public dtFimBenef As String
+        <XmlElement(DataType:="date")> Public dtFimBenef As Date
         Public mtvFim As String
     End Class
 
     Public Class EvtCdBenPrRPIdeBenefDadosBenefDadosNasc
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public codMunic As String
         Public uf As String
         Public paisNascto As String

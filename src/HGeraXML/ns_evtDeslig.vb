@@ -38,9 +38,9 @@ Namespace Global.HGeraXML.ns_evtDeslig
 
     Public Class EvtDesligInfoDeslig
         Public mtvDeslig As String
-        Public dtDeslig As String
+        <XmlElement(DataType:="date")> Public dtDeslig As Date
         Public indPagtoAPI As String
-        Public dtProjFimAPI As String
+        <XmlElement(DataType:="date")> Public dtProjFimAPI As Date
         <XmlIgnore()> Public dtProjFimAPISpecified As Boolean
         Public pensAlim As String
         Public percAliment As Decimal
@@ -72,7 +72,7 @@ Namespace Global.HGeraXML.ns_evtDeslig
 
     Public Class EvtDesligInfoDesligTransfTit
         Public cpfSubstituto As String
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
     End Class
 
     Public Class EvtDesligInfoDesligMudancaCPF
@@ -87,7 +87,7 @@ Namespace Global.HGeraXML.ns_evtDeslig
     End Class
 
     Public Class EvtDesligInfoDesligQuarentena
-        Public dtFimQuar As String
+        <XmlElement(DataType:="date")> Public dtFimQuar As Date
     End Class
 
     Public Class EvtDesligInfoDesligConsigFGTS
@@ -97,8 +97,8 @@ Namespace Global.HGeraXML.ns_evtDeslig
 
     Public Class EvtDesligInfoDesligVerbasRescDmDev
         Public ideDmDev As String
-        <XmlElement("infoPerApur")> Public infoPerApur As EvtDesligInfoDesligVerbasRescDmDevIdeEstabLot()
-        <XmlElement("infoPerAnt")> Public infoPerAnt As EvtDesligInfoDesligVerbasRescDmDevIdeADC()
+        <XmlArray("infoPerApur"), XmlArrayItem("ideEstabLot")> Public infoPerApur As EvtDesligInfoDesligVerbasRescDmDevIdeEstabLot()
+        <XmlArray("infoPerAnt"), XmlArrayItem("ideADC")> Public infoPerAnt As EvtDesligInfoDesligVerbasRescDmDevIdeADC()
     End Class
 
     Public Class EvtDesligInfoDesligVerbasRescProcJudTrab
@@ -117,16 +117,16 @@ Namespace Global.HGeraXML.ns_evtDeslig
         Public nrInsc As String
         Public codLotacao As String
         <XmlElement("detVerbas")> Public detVerbas As EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotDetVerbas()
-        <XmlElement("infoSaudeColet")> Public infoSaudeColet As TSaudeColDetOper()
+        <XmlArray("infoSaudeColet"), XmlArrayItem("detOper")> Public infoSaudeColet As TSaudeColDetOper()
         Public infoAgNocivo As New EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoAgNocivo
         Public infoSimples As New EvtDesligInfoDesligVerbasRescDmDevIdeEstabLotInfoSimples
     End Class
 
     Public Class EvtDesligInfoDesligVerbasRescDmDevIdeADC
-        Public dtAcConv As String
+        <XmlElement(DataType:="date")> Public dtAcConv As Date
         Public tpAcConv As String
         Public compAcConv As String
-        Public dtEfAcConv As String
+        <XmlElement(DataType:="date")> Public dtEfAcConv As Date
         Public dsc As String
         <XmlElement("idePeriodo")> Public idePeriodo As EvtDesligInfoDesligVerbasRescDmDevIdeADCIdePeriodo()
     End Class
@@ -174,7 +174,7 @@ Namespace Global.HGeraXML.ns_evtDeslig
         Public tpDep As String
         Public cpfDep As String
         Public nmDep As String
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public vlrPgDep As Decimal
     End Class
 

@@ -38,7 +38,7 @@ Namespace Global.HGeraXML.ns_evtExpRisco
     End Class
 
     Public Class EvtExpRiscoInfoExpRisco
-        Public dtIniCondicao As String
+        <XmlElement(DataType:="date")> Public dtIniCondicao As Date
         <XmlElement("infoAmb")> Public infoAmb As EvtExpRiscoInfoExpRiscoInfoAmb()
         Public infoAtiv As New EvtExpRiscoInfoExpRiscoInfoAtiv
         <XmlElement("fatRisco")> Public fatRisco As EvtExpRiscoInfoExpRiscoFatRisco()

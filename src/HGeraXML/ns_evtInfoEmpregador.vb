@@ -117,11 +117,11 @@ Namespace Global.HGeraXML.ns_evtInfoEmpregador
     Public Class EvtInfoEmpregadorInfoEmpregadorInclusaoInfoCadastroDadosIsencao
         Public ideMinLei As String
         Public nrCertif As String
-        Public dtEmisCertif As String
-        Public dtVencCertif As String
+        <XmlElement(DataType:="date")> Public dtEmisCertif As Date
+        <XmlElement(DataType:="date")> Public dtVencCertif As Date
         Public nrProtRenov As String
-        Public dtProtRenov As String
-        Public dtDou As String
+        <XmlElement(DataType:="date")> Public dtProtRenov As Date
+        <XmlElement(DataType:="date")> Public dtDou As Date
         Public pagDou As String
     End Class
 
@@ -159,11 +159,11 @@ Namespace Global.HGeraXML.ns_evtInfoEmpregador
     Public Class EvtInfoEmpregadorInfoEmpregadorAlteracaoInfoCadastroDadosIsencao
         Public ideMinLei As String
         Public nrCertif As String
-        Public dtEmisCertif As String
-        Public dtVencCertif As String
+        <XmlElement(DataType:="date")> Public dtEmisCertif As Date
+        <XmlElement(DataType:="date")> Public dtVencCertif As Date
         Public nrProtRenov As String
-        Public dtProtRenov As String
-        Public dtDou As String
+        <XmlElement(DataType:="date")> Public dtProtRenov As Date
+        <XmlElement(DataType:="date")> Public dtDou As Date
         Public pagDou As String
     End Class
 

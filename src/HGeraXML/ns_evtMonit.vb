@@ -44,7 +44,7 @@ Namespace Global.HGeraXML.ns_evtMonit
     End Class
 
     Public Class EvtMonitExMedOcupAso
-        Public dtAso As String
+        <XmlElement(DataType:="date")> Public dtAso As Date
         Public resAso As String
         <XmlElement("exame")> Public exame As EvtMonitExMedOcupAsoExame()
         Public medico As New EvtMonitExMedOcupAsoMedico
@@ -58,7 +58,7 @@ Namespace Global.HGeraXML.ns_evtMonit
     End Class
 
     Public Class EvtMonitExMedOcupAsoExame
-        Public dtExm As String
+        <XmlElement(DataType:="date")> Public dtExm As Date
         Public procRealizado As String
         Public obsProc As String
         Public ordExame As String

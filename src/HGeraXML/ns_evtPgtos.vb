@@ -42,7 +42,7 @@ Namespace Global.HGeraXML.ns_evtPgtos
     End Class
 
     Public Class EvtPgtosIdeBenefInfoPgto
-        Public dtPgto As String
+        <XmlElement(DataType:="date")> Public dtPgto As Date
         Public tpPgto As String
         Public indResBr As String
         <XmlElement("detPgtoFl")> Public detPgtoFl As EvtPgtosIdeBenefInfoPgtoDetPgtoFl()
@@ -72,7 +72,7 @@ Namespace Global.HGeraXML.ns_evtPgtos
     Public Class EvtPgtosIdeBenefInfoPgtoDetPgtoFer
         Public codCateg As String
         Public matricula As String
-        Public dtIniGoz As String
+        <XmlElement(DataType:="date")> Public dtIniGoz As Date
         Public qtDias As String
         Public vrLiq As Decimal
         <XmlElement("detRubrFer")> Public detRubrFer As EvtPgtosIdeBenefInfoPgtoDetPgtoFerDetRubrFer()
@@ -148,7 +148,7 @@ Namespace Global.HGeraXML.ns_evtPgtos
 
     Public Class TPensaoAlim
         Public cpfBenef As String
-        Public dtNasctoBenef As String
+        <XmlElement(DataType:="date")> Public dtNasctoBenef As Date
         Public nmBenefic As String
         Public vlrPensao As Decimal
     End Class

@@ -45,8 +45,8 @@ Namespace Global.HGeraXML.ns_evtRemun
         Public ideDmDev As String
         Public codCateg As String
         Public infoComplCont As New EvtRemunDmDevInfoComplCont
-        <XmlElement("infoPerApur")> Public infoPerApur As EvtRemunDmDevIdeEstabLot()
-        <XmlElement("infoPerAnt")> Public infoPerAnt As EvtRemunDmDevIdeADC()
+        <XmlArray("infoPerApur"), XmlArrayItem("ideEstabLot")> Public infoPerApur As EvtRemunDmDevIdeEstabLot()
+        <XmlArray("infoPerAnt"), XmlArrayItem("ideADC")> Public infoPerAnt As EvtRemunDmDevIdeADC()
     End Class
 
     Public Class EvtRemunIdeTrabalhadorInfoInterm
@@ -60,7 +60,7 @@ Namespace Global.HGeraXML.ns_evtRemun
 
     Public Class EvtRemunIdeTrabalhadorInfoComplem
         Public nmTrab As String
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public sucessaoVinc As New EvtRemunIdeTrabalhadorInfoComplemSucessaoVinc
     End Class
 
@@ -87,11 +87,11 @@ Namespace Global.HGeraXML.ns_evtRemun
     End Class
 
     Public Class EvtRemunDmDevIdeADC
-        Public dtAcConv As String
+        <XmlElement(DataType:="date")> Public dtAcConv As Date
         <XmlIgnore()> Public dtAcConvSpecified As Boolean
         Public tpAcConv As String
         Public compAcConv As String
-        Public dtEfAcConv As String
+        <XmlElement(DataType:="date")> Public dtEfAcConv As Date
         <XmlIgnore()> Public dtEfAcConvSpecified As Boolean
         Public dsc As String
         Public remunSuc As String
@@ -109,7 +109,7 @@ Namespace Global.HGeraXML.ns_evtRemun
         Public tpInscAnt As String
         Public cnpjEmpregAnt As String
         Public matricAnt As String
-        Public dtAdm As String
+        <XmlElement(DataType:="date")> Public dtAdm As Date
         Public observacao As String
     End Class
 
@@ -118,7 +118,7 @@ Namespace Global.HGeraXML.ns_evtRemun
         Public indSimples As String
         <XmlIgnore()> Public indSimplesSpecified As Boolean
         <XmlElement("itensRemun")> Public itensRemun As TItemRemuneracao()
-        <XmlElement("infoSaudeColet")> Public infoSaudeColet As TSaudeColDetOper()
+        <XmlArray("infoSaudeColet"), XmlArrayItem("detOper")> Public infoSaudeColet As TSaudeColDetOper()
         Public infoAgNocivo As New EvtRemunDmDevIdeEstabLotRemunPerApurInfoAgNocivo
         <XmlElement("infoTrabInterm")> Public infoTrabInterm As EvtRemunDmDevIdeEstabLotRemunPerApurInfoTrabInterm()
     End Class
@@ -166,7 +166,7 @@ Namespace Global.HGeraXML.ns_evtRemun
         Public tpDep As String
         Public cpfDep As String
         Public nmDep As String
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public vlrPgDep As Decimal
     End Class
 

@@ -41,8 +41,8 @@ Namespace Global.HGeraXML.ns_evtRmnRPPS
 
     Public Class EvtRmnRPPSDmDev
         Public ideDmDev As String
-        <XmlElement("infoPerApur")> Public infoPerApur As EvtRmnRPPSDmDevIdeEstab()
-        <XmlElement("infoPerAnt")> Public infoPerAnt As EvtRmnRPPSDmDevIdeADC()
+        <XmlArray("infoPerApur"), XmlArrayItem("ideEstab")> Public infoPerApur As EvtRmnRPPSDmDevIdeEstab()
+        <XmlArray("infoPerAnt"), XmlArrayItem("ideADC")> Public infoPerAnt As EvtRmnRPPSDmDevIdeADC()
     End Class
 
     Public Class EvtRmnRPPSIdeTrabalhadorProcJudTrab
@@ -58,9 +58,9 @@ Namespace Global.HGeraXML.ns_evtRmnRPPS
     End Class
 
     Public Class EvtRmnRPPSDmDevIdeADC
-        Public dtLei As String
+        <XmlElement(DataType:="date")> Public dtLei As Date
         Public nrLei As String
-        Public dtEf As String
+        <XmlElement(DataType:="date")> Public dtEf As Date
         <XmlElement("idePeriodo")> Public idePeriodo As EvtRmnRPPSDmDevIdeADCIdePeriodo()
     End Class
 
@@ -68,7 +68,7 @@ Namespace Global.HGeraXML.ns_evtRmnRPPS
         Public matricula As String
         Public codCateg As String
         <XmlElement("itensRemun")> Public itensRemun As TItemRemunRPPS()
-        <XmlElement("infoSaudeColet")> Public infoSaudeColet As TSaudeColDetOper()
+        <XmlArray("infoSaudeColet"), XmlArrayItem("detOper")> Public infoSaudeColet As TSaudeColDetOper()
     End Class
 
     Public Class EvtRmnRPPSDmDevIdeADCIdePeriodo
@@ -105,7 +105,7 @@ Namespace Global.HGeraXML.ns_evtRmnRPPS
         Public tpDep As String
         Public cpfDep As String
         Public nmDep As String
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public vlrPgDep As Decimal
     End Class
 

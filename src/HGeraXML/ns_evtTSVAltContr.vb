@@ -37,7 +37,7 @@ Namespace Global.HGeraXML.ns_evtTSVAltContr
     End Class
 
     Public Class EvtTSVAltContrInfoTSVAlteracao
-        Public dtAlteracao As String
+        <XmlElement(DataType:="date")> Public dtAlteracao As Date
         Public natAtividade As String
         <XmlIgnore()> Public natAtividadeSpecified As Boolean
         Public infoComplementares As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementares
@@ -67,7 +67,7 @@ Namespace Global.HGeraXML.ns_evtTSVAltContr
         Public nrApol As String
         Public vlrBolsa As Decimal
         <XmlIgnore()> Public vlrBolsaSpecified As Boolean
-        Public dtPrevTerm As String
+        <XmlElement(DataType:="date")> Public dtPrevTerm As Date
         Public instEnsino As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiarioInstEnsino
         Public ageIntegracao As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiarioAgeIntegracao
         Public supervisorEstagio As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiarioSupervisorEstagio

@@ -52,7 +52,7 @@ Namespace Global.HGeraXML.ns_evtTSVInicio
     Public Class EvtTSVInicioInfoTSVInicio
         Public cadIni As String
         Public codCateg As String
-        Public dtInicio As String
+        <XmlElement(DataType:="date")> Public dtInicio As Date
         Public natAtividade As String
         <XmlIgnore()> Public natAtividadeSpecified As Boolean
         Public infoComplementares As New EvtTSVInicioInfoTSVInicioInfoComplementares
@@ -62,7 +62,7 @@ Namespace Global.HGeraXML.ns_evtTSVInicio
     End Class
 
     Public Class EvtTSVInicioTrabalhadorNascimento
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public codMunic As String
         Public uf As String
         <XmlIgnore()> Public ufSpecified As Boolean
@@ -86,7 +86,7 @@ Namespace Global.HGeraXML.ns_evtTSVInicio
     End Class
 
     Public Class EvtTSVInicioTrabalhadorTrabEstrangeiro
-        Public dtChegada As String
+        <XmlElement(DataType:="date")> Public dtChegada As Date
         <XmlIgnore()> Public dtChegadaSpecified As Boolean
         Public classTrabEstrang As String
         Public casadoBr As String
@@ -106,7 +106,7 @@ Namespace Global.HGeraXML.ns_evtTSVInicio
     Public Class TDependente
         Public tpDep As String
         Public nmDep As String
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public cpfDep As String
         Public depIRRF As String
         Public depSF As String
@@ -131,17 +131,17 @@ Namespace Global.HGeraXML.ns_evtTSVInicio
 
     Public Class EvtTSVInicioInfoTSVInicioMudancaCPF
         Public cpfAnt As String
-        Public dtAltCPF As String
+        <XmlElement(DataType:="date")> Public dtAltCPF As Date
         Public observacao As String
     End Class
 
     Public Class EvtTSVInicioInfoTSVInicioAfastamento
-        Public dtIniAfast As String
+        <XmlElement(DataType:="date")> Public dtIniAfast As Date
         Public codMotAfast As String
     End Class
 
     Public Class EvtTSVInicioInfoTSVInicioTermino
-        Public dtTerm As String
+        <XmlElement(DataType:="date")> Public dtTerm As Date
     End Class
 
     Public Class EvtTSVInicioTrabalhadorDocumentosCTPS
@@ -153,35 +153,35 @@ Namespace Global.HGeraXML.ns_evtTSVInicio
     Public Class EvtTSVInicioTrabalhadorDocumentosRIC
         Public nrRic As String
         Public orgaoEmissor As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
     End Class
 
     Public Class EvtTSVInicioTrabalhadorDocumentosRG
         Public nrRg As String
         Public orgaoEmissor As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
         <XmlIgnore()> Public dtExpedSpecified As Boolean
     End Class
 
     Public Class EvtTSVInicioTrabalhadorDocumentosRNE
         Public nrRne As String
         Public orgaoEmissor As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
     End Class
 
     Public Class EvtTSVInicioTrabalhadorDocumentosOC
         Public nrOc As String
         Public orgaoEmissor As String
-        Public dtExped As String
-        Public dtValid As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
+        <XmlElement(DataType:="date")> Public dtValid As Date
     End Class
 
     Public Class EvtTSVInicioTrabalhadorDocumentosCNH
         Public nrRegCnh As String
-        Public dtExped As String
+        <XmlElement(DataType:="date")> Public dtExped As Date
         Public ufCnh As String
-        Public dtValid As String
-        Public dtPriHab As String
+        <XmlElement(DataType:="date")> Public dtValid As Date
+        <XmlElement(DataType:="date")> Public dtPriHab As Date
         Public categoriaCnh As String
     End Class
 
@@ -219,14 +219,14 @@ Namespace Global.HGeraXML.ns_evtTSVInicio
 
     Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresFgts
         Public opcFGTS As String
-        Public dtOpcFGTS As String
+        <XmlElement(DataType:="date")> Public dtOpcFGTS As Date
         <XmlIgnore()> Public dtOpcFGTSSpecified As Boolean
     End Class
 
     Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresInfoDirigenteSindical
         Public categOrig As String
         Public cnpjOrigem As String
-        Public dtAdmOrig As String
+        <XmlElement(DataType:="date")> Public dtAdmOrig As Date
         Public matricOrig As String
     End Class
 
@@ -234,7 +234,7 @@ Namespace Global.HGeraXML.ns_evtTSVInicio
         Public categOrig As String
         Public cnpjCednt As String
         Public matricCed As String
-        Public dtAdmCed As String
+        <XmlElement(DataType:="date")> Public dtAdmCed As Date
         Public tpRegTrab As String
         Public tpRegPrev As String
         Public infOnus As String
@@ -247,7 +247,7 @@ Namespace Global.HGeraXML.ns_evtTSVInicio
         Public nrApol As String
         Public vlrBolsa As Decimal
         <XmlIgnore()> Public vlrBolsaSpecified As Boolean
-        Public dtPrevTerm As String
+        <XmlElement(DataType:="date")> Public dtPrevTerm As Date
         Public instEnsino As New EvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiarioInstEnsino
         Public ageIntegracao As New EvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiarioAgeIntegracao
         Public supervisorEstagio As New EvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiarioSupervisorEstagio

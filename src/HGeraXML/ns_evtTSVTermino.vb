@@ -37,7 +37,7 @@ Namespace Global.HGeraXML.ns_evtTSVTermino
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTermino
-        Public dtTerm As String
+        <XmlElement(DataType:="date")> Public dtTerm As Date
         Public mtvDesligTSV As String
         Public pensAlim As String
         <XmlIgnore()> Public pensAlimSpecified As Boolean
@@ -61,7 +61,7 @@ Namespace Global.HGeraXML.ns_evtTSVTermino
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTerminoQuarentena
-        Public dtFimQuar As String
+        <XmlElement(DataType:="date")> Public dtFimQuar As Date
     End Class
 
     Public Class EvtTSVTerminoInfoTSVTerminoVerbasRescProcJudTrab
@@ -92,7 +92,7 @@ Namespace Global.HGeraXML.ns_evtTSVTermino
         Public nrInsc As String
         Public codLotacao As String
         <XmlElement("detVerbas")> Public detVerbas As EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotDetVerbas()
-        <XmlElement("infoSaudeColet")> Public infoSaudeColet As TSaudeColDetOper()
+        <XmlArray("infoSaudeColet"), XmlArrayItem("detOper")> Public infoSaudeColet As TSaudeColDetOper()
         Public infoAgNocivo As New EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoAgNocivo
         Public infoSimples As New EvtTSVTerminoInfoTSVTerminoVerbasRescDmDevIdeEstabLotInfoSimples
     End Class
@@ -128,7 +128,7 @@ Namespace Global.HGeraXML.ns_evtTSVTermino
         Public cpfDep As String
         Public tpDep As String
         Public nmDep As String
-        Public dtNascto As String
+        <XmlElement(DataType:="date")> Public dtNascto As Date
         Public vlrPgDep As Decimal
     End Class
 

@@ -38,7 +38,7 @@ Namespace Global.HGeraXML.ns_evtToxic
     End Class
 
     Public Class EvtToxicToxicologico
-        Public dtExame As String
+        <XmlElement(DataType:="date")> Public dtExame As Date
         Public codSeqExame As String
         Public nmMed As String
         Public cnpjLab As String

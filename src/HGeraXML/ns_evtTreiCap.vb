@@ -44,7 +44,7 @@ Namespace Global.HGeraXML.ns_evtTreiCap
     End Class
 
     Public Class EvtTreiCapTreiCapInfoComplem
-        Public dtTreiCap As String
+        <XmlElement(DataType:="date")> Public dtTreiCap As Date
         Public durTreiCap As Decimal
         Public modTreiCap As String
         Public tpTreiCap As String
