@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Linq
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Security.Cryptography.Xml
 Imports System.Xml
@@ -64,6 +65,65 @@ Public Class XmlTests
         oAssinatura.LoadXml(CType(oDoc.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
         Assert.Equal(SignedXml.XmlDsigRSASHA256Url, oAssinatura.SignatureMethod)
         Assert.True(oAssinatura.CheckSignature(New X509Certificate2(mCertificado, ""), True))
+    End Sub
+
+    ' The S-1200 screen's export of a worker with complementary data and a health plan: dates in
+    ' the layout's format (yyyy-MM-dd, not the screen's dd/mm/yyyy), and infoPerApur and
+    ' infoSaudeColet as groups around each ideEstabLot and detOper.
+    <Fact>
+    Public Sub ExportacaoS1200_DatasNoFormatoDoLeiauteEGrupos()
+        Dim sPasta As String = fPastaNova()
+        Dim sCompet As String = Format(Today, "yyyyMM")
+        Dim aChave As String()
+        Dim oDoc As New XmlDocument
+        Dim oNs As XmlNamespaceManager
+
+        Mdi()
+        aChave = {Format(Today, "yyyy-MM-dd"), "23:59:59", HSIS.CodEmpresa, sCompet, "11144477735"}
+        For Each sTabela As String In New String() {"ESO_S1200_REMUN", "ESO_S1200_REMUN_REC", "ESO_S1200_REMUN_REC_ITENS", "ESO_S1200_REMUN_REC_PLSAUOP", "ESO_S1200_REMUN_REC_PLSAUOPDP"}
+            sExecuta("DELETE FROM " & sTabela & " WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ?", aChave(0), aChave(1), aChave(2))
+        Next
+        sExecuta("INSERT INTO ESO_S1200_REMUN (DataGeracao, HoraGeracao, CodEmpresa, Competencia, cpfTrab, NroFilial, CodPessoa, chvIdentificacao, Evento, idEvento, " &
+                 "indRetificacao, indApuracao, perApuracao, tpAmb, procEmi, verProc, tpInscricao, nrInscricao, infComplNmTrab, infComplDtNascto) " &
+                 "VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                 aChave.Concat({"1", "103", "103", "S-1200", "ID1112223330001812024011523595900001", "1", "1", Format(Today, "yyyy-MM"), "2", "1", "8.0", "1", "11222333", "CARLA DIAS", "1979-01-05"}).ToArray())
+        sExecuta("INSERT INTO ESO_S1200_REMUN_REC (DataGeracao, HoraGeracao, CodEmpresa, Competencia, cpfTrab, ideRecPgto, CodPessoa, codCateg) VALUES (?, ?, ?, ?, ?, ?, ?, ?)",
+                 aChave.Concat({"1", "103", "701"}).ToArray())
+        sExecuta("INSERT INTO ESO_S1200_REMUN_REC_ITENS (DataGeracao, HoraGeracao, CodEmpresa, Competencia, cpfTrab, ideRecPgto, CodPessoa, ideEstabLotTpInsc, " &
+                 "ideEstabLotNrInsc, ideEstabLotCodLotacao, codRubr, ideTabRubr, vrRubr) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                 aChave.Concat({"1", "103", "1", "11222333000181", "L01", "1", "HUMARUBR", "1200"}).ToArray())
+        sExecuta("INSERT INTO ESO_S1200_REMUN_REC_PLSAUOP (DataGeracao, HoraGeracao, CodEmpresa, Competencia, cpfTrab, ideRecPgto, CodPessoa, ideEstabLotTpInsc, " &
+                 "ideEstabLotNrInsc, ideEstabLotCodLotacao, cnpjOper, regANS, vrPgTit) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                 aChave.Concat({"1", "103", "1", "11222333000181", "L01", "44555666000177", "123456", "150"}).ToArray())
+        sExecuta("INSERT INTO ESO_S1200_REMUN_REC_PLSAUOPDP (DataGeracao, HoraGeracao, CodEmpresa, Competencia, cpfTrab, ideRecPgto, CodPessoa, ideEstabLotTpInsc, " &
+                 "ideEstabLotNrInsc, ideEstabLotCodLotacao, cnpjOper, NroSeq, tpDep, nmDep, dtNasctoDep, vlrPgDep) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                 aChave.Concat({"1", "103", "1", "11222333000181", "L01", "44555666000177", "1", "03", "LUCAS DIAS", "2010-02-10", "50"}).ToArray())
+
+        Mensagens.Clear()
+        NaTela(Sub()
+                   CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = sPasta
+                   CR77LibWS_eSocial.gTipoAmbAtualeSocial = 2
+                   CR77LibWS_eSocial.vSerialCertificado = ""
+                   CR77LibWS_eSocial.vCaminhoCertificado = mCertificado
+                   Mdi().mnueSocMensal_000.PerformClick()
+                   Dim o As f77ESOS1200RemunRGPS = System.Windows.Forms.Application.OpenForms.OfType(Of f77ESOS1200RemunRGPS)().Single()
+                   Try
+                       ' The competence typed lists its generations, the newest first.
+                       o.txeCompet.Text = sCompet
+                       o.lstLista.ListIndex = 0
+                       o.cmdExportacao.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+
+        Assert.Contains(Mensagens, Function(m) m.EndsWith("Arquivos XML gerados com sucesso em " & sPasta & " "))
+        oDoc.Load(sPasta & "S1200_ID1112223330001812024011523595900001.xml")
+        oNs = New XmlNamespaceManager(oDoc.NameTable)
+        oNs.AddNamespace("e", "http://www.esocial.gov.br/schema/evt/evtRemun/v_S_01_02_00")
+        Assert.Equal("1979-01-05", oDoc.SelectSingleNode("//e:ideTrabalhador/e:infoComplem/e:dtNascto", oNs)?.InnerText)
+        Assert.Equal("L01", oDoc.SelectSingleNode("//e:dmDev/e:infoPerApur/e:ideEstabLot/e:codLotacao", oNs)?.InnerText)
+        Assert.Equal("2010-02-10", oDoc.SelectSingleNode("//e:ideEstabLot/e:remunPerApur/e:infoSaudeColet/e:detOper/e:detPlano/e:dtNascto", oNs)?.InnerText)
     End Sub
 
     <Fact>
