@@ -1473,6 +1473,115 @@ CREATE TABLE PARAMCALC (
 
 -- == Communication panel, batches, protocols, returns ==
 
+-- The event batches (CR77LibWS_eSocial.CR_77GetLoteControle): control code "HP" company group date
+-- time sequence; StatusLote 0 empty, 1 built (Gerado), 2 sent (Enviado), 3 failed, 4 partial,
+-- 5 removed, 9 processed. The web service gives the eSocial protocol (codProtLote) and the dates.
+CREATE TABLE ESO_PROT_CONT (
+  CodProtControle VARCHAR(40) NOT NULL PRIMARY KEY,
+  StatusLote SMALLINT NOT NULL DEFAULT 0,
+  DataConsulta DATETIME NULL,
+  HoraConsulta VARCHAR(8) NULL,
+  DataRecepcao DATETIME NULL,
+  HoraRecepcao VARCHAR(8) NULL,
+  codProtLote VARCHAR(40) NULL,
+  versaoAplicrec VARCHAR(40) NULL
+);
+
+-- The events of a batch (CR_77SalvaLoteEvento) and the eSocial's answer for each: receipt,
+-- answer code and text.
+CREATE TABLE ESO_PROT_CONT_EVT (
+  CodProtControle VARCHAR(40) NOT NULL,
+  IdEvento VARCHAR(40) NOT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  codRespostaEvento INT NULL,
+  DescRespEventoA VARCHAR(200) NULL,
+  DescRespEventoB VARCHAR(200) NULL,
+  DescRespEventoC VARCHAR(200) NULL,
+  DescRespEventoD VARCHAR(200) NULL,
+  DescRespEventoE VARCHAR(200) NULL,
+  DescRespEventoF VARCHAR(200) NULL,
+  DescRespEventoG VARCHAR(200) NULL,
+  DescRespEventoH VARCHAR(200) NULL,
+  PRIMARY KEY (CodProtControle, IdEvento)
+);
+
+-- Occurrences of a batch's sending, of its processing, and of each of its events.
+CREATE TABLE ESO_PROT_CONT_OCR_ENVIO (
+  CodProtControle VARCHAR(40) NOT NULL,
+  Tipo SMALLINT NULL,
+  codOcrEnvio VARCHAR(20) NULL,
+  DescOcrEnvioA VARCHAR(200) NULL,
+  DescOcrEnvioB VARCHAR(200) NULL,
+  DescOcrEnvioC VARCHAR(200) NULL,
+  DescOcrEnvioD VARCHAR(200) NULL,
+  DescOcrEnvioE VARCHAR(200) NULL,
+  DescOcrEnvioF VARCHAR(200) NULL,
+  DescOcrEnvioG VARCHAR(200) NULL,
+  DescOcrEnvioH VARCHAR(200) NULL,
+  LocalEnvioA VARCHAR(200) NULL,
+  LocalEnvioB VARCHAR(200) NULL,
+  LocalEnvioC VARCHAR(200) NULL,
+  LocalEnvioD VARCHAR(200) NULL,
+  LocalEnvioE VARCHAR(200) NULL,
+  LocalEnvioF VARCHAR(200) NULL,
+  LocalEnvioG VARCHAR(200) NULL,
+  LocalEnvioH VARCHAR(200) NULL
+);
+
+CREATE TABLE ESO_PROT_CONT_OCR_PROC (
+  CodProtControle VARCHAR(40) NOT NULL,
+  Tipo SMALLINT NULL,
+  codOcrProc VARCHAR(20) NULL,
+  DescOcrProcA VARCHAR(200) NULL,
+  DescOcrProcB VARCHAR(200) NULL,
+  DescOcrProcC VARCHAR(200) NULL,
+  DescOcrProcD VARCHAR(200) NULL,
+  DescOcrProcE VARCHAR(200) NULL,
+  DescOcrProcF VARCHAR(200) NULL,
+  DescOcrProcG VARCHAR(200) NULL,
+  DescOcrProcH VARCHAR(200) NULL,
+  LocalProcA VARCHAR(200) NULL,
+  LocalProcB VARCHAR(200) NULL,
+  LocalProcC VARCHAR(200) NULL,
+  LocalProcD VARCHAR(200) NULL,
+  LocalProcE VARCHAR(200) NULL,
+  LocalProcF VARCHAR(200) NULL,
+  LocalProcG VARCHAR(200) NULL,
+  LocalProcH VARCHAR(200) NULL
+);
+
+CREATE TABLE ESO_PROT_CONT_OCR_EVT (
+  CodProtControle VARCHAR(40) NOT NULL,
+  idevento VARCHAR(40) NOT NULL,
+  Tipo SMALLINT NULL,
+  Codocorrencia VARCHAR(20) NULL,
+  descocrevtA VARCHAR(200) NULL,
+  descocrevtB VARCHAR(200) NULL,
+  descocrevtC VARCHAR(200) NULL,
+  descocrevtD VARCHAR(200) NULL,
+  descocrevtE VARCHAR(200) NULL,
+  descocrevtF VARCHAR(200) NULL,
+  descocrevtG VARCHAR(200) NULL,
+  descocrevtH VARCHAR(200) NULL,
+  LocalEvtA VARCHAR(200) NULL,
+  LocalEvtB VARCHAR(200) NULL,
+  LocalEvtC VARCHAR(200) NULL,
+  LocalEvtD VARCHAR(200) NULL,
+  LocalEvtE VARCHAR(200) NULL,
+  LocalEvtF VARCHAR(200) NULL,
+  LocalEvtG VARCHAR(200) NULL,
+  LocalEvtH VARCHAR(200) NULL
+);
+
+-- The table events of a station waiting to go into a batch, ordered by operation (CR_77GeraLoteXML).
+CREATE TABLE ESO_TEMP_GRUPO1 (
+  NroEstacao INT NOT NULL,
+  CodEmpresa VARCHAR(15) NOT NULL,
+  idEvento VARCHAR(40) NOT NULL,
+  Operacao VARCHAR(1) NULL
+);
+
+
 
 -- == CAGED, GFIP/SEFIP, GRRF ==
 

@@ -31,7 +31,7 @@ INSERT INTO ESO_PARAMETRO_EMPRESA (EmpCodEmpresa, EmpNroSequencial, EmpNomeParam
   ('0001', 11, 'Geração de XML em lote (S/N)', 'N');
 INSERT INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES
   ('0001', 1, 630, 'Tipo de ambiente (1 = produção, 2 = produção restrita)', '2'),
-  ('0001', 1, 900, 'Caminho do certificado digital', '');
+  ('0001', 1, 900, 'Caminho da aplicação no servidor do certificado digital', 'http://localhost:8077/');
 INSERT INTO OPCAO_MODULO (opmNroModulo, opmNroOpcao, opmDescricao, opmConteudo) VALUES
   (6, 3, 'Processa a GFIP com a folha encerrada (0/1)', '0'),
   (6, 7, 'Retenção da GPS pela competência (0/1)', '0'),

@@ -176,8 +176,8 @@ Partial Class f77ESOPainelComunicacaoeSocial
 				f77ESOS2399Deslig.CR_IdEvento = psIDEvento
 				f77ESOS2399Deslig.Show()
 			ElseIf psEvento = "S-2400" Then
-				f77EsoS2400BenefPrevid.CR_IdEvento = psIDEvento
-				f77EsoS2400BenefPrevid.Show()
+				f77ESOS2400BeneficiarioEntPubl.CR_IdEvento = psIDEvento
+				f77ESOS2400BeneficiarioEntPubl.Show()
 
 			ElseIf psEvento = "S-3000" Then
 				f77EsoExclusaoEventos.CR_IdEvento = psIDEvento
@@ -269,8 +269,8 @@ Partial Class f77ESOPainelComunicacaoeSocial
 		ElseIf CR77LibLogin.HSIS.BDClasse = typBancoFB.fbSybase Then
 			lnVCpo = "to_varchar(" & ptexto & ")"
 		ElseIf CR77LibLogin.HSIS.BDClasse = typBancoFB.fbSqlServer Then
-			' Cast to varchar without a length gives at most 30 characters in SQL Server.
-			lnVCpo = "cast(" & ptexto & " as varchar)"
+			' Class 3 (MariaDB) takes a cast to char without a length, and keeps the whole text.
+			lnVCpo = "cast(" & ptexto & " as char)"
 		ElseIf CR77LibLogin.HSIS.BDClasse = typBancoFB.fbAccessOLE Then
 			lnVCpo = "Cstr(" & ptexto & ")"
 		End If

@@ -183,7 +183,6 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
         If pProtocolo.Substring(0, 2).ToUpper.Equals("HP") Then
           'inform do protoc outro, o do modulo interno
           pProtocolo = BuscaeSocialProtocolo(pProtocolo)
-          Throw New Exception("use o protocolo eSocial!")
         End If
 
         Dim wsurl As String
