@@ -44,12 +44,23 @@ build() {
   dotnet build -nologo -v q -clp:ErrorsOnly "$1"
 }
 
+# The stand-in of the eSocial web service (stubs/WebServiceH) at the address of branch parameter 900
+# (http://localhost:8077/), on the database of the BDCnxString setting of the given .config; it stops
+# when this script ends.
+webservice() {
+  build stubs/WebServiceH/WebServiceH.vbproj
+  mono stubs/WebServiceH/bin/Debug/net48/WebServiceH.exe 8077 "$1" >"${TMPDIR:-/tmp}/dranerio-webserviceh.log" 2>&1 &
+  ws_pid=$!
+  trap 'kill $ws_pid 2>/dev/null' EXIT
+}
+
 case "${1:-}" in
   test)
     install
     database
     db/create.sh dranerio_test
     certificate
+    webservice tests/DraneRio.Tests/app.config
     build tests/DraneRio.Tests/DraneRio.Tests.vbproj
     runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
     rm -f /tmp/dranerio-tests.xml
@@ -60,6 +71,7 @@ case "${1:-}" in
     install
     database
     mariadb -uroot -e "USE dranerio" 2>/dev/null || db/create.sh dranerio
+    webservice src/app.config
     build src/DraneRio.vbproj
     PATH="$root/src/bin/Debug/net48:$PATH" MONO_IOMAP=all mono src/bin/Debug/net48/DraneRio.exe
     ;;
