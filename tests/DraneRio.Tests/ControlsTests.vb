@@ -95,6 +95,30 @@ Public Class ControlsTests
         End Try
     End Sub
 
+    ' F4 on the S-1060 screen's grid exports it to a spreadsheet named S1060, saved in the
+    ' temporary folder with the grid's headings.
+    <Fact>
+    Public Sub F4ExportaAGradeParaPlanilha()
+        Dim sArquivo As String
+        Dim sPlanilha As String
+
+        Mdi()
+        sArquivo = CR77LibLogin.HSIS.DiretorioTemp & "S1060.xml"
+        File.Delete(sArquivo)
+        NaTela(Sub()
+                   Dim f As New f77ESOS1060AmbTrabalho
+                   f.Show()
+                   f.GridHeader.Row = 0
+                   f.GridHeader.Col = 0
+                   GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {New KeyEventArgs(Keys.F4)})
+                   f.Close()
+               End Sub)
+        sPlanilha = File.ReadAllText(sArquivo)
+        Assert.Contains("Name=""S1060""", sPlanilha)
+        Assert.Contains(">Data<", sPlanilha)
+        Assert.Contains(">Exportado<", sPlanilha)
+    End Sub
+
     ' The CAGED screen's mirror report goes to the report engine with the company's selection and
     ' name (the engine's stand-in writes the job to rrescg.txt in the temporary folder).
     <Fact>
