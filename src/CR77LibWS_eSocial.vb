@@ -22,6 +22,8 @@ Partial Module CR77LibWS_eSocial
     Public fso As New VBLibrary.VB6FileSystemObject
     Public gCaminhoImportaXMLSoc As String = ""
     Public gCaminhoImportadoXMLSoc As String = ""
+    ' The Exportado mark of an event row whose XML was generated for transmission.
+    Public Const sFlagTransmitido_S As String = "S"
     Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hWnd%, ByVal lpOperation$, ByVal lpFile$, ByVal lpParameters$, ByVal lpDirectory$, ByVal nShowCmd%) As Integer
     Public Function CR_77ContaArquivosXML(ByVal vCaminho As String) As Integer
         '------------------------------------------------------------------------------------
