@@ -111,10 +111,10 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
   End Sub
   Private Sub enviaLotes()
 
-    ' The five-second gate is shared by all three web-service calls. A call that arrives too early
-    ' is dropped, and it still restarts the timer, so calls must be at least five seconds apart
-    ' from the last attempt to go through. On the first call the field is still at its default
-    ' value, so the call passes.
+    ' The five-second gate is shared by the send and the re-query of one batch. A call that arrives
+    ' too early is dropped, and it still restarts the timer, so calls must be at least five seconds
+    ' apart from the last attempt to go through. The field starts at the moment the form was
+    ' created, so a call in the first five seconds is dropped.
     If delayws.AddSeconds(5) > Now Then
       delayws = Now
       Exit Sub
@@ -143,13 +143,8 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
   End Sub
   Private Sub consultaLotes()
 
-    If delayws.AddSeconds(5) > Now Then
-      delayws = Now
-      Exit Sub
-    End If
-
-    delayws = Now
-
+    ' No gate of its own: it always follows the send of the same click, which has just reset the
+    ' gate, so the gate would drop every query of the batches.
     If mURLWS900 <> "" Then
 
       Try
@@ -203,9 +198,10 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
       Dim wr As System.Net.WebRequest
       wr = System.Net.WebRequest.Create(pUri)
 
-      ' The request sends the Windows identity of the user running the program.
+      ' The request sends the Windows identity of the user running the program. The answer is
+      ' closed unread: an answer left open holds its connection, and a third call would wait.
       wr.Credentials = System.Net.CredentialCache.DefaultCredentials
-      wr.GetResponse()
+      wr.GetResponse().Close()
 
     Catch ex As Exception
     Finally
