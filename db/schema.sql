@@ -88,13 +88,13 @@ CREATE TABLE USUARIO_HORARIO (
   uhoHoraFim VARCHAR(5) NOT NULL
 );
 
--- Event ids and their events (oModObj.CR_f77GetIdEvento; the panel joins it on Idchave).
+-- Event ids and their events (oModObj.CR_f77GetIdEvento; the panel joins it on Idchave). No
+-- Exportado: the panel's list of events not sent names the event table's Exportado unqualified.
 CREATE TABLE ESO_EVENTO_CONTROLE (
   Idchave VARCHAR(40) NOT NULL PRIMARY KEY,
   Evento VARCHAR(10) NULL,
   CodEmpresa VARCHAR(15) NULL,
   DataGeracao DATETIME NULL,
-  Exportado VARCHAR(1) NULL,
   ProtocoloControle VARCHAR(40) NULL,
   nroRecibo VARCHAR(40) NULL
 );
