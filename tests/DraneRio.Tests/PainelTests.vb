@@ -178,12 +178,12 @@ Public Class PainelTests
         End Try
     End Sub
 
-    ' F7 on a built batch forces it to fail, after the confirmation, and the audit keeps it.
+    ' F7 on a built batch (the panel opened from the toolbar) forces it to fail, after the
+    ' confirmation, and the audit keeps it.
     <Fact>
     Public Sub F7_ForcaFalhaDoLoteGerado()
         Dim sLote As String = fLotePronto(fId(7))
-        sExecuta("UPDATE ESO_PROT_CONT SET DataConsulta = CURDATE() WHERE CodProtControle = ?", sLote)
-        Dim f As f77ESOPainelComunicacaoeSocial = fAbrePainel()
+        Dim f As f77ESOPainelComunicacaoeSocial = fAbrePainel(True)
         Try
             Mensagens.Clear()
             NaTela(Sub()
@@ -339,12 +339,18 @@ Public Class PainelTests
 
     ' ---- The panel ----
 
-    ' The panel opened from the menu eSocial, Painel de Comunicação, on company 0001.
-    Private Shared Function fAbrePainel() As f77ESOPainelComunicacaoeSocial
+    ' The panel opened from the menu eSocial, Painel de Comunicação, or from its toolbar button, on
+    ' company 0001.
+    Private Shared Function fAbrePainel(Optional ByVal bBarra As Boolean = False) As f77ESOPainelComunicacaoeSocial
         Dim f As MDIPrevSocial = Mdi()
         Assert.True(EscolheEmpresa("0001"))
         Return NaTela(Function()
-                          f.mnueSocialTipoEventos_011.PerformClick()
+                          If bBarra Then
+                              Assert.True(f.Toolbar_Button10.Available And f.Toolbar_Button10.Enabled)
+                              f.Toolbar_Button10.PerformClick()
+                          Else
+                              f.mnueSocialTipoEventos_011.PerformClick()
+                          End If
                           Return Application.OpenForms.OfType(Of f77ESOPainelComunicacaoeSocial)().Single()
                       End Function)
     End Function
