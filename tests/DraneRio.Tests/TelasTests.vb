@@ -163,11 +163,12 @@ Public Class TelasTests
         "mnueSocEventos_022",
         "mnueSocMensal_000", "mnueSocMensal_001", "mnueSocMensal_002", "mnueSocMensal_003", "mnueSocMensal_004", "mnueSocMensal_005",
         "mnueSocMensal_006", "mnueSocMensal_007", "mnueSocMensal_009", "mnueSocMensal_011", "mnueSocMensal_013", "mnueSocMensal_015",
+        "mnueSocBnfPrev_000", "mnueSocBnfPrev_001",
         "mnueSocialTipoEventos_006", "mnueSocialTipoEventosCadINI_001", "mnueSocialTipoEventosCadINI_002", "mnueSocialTipoEventos_009",
         "mnueSocialTipoEventos_011", "mnueSocialTipoEventos_013", "mnueSocialTipoEventos_015",
         "mnuHistOpc_000", "mnuRelatOpc_000", "mnuAjuOpc_002"}
 
-    ' Clicks the menu item with every other screen closed; the name of the window it opened, or
+    ' Clicks the menu item with every other screen closed; the class of the window it opened, or
     ' Nothing. A modal window is closed from the queue once it is up (message boxes are the
     ' fixture's).
     Private Shared Function fAbreJanela(ByVal f As MDIPrevSocial, ByVal sItem As String) As String
@@ -177,13 +178,13 @@ Public Class TelasTests
                    f.BeginInvoke(New Action(Sub()
                                                 For Each d As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                                                     If d.Modal AndAlso d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance) Is Nothing AndAlso d.Name <> "DialogoAcesso" Then
-                                                        sJanela = d.Name
+                                                        sJanela = d.GetType().Name
                                                         d.Close()
                                                     End If
                                                 Next
                                             End Sub))
                    CType(CallByName(f, sItem, CallType.Get), ToolStripItem).PerformClick()
-                   If sJanela Is Nothing Then sJanela = Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot f AndAlso x.Visible).Select(Function(x) x.Name).FirstOrDefault()
+                   If sJanela Is Nothing Then sJanela = Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot f AndAlso x.Visible).Select(Function(x) x.GetType().Name).FirstOrDefault()
                End Sub)
         NaTela(Sub() sFechaJanelas(f))
         Return sJanela
