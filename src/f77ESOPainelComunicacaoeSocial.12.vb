@@ -176,8 +176,8 @@ Partial Class f77ESOPainelComunicacaoeSocial
 				f77ESOS2399Deslig.CR_IdEvento = psIDEvento
 				f77ESOS2399Deslig.Show()
 			ElseIf psEvento = "S-2400" Then
-				f77EsoS2400BenefPrevid.CR_IdEvento = psIDEvento
-				f77EsoS2400BenefPrevid.Show()
+				f77ESOS2400BeneficiarioEntPubl.CR_IdEvento = psIDEvento
+				f77ESOS2400BeneficiarioEntPubl.Show()
 
 			ElseIf psEvento = "S-3000" Then
 				f77EsoExclusaoEventos.CR_IdEvento = psIDEvento

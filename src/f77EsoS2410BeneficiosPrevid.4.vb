@@ -46,8 +46,15 @@ Partial Class f77EsoS2410BeneficiosPrevid
     Private Sub cmdExportacao_Click() Handles cmdExportacao.Click
 
         ' Export runs only when the user's privilege string grants the export privilege.
+        ' Each event of the chosen generation is written by its own writer.
         If CR_f76ChecaUsrPriv(lsUsrPrivInd, CR_PrivExportaNor, 0) Then
-            pGeraXML2400()
+            If mTipoAlteracao = 1 Then
+                pGeraXML2410()
+            ElseIf mTipoAlteracao = 2 Then
+                pGeraXML2416()
+            Else
+                pGeraXML2420()
+            End If
         End If
     End Sub
 

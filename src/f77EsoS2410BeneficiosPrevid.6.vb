@@ -28,7 +28,7 @@ Partial Class f77EsoS2410BeneficiosPrevid
             ' The receipt number sits in a different grid column for each event type.
             If mTipoAlteracao = 1 Then
                 GridHeader.Col = 44
-            ElseIf mTipoAlteracao = 1 Then
+            ElseIf mTipoAlteracao = 2 Then
                 GridHeader.Col = 39
             Else
                 GridHeader.Col = 31
@@ -176,8 +176,8 @@ L1:
                 Exit Sub
             End If
 
-            .Col = 20
-            ' The event id from column 20 is passed in before the summary form is shown.
+            .Col = 17
+            ' The event id from column 17 is passed in before the summary form is shown.
             My.Forms.f77ESOPainelComunicacaoResumo.CR_IdEvento = Trim(.Text)
             .Col = 0
             My.Forms.f77ESOPainelComunicacaoResumo.Show(0, Nothing)

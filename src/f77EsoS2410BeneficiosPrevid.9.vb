@@ -1,16 +1,21 @@
 Imports VBLibrary
 
-Partial Friend Class f77EsoS2410BeneficiosPrevid
-    Inherits VBLibrary.VB6Form
+' The export of the benefit events, moved here from the S-2410 screen so that both benefit screens
+' reach it: the S-2400/S-2405 screen (f77ESOS2400BeneficiarioEntPubl) and the S-2410/S-2416/S-2420
+' screen (f77EsoS2410BeneficiosPrevid). Each event's writer names its table, its event and the
+' function that fills the event's XML object from one row; fMontaXML2400 is the S-2400 one.
+Partial Module CR77LibWS_eSocial
 
     'Alteracoes de modificacoes de geracao XML realizadas junto ao layout S-1.1 a partir de 02/07/2020
-    Private Sub pGeraXML2400()
+    Friend Sub pGeraXMLBeneficio(ByVal pLista As String, ByVal pUsrPrivInd As String, ByVal pTabela As String, ByVal pEvento As String, ByVal pMontaXML As Func(Of ADODB.Recordset, Object))
         On Error GoTo ERR_OBTER
 
         Dim sSQL As String = ""
         Dim rsRetorno As ADODB.Recordset
 
-        Dim oXML As HGeraXML.ns_evtCdBenPrRP.eSocial = New HGeraXML.ns_evtCdBenPrRP.eSocial()
+        Dim oXML As Object
+        Dim oParFil As New o77ParametroFilialEsocial
+        Dim iFilialResp As Short
         Dim oGrvXML As HGeraXML.ClsGeraXML = New HGeraXML.ClsGeraXML()
         Dim oAssinaXML As HAssinaXML.ClsAssinaXML = New HAssinaXML.ClsAssinaXML()
         Dim tTexto As String = ""
@@ -22,11 +27,9 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
         Dim lRegStOK As Boolean
         Dim dPercValor As Double
         Dim sEnvioAutomEvento As String = ""
-        Dim sXMLEnderecoExterior As Object = New Object
-        Dim sXMLEnderecoBrasil As Object = New Object
 
         ' Without the privilege the routine ends with no message.
-        If CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crExecutaExcluir, 0) <> True Then
+        If CR_f76ChecaUsrPriv(pUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crExecutaExcluir, 0) <> True Then
             Exit Sub
         End If
 
@@ -34,6 +37,8 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
         iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
 
         With oParFil
+            .BD = HSIS.BDConexao
+            .TipoBanco = HSIS.BDClasse
             .FilCodEmpresa = HSIS.CodEmpresa
             .FilNroFilial = iFilialResp
             ' Parameter 630 of the responsible branch decides whether already exported rows are
@@ -51,7 +56,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
         ' The selected list entry holds the batch date in its first 10 characters and the time in
         ' characters 14 to 21. The same slices are used by the SELECT and the UPDATE, so they must
         ' stay in step with the list format.
-        i_total_reg = ESO_ContaReg(Strings.Left(lstLista.Text, 10), Mid$(lstLista.Text, 14, 8), HSIS.CodEmpresa, "ESO_S2400_BENEF_PREVID", sEnvioAutomEvento)
+        i_total_reg = ESO_ContaReg(Strings.Left(pLista, 10), Mid$(pLista, 14, 8), HSIS.CodEmpresa, pTabela, sEnvioAutomEvento)
 
         If i_total_reg <> 0 Then
             ' This is the progress step per record. For example, 4 records give 25, so the third
@@ -60,11 +65,11 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
         End If
 
         sSQL = ""
-        sSQL = sSQL & " SELECT * FROM ESO_S2400_BENEF_PREVID "
-        sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-        sSQL = sSQL & " AND HoraGeracao = $[" & Mid$(lstLista.Text, 14, 8) & "]"
+        sSQL = sSQL & " SELECT * FROM " & pTabela
+        sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(pLista, 10)
+        sSQL = sSQL & " AND HoraGeracao = $[" & Mid$(pLista, 14, 8) & "]"
         sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-        sSQL = sSQL & " AND Evento = $[S-2400]"
+        sSQL = sSQL & " AND Evento = $[" & pEvento & "]"
 
         ' When parameter 630 is "1", rows already marked S are skipped. Any other value, including
         ' the "0" fallback, reselects every row of the batch, even ones exported before.
@@ -92,12 +97,12 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                 ' Atualiza Tabela para Exportado
                 '##########################################################################
                 sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S2400_BENEF_PREVID SET "
+                sSQL = sSQL & " UPDATE " & pTabela & " SET "
                 sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid$(lstLista.Text, 14, 8) & "]"
+                sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(pLista, 10)
+                sSQL = sSQL & " AND HoraGeracao = $[" & Mid$(pLista, 14, 8) & "]"
                 sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[S-2400]"
+                sSQL = sSQL & " AND Evento = $[" & pEvento & "]"
                 ' The same four batch filters as the SELECT, plus this row's idEvento, so only the
                 ' current record is updated and not the whole batch.
                 sSQL = sSQL & " AND idEvento = $[" & rsRetorno.Fields("idEvento").Value & "]"
@@ -118,103 +123,10 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                 '
                 '##########################################################################
 
-                oXML = New HGeraXML.ns_evtCdBenPrRP.eSocial()
-
                 i = i + 1
-                ' oXML is recreated just above for each record, so optional groups set for one
-                ' record do not carry over to the next.
-                oXML.evtCdBenPrRP.Id = If(IsDBNull(rsRetorno.Fields("idEvento").Value), "", rsRetorno.Fields("idEvento").Value)
-
-                oXML.evtCdBenPrRP.ideEvento.indRetif = If(IsDBNull(rsRetorno.Fields("indRetificacao").Value), 0, rsRetorno.Fields("indRetificacao").Value)
-
-                ' nrRecibo is sent only for a rectification (indRetificacao = 2). Otherwise it is
-                ' left empty.
-                If IsDBNull(rsRetorno.Fields("indRetificacao").Value) = False AndAlso rsRetorno.Fields("indRetificacao").Value = 2 Then 'Na retificação o sistema enviara obrigatoriamente o nrRecibo
-                    oXML.evtCdBenPrRP.ideEvento.nrRecibo = If(IsDBNull(rsRetorno.Fields("nrRecibo").Value), "", rsRetorno.Fields("nrRecibo").Value)
-                Else
-                    oXML.evtCdBenPrRP.ideEvento.nrRecibo = VB6VariantMethods.Empty6
-                End If
-
-                oXML.evtCdBenPrRP.ideEvento.tpAmb = If(IsDBNull(rsRetorno.Fields("tpAmb").Value), 0, rsRetorno.Fields("tpAmb").Value)
-                oXML.evtCdBenPrRP.ideEvento.procEmi = If(IsDBNull(rsRetorno.Fields("procEmi").Value), 0, rsRetorno.Fields("procEmi").Value)
-                oXML.evtCdBenPrRP.ideEvento.verProc = If(IsDBNull(rsRetorno.Fields("verProc").Value), "", rsRetorno.Fields("verProc").Value)
-
-                oXML.evtCdBenPrRP.ideEmpregador.tpInsc = If(IsDBNull(rsRetorno.Fields("tpInscricao").Value), 0, rsRetorno.Fields("tpInscricao").Value)
-                oXML.evtCdBenPrRP.ideEmpregador.nrInsc = If(IsDBNull(rsRetorno.Fields("nrInscricao").Value), "", rsRetorno.Fields("nrInscricao").Value)
-
-                oXML.evtCdBenPrRP.ideBenef.cpfBenef = If(IsDBNull(rsRetorno.Fields("cpfTrab").Value), "", rsRetorno.Fields("cpfTrab").Value)
-                oXML.evtCdBenPrRP.ideBenef.nmBenefic = If(IsDBNull(rsRetorno.Fields("nomeTrab").Value), "", rsRetorno.Fields("nomeTrab").Value)
-
-                oXML.evtCdBenPrRP.ideBenef.cpfBenef = If(IsDBNull(rsRetorno.Fields("cpfTrab").Value), "", rsRetorno.Fields("cpfTrab").Value)
-                oXML.evtCdBenPrRP.ideBenef.nmBenefic = If(IsDBNull(rsRetorno.Fields("nomeTrab").Value), "", rsRetorno.Fields("nomeTrab").Value)
-                oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.dtNascto = If(IsDBNull(rsRetorno.Fields("dtNascto").Value), VB6VariantMethods.Empty6, ESO_Valida_Data(rsRetorno.Fields("dtNascto").Value))
-
-                ' A municipality code of 0 is treated as absent, the same as a null value.
-                oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.codMunic = If(IsDBNull(rsRetorno.Fields("codMunicipioNascto").Value), VB6VariantMethods.Empty6, If(Val(rsRetorno.Fields("codMunicipioNascto").Value) = 0, VB6VariantMethods.Empty6, Val(rsRetorno.Fields("codMunicipioNascto").Value)))
-
-                ' An empty string counts as absent here, as it does for the mother's and father's
-                ' names. Those fields are left empty rather than sent as "".
-                oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.uf = If(IsDBNull(rsRetorno.Fields("ufNascto").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("ufNascto").Value = "", VB6VariantMethods.Empty6, CR_f77GetUFeSocial("" & rsRetorno.Fields("ufNascto").Value)))
-                oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.paisNascto = If(IsDBNull(rsRetorno.Fields("paisNascto").Value), "", rsRetorno.Fields("paisNascto").Value)
-                oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.paisNac = If(IsDBNull(rsRetorno.Fields("paisNacionalidade").Value), "", rsRetorno.Fields("paisNacionalidade").Value)
-                oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.nmMae = If(IsDBNull(rsRetorno.Fields("NomeMae").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("NomeMae").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("NomeMae").Value))
-                oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.nmPai = If(IsDBNull(rsRetorno.Fields("nomePai").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("nomePai").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("nomePai").Value))
-
-                ' The foreign address is used only when a country of residence is filled in.
-                ' Otherwise the Brazilian address is sent, even if all its fields are null.
-                If IsDBNull(rsRetorno.Fields("paisResidenciaEndExt").Value) = False AndAlso rsRetorno.Fields("paisResidenciaEndExt").Value <> "" Then
-                    sXMLEnderecoExterior.paisResid = (If(IsDBNull(rsRetorno.Fields("paisResidenciaEndExt").Value), "", rsRetorno.Fields("paisResidenciaEndExt").Value))
-                    sXMLEnderecoExterior.dscLograd = (If(IsDBNull(rsRetorno.Fields("descLogradouroEndExt").Value), "", rsRetorno.Fields("descLogradouroEndExt").Value))
-                    sXMLEnderecoExterior.nrLograd = (If(IsDBNull(rsRetorno.Fields("nrLogradouroEndExt").Value), "", rsRetorno.Fields("nrLogradouroEndExt").Value))
-                    sXMLEnderecoExterior.complemento = (If(IsDBNull(rsRetorno.Fields("complementoEndExt").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("complementoEndExt").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("complementoEndExt").Value)))
-                    sXMLEnderecoExterior.bairro = (If(IsDBNull(rsRetorno.Fields("bairroEndExt").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("bairroEndExt").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("bairroEndExt").Value)))
-                    sXMLEnderecoExterior.nmCid = (If(IsDBNull(rsRetorno.Fields("nomeCidadeEndExt").Value), 0, rsRetorno.Fields("nomeCidadeEndExt").Value))
-                    sXMLEnderecoExterior.codPostal = (If(IsDBNull(rsRetorno.Fields("codPostalEndExt").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("codPostalEndExt").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("codPostalEndExt").Value)))
-
-                    oXML.evtCdBenPrRP.ideBenef.dadosBenef.endereco.Item = sXMLEnderecoExterior
-                Else
-                    sXMLEnderecoBrasil.tpLograd = (If(IsDBNull(rsRetorno.Fields("tpLogradouroEndBR").Value), "", rsRetorno.Fields("tpLogradouroEndBR").Value))
-                    sXMLEnderecoBrasil.dscLograd = (If(IsDBNull(rsRetorno.Fields("descLogradouroEndBR").Value), "", rsRetorno.Fields("descLogradouroEndBR").Value))
-                    sXMLEnderecoBrasil.nrLograd = (If(IsDBNull(rsRetorno.Fields("nrLogradouroEndBR").Value), "", rsRetorno.Fields("nrLogradouroEndBR").Value))
-                    sXMLEnderecoBrasil.complemento = (If(IsDBNull(rsRetorno.Fields("complementoEndBR").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("complementoEndBR").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("complementoEndBR").Value)))
-                    sXMLEnderecoBrasil.bairro = (If(IsDBNull(rsRetorno.Fields("bairroEndBR").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("bairroEndBR").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("bairroEndBR").Value)))
-                    sXMLEnderecoBrasil.cep = (If(IsDBNull(rsRetorno.Fields("cepEndBR").Value), "", rsRetorno.Fields("cepEndBR").Value))
-                    sXMLEnderecoBrasil.codMunic = (If(IsDBNull(rsRetorno.Fields("codMunicipioEndBR").Value), "", rsRetorno.Fields("codMunicipioEndBR").Value))
-                    sXMLEnderecoBrasil.uf = (If(IsDBNull(rsRetorno.Fields("ufEndBR").Value), "", CR_f77GetUFeSocial("" & rsRetorno.Fields("ufEndBR").Value)))
-
-                    oXML.evtCdBenPrRP.ideBenef.dadosBenef.endereco.Item = sXMLEnderecoBrasil
-                End If
-
-                oXML.evtCdBenPrRP.infoBeneficio.tpPlanRP = If(IsDBNull(rsRetorno.Fields("tpPlanRP").Value), 0, rsRetorno.Fields("tpPlanRP").Value)
-
-                ' The benefit-change group is filled only when nrBenefAlt is non-null and
-                ' non-empty. In that case the death-pension data is cleared unless idQuotaAlt is
-                ' filled.
-                If IsDBNull(rsRetorno.Fields("nrBenefAlt").Value) = False Then
-                    If rsRetorno.Fields("nrBenefAlt").Value <> "" Then
-                        oXML.evtCdBenPrRP.infoBeneficio.altBeneficio.tpBenef = Val(rsRetorno.Fields("tpBenefAlt").Value)
-                        oXML.evtCdBenPrRP.infoBeneficio.altBeneficio.nrBenefic = If(IsDBNull(rsRetorno.Fields("nrBenefAlt").Value), "", rsRetorno.Fields("nrBenefAlt").Value)
-                        oXML.evtCdBenPrRP.infoBeneficio.altBeneficio.dtIniBenef = If(IsDBNull(rsRetorno.Fields("dtIniBenefAlt").Value), VB6VariantMethods.Empty6, ESO_Valida_Data(rsRetorno.Fields("dtIniBenefAlt").Value))
-                        oXML.evtCdBenPrRP.infoBeneficio.altBeneficio.vrBenef = If(IsDBNull(rsRetorno.Fields("vrBenefAlt").Value), 0, ESO_Valida_Valor(rsRetorno.Fields("vrBenefAlt").Value, 2))
-
-                        If IsDBNull(rsRetorno.Fields("idQuotaAlt").Value) = False AndAlso rsRetorno.Fields("idQuotaAlt").Value <> "" Then
-                            oXML.evtCdBenPrRP.infoBeneficio.altBeneficio.infoPenMorte.idQuota = If(IsDBNull(rsRetorno.Fields("idQuotaAlt").Value), "", rsRetorno.Fields("idQuotaAlt").Value)
-                            oXML.evtCdBenPrRP.infoBeneficio.altBeneficio.infoPenMorte.cpfInst = If(IsDBNull(rsRetorno.Fields("cpfInstAlt").Value), "", rsRetorno.Fields("cpfInstAlt").Value)
-                        Else
-                            oXML.evtCdBenPrRP.infoBeneficio.altBeneficio.infoPenMorte = Nothing
-                        End If
-                    End If
-                End If
-
-                ' The benefit-end group follows the same rule, keyed on nrBenefFim.
-                If IsDBNull(rsRetorno.Fields("nrBenefFim").Value) = False Then
-                    If rsRetorno.Fields("nrBenefFim").Value <> "" Then
-                        oXML.evtCdBenPrRP.infoBeneficio.fimBeneficio.tpBenef = Val(rsRetorno.Fields("tpBenefFim").Value)
-                        oXML.evtCdBenPrRP.infoBeneficio.fimBeneficio.nrBenefic = If(IsDBNull(rsRetorno.Fields("nrBenefFim").Value), "", rsRetorno.Fields("nrBenefFim").Value)
-                        oXML.evtCdBenPrRP.infoBeneficio.fimBeneficio.dtFimBenef = If(IsDBNull(rsRetorno.Fields("dtBenefFim").Value), VB6VariantMethods.Empty6, ESO_Valida_Data(rsRetorno.Fields("dtBenefFim").Value))
-                        oXML.evtCdBenPrRP.infoBeneficio.fimBeneficio.mtvFim = Val(rsRetorno.Fields("mtvFim").Value)
-                    End If
-                End If
+                ' A new object for each record, so optional groups set for one record do not
+                ' carry over to the next.
+                oXML = pMontaXML(rsRetorno)
 
                 ' The output path from company parameter 4 is checked inside the loop. When it is
                 ' empty, the run stops at the first record, after that record has already been
@@ -231,15 +143,15 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 
                 'Gera o objeto XML nesta camada
                 oGrvXML.CaminhoArquivo = gCaminhoGeraXMLeSocial
-                iResultado = oGrvXML.GerarArquivo(HGeraXML.ClsGeraXML.hTipoArquivoXSD.eArq_evtCdBenPrRP, oXML)
+                iResultado = oGrvXML.GerarArquivo(HGeraXML.ClsGeraXML.hTipoArquivoXSD.eSocial, oXML)
 
                 ' Signing runs only when generation returned 0. The file name is the path, then
-                ' "S2400_", then idEvento, then ".xml", with no separator added. For example,
-                ' C:\xml\ and 123 give C:\xml\S2400_123.xml, so the path parameter must end with a
-                ' backslash.
+                ' the event code ("S2400_" for S-2400), then idEvento, then ".xml", with no
+                ' separator added. For example, C:\xml\ and 123 give C:\xml\S2400_123.xml, so the
+                ' path parameter must end with a backslash.
                 If iResultado = 0 Then ' Gerado OK o XML
                     'Chama a Assinatura Digital do XML
-                    iResultadoAssinatura = oAssinaXML.AssinarArquivo(gCaminhoGeraXMLeSocial & "S2400_" & If(IsDBNull(rsRetorno.Fields("idEvento").Value), "", rsRetorno.Fields("idEvento").Value) & ".xml",
+                    iResultadoAssinatura = oAssinaXML.AssinarArquivo(gCaminhoGeraXMLeSocial & Replace(pEvento, "-", "") & "_" & If(IsDBNull(rsRetorno.Fields("idEvento").Value), "", rsRetorno.Fields("idEvento").Value) & ".xml",
                                                                      vSerialCertificado,
                                                                      vCaminhoCertificado)
                 End If
@@ -271,8 +183,8 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
         ' single failure shows the warning, even though the other files were written.
         If lRegStOK = True Then
             VB6Methods.MsgBox6("Arquivos XML gerados com sucesso em " & gCaminhoGeraXMLeSocial & " ", vbInformation, Nothing)
-            ' The S-2400 generation control is updated only when every record succeeded.
-            Call oModObj.CR_f77CtrGerEventoSet("S-2400")
+            ' The event's generation control is updated only when every record succeeded.
+            Call oModObj.CR_f77CtrGerEventoSet(pEvento)
         Else
             VB6Methods.MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & tTexto, vbExclamation, Nothing)
         End If
@@ -287,4 +199,87 @@ ERR_OBTER:
         iResultado = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
     End Sub
 
-End Class
+    ' The event's id, ideEvento and ideEmpregador: the same columns in every benefit table and the
+    ' same elements in every benefit event.
+    Friend Sub sMontaIdeXML(ByVal oEvt As Object, ByVal rsRetorno As ADODB.Recordset)
+        oEvt.Id = If(IsDBNull(rsRetorno.Fields("idEvento").Value), "", rsRetorno.Fields("idEvento").Value)
+
+        oEvt.ideEvento.indRetif = If(IsDBNull(rsRetorno.Fields("indRetificacao").Value), 0, rsRetorno.Fields("indRetificacao").Value)
+
+        ' nrRecibo is sent only for a rectification (indRetificacao = 2). Otherwise it is
+        ' left empty.
+        If IsDBNull(rsRetorno.Fields("indRetificacao").Value) = False AndAlso rsRetorno.Fields("indRetificacao").Value = 2 Then 'Na retificação o sistema enviara obrigatoriamente o nrRecibo
+            oEvt.ideEvento.nrRecibo = If(IsDBNull(rsRetorno.Fields("nrRecibo").Value), "", rsRetorno.Fields("nrRecibo").Value)
+        Else
+            oEvt.ideEvento.nrRecibo = VB6VariantMethods.Empty6
+        End If
+
+        oEvt.ideEvento.tpAmb = If(IsDBNull(rsRetorno.Fields("tpAmb").Value), 0, rsRetorno.Fields("tpAmb").Value)
+        oEvt.ideEvento.procEmi = If(IsDBNull(rsRetorno.Fields("procEmi").Value), 0, rsRetorno.Fields("procEmi").Value)
+        oEvt.ideEvento.verProc = If(IsDBNull(rsRetorno.Fields("verProc").Value), "", rsRetorno.Fields("verProc").Value)
+
+        oEvt.ideEmpregador.tpInsc = If(IsDBNull(rsRetorno.Fields("tpInscricao").Value), 0, rsRetorno.Fields("tpInscricao").Value)
+        oEvt.ideEmpregador.nrInsc = If(IsDBNull(rsRetorno.Fields("nrInscricao").Value), "", rsRetorno.Fields("nrInscricao").Value)
+    End Sub
+
+    ' S-2400: the beneficiary of one row of ESO_CAD_BENEFICIARIO. The benefit itself goes in S-2410,
+    ' S-2416 and S-2420, so the event carries no infoBeneficio.
+    Friend Function fMontaXML2400(ByVal rsRetorno As ADODB.Recordset) As Object
+        Dim oXML As New HGeraXML.ns_evtCdBenPrRP.eSocial()
+
+        Call sMontaIdeXML(oXML.evtCdBenPrRP, rsRetorno)
+
+        oXML.evtCdBenPrRP.ideBenef.cpfBenef = If(IsDBNull(rsRetorno.Fields("cpfTrab").Value), "", rsRetorno.Fields("cpfTrab").Value)
+        oXML.evtCdBenPrRP.ideBenef.nmBenefic = If(IsDBNull(rsRetorno.Fields("nomeTrab").Value), "", rsRetorno.Fields("nomeTrab").Value)
+
+        oXML.evtCdBenPrRP.ideBenef.cpfBenef = If(IsDBNull(rsRetorno.Fields("cpfTrab").Value), "", rsRetorno.Fields("cpfTrab").Value)
+        oXML.evtCdBenPrRP.ideBenef.nmBenefic = If(IsDBNull(rsRetorno.Fields("nomeTrab").Value), "", rsRetorno.Fields("nomeTrab").Value)
+        oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.dtNascto = If(IsDBNull(rsRetorno.Fields("dtNascto").Value), VB6VariantMethods.Empty6, ESO_Valida_Data(rsRetorno.Fields("dtNascto").Value))
+
+        ' A municipality code of 0 is treated as absent, the same as a null value.
+        oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.codMunic = If(IsDBNull(rsRetorno.Fields("codMunicipioNascto").Value), VB6VariantMethods.Empty6, If(Val(rsRetorno.Fields("codMunicipioNascto").Value) = 0, VB6VariantMethods.Empty6, Val(rsRetorno.Fields("codMunicipioNascto").Value)))
+
+        ' An empty string counts as absent here, as it does for the mother's and father's
+        ' names. Those fields are left empty rather than sent as "".
+        oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.uf = If(IsDBNull(rsRetorno.Fields("ufNascto").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("ufNascto").Value = "", VB6VariantMethods.Empty6, CR_f77GetUFeSocial("" & rsRetorno.Fields("ufNascto").Value)))
+        oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.paisNascto = If(IsDBNull(rsRetorno.Fields("paisNascto").Value), "", rsRetorno.Fields("paisNascto").Value)
+        oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.paisNac = If(IsDBNull(rsRetorno.Fields("paisNacionalidade").Value), "", rsRetorno.Fields("paisNacionalidade").Value)
+        oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.nmMae = If(IsDBNull(rsRetorno.Fields("NomeMae").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("NomeMae").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("NomeMae").Value))
+        oXML.evtCdBenPrRP.ideBenef.dadosBenef.dadosNasc.nmPai = If(IsDBNull(rsRetorno.Fields("nomePai").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("nomePai").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("nomePai").Value))
+        oXML.evtCdBenPrRP.ideBenef.dadosBenef.endereco.Item = fEnderecoXML(rsRetorno)
+        oXML.evtCdBenPrRP.infoBeneficio = Nothing
+        Return oXML
+    End Function
+
+    ' The beneficiary's address of a row of ESO_CAD_BENEFICIARIO, for S-2400 and S-2405.
+    Friend Function fEnderecoXML(ByVal rsRetorno As ADODB.Recordset) As Object
+        Dim sXMLEnderecoExterior As New HGeraXML.ns_evtCdBenPrRP.TEnderecoExterior
+        Dim sXMLEnderecoBrasil As New HGeraXML.ns_evtCdBenPrRP.TEnderecoBrasil
+
+        ' The foreign address is used only when a country of residence is filled in.
+        ' Otherwise the Brazilian address is sent, even if all its fields are null.
+        If IsDBNull(rsRetorno.Fields("paisResidenciaEndExt").Value) = False AndAlso rsRetorno.Fields("paisResidenciaEndExt").Value <> "" Then
+            sXMLEnderecoExterior.paisResid = (If(IsDBNull(rsRetorno.Fields("paisResidenciaEndExt").Value), "", rsRetorno.Fields("paisResidenciaEndExt").Value))
+            sXMLEnderecoExterior.dscLograd = (If(IsDBNull(rsRetorno.Fields("descLogradouroEndExt").Value), "", rsRetorno.Fields("descLogradouroEndExt").Value))
+            sXMLEnderecoExterior.nrLograd = (If(IsDBNull(rsRetorno.Fields("nrLogradouroEndExt").Value), "", rsRetorno.Fields("nrLogradouroEndExt").Value))
+            sXMLEnderecoExterior.complemento = (If(IsDBNull(rsRetorno.Fields("complementoEndExt").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("complementoEndExt").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("complementoEndExt").Value)))
+            sXMLEnderecoExterior.bairro = (If(IsDBNull(rsRetorno.Fields("bairroEndExt").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("bairroEndExt").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("bairroEndExt").Value)))
+            sXMLEnderecoExterior.nmCid = (If(IsDBNull(rsRetorno.Fields("nomeCidadeEndExt").Value), 0, rsRetorno.Fields("nomeCidadeEndExt").Value))
+            sXMLEnderecoExterior.codPostal = (If(IsDBNull(rsRetorno.Fields("codPostalEndExt").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("codPostalEndExt").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("codPostalEndExt").Value)))
+
+            Return sXMLEnderecoExterior
+        Else
+            sXMLEnderecoBrasil.tpLograd = (If(IsDBNull(rsRetorno.Fields("tpLogradouroEndBR").Value), "", rsRetorno.Fields("tpLogradouroEndBR").Value))
+            sXMLEnderecoBrasil.dscLograd = (If(IsDBNull(rsRetorno.Fields("descLogradouroEndBR").Value), "", rsRetorno.Fields("descLogradouroEndBR").Value))
+            sXMLEnderecoBrasil.nrLograd = (If(IsDBNull(rsRetorno.Fields("nrLogradouroEndBR").Value), "", rsRetorno.Fields("nrLogradouroEndBR").Value))
+            sXMLEnderecoBrasil.complemento = (If(IsDBNull(rsRetorno.Fields("complementoEndBR").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("complementoEndBR").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("complementoEndBR").Value)))
+            sXMLEnderecoBrasil.bairro = (If(IsDBNull(rsRetorno.Fields("bairroEndBR").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("bairroEndBR").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("bairroEndBR").Value)))
+            sXMLEnderecoBrasil.cep = (If(IsDBNull(rsRetorno.Fields("cepEndBR").Value), "", rsRetorno.Fields("cepEndBR").Value))
+            sXMLEnderecoBrasil.codMunic = (If(IsDBNull(rsRetorno.Fields("codMunicipioEndBR").Value), "", rsRetorno.Fields("codMunicipioEndBR").Value))
+            sXMLEnderecoBrasil.uf = (If(IsDBNull(rsRetorno.Fields("ufEndBR").Value), "", CR_f77GetUFeSocial("" & rsRetorno.Fields("ufEndBR").Value)))
+
+            Return sXMLEnderecoBrasil
+        End If
+    End Function
+
+End Module

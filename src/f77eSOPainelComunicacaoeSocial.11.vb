@@ -324,8 +324,8 @@ goError:
                     f77ESOS2399Deslig.CR_IdEvento = sEvento2
                     f77ESOS2399Deslig.Show(0, Nothing)
                 ElseIf sEvento = "S-2400" Then
-                    f77EsoS2400BenefPrevid.CR_IdEvento = sEvento2
-                    f77EsoS2400BenefPrevid.Show(0, Nothing)
+                    f77ESOS2400BeneficiarioEntPubl.CR_IdEvento = sEvento2
+                    f77ESOS2400BeneficiarioEntPubl.Show(0, Nothing)
                 ElseIf sEvento = "S-3000" Then
                     f77EsoExclusaoEventos.CR_IdEvento = sEvento2
                     f77EsoExclusaoEventos.Show(0, Nothing)

@@ -110,6 +110,10 @@ Namespace Global.HGeraXML
                 Case "evtTSVAltContr" : Return "S2306"
                 Case "evtTSVTermino" : Return "S2399"
                 Case "evtCdBenPrRP" : Return "S2400"
+                Case "evtCdBenefAlt" : Return "S2405"
+                Case "evtCdBenIn" : Return "S2410"
+                Case "evtCdBenAlt" : Return "S2416"
+                Case "evtCdBenTerm" : Return "S2420"
             End Select
             Return ""
         End Function
