@@ -601,13 +601,15 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
                                     End If
 
                                     .dtIncFisMen = F_LEGAIS.oCadPes.CR_PFIESDtIncFisMen
-                                    If .dtIncFisMen <> .HdtIncFisMen Then
+                                    ' Dates are compared as text: with no history the H value is "", which
+                                    ' is no date.
+                                    If CStr(.dtIncFisMen) <> CStr(.HdtIncFisMen) Then
                                         bItemAlterado = True
                                         iItem(35) = 1
                                     End If
 
                                     .dtNascto = F_LEGAIS.oCadPes.CR_PFIDataNascimento
-                                    If .dtNascto <> .HdtNascto Then
+                                    If CStr(.dtNascto) <> CStr(.HdtNascto) Then
                                         bItemAlterado = True
                                         iItem(36) = 1
                                     End If

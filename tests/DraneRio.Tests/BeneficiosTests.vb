@@ -113,24 +113,20 @@ Public Class BeneficiosTests
                    f.mnueSocBnfPrev_000.PerformClick()
                    Dim o As f77ESOS2400BeneficiarioEntPubl = Aberta(Of f77ESOS2400BeneficiarioEntPubl)()
                    Try
+                       o.SSTab1.Tab = 1
                        EscolhePessoa(o.CRMATR1, "9401")
                        EscolhePessoa(o.CRMATR1, "9402")
                        o.lstDados(3).Selected(0) = True
                        o.lstDados(3).Selected(1) = True
                        o.txeDataReferencia.Text = "20/05/2024"
                        o.cmdAtualizacao.PerformClick()
-                       Dim sDbg As String = String.Join(";", o.lstDados(3).Items.Cast(Of Object)().Select(Function(x) x.ToString().Trim()))
-                       For Each fr As Form In Application.OpenForms
-                           sDbg &= " || " & fr.Name & ":" & fr.Text & ":" & String.Join(",", fr.Controls.OfType(Of TextBox)().Select(Function(t) t.Text))
-                       Next
-                       Console.WriteLine("DBG " & sDbg)
                    Finally
                        o.Close()
                    End Try
                End Sub)
         Assert.Equal("S-2400|" & Cpf1 & "|ANTONIO APOSENTADO|M|1", Valor("SELECT CONCAT_WS('|', Evento, cpfTrab, nomeTrab, sexo, indRetificacao) FROM ESO_CAD_BENEFICIARIO WHERE chvIdentificacao = '94001'"))
-        Assert.Equal("S-2405|BEATRIZ PENSIONISTA|F|2024-05-20", Valor("SELECT CONCAT_WS('|', Evento, nomeTrab, sexo, dtAlteracao) FROM ESO_CAD_BENEFICIARIO WHERE chvIdentificacao = '94002' AND Exportado = ''"))
-        Assert.Equal("03|CAIO FILHO|94003000340|S", Valor("SELECT CONCAT_WS('|', tpDep, nomeDep, cpfDep, depIRRF) FROM ESO_CAD_BENEFICIARIO_DEP WHERE chvIdentificacao = '94002'"))
+        Assert.Equal("S-2405|BEATRIZ PENSIONISTA|F|2024-05-20", Valor("SELECT CONCAT_WS('|', Evento, nomeTrab, sexo, dtAlteracao) FROM ESO_CAD_BENEFICIARIO WHERE chvIdentificacao = '94002' AND Exportado IS NULL"))
+        Assert.Equal("03|CAIO FILHO|94003000340|M|S", Valor("SELECT CONCAT_WS('|', tpDep, nomeDep, cpfDep, sexoDep, depIRRF) FROM ESO_CAD_BENEFICIARIO_DEP WHERE chvIdentificacao = '94002'"))
         Assert.Empty(Mensagens)
     End Sub
 
