@@ -130,12 +130,249 @@ Public Class BeneficiosTests
         Assert.Empty(Mensagens)
     End Sub
 
+    ' S-2400 exported from the screen: the generation chosen in the month's list is written as one
+    ' signed file per beneficiary, with the beneficiary's birth and address and no benefit (which
+    ' S-2410 carries); the row is marked exported.
+    <Fact>
+    Public Sub S2400_Exportacao()
+        Dim sPasta As String = fPastaXML()
+        Dim f As MDIPrevSocial = fMdi()
+        Dim oDoc As XmlDocument
+        Executa(fBeneficiario("S-2400", "21", "ID1240001"))
+        Mensagens.Clear()
+        NaTela(Sub()
+                   Dim o As f77ESOS2400BeneficiarioEntPubl = fAbre2400(f, 0, "21/05/2024 - 10:00:00")
+                   Try
+                       o.cmdExportacao.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Contains(Mensagens, Function(m) m.EndsWith("Arquivos XML gerados com sucesso em " & sPasta & " "))
+        oDoc = fXML(sPasta & "S2400_ID1240001.xml", "evtCdBenPrRP")
+        Assert.Equal(Cpf1, No(oDoc, "//e:ideBenef/e:cpfBenef"))
+        Assert.Equal("ANTONIO APOSENTADO", No(oDoc, "//e:ideBenef/e:nmBenefic"))
+        Assert.Equal("1950-04-12", No(oDoc, "//e:dadosNasc/e:dtNascto"))
+        Assert.Equal("RUA A", No(oDoc, "//e:endereco/e:brasil/e:dscLograd"))
+        Assert.Null(No(oDoc, "//e:infoBeneficio"))
+        Assert.Equal("S", Valor("SELECT Exportado FROM ESO_CAD_BENEFICIARIO WHERE idEvento = 'ID1240001'"))
+    End Sub
+
+    ' S-2405 exported from the screen (option S-2405): the pensioner's new register with the date of
+    ' the change, her address and the dependant of the same generation.
+    <Fact>
+    Public Sub S2405_Exportacao()
+        Dim sPasta As String = fPastaXML()
+        Dim f As MDIPrevSocial = fMdi()
+        Dim oDoc As XmlDocument
+        Executa(fBeneficiario("S-2405", "22", "ID1240502"))
+        Mensagens.Clear()
+        NaTela(Sub()
+                   Dim o As f77ESOS2400BeneficiarioEntPubl = fAbre2400(f, 1, "22/05/2024 - 10:00:00")
+                   Try
+                       o.cmdExportacao.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Contains(Mensagens, Function(m) m.EndsWith("Arquivos XML gerados com sucesso em " & sPasta & " "))
+        oDoc = fXML(sPasta & "S2405_ID1240502.xml", "evtCdBenefAlt")
+        Assert.Equal(Cpf2, No(oDoc, "//e:ideBenef/e:cpfBenef"))
+        Assert.Equal("2024-05-22", No(oDoc, "//e:alteracao/e:dtAlteracao"))
+        Assert.Equal("BEATRIZ PENSIONISTA", No(oDoc, "//e:dadosBenef/e:nmBenefic"))
+        Assert.Equal("20010000", No(oDoc, "//e:dadosBenef/e:endereco/e:brasil/e:cep"))
+        Assert.Equal("CAIO FILHO", No(oDoc, "//e:dadosBenef/e:dependente/e:nmDep"))
+    End Sub
+
+    ' An S-2400 edited on the screen: the row clicked in the grid, Editar, the return receipt typed,
+    ' Salvar.
+    <Fact>
+    Public Sub S2400_Edicao()
+        Dim f As MDIPrevSocial = fMdi()
+        Executa(fBeneficiario("S-2400", "23", "ID1240003"))
+        NaTela(Sub()
+                   Dim o As f77ESOS2400BeneficiarioEntPubl = fAbre2400(f, 0, "23/05/2024 - 10:00:00")
+                   Try
+                       ClicaLinha(o.GridHeader, 1)
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.txcampo(4).Text = "1.2.0000000000000000023"
+                       Clica(o.CRTBAR1, "SALVA")
+                   Finally
+                       If Not o.IsDisposed Then o.Close()
+                   End Try
+               End Sub)
+        Assert.Equal("1.2.0000000000000000023", Valor("SELECT nrReciboRetorno FROM ESO_CAD_BENEFICIARIO WHERE idEvento = 'ID1240003'"))
+    End Sub
+
+    ' A whole S-2400 generation deleted from the screen: the generation chosen in the list,
+    ' Excluir, confirmed.
+    <Fact>
+    Public Sub S2400_Exclusao()
+        Dim f As MDIPrevSocial = fMdi()
+        Executa(fBeneficiario("S-2400", "24", "ID1240004"))
+        Mensagens.Clear()
+        NaTela(Sub()
+                   Dim o As f77ESOS2400BeneficiarioEntPubl = fAbre2400(f, 0, "24/05/2024 - 10:00:00")
+                   Try
+                       Clica(o.CRTBAR1, "EXCLUI")
+                   Finally
+                       If Not o.IsDisposed Then o.Close()
+                   End Try
+               End Sub)
+        Assert.Contains(Mensagens, Function(m) m.Contains("exclusão de toda geração Data: 24/05/2024"))
+        Assert.Null(Valor("SELECT idEvento FROM ESO_CAD_BENEFICIARIO WHERE DataGeracao = '2024-05-24'"))
+    End Sub
+
+    ' The S-3000 of an S-2400 accepted by the eSocial: exclusion mode, all rows with a receipt
+    ' marked, the exclusion generated; the S-2400 is marked E.
+    <Fact>
+    Public Sub S2400_ExclusaoDeEventoS3000()
+        Dim f As MDIPrevSocial = fMdi()
+        Executa(fBeneficiario("S-2400", "25", "ID1240005"))
+        Executa("UPDATE ESO_CAD_BENEFICIARIO SET Exportado = 'S', nrReciboRetorno = '1.2.0000000000000000025' WHERE idEvento = 'ID1240005'",
+                "DELETE FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000000025'")
+        Mensagens.Clear()
+        NaTela(Sub()
+                   Dim o As f77ESOS2400BeneficiarioEntPubl = fAbre2400(f, 0, "25/05/2024 - 10:00:00")
+                   Try
+                       ClicaLinha(o.GridHeader, 1)
+                       o.cmdExcluiEvento.PerformClick()
+                       o.cmdSelecionaTodos.PerformClick()
+                       o.cmdGeraExclEvento.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Equal("S-2400|" & Cpf1, Valor("SELECT CONCAT_WS('|', Evento, cpfTrab) FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000000025'"))
+        Assert.Equal("E", Valor("SELECT Exportado FROM ESO_CAD_BENEFICIARIO WHERE idEvento = 'ID1240005'"))
+        Assert.Contains(Mensagens, Function(m) m.Contains("Foi gerado o evento de exclusão"))
+    End Sub
+
+    ' The dependants of an S-2405 from the screen's button: the dependant clicked in the dialog,
+    ' Editar, the name changed, Salvar.
+    <Fact>
+    Public Sub S2405_DependenteEditado()
+        Dim f As MDIPrevSocial = fMdi()
+        Executa(fBeneficiario("S-2405", "26", "ID1240506"))
+        NaTela(Sub()
+                   Dim o As f77ESOS2400BeneficiarioEntPubl = fAbre2400(f, 1, "26/05/2024 - 10:00:00")
+                   Try
+                       ClicaLinha(o.GridHeader, 1)
+                       NoDialogo(Of f77ESOS2400BenefEntPublDep)(o, Sub(d)
+                           Assert.Equal("CAIO FILHO", d.grCot.TextMatrix(1, 2))
+                           ClicaLinha(d.grCot, 1)
+                           Clica(d.CRTBAR1, "EDITA")
+                           d.txCampo(1).Text = "CAIO DE SOUZA FILHO"
+                           Clica(d.CRTBAR1, "SALVA")
+                           Clica(d.CRTBAR1, "SAI")
+                       End Sub)
+                       o.cmdDependentes.PerformClick()
+                       Falhou()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Equal("CAIO DE SOUZA FILHO", Valor("SELECT nomeDep FROM ESO_CAD_BENEFICIARIO_DEP WHERE DataGeracao = '2024-05-26'"))
+    End Sub
+
     ' Chooses the person of registration pMatricula in a screen's selector, as typing the number and
     ' Enter does.
     Private Shared Sub EscolhePessoa(ByVal oSeletor As CRSelMat80.CRMATR, ByVal pMatricula As String)
         Dim txMatricula As TextBox = oSeletor.Controls(0).Controls.OfType(Of TextBox)().Single()
         txMatricula.Text = pMatricula
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(txMatricula, New Object() {New KeyEventArgs(Keys.Enter)})
+    End Sub
+
+    ' An S-2400 or S-2405 row of the servant (the pensioner for S-2405, with her dependant) in a
+    ' generation of May 2024 made on the day pDia at 10:00:00.
+    Private Shared Function fBeneficiario(ByVal pEvento As String, ByVal pDia As String, ByVal pId As String) As String()
+        Dim sChave As String = If(pEvento = "S-2400", "94001", "94002")
+        Return New String() {
+            "DELETE FROM ESO_CAD_BENEFICIARIO WHERE DataGeracao = '2024-05-" & pDia & "'",
+            "DELETE FROM ESO_CAD_BENEFICIARIO_DEP WHERE DataGeracao = '2024-05-" & pDia & "'",
+            "INSERT INTO ESO_CAD_BENEFICIARIO (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, cpfTrab, CodPessoa, chvIdentificacao, matricula, DtGeracao, IndExportacao, Evento, idEvento, " &
+                "indRetificacao, tpAmb, procEmi, verProc, tpInscricao, nrInscricao, nomeTrab, dtAlteracao, sexo, racaCor, estadoCivil, incFisMen, dtNascto, paisNascto, paisNacionalidade, " &
+                "tpLogradouroEndBR, descLogradouroEndBR, nrLogradouroEndBR, cepEndBR, codMunicipioEndBR, ufEndBR) VALUES ('2024-05-" & pDia & "', '10:00:00', '0001', 1, '" &
+                If(pEvento = "S-2400", Cpf1, Cpf2) & "', " & sChave & ", '" & sChave & "', '" & sChave & "', '2024-05-" & pDia & "', 'S', '" & pEvento & "', '" & pId & "', 1, 2, 1, '8.0', 1, '11222333', '" &
+                If(pEvento = "S-2400", "ANTONIO APOSENTADO', '2024-05-" & pDia & "', 'M", "BEATRIZ PENSIONISTA', '2024-05-" & pDia & "', 'F") & "', 1, 2, 'N', '1950-04-12', '105', '105', 'R', 'RUA A', '10', '20010000', '3304557', 'RJ')",
+            "INSERT INTO ESO_CAD_BENEFICIARIO_DEP (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, NroDependente, tpDep, nomeDep, dtNascto, cpfDep, sexoDep, depIRRF, incFisMen) VALUES " &
+                "('2024-05-" & pDia & "', '10:00:00', '0001', 1, '" & sChave & "', 1, '03', 'CAIO FILHO', '2010-01-15', '94003000340', 'M', 'S', 'N')"}
+    End Function
+
+    ' The beneficiaries' screen from the menu, on the event of option pOpcao (0 S-2400, 1 S-2405)
+    ' of May 2024, with the generation pGeracao ("dd/mm/yyyy - hh:mm:ss") chosen in the list.
+    Private Shared Function fAbre2400(ByVal f As MDIPrevSocial, ByVal pOpcao As Short, ByVal pGeracao As String) As f77ESOS2400BeneficiarioEntPubl
+        Dim o As f77ESOS2400BeneficiarioEntPubl
+        f.mnueSocBnfPrev_000.PerformClick()
+        o = Aberta(Of f77ESOS2400BeneficiarioEntPubl)()
+        o.opAlter(pOpcao).Value = True
+        o.txeCompet.Text = "202405"
+        o.lstLista.ListIndex = Enumerable.Range(0, o.lstLista.ListCount).First(Function(i) o.lstLista.List(i).StartsWith(pGeracao))
+        Return o
+    End Function
+
+    ' A new folder for the XML files as company parameter 4, and the test certificate, as the
+    ' company choice loads them.
+    Private Function fPastaXML() As String
+        Dim sPasta As String = Path.Combine(Path.GetTempPath(), "dranerio-xml-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(sPasta)
+        Mdi()
+        Executa("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 4",
+                "INSERT INTO ESO_PARAMETRO_EMPRESA (EmpCodEmpresa, EmpNroSequencial, EmpConteudoParam) VALUES ('0001', 4, '" & sPasta & "')")
+        NaTela(Sub()
+                   CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = sPasta
+                   CR77LibWS_eSocial.vSerialCertificado = ""
+                   CR77LibWS_eSocial.vCaminhoCertificado = Environment.GetEnvironmentVariable("DRANERIO_CERTIFICADO")
+               End Sub)
+        Return sPasta
+    End Function
+
+    ' A signed event file, its signature checked; its elements are read with the prefix "e".
+    Private Function fXML(ByVal pArquivo As String, ByVal pEvento As String) As XmlDocument
+        Dim oDoc As New XmlDocument
+        Dim oAssinatura As Security.Cryptography.Xml.SignedXml
+        oDoc.PreserveWhitespace = True
+        oDoc.Load(pArquivo)
+        Assert.Equal("http://www.esocial.gov.br/schema/evt/" & pEvento & "/v_S_01_02_00", oDoc.DocumentElement.NamespaceURI)
+        oAssinatura = New Security.Cryptography.Xml.SignedXml(oDoc)
+        oAssinatura.LoadXml(CType(oDoc.GetElementsByTagName("Signature", Security.Cryptography.Xml.SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
+        Assert.True(oAssinatura.CheckSignature(New Security.Cryptography.X509Certificates.X509Certificate2(Environment.GetEnvironmentVariable("DRANERIO_CERTIFICADO"), ""), True))
+        Return oDoc
+    End Function
+
+    ' The text of the element at pCaminho (prefix "e" for the event's namespace), or Nothing.
+    Private Function No(ByVal oDoc As XmlDocument, ByVal pCaminho As String) As String
+        Dim oNs As New XmlNamespaceManager(oDoc.NameTable)
+        oNs.AddNamespace("e", oDoc.DocumentElement.NamespaceURI)
+        Dim oNo As XmlNode = oDoc.SelectSingleNode(pCaminho, oNs)
+        Return If(oNo Is Nothing, Nothing, oNo.InnerText)
+    End Function
+
+    Private Shared mFalha As Exception
+
+    ' Runs pAcao on the modal dialog that the next click opens: posted to the screen's thread, it
+    ' runs once the dialog is up. A failure is kept for Falhou and closes the dialog.
+    Private Shared Sub NoDialogo(Of T As Form)(ByVal oTela As Form, ByVal pAcao As Action(Of T))
+        mFalha = Nothing
+        oTela.BeginInvoke(New Action(Sub()
+                                         Dim d As T = Aberta(Of T)()
+                                         Try
+                                             pAcao(d)
+                                         Catch ex As Exception
+                                             mFalha = ex
+                                             If Not d.IsDisposed Then d.DialogResult = DialogResult.Cancel
+                                         End Try
+                                     End Sub))
+    End Sub
+
+    Private Shared Sub Falhou()
+        If mFalha IsNot Nothing Then Throw New Exception("No diálogo: " & mFalha.Message, mFalha)
+    End Sub
+
+    ' Clicks a grid row as a user does: the row becomes current and the grid raises Click.
+    Private Shared Sub ClicaLinha(ByVal oGrade As VBLibrary.VB6MSFlexGrid, ByVal iLinha As Integer)
+        oGrade.Row = iLinha
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oGrade, New Object() {EventArgs.Empty})
     End Sub
 
     Private Shared Function Aberta(Of T As Form)() As T
