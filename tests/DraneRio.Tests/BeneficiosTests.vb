@@ -31,7 +31,9 @@ Public Class BeneficiosTests
             "('0001', 94001, 'ANTONIO APOSENTADO', 1, 9401, 0, '1'), ('0001', 94002, 'BEATRIZ PENSIONISTA', 1, 9402, 0, '1')",
         "INSERT INTO PESSOA_PESS (pesCodPessoa, pesNomeExtenso, pesNroFilial, pesTipoPessoa) VALUES (94003, 'CARLOS SERVIDOR', 1, 'BP')",
         "INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito) VALUES (94003, '94003000340')",
-        "INSERT INTO MATRICULA_EXTERNA (mteCodEmpresa, mteCodPessoa, mteNomeExtenso, mteNroFilial, mteNroMatrExterno, mteCandidato, mteUltSituacao) VALUES ('0001', 94003, 'CARLOS SERVIDOR', 1, 9403, 0, '1')",
+        "INSERT INTO MATRICULA_EXTERNA (mteCodEmpresa, mteCodPessoa, mteNomeExtenso, mteNroFilial, mteNroMatrExterno, mteCandidato, mteUltSituacao) VALUES " &
+            "('0001', 94003, 'CARLOS SERVIDOR', 1, 9403, 0, '1'), ('0001', 94004, 'DORA PENSIONISTA', 1, 9404, 0, '1')",
+        "INSERT INTO PESSOA_PESS (pesCodPessoa, pesNomeExtenso, pesNroFilial, pesTipoPessoa) VALUES (94004, 'DORA PENSIONISTA', 1, 'BP')",
         "INSERT INTO CAD_BENEF_PREVIDENCIA (cbpCodPessoa, cbpNroSeqlBenef, cbpTipoBenef, cbpNroBenef, cbpDataInicio, cbpVlrBenef, cbpTpPlanRP, cbpIndDecJud, cbpTpPenMorte) VALUES " &
             "(94001, 1, '0101', '5550001', '2024-05-02', 5200.00, 1, 0, 0)",
         "INSERT INTO CAD_BENEF_PREVIDENCIA (cbpCodPessoa, cbpNroSeqlBenef, cbpTipoBenef, cbpNroBenef, cbpDataInicio, cbpVlrBenef, cbpTpPlanRP, cbpIndDecJud, cbpTpPenMorte, " &
@@ -96,6 +98,81 @@ Public Class BeneficiosTests
                End Sub)
         Assert.Equal("0101|1122334455|2024-03-01|4250.7500|1", Valor("SELECT CONCAT_WS('|', cbpTipoBenef, cbpNroBenef, cbpDataInicio, cbpVlrBenef, cbpTpPlanRP) FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 94003 AND cbpNroSeqlBenef = 1"))
         Assert.Empty(Mensagens)
+    End Sub
+
+    ' A benefit opened from the tree (the screen opens it for editing), ended on 31/05/2024 by death
+    ' and saved: the end is stored, the rest of the benefit stays.
+    <Fact>
+    Public Sub CadastroDeBeneficio_Altera()
+        Dim f As MDIPrevSocial = fMdi()
+        Executa("DELETE FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 94004 AND cbpNroSeqlBenef = 1",
+                "INSERT INTO CAD_BENEF_PREVIDENCIA (cbpCodPessoa, cbpNroSeqlBenef, cbpTipoBenef, cbpNroBenef, cbpDataInicio, cbpVlrBenef, cbpTpPlanRP, cbpIndDecJud, cbpTpPenMorte, cbpPenMorteCpfInst) VALUES " &
+                    "(94004, 1, '0601', '7770001', '2022-02-01', 2100.00, 2, 1, 2, '52998224725')")
+        Mensagens.Clear()
+        NaTela(Sub()
+                   f.mnuCadOpc_004.PerformClick()
+                   Dim o As f77CadBenefPrevid = Aberta(Of f77CadBenefPrevid)()
+                   Try
+                       ClicaNo(o.LWMatr, "P94004@1")
+                       Assert.Equal("7770001", o.txNroBenef.Text)
+                       o.txeDataFim.Text = "31/05/2024"
+                       o.txMotivoFim.Text = "01"
+                       Clica(o.CRTBAR1, "SALVA")
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Equal("2024-05-31|01|0601|2100.0000|2|1|2|52998224725", Valor("SELECT CONCAT_WS('|', cbpDataFim, cbpMotivoFim, cbpTipoBenef, cbpVlrBenef, cbpTpPlanRP, cbpIndDecJud, cbpTpPenMorte, cbpPenMorteCpfInst) " &
+                                                                             "FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 94004 AND cbpNroSeqlBenef = 1"))
+        Assert.Empty(Mensagens)
+    End Sub
+
+    ' A benefit opened from the tree and deleted, confirmed.
+    <Fact>
+    Public Sub CadastroDeBeneficio_Exclui()
+        Dim f As MDIPrevSocial = fMdi()
+        Executa("DELETE FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 94004 AND cbpNroSeqlBenef = 2",
+                "INSERT INTO CAD_BENEF_PREVIDENCIA (cbpCodPessoa, cbpNroSeqlBenef, cbpTipoBenef, cbpNroBenef, cbpDataInicio) VALUES (94004, 2, '0101', '7770002', '2021-01-01')")
+        Mensagens.Clear()
+        NaTela(Sub()
+                   f.mnuCadOpc_004.PerformClick()
+                   Dim o As f77CadBenefPrevid = Aberta(Of f77CadBenefPrevid)()
+                   Try
+                       ClicaNo(o.LWMatr, "P94004@2")
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Empty(CType(o.LWMatr, TreeView).Nodes.Find("P94004@2", True))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Null(Valor("SELECT cbpNroBenef FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 94004 AND cbpNroSeqlBenef = 2"))
+        Assert.Single(Mensagens)
+    End Sub
+
+    ' A new benefit without its type is refused, and so is one whose end date is no date: nothing
+    ' is saved.
+    <Fact>
+    Public Sub CadastroDeBeneficio_SemTipoOuComDataInvalida_Recusa()
+        Dim f As MDIPrevSocial = fMdi()
+        Mensagens.Clear()
+        NaTela(Sub()
+                   f.mnuCadOpc_004.PerformClick()
+                   Dim o As f77CadBenefPrevid = Aberta(Of f77CadBenefPrevid)()
+                   Try
+                       Clica(o.CRTBAR1, "INCLUI")
+                       EscolhePessoa(o.CRMATR1, "9403")
+                       o.txeDataInicio.Text = "01/04/2024"
+                       o.txNroBenef.Text = "8880001"
+                       Clica(o.CRTBAR1, "SALVA")
+                       o.txTipoBenef.Text = "0101"
+                       o.txeDataFim.Text = "31/02/2024"
+                       Clica(o.CRTBAR1, "SALVA")
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Equal({"Crítica: Informe o tipo de benefício!", "Crítica: Data inválida! Informe uma data válida."}, Mensagens.ToArray())
+        Assert.Null(Valor("SELECT cbpNroBenef FROM CAD_BENEF_PREVIDENCIA WHERE cbpNroBenef = '8880001'"))
     End Sub
 
     ' S-2400 from the menu, on the reference date 20/05/2024 for the two beneficiaries picked in
@@ -275,6 +352,115 @@ Public Class BeneficiosTests
         Assert.Equal("CAIO DE SOUZA FILHO", Valor("SELECT nomeDep FROM ESO_CAD_BENEFICIARIO_DEP WHERE DataGeracao = '2024-05-26'"))
     End Sub
 
+    ' S-2410/S-2416/S-2420 from the menu for May 2024 and the two beneficiaries picked in the
+    ' selector: the servant's benefit began in May (S-2410); the pension, begun before the first
+    ' month of the events (an initial register), was suspended and ended in May (S-2410, S-2416,
+    ' S-2420).
+    <Fact>
+    Public Sub S2410_Geracao()
+        Dim f As MDIPrevSocial = fMdi()
+        Executa("DELETE FROM ESO_S2410_BENEF_PREVID WHERE chvIdentificacao IN ('94001', '94002')",
+                "DELETE FROM ESO_S2416_BENEF_PREVID WHERE chvIdentificacao IN ('94001', '94002')",
+                "DELETE FROM ESO_S2420_BENEF_PREVID WHERE chvIdentificacao IN ('94001', '94002')")
+        Mensagens.Clear()
+        NaTela(Sub()
+                   f.mnueSocBnfPrev_001.PerformClick()
+                   Dim o As f77EsoS2410BeneficiosPrevid = Aberta(Of f77EsoS2410BeneficiosPrevid)()
+                   Try
+                       o.SSTab1.Tab = 1
+                       o.SSTab2.Tab = 3
+                       EscolhePessoa(o.CRMATR1, "9401")
+                       EscolhePessoa(o.CRMATR1, "9402")
+                       o.lstDados(3).Selected(0) = True
+                       o.lstDados(3).Selected(1) = True
+                       o.txeCompetFiltro.Text = "202405"
+                       o.cmdAtualizacao.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Equal("S-2410|" & Cpf1 & "|N|5550001|2024-05-02|0101|5200.0000|1", Valor("SELECT CONCAT_WS('|', Evento, cpfBenef, cadIni, nrBenef, dtBenef, tpBenef, vrBenef, tpPlanRP) FROM ESO_S2410_BENEF_PREVID WHERE chvIdentificacao = '94001'"))
+        Assert.Equal("S|1|52998224725", Valor("SELECT CONCAT_WS('|', cadIni, tpPenMorte, cpfInst) FROM ESO_S2410_BENEF_PREVID WHERE chvIdentificacao = '94002'"))
+        Assert.Equal("S-2416|2024-05-10|S|01|RECADASTRAMENTO", Valor("SELECT CONCAT_WS('|', Evento, dtBenef, indSuspensao, mtvSuspensao, dscSuspensao) FROM ESO_S2416_BENEF_PREVID WHERE chvIdentificacao = '94002'"))
+        Assert.Equal("S-2420|2024-05-25|01", Valor("SELECT CONCAT_WS('|', Evento, dtBenef, mtvTermino) FROM ESO_S2420_BENEF_PREVID WHERE chvIdentificacao = '94002'"))
+        Assert.Null(Valor("SELECT Evento FROM ESO_S2416_BENEF_PREVID WHERE chvIdentificacao = '94001'"))
+    End Sub
+
+    ' The export of each event of the benefits' screen writes that event: the S-2410 of the
+    ' servant, the S-2416 (suspended) and the S-2420 of the pension, each signed.
+    <Fact>
+    Public Sub S2410_S2416_S2420_Exportacao()
+        Dim sPasta As String = fPastaXML()
+        Dim f As MDIPrevSocial = fMdi()
+        Dim oDoc As XmlDocument
+        Executa(fBeneficio("27", "S", ""))
+        Mensagens.Clear()
+        NaTela(Sub()
+                   Dim o As f77EsoS2410BeneficiosPrevid
+                   For iOpcao As Short = 0 To 2
+                       o = fAbre2410(f, iOpcao, "27/05/2024 - 10:00:00")
+                       Try
+                           o.cmdExportacao.PerformClick()
+                       Finally
+                           o.Close()
+                       End Try
+                   Next
+               End Sub)
+        Assert.Equal(3, Mensagens.Where(Function(m) m.EndsWith("Arquivos XML gerados com sucesso em " & sPasta & " ")).Count())
+        oDoc = fXML(sPasta & "S2410_ID2410027.xml", "evtCdBenIn")
+        Assert.Equal(Cpf1, No(oDoc, "//e:beneficiario/e:cpfBenef"))
+        Assert.Equal("2024-05-02", No(oDoc, "//e:infoBenInicio/e:dtIniBeneficio"))
+        Assert.Equal("0101", No(oDoc, "//e:dadosBeneficio/e:tpBeneficio"))
+        Assert.Equal("5200.00", No(oDoc, "//e:dadosBeneficio/e:vrBeneficio"))
+        Assert.Null(No(oDoc, "//e:dadosBeneficio/e:infoPenMorte"))
+        oDoc = fXML(sPasta & "S2416_ID2416027.xml", "evtCdBenAlt")
+        Assert.Equal("5550002", No(oDoc, "//e:ideBeneficio/e:nrBeneficio"))
+        Assert.Equal("01", No(oDoc, "//e:suspensao/e:mtvSuspensao"))
+        oDoc = fXML(sPasta & "S2420_ID2420027.xml", "evtCdBenTerm")
+        Assert.Equal("2024-05-25", No(oDoc, "//e:infoBenTermino/e:dtTermBeneficio"))
+        Assert.Equal("01", No(oDoc, "//e:infoBenTermino/e:mtvTermino"))
+    End Sub
+
+    ' A whole S-2410 generation deleted from the screen, confirmed.
+    <Fact>
+    Public Sub S2410_Exclusao()
+        Dim f As MDIPrevSocial = fMdi()
+        Executa(fBeneficio("28", "S", ""))
+        NaTela(Sub()
+                   Dim o As f77EsoS2410BeneficiosPrevid = fAbre2410(f, 0, "28/05/2024 - 10:00:00")
+                   Try
+                       Clica(o.CRTBAR1, "EXCLUI")
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Null(Valor("SELECT idEvento FROM ESO_S2410_BENEF_PREVID WHERE DataGeracao = '2024-05-28'"))
+        Assert.NotNull(Valor("SELECT idEvento FROM ESO_S2416_BENEF_PREVID WHERE DataGeracao = '2024-05-28'"))
+    End Sub
+
+    ' The S-3000 of an S-2416 accepted by the eSocial, from the benefits' screen.
+    <Fact>
+    Public Sub S2416_ExclusaoDeEventoS3000()
+        Dim f As MDIPrevSocial = fMdi()
+        Executa(fBeneficio("29", "S", "1.2.0000000000000000029"))
+        Executa("DELETE FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000000029'")
+        Mensagens.Clear()
+        NaTela(Sub()
+                   Dim o As f77EsoS2410BeneficiosPrevid = fAbre2410(f, 1, "29/05/2024 - 10:00:00")
+                   Try
+                       ClicaLinha(o.GridHeader, 1)
+                       o.cmdExcluiEvento.PerformClick()
+                       o.cmdSelecionaTodos.PerformClick()
+                       o.cmdGeraExclEvento.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Equal("S-2416|" & Cpf2, Valor("SELECT CONCAT_WS('|', Evento, cpfTrab) FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000000029'"))
+        Assert.Equal("E", Valor("SELECT Exportado FROM ESO_S2416_BENEF_PREVID WHERE idEvento = 'ID2416029'"))
+        Assert.Contains(Mensagens, Function(m) m.Contains("Foi gerado o evento de exclusão"))
+    End Sub
+
     ' Chooses the person of registration pMatricula in a screen's selector, as typing the number and
     ' Enter does.
     Private Shared Sub EscolhePessoa(ByVal oSeletor As CRSelMat80.CRMATR, ByVal pMatricula As String)
@@ -297,6 +483,38 @@ Public Class BeneficiosTests
                 If(pEvento = "S-2400", "ANTONIO APOSENTADO', '2024-05-" & pDia & "', 'M", "BEATRIZ PENSIONISTA', '2024-05-" & pDia & "', 'F") & "', 1, 2, 'N', '1950-04-12', '105', '105', 'R', 'RUA A', '10', '20010000', '3304557', 'RJ')",
             "INSERT INTO ESO_CAD_BENEFICIARIO_DEP (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, NroDependente, tpDep, nomeDep, dtNascto, cpfDep, sexoDep, depIRRF, incFisMen) VALUES " &
                 "('2024-05-" & pDia & "', '10:00:00', '0001', 1, '" & sChave & "', 1, '03', 'CAIO FILHO', '2010-01-15', '94003000340', 'M', 'S', 'N')"}
+    End Function
+
+    ' A generation of May 2024 made on the day pDia at 10:00:00 with one event of each kind: the
+    ' S-2410 of the servant, the S-2416 and the S-2420 of the pension; pExportado and
+    ' pRecibo (the return receipt) on each.
+    Private Shared Function fBeneficio(ByVal pDia As String, ByVal pExportado As String, ByVal pRecibo As String) As String()
+        Dim sComum As String = "DataGeracao, HoraGeracao, CodEmpresa, Competencia, NroFilial, cpfTrab, CodPessoa, chvIdentificacao, matricula, ESTipoCategoria, ESTipoVinculo, IndExportacao, " &
+                               "Exportado, Evento, idEvento, indRetificacao, tpAmb, procEmi, verProc, tpInscricao, nrInscricao, nomeTrab, cpfBenef, nrBenef, dtBenef, tpBenef, nrReciboRetorno"
+        Dim sGeracao As String = "'2024-05-" & pDia & "', '10:00:00', '0001', 202405, 1, "
+        Dim sFim As String = "1, 1, 'S', '" & pExportado & "', "
+        Return New String() {
+            "DELETE FROM ESO_S2410_BENEF_PREVID WHERE DataGeracao = '2024-05-" & pDia & "'",
+            "DELETE FROM ESO_S2416_BENEF_PREVID WHERE DataGeracao = '2024-05-" & pDia & "'",
+            "DELETE FROM ESO_S2420_BENEF_PREVID WHERE DataGeracao = '2024-05-" & pDia & "'",
+            "INSERT INTO ESO_S2410_BENEF_PREVID (" & sComum & ", cadIni, vrBenef, tpPlanRP, indDecJud, tpPenMorte) VALUES (" & sGeracao & "'" & Cpf1 & "', 9401, '94001', '9941', " & sFim &
+                "'S-2410', 'ID2410" & pDia & "', 1, 2, 1, '8.0', 1, '11222333', 'ANTONIO APOSENTADO', '" & Cpf1 & "', '5550001', '2024-05-02', '0101', '" & pRecibo & "', 'N', 5200, 1, 'N', 0)",
+            "INSERT INTO ESO_S2416_BENEF_PREVID (" & sComum & ", tpPlanRP, indDecJud, indSuspensao, tpPenMorte, mtvSuspensao, dscSuspensao) VALUES (" & sGeracao & "'" & Cpf2 & "', 9402, '94002', '9942', " & sFim &
+                "'S-2416', 'ID2416" & pDia & "', 1, 2, 1, '8.0', 1, '11222333', 'BEATRIZ PENSIONISTA', '" & Cpf2 & "', '5550002', '2024-05-10', '0601', '" & pRecibo & "', 1, 'N', 'S', 1, '01', 'RECADASTRAMENTO')",
+            "INSERT INTO ESO_S2420_BENEF_PREVID (" & sComum & ", mtvTermino) VALUES (" & sGeracao & "'" & Cpf2 & "', 9402, '94002', '9942', " & sFim &
+                "'S-2420', 'ID2420" & pDia & "', 1, 2, 1, '8.0', 1, '11222333', 'BEATRIZ PENSIONISTA', '" & Cpf2 & "', '5550002', '2024-05-25', '0601', '" & pRecibo & "', '01')"}
+    End Function
+
+    ' The benefits' screen from the menu, on the event of option pOpcao (0 S-2410, 1 S-2416, 2
+    ' S-2420) of May 2024, with the generation pGeracao ("dd/mm/yyyy - hh:mm:ss") chosen in the list.
+    Private Shared Function fAbre2410(ByVal f As MDIPrevSocial, ByVal pOpcao As Short, ByVal pGeracao As String) As f77EsoS2410BeneficiosPrevid
+        Dim o As f77EsoS2410BeneficiosPrevid
+        f.mnueSocBnfPrev_001.PerformClick()
+        o = Aberta(Of f77EsoS2410BeneficiosPrevid)()
+        o.txeCompet.Text = "202405"
+        o.opAlter(pOpcao).Value = True
+        o.lstLista.ListIndex = Enumerable.Range(0, o.lstLista.ListCount).First(Function(i) o.lstLista.List(i).StartsWith(pGeracao))
+        Return o
     End Function
 
     ' The beneficiaries' screen from the menu, on the event of option pOpcao (0 S-2400, 1 S-2405)
@@ -347,6 +565,12 @@ Public Class BeneficiosTests
         Dim oNo As XmlNode = oDoc.SelectSingleNode(pCaminho, oNs)
         Return If(oNo Is Nothing, Nothing, oNo.InnerText)
     End Function
+
+    ' Clicks the tree's node of key pChave as a user does.
+    Private Shared Sub ClicaNo(ByVal oArvore As VBLibrary.VB6TreeView, ByVal pChave As String)
+        Dim oNo As TreeNode = CType(oArvore, TreeView).Nodes.Find(pChave, True).Single()
+        GetType(TreeView).GetMethod("OnNodeMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oArvore, New Object() {New TreeNodeMouseClickEventArgs(oNo, MouseButtons.Left, 1, 0, 0)})
+    End Sub
 
     Private Shared mFalha As Exception
 
