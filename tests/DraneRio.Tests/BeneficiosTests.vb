@@ -407,16 +407,16 @@ Public Class BeneficiosTests
                    Next
                End Sub)
         Assert.Equal(3, Mensagens.Where(Function(m) m.EndsWith("Arquivos XML gerados com sucesso em " & sPasta & " ")).Count())
-        oDoc = fXML(sPasta & "S2410_ID2410027.xml", "evtCdBenIn")
+        oDoc = fXML(sPasta & "S2410_ID241027.xml", "evtCdBenIn")
         Assert.Equal(Cpf1, No(oDoc, "//e:beneficiario/e:cpfBenef"))
         Assert.Equal("2024-05-02", No(oDoc, "//e:infoBenInicio/e:dtIniBeneficio"))
         Assert.Equal("0101", No(oDoc, "//e:dadosBeneficio/e:tpBeneficio"))
-        Assert.Equal("5200.00", No(oDoc, "//e:dadosBeneficio/e:vrBeneficio"))
+        Assert.Equal("5200", No(oDoc, "//e:dadosBeneficio/e:vrBeneficio"))
         Assert.Null(No(oDoc, "//e:dadosBeneficio/e:infoPenMorte"))
-        oDoc = fXML(sPasta & "S2416_ID2416027.xml", "evtCdBenAlt")
+        oDoc = fXML(sPasta & "S2416_ID241627.xml", "evtCdBenAlt")
         Assert.Equal("5550002", No(oDoc, "//e:ideBeneficio/e:nrBeneficio"))
         Assert.Equal("01", No(oDoc, "//e:suspensao/e:mtvSuspensao"))
-        oDoc = fXML(sPasta & "S2420_ID2420027.xml", "evtCdBenTerm")
+        oDoc = fXML(sPasta & "S2420_ID242027.xml", "evtCdBenTerm")
         Assert.Equal("2024-05-25", No(oDoc, "//e:infoBenTermino/e:dtTermBeneficio"))
         Assert.Equal("01", No(oDoc, "//e:infoBenTermino/e:mtvTermino"))
     End Sub
@@ -425,7 +425,7 @@ Public Class BeneficiosTests
     <Fact>
     Public Sub S2410_Exclusao()
         Dim f As MDIPrevSocial = fMdi()
-        Executa(fBeneficio("28", "S", ""))
+        Executa(fBeneficio("28", "", ""))
         NaTela(Sub()
                    Dim o As f77EsoS2410BeneficiosPrevid = fAbre2410(f, 0, "28/05/2024 - 10:00:00")
                    Try
@@ -457,7 +457,7 @@ Public Class BeneficiosTests
                    End Try
                End Sub)
         Assert.Equal("S-2416|" & Cpf2, Valor("SELECT CONCAT_WS('|', Evento, cpfTrab) FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000000029'"))
-        Assert.Equal("E", Valor("SELECT Exportado FROM ESO_S2416_BENEF_PREVID WHERE idEvento = 'ID2416029'"))
+        Assert.Equal("E", Valor("SELECT Exportado FROM ESO_S2416_BENEF_PREVID WHERE idEvento = 'ID241629'"))
         Assert.Contains(Mensagens, Function(m) m.Contains("Foi gerado o evento de exclusão"))
     End Sub
 
