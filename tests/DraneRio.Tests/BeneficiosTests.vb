@@ -45,14 +45,13 @@ Public Class BeneficiosTests
             "('TPCEBNPR', '01', 'OBITO')"}
 
     ' What the generations read, set again for each test (other tests change them): the employer's
-    ' S-1000 generated, branch parameters 4 (first month of the events), 20 and 630 (restricted
-    ' production, the session's environment).
+    ' S-1000 generated and branch parameter 4 (first month of the events). The tests' rows are of
+    ' restricted production (tpAmb 2), the session's environment.
     Private Shared ReadOnly aParametros As String() = {
         "DELETE FROM ESO_CTR_GER_EVENTO WHERE cgeCodEmpresa = '0001' AND cgeEvento = 'S-1000'",
         "INSERT INTO ESO_CTR_GER_EVENTO (cgeCodEmpresa, cgeEvento, cgeDataGeracao, cgeAlterado) VALUES ('0001', 'S-1000', '2024-01-10', 0)",
-        "DELETE FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial IN (4, 20, 630)",
-        "INSERT INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES ('0001', 1, 4, 'Início dos eventos', '202401'), " &
-            "('0001', 1, 20, 'Natureza Jurídica', '1031'), ('0001', 1, 630, 'Ambiente', '2')"}
+        "DELETE FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 4",
+        "INSERT INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES ('0001', 1, 4, 'Início dos eventos', '202401')"}
 
     ' The main window with company 0001 open and the beneficiaries entered.
     Private Shared Function fMdi() As MDIPrevSocial
@@ -205,6 +204,46 @@ Public Class BeneficiosTests
         Assert.Equal("S-2405|BEATRIZ PENSIONISTA|F|2024-05-20", Valor("SELECT CONCAT_WS('|', Evento, nomeTrab, sexo, dtAlteracao) FROM ESO_CAD_BENEFICIARIO WHERE chvIdentificacao = '94002' AND Exportado IS NULL"))
         Assert.Equal("03|CAIO FILHO|94003000340|M|S", Valor("SELECT CONCAT_WS('|', tpDep, nomeDep, cpfDep, sexoDep, depIRRF) FROM ESO_CAD_BENEFICIARIO_DEP WHERE chvIdentificacao = '94002'"))
         Assert.Empty(Mensagens)
+    End Sub
+
+    ' A reference date before the first month of the events (branch parameter 4) is refused:
+    ' nothing is generated.
+    <Fact>
+    Public Sub S2400_GeracaoAntesDoInicioDosEventos_Recusa()
+        Dim f As MDIPrevSocial = fMdi()
+        Mensagens.Clear()
+        NaTela(Sub()
+                   f.mnueSocBnfPrev_000.PerformClick()
+                   Dim o As f77ESOS2400BeneficiarioEntPubl = Aberta(Of f77ESOS2400BeneficiarioEntPubl)()
+                   Try
+                       o.SSTab1.Tab = 1
+                       o.txeDataReferencia.Text = "15/12/2023"
+                       o.cmdAtualizacao.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Equal({"Crítica: ATENÇÃO - Eventos de Alteração não podem ser gerados com data inferior a 01/01/2024!"}, Mensagens.ToArray())
+        Assert.Null(Valor("SELECT Evento FROM ESO_CAD_BENEFICIARIO WHERE DtGeracao = '2023-12-15'"))
+    End Sub
+
+    ' The communication panel opens the S-2400 screen on one event (CR_IdEvento; the panel named the
+    ' screen by its old name): the event's generation is listed and its rows shown.
+    <Fact>
+    Public Sub S2400_AbertaPeloPainelNoEvento()
+        fMdi()
+        Executa(fBeneficiario("S-2400", "30", "ID1240030"))
+        NaTela(Sub()
+                   Dim o As f77ESOS2400BeneficiarioEntPubl = Global.DraneRio.My.MyProject.Forms.f77ESOS2400BeneficiarioEntPubl
+                   o.CR_IdEvento = "ID1240030"
+                   o.Show()
+                   Try
+                       Assert.Equal("30/05/2024 - 10:00:00 - 0001", o.lstLista.List(0))
+                       Assert.Equal("ID1240030", o.GridHeader.TextMatrix(1, 20))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
     End Sub
 
     ' S-2400 exported from the screen: the generation chosen in the month's list is written as one
