@@ -1441,6 +1441,1141 @@ CREATE TABLE ESO_EXCLUSAO_EVENTOS (
 
 -- == eSocial periodic events (S-1200 .. S-1299) ==
 
+-- The payroll the periodic events are generated from (read only here). A payroll run is
+-- identified by its competence (yyyyMM), run code (TIPOFOLHA, four digits: "0801", the screens
+-- show "08.01"), start of validity and characteristic; FICHAFINANC_HEADER holds one person in a run, FICHAFINANC_DETALHE its rubrics.
+CREATE TABLE TIPOFOLHA (
+  tflCodEmpresa VARCHAR(15) NOT NULL,
+  tflCodFolha VARCHAR(4) NOT NULL,
+  tflDenominacao VARCHAR(60) NULL,
+  tflTipoFolha SMALLINT NULL,
+  tflESTpRegPrev SMALLINT NULL,
+  tflESTpFolhaESocial SMALLINT NULL,
+  tflFolhaConsolidadora SMALLINT NULL,
+  tflTipoBenPrev VARCHAR(4) NULL,
+  PRIMARY KEY (tflCodEmpresa, tflCodFolha)
+);
+
+CREATE TABLE FICHAFINANC_HEADER (
+  fihCodEmpresa VARCHAR(15) NOT NULL,
+  fihCodPessoa INT NOT NULL,
+  fihDataCompet INT NOT NULL,
+  fihTipoFolha VARCHAR(4) NOT NULL,
+  fihTipoFolhaSecund VARCHAR(4) NOT NULL,
+  fihDtInicVigencia DATE NOT NULL,
+  fihDtFimVigencia DATE NULL,
+  fihCaracFolha SMALLINT NOT NULL,
+  fihNroFilial SMALLINT NULL,
+  fihCodLotacao VARCHAR(17) NULL,
+  fihCodGRPS SMALLINT NULL,
+  fihTipoPessoa VARCHAR(10) NULL,
+  fihNroMatrExterno INT NULL,
+  fihNroRegistro INT NULL,
+  fihNomeExtenso VARCHAR(70) NULL,
+  fihDataPagto DATE NULL,
+  fihHorasDia DECIMAL(7,2) NULL,
+  fihDepIRRF SMALLINT NULL,
+  fihESCodCateg SMALLINT NULL,
+  fihESIndMV SMALLINT NULL,
+  fihESGrauExp SMALLINT NULL,
+  fihESIndSimples SMALLINT NULL,
+  fihDtInicVigenciaOrig DATE NULL,
+  fihDiaInicVigenciaOrig SMALLINT NULL,
+  fihDataCompetOrig INT NULL,
+  fihCodGPSOrig SMALLINT NULL,
+  fihCodLotacaoOrig VARCHAR(17) NULL,
+  fihESCodCategOrig SMALLINT NULL,
+  fihESDtAcordo DATE NULL,
+  fihESTpAcordo SMALLINT NULL,
+  fihESDtEfAcConv DATE NULL,
+  fihESDscAcConv VARCHAR(255) NULL,
+  fihEScompacconv VARCHAR(7) NULL,
+  PRIMARY KEY (fihCodPessoa, fihDataCompet, fihTipoFolha, fihTipoFolhaSecund, fihDtInicVigencia, fihCaracFolha)
+);
+
+CREATE TABLE FICHAFINANC_DETALHE (
+  finCodPessoa INT NOT NULL,
+  finDataCompet INT NOT NULL,
+  finTipoFolha VARCHAR(4) NOT NULL,
+  finTipoFolhaSecund VARCHAR(4) NOT NULL,
+  finDtInicVigencia DATE NOT NULL,
+  finDtFimVigencia DATE NULL,
+  finCaracFolha SMALLINT NOT NULL,
+  finCodigoRubrica SMALLINT NOT NULL,
+  finValorReferencia DECIMAL(15,4) NULL,
+  finValorMonetario DECIMAL(15,2) NULL,
+  PRIMARY KEY (finCodPessoa, finDataCompet, finTipoFolha, finTipoFolhaSecund, finDtInicVigencia, finCaracFolha, finCodigoRubrica)
+);
+
+-- Health-plan details of a run: one row an operator (finCodFornecedor) and a dependant
+-- (finNroDependente 0 is the holder).
+CREATE TABLE FICHAFINANC_DETALHE_BENEF (
+  finCodPessoa INT NOT NULL,
+  finDataCompet INT NOT NULL,
+  finTipoFolha VARCHAR(4) NOT NULL,
+  finTipoFolhaSecund VARCHAR(4) NOT NULL,
+  finDtInicVigencia DATE NOT NULL,
+  finCaracFolha SMALLINT NOT NULL,
+  finCodFornecedor SMALLINT NOT NULL,
+  finNroDependente SMALLINT NOT NULL,
+  finValorMonetario DECIMAL(15,2) NULL,
+  finVlrCoParticipacao DECIMAL(15,2) NULL,
+  PRIMARY KEY (finCodPessoa, finDataCompet, finTipoFolha, finTipoFolhaSecund, finDtInicVigencia, finCaracFolha, finCodFornecedor, finNroDependente)
+);
+
+-- The run's rubrics apportioned by branch and lotação (branch parameter 650 other than 1).
+CREATE TABLE RATEIO_LOTAC (
+  rtlCodEmpresa VARCHAR(15) NOT NULL,
+  rtlCodPessoa INT NOT NULL,
+  rtlNroFilial SMALLINT NOT NULL,
+  rtlCodLotacao VARCHAR(17) NOT NULL,
+  rtlDataCompet INT NOT NULL,
+  rtlTipoFolha VARCHAR(4) NOT NULL,
+  rtlTipoFolhaSecund VARCHAR(4) NOT NULL,
+  rtlDtInicVigencia DATE NOT NULL,
+  rtlDtFimVigencia DATE NULL,
+  rtlCaracFolha SMALLINT NOT NULL,
+  rtlCodigoRubrica SMALLINT NOT NULL,
+  rtlValorReferencia DECIMAL(15,4) NULL,
+  rtlValorMonetario DECIMAL(15,2) NULL,
+  PRIMARY KEY (rtlCodPessoa, rtlNroFilial, rtlCodLotacao, rtlDataCompet, rtlTipoFolha, rtlTipoFolhaSecund, rtlDtInicVigencia, rtlCaracFolha, rtlCodigoRubrica)
+);
+
+-- The GPS of a branch and lotação (apportionment method 1, module option 6/8).
+CREATE TABLE GPS_MAPA (
+  CodEmpresa VARCHAR(15) NOT NULL,
+  NroFilial SMALLINT NOT NULL,
+  CodLotacao VARCHAR(17) NOT NULL,
+  CodGps SMALLINT NULL,
+  PRIMARY KEY (CodEmpresa, NroFilial, CodLotacao)
+);
+
+-- Rubric groups and subgroups (the other bonds' amounts, option 6/33).
+CREATE TABLE GRUPAMENTO_RUBRICA (
+  grrCodGrupo INT NOT NULL,
+  grrCodSubGrupo INT NOT NULL,
+  grrCodigoRubrica SMALLINT NOT NULL,
+  grrFatorMultipl DECIMAL(9,4) NULL,
+  grrFatorDivisao DECIMAL(9,4) NULL,
+  PRIMARY KEY (grrCodGrupo, grrCodSubGrupo, grrCodigoRubrica)
+);
+
+-- The lotações of the payroll (filter tab of the event screens).
+CREATE TABLE LOTACAO (
+  lotCodEmpresa VARCHAR(15) NOT NULL,
+  lotCodLotacao VARCHAR(17) NOT NULL,
+  lotDenominacao VARCHAR(60) NULL,
+  lotHabilitado SMALLINT NULL,
+  PRIMARY KEY (lotCodEmpresa, lotCodLotacao)
+);
+
+-- Health-plan operators and the company that holds them for another (EMPRESA_DESCRITOR).
+CREATE TABLE PRESTADOR_BENEFICIO (
+  prsCodEmpresa VARCHAR(15) NOT NULL,
+  prsCodPrestador SMALLINT NOT NULL,
+  prsCGCCompleto VARCHAR(14) NULL,
+  prsRegistroANS VARCHAR(6) NULL,
+  PRIMARY KEY (prsCodEmpresa, prsCodPrestador)
+);
+
+CREATE TABLE EMPRESA_DESCRITOR (
+  dcrCodEmpresa VARCHAR(15) NOT NULL PRIMARY KEY,
+  dcrCodEmpPrest VARCHAR(15) NULL
+);
+
+-- The cargos of a company and their CBO (oModObj.CR_f76GetCodCBO: the CBO of infoComplCont).
+CREATE TABLE CES_CARGO (
+  CodEmpresa VARCHAR(15) NOT NULL,
+  CodCargo VARCHAR(10) NOT NULL,
+  Denominacao VARCHAR(60) NULL,
+  Sigla VARCHAR(20) NULL,
+  CodCBO VARCHAR(6) NULL,
+  PRIMARY KEY (CodEmpresa, CodCargo)
+);
+
+-- The company's judicial and administrative processes (oModObj.CR_f77GetCodSuspProcesso: the
+-- suspension code of a worker's process).
+CREATE TABLE ESO_PROCESSO_ESOCIAL (
+  eprCodEmpresa VARCHAR(15) NOT NULL,
+  eprNrProcesso VARCHAR(21) NOT NULL,
+  eprTpProcesso SMALLINT NULL,
+  eprCodSusp VARCHAR(14) NULL,
+  PRIMARY KEY (eprCodEmpresa, eprNrProcesso)
+);
+
+-- Intermittent calls of a worker (codConv of S-1200, days of CR_f77NroDiasTrabInterm).
+CREATE TABLE RGL_HIST_CONV_INTERM (
+  hciCodPessoa INT NOT NULL,
+  hciCodConv VARCHAR(30) NOT NULL,
+  hciDataInicial DATE NULL,
+  hciDataFinal DATE NULL,
+  PRIMARY KEY (hciCodPessoa, hciCodConv)
+);
+
+-- The staging tables of the periodic events: one generation (DataGeracao, HoraGeracao) of a
+-- company and competence, a header row a worker and the child rows of its payments. The columns
+-- are those the o77 classes write and the XML writers read; keys are plain indexes, as empty key
+-- texts are written as NULL.
+-- ESO_S1200_REMUN (o77EsoS1200Rem).
+CREATE TABLE ESO_S1200_REMUN (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  nisTrab VARCHAR(11) NULL,
+  CodPessoa INT NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nomeTrab VARCHAR(70) NULL,
+  infQtdDiasTrabInterm SMALLINT NULL,
+  indMV SMALLINT NULL,
+  infComplNmTrab VARCHAR(70) NULL,
+  infComplDtNascto DATE NULL,
+  infComplCodCBO VARCHAR(6) NULL,
+  infComplNatAtividade SMALLINT NULL,
+  infComplQtdDiasTrab SMALLINT NULL,
+  tpInscAnt SMALLINT NULL,
+  cnpjEmpregAnt VARCHAR(14) NULL,
+  matricAnt VARCHAR(30) NULL,
+  dtAdm DATE NULL,
+  obsInfoCompl VARCHAR(255) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  UltEvtCompet SMALLINT NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_PROC_JUDICIAL (o77EsoS1200RemPJ).
+CREATE TABLE ESO_S1200_REMUN_PROC_JUDICIAL (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ProcJudTpTrib SMALLINT NULL,
+  ProcJudNrProcJud VARCHAR(21) NULL,
+  ProcJudCodSusp VARCHAR(14) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_OUTR_REM_MV (o77EsoS1200RemMV).
+CREATE TABLE ESO_S1200_REMUN_OUTR_REM_MV (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  OutrRemTpInsc SMALLINT NULL,
+  OutrRemNrInsc VARCHAR(15) NULL,
+  codCateg VARCHAR(3) NULL,
+  OutrRemVlrRemunOE DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC (o77EsoS1200RemRec).
+CREATE TABLE ESO_S1200_REMUN_REC (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  matrESocial VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  codCateg VARCHAR(3) NULL,
+  dtPgto DATE NULL,
+  vrRec DECIMAL(15,4) NULL,
+  infComplCodCBO VARCHAR(6) NULL,
+  infComplNatAtividade SMALLINT NULL,
+  infComplQtdDiasTrab SMALLINT NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC_PA (o77EsoS1200RemRecPAnt).
+CREATE TABLE ESO_S1200_REMUN_REC_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  MatrESocial VARCHAR(30) NULL,
+  codCateg VARCHAR(3) NULL,
+  dtAcConv DATE NULL,
+  tpAcConv VARCHAR(1) NULL,
+  compAcConv VARCHAR(7) NULL,
+  DtEfAcConv DATE NULL,
+  dsc VARCHAR(255) NULL,
+  remunSuc VARCHAR(1) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC_PLSAUOP (o77EsoS1200RemRecPlSauOp).
+CREATE TABLE ESO_S1200_REMUN_REC_PLSAUOP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideEstabLotCodLotacao VARCHAR(60) NULL,
+  cnpjOper VARCHAR(14) NULL,
+  regANS VARCHAR(6) NULL,
+  vrPgTit DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC_PLSAUOPDP (o77EsoS1200RemRecPlSauOpDep).
+CREATE TABLE ESO_S1200_REMUN_REC_PLSAUOPDP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideEstabLotCodLotacao VARCHAR(60) NULL,
+  cnpjOper VARCHAR(14) NULL,
+  NroSeq SMALLINT NULL,
+  tpDep VARCHAR(2) NULL,
+  cpfDep VARCHAR(11) NULL,
+  nmDep VARCHAR(70) NULL,
+  dtNasctoDep DATE NULL,
+  vlrPgDep DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS (o77EsoS1202Rem).
+CREATE TABLE ESO_S1202_RMRPPS (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  nisTrab VARCHAR(11) NULL,
+  CodPessoa INT NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nomeTrab VARCHAR(70) NULL,
+  qtdDepFP SMALLINT NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS_PROC_JUDICIAL (o77EsoS1202RemPJ).
+CREATE TABLE ESO_S1202_RMRPPS_PROC_JUDICIAL (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ProcJudTpTrib SMALLINT NULL,
+  ProcJudNrProcJud VARCHAR(21) NULL,
+  ProcJudCodSusp VARCHAR(14) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS_REC (o77EsoS1202RemRec).
+CREATE TABLE ESO_S1202_RMRPPS_REC (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  matrESocial VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  codCateg VARCHAR(3) NULL,
+  dtPgto DATE NULL,
+  vrRec DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS_REC_ITENS (o77EsoS1202RemRecIt).
+CREATE TABLE ESO_S1202_RMRPPS_REC_ITENS (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS_REC_PA (o77EsoS1202RemRecPAnt).
+CREATE TABLE ESO_S1202_RMRPPS_REC_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  MatrESocial VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  codCateg VARCHAR(3) NULL,
+  dtPgto DATE NULL,
+  vrRec DECIMAL(15,4) NULL,
+  dtLei DATE NULL,
+  tpAcConv VARCHAR(1) NULL,
+  compAcConv VARCHAR(7) NULL,
+  dtEfLei DATE NULL,
+  NrLei VARCHAR(255) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1202_RMRPPS_REC_ITENS_PA (o77EsoS1202RemRecItPAnt).
+CREATE TABLE ESO_S1202_RMRPPS_REC_ITENS_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  perRef VARCHAR(7) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV (o77EsoS1207BnPrv).
+CREATE TABLE ESO_S1207_BEN_PREV (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  nisTrab VARCHAR(11) NULL,
+  CodPessoa INT NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nomeTrab VARCHAR(70) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV_PROC_JUDICIAL (o77EsoS1207BnPrvPJ).
+CREATE TABLE ESO_S1207_BEN_PREV_PROC_JUDICIAL (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ProcJudTpTrib SMALLINT NULL,
+  ProcJudNrProcJud VARCHAR(21) NULL,
+  ProcJudCodSusp VARCHAR(14) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV_REC (o77EsoS1207BnPrvRec).
+CREATE TABLE ESO_S1207_BEN_PREV_REC (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  MatrESocial VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  tpBenef VARCHAR(2) NULL,
+  nrBenef VARCHAR(20) NULL,
+  dtPgto DATE NULL,
+  vrRec DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV_REC_ITENS (o77EsoS1207BnPrvRecI).
+CREATE TABLE ESO_S1207_BEN_PREV_REC_ITENS (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV_REC_ITENS_PA (o77EsoS1207BnPrvRecItPAnt).
+CREATE TABLE ESO_S1207_BEN_PREV_REC_ITENS_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  perRef VARCHAR(7) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1210_PAGTO_REND_TRAB (o77EsoS1210RendTrab).
+CREATE TABLE ESO_S1210_PAGTO_REND_TRAB (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  nisTrab VARCHAR(11) NULL,
+  CodPessoa INT NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nomeTrab VARCHAR(70) NULL,
+  VrDedDep DECIMAL(15,4) NULL,
+  NrEvento SMALLINT NULL,
+  MatrHumanus VARCHAR(30) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1210_PAGTO_REND_TRAB_PAGI (o77EsoS1210RendTrabPagI).
+CREATE TABLE ESO_S1210_PAGTO_REND_TRAB_PAGI (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  chvSegmento VARCHAR(120) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1210_PAGTO_REND_TRAB_PAGP (o77EsoS1210RendTrabPagP).
+CREATE TABLE ESO_S1210_PAGTO_REND_TRAB_PAGP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  chvSegmento VARCHAR(120) NULL,
+  codRubr VARCHAR(30) NULL,
+  cpfBenef VARCHAR(11) NULL,
+  dtNasctoBenef DATE NULL,
+  nmBenefic VARCHAR(70) NULL,
+  vlrPensao DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1210_PAGTO_REND_TRAB_PAGR (o77EsoS1210RendTrabPagR).
+CREATE TABLE ESO_S1210_PAGTO_REND_TRAB_PAGR (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  chvSegmento VARCHAR(120) NULL,
+  codCategAnt VARCHAR(3) NULL,
+  perRef VARCHAR(7) NULL,
+  tpBcIRRF SMALLINT NULL,
+  vrBcIRRF DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1295_SOL_TOT_PAG (o77EsoS1295SlTtPg).
+CREATE TABLE ESO_S1295_SOL_TOT_PAG (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nmResp VARCHAR(70) NULL,
+  cpfResp VARCHAR(11) NULL,
+  telefone VARCHAR(13) NULL,
+  email VARCHAR(60) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1299_FECHAMENTO_EVENTO (o77EsoS1299FechEvent).
+CREATE TABLE ESO_S1299_FECHAMENTO_EVENTO (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  versao VARCHAR(20) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  nmResp VARCHAR(70) NULL,
+  cpfResp VARCHAR(11) NULL,
+  telefone VARCHAR(13) NULL,
+  email VARCHAR(60) NULL,
+  evtRemun VARCHAR(1) NULL,
+  evtPgtos VARCHAR(1) NULL,
+  evtAqProd VARCHAR(1) NULL,
+  evtComProd VARCHAR(1) NULL,
+  evtContratAvNP VARCHAR(1) NULL,
+  evtInfoComplPer VARCHAR(1) NULL,
+  compSemMovto VARCHAR(7) NULL,
+  movFinancSocios VARCHAR(1) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC_ITENS (o77EsoS1200RemRecIt).
+CREATE TABLE ESO_S1200_REMUN_REC_ITENS (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideEstabLotCodLotacao VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  indSimples SMALLINT NULL,
+  grauExp SMALLINT NULL,
+  codConv0 VARCHAR(30) NULL,
+  codConv1 VARCHAR(30) NULL,
+  codConv2 VARCHAR(30) NULL,
+  codConv3 VARCHAR(30) NULL,
+  codConv4 VARCHAR(30) NULL,
+  codConv5 VARCHAR(30) NULL,
+  codConv6 VARCHAR(30) NULL,
+  codConv7 VARCHAR(30) NULL,
+  codConv8 VARCHAR(30) NULL,
+  codConv9 VARCHAR(30) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  qtdDiasAv SMALLINT NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1200_REMUN_REC_ITENS_PA (o77EsoS1200RemRecItPAnt).
+CREATE TABLE ESO_S1200_REMUN_REC_ITENS_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  perRef VARCHAR(7) NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  ideEstabLotCodLotacao VARCHAR(60) NULL,
+  ideChaveLocal VARCHAR(40) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  codRubr VARCHAR(30) NULL,
+  ideTabRubr VARCHAR(8) NULL,
+  qtdRubr DECIMAL(15,4) NULL,
+  fatorRubr DECIMAL(15,4) NULL,
+  vrUnit DECIMAL(15,4) NULL,
+  indSimples SMALLINT NULL,
+  grauExp SMALLINT NULL,
+  codConv0 VARCHAR(30) NULL,
+  codConv1 VARCHAR(30) NULL,
+  codConv2 VARCHAR(30) NULL,
+  codConv3 VARCHAR(30) NULL,
+  codConv4 VARCHAR(30) NULL,
+  codConv5 VARCHAR(30) NULL,
+  codConv6 VARCHAR(30) NULL,
+  codConv7 VARCHAR(30) NULL,
+  codConv8 VARCHAR(30) NULL,
+  codConv9 VARCHAR(30) NULL,
+  vrRubr DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1207_BEN_PREV_REC_PA (o77EsoS1207BnPrvRecPAnt).
+CREATE TABLE ESO_S1207_BEN_PREV_REC_PA (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  dtAcConv DATE NULL,
+  tpAcConv VARCHAR(1) NULL,
+  compAcConv VARCHAR(7) NULL,
+  DtEfAcConv DATE NULL,
+  dsc VARCHAR(255) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  vrRec DECIMAL(15,4) NULL,
+  ideChavePeriodo VARCHAR(120) NULL,
+  CodPessoa INT NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  tpBenef VARCHAR(2) NULL,
+  nrBenef VARCHAR(20) NULL,
+  dtPgto DATE NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1210_PAGTO_REND_TRAB_PAG (o77EsoS1210RendTrabPag).
+CREATE TABLE ESO_S1210_PAGTO_REND_TRAB_PAG (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  CodPessoa INT NULL,
+  chvIdentificacao VARCHAR(15) NULL,
+  matricula VARCHAR(30) NULL,
+  ESTipoCategoria SMALLINT NULL,
+  ESTipoVinculo SMALLINT NULL,
+  dtPgto DATE NULL,
+  indResBr VARCHAR(1) NULL,
+  tpPgto SMALLINT NULL,
+  chvSegmento VARCHAR(120) NULL,
+  perRefFol VARCHAR(60) NULL,
+  vlrPgtoFol DECIMAL(15,4) NULL,
+  ideRecPgtoFol VARCHAR(60) NULL,
+  nrReqArqRes VARCHAR(60) NULL,
+  indTpPgto SMALLINT NULL,
+  indPgtoTt SMALLINT NULL,
+  CodCategFer VARCHAR(60) NULL,
+  dtIniGozFer DATE NULL,
+  qtdiasFer SMALLINT NULL,
+  codPaisExt VARCHAR(60) NULL,
+  indNIFExt SMALLINT NULL,
+  nifBenefExt VARCHAR(60) NULL,
+  dscLogradExt VARCHAR(60) NULL,
+  nrLogradExt VARCHAR(60) NULL,
+  complemExt VARCHAR(60) NULL,
+  bairroExt VARCHAR(60) NULL,
+  nmCidExt VARCHAR(60) NULL,
+  codPostalExt VARCHAR(60) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- ESO_S1250_MENSAL_AQS_PRODUCAO (o77ESOS1250AqsProd).
+CREATE TABLE ESO_S1250_MENSAL_AQS_PRODUCAO (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  InscricaoEmp VARCHAR(60) NULL,
+  tpInscricaoAdq SMALLINT NULL,
+  nrInscricaoAdq VARCHAR(60) NULL,
+  InscricaoAdq VARCHAR(60) NULL,
+  tpInscProdutor SMALLINT NULL,
+  nrInscProdutor VARCHAR(60) NULL,
+  InscricaoProdutor VARCHAR(60) NULL,
+  nomeProdutor VARCHAR(60) NULL,
+  indAquisicao SMALLINT NULL,
+  vlrTotalAquisicaoAdq DECIMAL(15,4) NULL,
+  vlrBrutoProd DECIMAL(15,4) NULL,
+  vlrContribDescPRProd DECIMAL(15,4) NULL,
+  vlrGilratDescPRProd DECIMAL(15,4) NULL,
+  vlrSenarDescPRProd DECIMAL(15,4) NULL,
+  serieNF VARCHAR(60) NULL,
+  numDoctoNF VARCHAR(60) NULL,
+  dtEmissaoNF DATE NULL,
+  vlrBruto DECIMAL(15,4) NULL,
+  vlrContribDescPR DECIMAL(15,4) NULL,
+  vlrGilratDescPR DECIMAL(15,4) NULL,
+  vlrSenarDescPR DECIMAL(15,4) NULL,
+  nrProcJud VARCHAR(60) NULL,
+  codSuspProcJud VARCHAR(60) NULL,
+  vrCPnRet DECIMAL(15,4) NULL,
+  vrRatNRet DECIMAL(15,4) NULL,
+  vrSenarNRet DECIMAL(15,4) NULL,
+  indOpcCP SMALLINT NULL,
+  JnrProcJud VARCHAR(60) NULL,
+  JcodSusp VARCHAR(60) NULL,
+  JvrCPNRet DECIMAL(15,4) NULL,
+  JvrRatNRet DECIMAL(15,4) NULL,
+  JvrSenarNRet DECIMAL(15,4) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- Acquisitions of rural production per GPS group and competence, the source of S-1250 (o77EsoGpsAqsProducao).
+CREATE TABLE ESO_GPS_AQS_PRODUCAO (
+  espCodEmpresa VARCHAR(60) NULL,
+  espCodGPS SMALLINT NULL,
+  espCompet INT NULL,
+  espTpInscricao SMALLINT NULL,
+  espNrInscricao VARCHAR(60) NULL,
+  espNmContratante VARCHAR(60) NULL,
+  espSerie VARCHAR(60) NULL,
+  espNumDocto VARCHAR(60) NULL,
+  espDtEmissaoNF DATE NULL,
+  espIndAquisicao SMALLINT NULL,
+  espVlrBruto DECIMAL(15,4) NULL,
+  espVlrContribDescPR DECIMAL(15,4) NULL,
+  espVlrGilratDescPR DECIMAL(15,4) NULL,
+  espVlrSenarDescPR DECIMAL(15,4) NULL,
+  espNrProcJud VARCHAR(60) NULL,
+  espvrCPNRet DECIMAL(15,4) NULL,
+  espvrRatNRet DECIMAL(15,4) NULL,
+  espvrSenarNRet DECIMAL(15,4) NULL,
+  espIndOpcCP SMALLINT NULL,
+  espJNrProcJud VARCHAR(60) NULL,
+  espJvrCPNRet DECIMAL(15,4) NULL,
+  espJvrRatNRet DECIMAL(15,4) NULL,
+  espJvrSenarNRet DECIMAL(15,4) NULL,
+  KEY (espCodEmpresa, espCodGPS, espCompet)
+);
+
+-- Social security benefits of a person (o77CadBenefPrevid); S-1207 reads the benefit number.
+CREATE TABLE CAD_BENEF_PREVIDENCIA (
+  cbpCodPessoa INT NULL,
+  cbpNroSeqlBenef SMALLINT NULL,
+  cbpMatrESocial VARCHAR(60) NULL,
+  cbpCnpjOrigem VARCHAR(60) NULL,
+  cbpNroBenef VARCHAR(60) NULL,
+  cbpTipoBenef VARCHAR(60) NULL,
+  cbpDataInicio DATE NULL,
+  cbpVlrBenef DECIMAL(15,4) NULL,
+  cbpTpPlanRP SMALLINT NULL,
+  cbpDescrSitOrigem VARCHAR(60) NULL,
+  cbpIndDecJud SMALLINT NULL,
+  cbpIndHomologTC SMALLINT NULL,
+  cbpDtHomologTC DATE NULL,
+  cbpNrAtoLegal VARCHAR(60) NULL,
+  cbpTpPenMorte SMALLINT NULL,
+  cbpPenMorteCpfInst VARCHAR(60) NULL,
+  cbpPenMorteDtObito DATE NULL,
+  cbpPenMorteAposentado SMALLINT NULL,
+  cbpIndSuspensao SMALLINT NULL,
+  cbpMtvSuspensao SMALLINT NULL,
+  cbpDescrSuspensao VARCHAR(60) NULL,
+  cbpDataAlteracao DATE NULL,
+  cbpDataFim DATE NULL,
+  cbpMotivoFim VARCHAR(60) NULL,
+  KEY (cbpCodPessoa, cbpNroSeqlBenef)
+);
+
+-- Health plans of a payment of S-1202, read by its export.
+CREATE TABLE ESO_S1202_RMRPPS_REC_PLSAUOP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  CpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  cnpjOper VARCHAR(14) NULL,
+  regANS VARCHAR(6) NULL,
+  vrPgTit DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- Dependants of the health plans of S-1202, read by its export.
+CREATE TABLE ESO_S1202_RMRPPS_REC_PLSAUOPDP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  CpfTrab VARCHAR(11) NULL,
+  ideRecPgto VARCHAR(80) NULL,
+  CodPessoa INT NULL,
+  ideEstabLotTpInsc SMALLINT NULL,
+  ideEstabLotNrInsc VARCHAR(60) NULL,
+  cnpjOper VARCHAR(14) NULL,
+  tpDep VARCHAR(2) NULL,
+  cpfDep VARCHAR(11) NULL,
+  nmDep VARCHAR(70) NULL,
+  dtNasctoDep DATE NULL,
+  vlrPgDep DECIMAL(15,4) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+
+-- S-1260 (o77ESOS1260ComProd; its screen is not in this program). S-1299 asks whether the
+-- competence has a sent S-1260.
+CREATE TABLE ESO_S1260_MENSAL_COM_PRODUCAO (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  InscricaoEmp VARCHAR(21) NULL,
+  tpInscricaoProd SMALLINT NULL,
+  nrInscricaoProd VARCHAR(20) NULL,
+  InscricaoProd VARCHAR(21) NULL,
+  tpInscAdquirente SMALLINT NULL,
+  nrInscAdquirente VARCHAR(20) NULL,
+  InscricaoAdquirente VARCHAR(21) NULL,
+  nomeAdquirente VARCHAR(70) NULL,
+  indComercializacao SMALLINT NULL,
+  vlrTotalComercializacaoProd DECIMAL(15,4) NULL,
+  vlrComercializacao DECIMAL(15,4) NULL,
+  serieNF VARCHAR(5) NULL,
+  numDoctoNF VARCHAR(20) NULL,
+  dtEmissaoNF DATE NULL,
+  vlrBruto DECIMAL(15,4) NULL,
+  vlrContribDescPR DECIMAL(15,4) NULL,
+  vlrGilratDescPR DECIMAL(15,4) NULL,
+  vlrSenarDescPR DECIMAL(15,4) NULL,
+  TpProc SMALLINT NULL,
+  vrCPSusp DECIMAL(15,4) NULL,
+  vrRatSusp DECIMAL(15,4) NULL,
+  vrSenarSusp DECIMAL(15,4) NULL,
+  nrProcJud VARCHAR(21) NULL,
+  codSuspProcJud VARCHAR(14) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+-- S-1270, S-1280 and S-1298 (screens not in this program): S-1299 asks whether the competence
+-- has a sent S-1270 or S-1280; the communication panel lists their events.
+CREATE TABLE ESO_S1270_CAD_TRAB_AVUL_NP (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  cpfTrab VARCHAR(11) NULL,
+  matricula VARCHAR(30) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+CREATE TABLE ESO_S1280_INFO_COMPL_PERIODIC (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  cpfTrab VARCHAR(11) NULL,
+  matricula VARCHAR(30) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+CREATE TABLE ESO_S1298_REABERTURA_EVENTO (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  Competencia INT NULL,
+  NroFilial SMALLINT NULL,
+  IndExportacao VARCHAR(1) NULL,
+  Exportado VARCHAR(1) NULL,
+  Evento VARCHAR(6) NULL,
+  idEvento VARCHAR(36) NULL,
+  indRetificacao SMALLINT NULL,
+  nrRecibo VARCHAR(40) NULL,
+  indApuracao SMALLINT NULL,
+  perApuracao VARCHAR(7) NULL,
+  tpAmb SMALLINT NULL,
+  procEmi SMALLINT NULL,
+  verProc VARCHAR(20) NULL,
+  tpInscricao SMALLINT NULL,
+  nrInscricao VARCHAR(20) NULL,
+  cpfTrab VARCHAR(11) NULL,
+  matricula VARCHAR(30) NULL,
+  nrReciboRetorno VARCHAR(40) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia)
+);
+
+
 -- The payroll's runs of a competence (read only here; o77ParametroCalculo and the event screens read it).
 CREATE TABLE PARAMCALC (
   pclCodEmpresa VARCHAR(15) NOT NULL,
@@ -1789,6 +2924,298 @@ CREATE TABLE ESO_S2420_BENEF_PREVID (
 
 
 -- == CAGED, GFIP/SEFIP, GRRF ==
+-- Payroll parameters of the company and of each branch that the CAGED and SEFIP files read
+-- (sequence numbers as the screens read them: company 3-6, 10-13 SEFIP, 15-18 CAGED, 30 unified
+-- company; branch 1-3, 6-8 SEFIP, 10-13 CAGED, 39 unified branch).
+CREATE TABLE PARAMETRO_EMPRESA (
+  parEmpCodEmpresa VARCHAR(15) NOT NULL,
+  parEmpNroSequencial SMALLINT NOT NULL,
+  parEmpConteudoParam VARCHAR(60) NULL,
+  PRIMARY KEY (parEmpCodEmpresa, parEmpNroSequencial)
+);
+
+CREATE TABLE PARAMETRO_FILIAL (
+  parFilCodEmpresa VARCHAR(15) NOT NULL,
+  parFilNroFilial SMALLINT NOT NULL,
+  parFilNroSequencial SMALLINT NOT NULL,
+  parFilConteudoParam VARCHAR(60) NULL,
+  PRIMARY KEY (parFilCodEmpresa, parFilNroFilial, parFilNroSequencial)
+);
+
+-- Code tables: SEFIP collection codes (pick list and list of the SEFIP screens) and the CAGED's
+-- RAIS codes of education, employment bond and kind of disability (fGetCodRAIS).
+CREATE TABLE TABCDREC (
+  cadCodDetAssunto VARCHAR(10) NOT NULL PRIMARY KEY,
+  cadDenominacao VARCHAR(120) NULL
+);
+
+CREATE TABLE GRAUINST (
+  cadCodDetAssunto VARCHAR(10) NOT NULL PRIMARY KEY,
+  cadDenominacao VARCHAR(120) NULL,
+  cadCodRAIS VARCHAR(5) NULL
+);
+
+CREATE TABLE VINCRAIS (
+  cadCodDetAssunto VARCHAR(10) NOT NULL PRIMARY KEY,
+  cadDenominacao VARCHAR(120) NULL,
+  cadCodRAIS VARCHAR(5) NULL
+);
+
+CREATE TABLE TPDEFIC (
+  cadCodDetAssunto VARCHAR(10) NOT NULL PRIMARY KEY,
+  cadDenominacao VARCHAR(120) NULL,
+  cadCodRAIS VARCHAR(5) NULL
+);
+
+-- Worker history that the files report: movements (admissions, transfers, terminations), the
+-- termination selection, position changes and the toxicological exams of the CAGED.
+CREATE TABLE HIST_MOVIMENTACAO (
+  hmvCodPessoa INT NOT NULL,
+  hmvDataMovimentacao DATE NOT NULL,
+  hmvTipoMovimentacao VARCHAR(2) NOT NULL,
+  hmvCodEmpresa VARCHAR(15) NULL,
+  hmvNroFilial SMALLINT NULL,
+  hmvNroMatrExterno INT NULL,
+  hmvCodMovimCAGED VARCHAR(2) NULL,
+  hmvCodMovimREMAG VARCHAR(2) NULL,
+  hmvCodMovimESocial VARCHAR(2) NULL,
+  hmvESMatrESocial INT NULL,
+  hmvESMatrESocialTx VARCHAR(30) NULL,
+  hmvReserva VARCHAR(20) NULL,
+  PRIMARY KEY (hmvCodPessoa, hmvDataMovimentacao, hmvTipoMovimentacao)
+);
+
+CREATE TABLE SELECAO_RESCISAO (
+  rscCodPessoa INT NOT NULL PRIMARY KEY,
+  rscDataRescisao DATE NULL,
+  rscDataPagamento DATE NULL,
+  rscIdRecMesAnt SMALLINT NULL,
+  rscComplementar SMALLINT NULL,
+  rscAvisoIndenizado SMALLINT NULL,
+  rscInicAvisoPrevio DATE NULL,
+  rscNroDiasAviso SMALLINT NULL,
+  rscConsInsConsig VARCHAR(14) NULL,
+  rscConsInsConsig1 VARCHAR(14) NULL,
+  rscConsInsConsig2 VARCHAR(14) NULL,
+  rscConsInsConsig3 VARCHAR(14) NULL,
+  rscConsInsConsig4 VARCHAR(14) NULL,
+  rscConsInsConsig5 VARCHAR(14) NULL,
+  rscConsNrContr VARCHAR(20) NULL,
+  rscConsNrContr1 VARCHAR(20) NULL,
+  rscConsNrContr2 VARCHAR(20) NULL,
+  rscConsNrContr3 VARCHAR(20) NULL,
+  rscConsNrContr4 VARCHAR(20) NULL,
+  rscConsNrContr5 VARCHAR(20) NULL,
+  rscESCausaRscESocial VARCHAR(2) NULL,
+  rscESDiretorNaoEmpregado SMALLINT NULL,
+  rscESDtFimQuarentena DATE NULL,
+  rscESIndCumprAvPrevio SMALLINT NULL,
+  rscESNrAtestadoObito VARCHAR(30) NULL,
+  rscESNrInscricaoSucessao VARCHAR(14) NULL,
+  rscESNrProcTrabalhista VARCHAR(20) NULL,
+  rscESTpAvisoPrevioObs VARCHAR(255) NULL
+);
+
+CREATE TABLE RGL_HISTORICO_SALARIAL (
+  CodEmpresa VARCHAR(15) NOT NULL,
+  CodPessoa INT NOT NULL,
+  DataAlteracao DATE NOT NULL,
+  CodCargo VARCHAR(10) NULL,
+  PRIMARY KEY (CodEmpresa, CodPessoa, DataAlteracao)
+);
+
+CREATE TABLE RGL_HIST_EXM_CAGED (
+  rheCodPessoa INT NOT NULL,
+  rheDataOcorrencia DATE NOT NULL,
+  rheOcorrencia VARCHAR(2) NOT NULL,
+  rheNroExame VARCHAR(17) NULL,
+  rheDataExame DATE NULL,
+  rheCNPJLab VARCHAR(14) NULL,
+  rheUFCRM VARCHAR(2) NULL,
+  rheCRM VARCHAR(10) NULL,
+  rheCodSeqlExame VARCHAR(10) NULL,
+  rheNmMedico VARCHAR(70) NULL,
+  rheIndRecusa VARCHAR(1) NULL,
+  PRIMARY KEY (rheCodPessoa, rheDataOcorrencia, rheOcorrencia)
+);
+
+-- CAGED generation: the workers gathered, the lines of the file (CAGED_APOIO, the record's
+-- columns 1-16 and from 22 on), the mirror the report rrescg prints and the occurrences of
+-- the report rrocag.
+CREATE TABLE CAGED_TRAB (
+  cgtCodEmpresa VARCHAR(15) NOT NULL,
+  cgtNroFilial SMALLINT NOT NULL,
+  cgtCodPessoa INT NOT NULL,
+  cgtNomeColab VARCHAR(70) NULL,
+  PRIMARY KEY (cgtCodEmpresa, cgtNroFilial, cgtCodPessoa)
+);
+
+CREATE TABLE CAGED_APOIO (
+  capCodEmpresa VARCHAR(15) NOT NULL,
+  capNroFilial SMALLINT NOT NULL,
+  capTipoReg VARCHAR(1) NOT NULL,
+  capNumSeq INT NOT NULL,
+  capParte1 VARCHAR(16) NULL,
+  capParte2 VARCHAR(200) NULL,
+  PRIMARY KEY (capCodEmpresa, capNumSeq, capTipoReg)
+);
+
+CREATE TABLE CAGED_OCORR (
+  cgdCodEmpresa VARCHAR(15) NOT NULL,
+  cgdNroSeql INT NOT NULL,
+  cgdFaseProc SMALLINT NULL,
+  cgdNroFilial SMALLINT NULL,
+  cgdCodTipoPessoa VARCHAR(10) NULL,
+  cgdCodPessoa INT NULL,
+  cgdNroMatrExterno INT NULL,
+  cgdOcorrencia VARCHAR(100) NULL,
+  cgdNroFilialAtu SMALLINT NULL,
+  PRIMARY KEY (cgdCodEmpresa, cgdNroSeql)
+);
+
+CREATE TABLE CAGED_ESPELHO (
+  cgeCodEmpresa VARCHAR(15) NOT NULL,
+  cgeNroFilial SMALLINT NOT NULL,
+  cgeDataCompet VARCHAR(6) NOT NULL,
+  cgeTipoRegistro SMALLINT NOT NULL,
+  cgeNumSeq INT NOT NULL,
+  cgeReg30 VARCHAR(2) NULL,
+  cgeCodPessoa INT NULL,
+  cgeNroMatrExterno INT NULL,
+  cgeTipoPessoa VARCHAR(10) NULL,
+  cgePisPasep VARCHAR(11) NULL,
+  cgeSexo VARCHAR(1) NULL,
+  cgeDataNasc DATE NULL,
+  cgeInstrucao VARCHAR(2) NULL,
+  cgeCBO VARCHAR(6) NULL,
+  cgeRemuneracao DECIMAL(15,2) NULL,
+  cgeHorTrab SMALLINT NULL,
+  cgeDataAdm DATE NULL,
+  cgeTpMovto VARCHAR(2) NULL,
+  cgeDiaDemis SMALLINT NULL,
+  cgeNomeColab VARCHAR(70) NULL,
+  cgeNrCart VARCHAR(8) NULL,
+  cgeSrCart VARCHAR(5) NULL,
+  cgeUFCart VARCHAR(2) NULL,
+  cgeReg40 VARCHAR(2) NULL,
+  cge1Dia INT NULL,
+  cge1Empr INT NULL,
+  cgeReEmpr INT NULL,
+  cgeTraEn INT NULL,
+  cgeReInt INT NULL,
+  cgeTotAdm INT NULL,
+  cgeSemJu INT NULL,
+  cgeJusca INT NULL,
+  cgeEspon INT NULL,
+  cgeApose INT NULL,
+  cgeMorte INT NULL,
+  cgeTraSa INT NULL,
+  cgeTerCo INT NULL,
+  cgeTotDem INT NULL,
+  cgeUDia INT NULL,
+  cgeReg50 VARCHAR(2) NULL,
+  cgeTotEstab INT NULL,
+  cgeTotTipo30 INT NULL,
+  cgeTotTipo40 INT NULL,
+  cgeReg30A VARCHAR(2) NULL,
+  cgeRacaCor VARCHAR(1) NULL,
+  cgeDeficFisico VARCHAR(1) NULL,
+  cgeReg40A VARCHAR(2) NULL,
+  cgePrzDet INT NULL,
+  cgeTermPrz INT NULL,
+  PRIMARY KEY (cgeCodEmpresa, cgeNroFilial, cgeDataCompet, cgeTipoRegistro, cgeNumSeq)
+);
+
+-- SEFIP generation: each worker's data as last reported (REMAG_LOG, one row a month), the
+-- workers gathered (REMAG_TRAB, and with apportionment REMAG_TRAB_RATEIO and the lotação's taker
+-- in REMAG_TRAB_LOTAC), the occurrences, and the file's lines (SEFIP: columns 1-250 and 251-360,
+-- read back in the order of the key columns).
+CREATE TABLE REMAG_LOG (
+  rmlCodPessoa INT NOT NULL,
+  rmlDataCompet INT NOT NULL,
+  rmlCTPSNumero VARCHAR(11) NULL,
+  rmlCTPSSerie VARCHAR(5) NULL,
+  rmlNomeColab VARCHAR(70) NULL,
+  rmlPIS VARCHAR(11) NULL,
+  rmlNroRegistro VARCHAR(11) NULL,
+  rmlDtNascim DATE NULL,
+  rmlDtAdmissao DATE NULL,
+  rmlDtOpcao DATE NULL,
+  rmlDtAfast DATE NULL,
+  rmlCodAfast VARCHAR(2) NULL,
+  rmlUnidTrab VARCHAR(17) NULL,
+  rmlGerar VARCHAR(1) NULL,
+  rmlCPF VARCHAR(11) NULL,
+  rmlEndLograd VARCHAR(50) NULL,
+  rmlEndBairro VARCHAR(60) NULL,
+  rmlEndCidade VARCHAR(50) NULL,
+  rmlEndEstado VARCHAR(2) NULL,
+  rmlEndCEP VARCHAR(8) NULL,
+  rmlReserva VARCHAR(20) NULL,
+  rmlCodCBO VARCHAR(6) NULL,
+  PRIMARY KEY (rmlCodPessoa, rmlDataCompet)
+);
+
+CREATE TABLE REMAG_TRAB (
+  rmtCodEmpresa VARCHAR(15) NOT NULL,
+  rmtNroFilial SMALLINT NOT NULL,
+  rmtCodPessoa INT NOT NULL,
+  rmtCodGrps SMALLINT NULL,
+  rmtTpInscrTom SMALLINT NULL,
+  rmtInscrTom VARCHAR(14) NULL,
+  rmtInscrEmpr VARCHAR(14) NULL,
+  PRIMARY KEY (rmtCodEmpresa, rmtNroFilial, rmtCodPessoa)
+);
+
+CREATE TABLE REMAG_TRAB_RATEIO (
+  rmtCodEmpresa VARCHAR(15) NOT NULL,
+  rmtNroFilial SMALLINT NOT NULL,
+  rmtCodPessoa INT NOT NULL,
+  rmtCodGrps SMALLINT NOT NULL,
+  rmtTpInscrTom SMALLINT NULL,
+  rmtInscrTom VARCHAR(14) NULL,
+  rmtInscrEmpr VARCHAR(14) NULL,
+  PRIMARY KEY (rmtCodEmpresa, rmtNroFilial, rmtCodPessoa, rmtCodGrps)
+);
+
+CREATE TABLE REMAG_TRAB_LOTAC (
+  rtlCodEmpresa VARCHAR(15) NOT NULL,
+  rtlNroFilial SMALLINT NOT NULL,
+  rtlCodPessoa INT NOT NULL,
+  rtlCodLotacao VARCHAR(17) NOT NULL,
+  rtlInscrTom VARCHAR(14) NULL,
+  PRIMARY KEY (rtlCodEmpresa, rtlNroFilial, rtlCodPessoa, rtlCodLotacao)
+);
+
+CREATE TABLE REMAG_OCORR (
+  rocCodEmpresa VARCHAR(15) NOT NULL,
+  rocFaseProc SMALLINT NOT NULL,
+  rocNroFilial SMALLINT NOT NULL,
+  rocCodTipoPessoa VARCHAR(10) NOT NULL,
+  rocNroMatrExterno INT NOT NULL,
+  rocNroSeql SMALLINT NOT NULL,
+  rocCodPessoa INT NULL,
+  rocOcorrencia VARCHAR(100) NULL,
+  rocNroFilialAtu SMALLINT NULL,
+  PRIMARY KEY (rocCodEmpresa, rocFaseProc, rocNroFilial, rocCodTipoPessoa, rocNroMatrExterno, rocNroSeql)
+);
+
+CREATE TABLE SEFIP (
+  sfpCodEmpresa VARCHAR(15) NOT NULL,
+  sfpTpEmp SMALLINT NOT NULL,
+  sfpInscr VARCHAR(14) NOT NULL,
+  sfpTpTom SMALLINT NOT NULL,
+  sfpInscrTom VARCHAR(14) NOT NULL,
+  sfpAgrupReg SMALLINT NOT NULL,
+  sfpPisPasep VARCHAR(11) NOT NULL,
+  sfpAdmissao VARCHAR(10) NOT NULL,
+  sfpCategTrab VARCHAR(2) NOT NULL,
+  sfpTpReg VARCHAR(2) NOT NULL,
+  sfpNrReg INT NOT NULL,
+  sfpParte1 VARCHAR(250) NULL,
+  sfpParte2 VARCHAR(110) NULL,
+  KEY (sfpCodEmpresa)
+);
 
 
 -- == Other screens ==
