@@ -2605,35 +2605,8 @@ CREATE TABLE PARAMCALC (
 
 -- == eSocial benefits (S-2400 .. S-2420) ==
 
--- Social security benefits of a person (o77CadBenefPrevid, the benefit register); the S-2400 and
--- S-2410 generations and S-1207 read it. (IF NOT EXISTS: the S-1207 part defines the same table.)
-CREATE TABLE IF NOT EXISTS CAD_BENEF_PREVIDENCIA (
-  cbpCodPessoa INT NULL,
-  cbpNroSeqlBenef SMALLINT NULL,
-  cbpMatrESocial VARCHAR(60) NULL,
-  cbpCnpjOrigem VARCHAR(60) NULL,
-  cbpNroBenef VARCHAR(60) NULL,
-  cbpTipoBenef VARCHAR(60) NULL,
-  cbpDataInicio DATE NULL,
-  cbpVlrBenef DECIMAL(15,4) NULL,
-  cbpTpPlanRP SMALLINT NULL,
-  cbpDescrSitOrigem VARCHAR(60) NULL,
-  cbpIndDecJud SMALLINT NULL,
-  cbpIndHomologTC SMALLINT NULL,
-  cbpDtHomologTC DATE NULL,
-  cbpNrAtoLegal VARCHAR(60) NULL,
-  cbpTpPenMorte SMALLINT NULL,
-  cbpPenMorteCpfInst VARCHAR(60) NULL,
-  cbpPenMorteDtObito DATE NULL,
-  cbpPenMorteAposentado SMALLINT NULL,
-  cbpIndSuspensao SMALLINT NULL,
-  cbpMtvSuspensao SMALLINT NULL,
-  cbpDescrSuspensao VARCHAR(60) NULL,
-  cbpDataAlteracao DATE NULL,
-  cbpDataFim DATE NULL,
-  cbpMotivoFim VARCHAR(60) NULL,
-  KEY (cbpCodPessoa, cbpNroSeqlBenef)
-);
+-- (CAD_BENEF_PREVIDENCIA, the benefit register the S-2400 and S-2410 generations read, is in the
+-- periodic events' section: S-1207 reads it too.)
 
 -- S-2400, S-2405: one row a beneficiary in a generation (o77ESOCadBeneficiario), its dependants
 -- (o77ESOCadBenefDep).
