@@ -10,7 +10,8 @@ Imports DraneRio
 ''' The benefits (S-2400 .. S-2420) from the main window's menu: the benefit register (Cadastros,
 ''' Beneficiário Previdenciário), the beneficiaries' screen (S-2400/S-2405) and the benefits' screen
 ''' (S-2410/S-2416/S-2420), on beneficiaries the tests enter in company 0001: a retired servant
-''' (94001) and a pensioner with a dependant (94002).
+''' (94001) and a pensioner with a dependant (94002) for the events, two more (94003, 94004) for the
+''' register.
 ''' </summary>
 Public Class BeneficiosTests
 
@@ -40,7 +41,7 @@ Public Class BeneficiosTests
             "cbpPenMorteCpfInst, cbpPenMorteDtObito, cbpDataAlteracao, cbpIndSuspensao, cbpMtvSuspensao, cbpDescrSuspensao, cbpDataFim, cbpMotivoFim) VALUES " &
             "(94002, 1, '0601', '5550002', '2023-06-01', 3100.00, 1, 0, 1, '52998224725', '2023-05-20', '2024-05-10', 1, 1, 'RECADASTRAMENTO', '2024-05-25', '01')",
         "INSERT INTO DEPENDENTE (depCodPessoa, depNroDepend, depNomeDepend, depDataNascDep, depCPFNumeroDigito, depSexoDepend, depESTpDepESocial, depValidoIRRF, depIdadeLimiteIRRF) VALUES " &
-            "(94002, 1, 'CAIO FILHO', '2010-01-15', '" & "94003000340" & "', '0', '03', 1, 21)",
+            "(94002, 1, 'CAIO FILHO', '2010-01-15', '94004000475', '0', '03', 1, 21)",
         "INSERT INTO CARACTERISTICA (carCodCarac, carCodigo, carDescricao) VALUES ('TPBNPRPP', '0101', 'APOSENTADORIA POR IDADE'), ('TPBNPRPP', '0601', 'PENSAO POR MORTE'), " &
             "('TPCEBNPR', '01', 'OBITO')"}
 
@@ -202,7 +203,7 @@ Public Class BeneficiosTests
                End Sub)
         Assert.Equal("S-2400|" & Cpf1 & "|ANTONIO APOSENTADO|M|1", Valor("SELECT CONCAT_WS('|', Evento, cpfTrab, nomeTrab, sexo, indRetificacao) FROM ESO_CAD_BENEFICIARIO WHERE chvIdentificacao = '94001'"))
         Assert.Equal("S-2405|BEATRIZ PENSIONISTA|F|2024-05-20", Valor("SELECT CONCAT_WS('|', Evento, nomeTrab, sexo, dtAlteracao) FROM ESO_CAD_BENEFICIARIO WHERE chvIdentificacao = '94002' AND Exportado IS NULL"))
-        Assert.Equal("03|CAIO FILHO|94003000340|M|S", Valor("SELECT CONCAT_WS('|', tpDep, nomeDep, cpfDep, sexoDep, depIRRF) FROM ESO_CAD_BENEFICIARIO_DEP WHERE chvIdentificacao = '94002'"))
+        Assert.Equal("03|CAIO FILHO|94004000475|M|S", Valor("SELECT CONCAT_WS('|', tpDep, nomeDep, cpfDep, sexoDep, depIRRF) FROM ESO_CAD_BENEFICIARIO_DEP WHERE chvIdentificacao = '94002'"))
         Assert.Empty(Mensagens)
     End Sub
 
@@ -521,7 +522,7 @@ Public Class BeneficiosTests
                 If(pEvento = "S-2400", Cpf1, Cpf2) & "', " & sChave & ", '" & sChave & "', '" & sChave & "', '2024-05-" & pDia & "', 'S', '" & pEvento & "', '" & pId & "', 1, 2, 1, '8.0', 1, '11222333', '" &
                 If(pEvento = "S-2400", "ANTONIO APOSENTADO', '2024-05-" & pDia & "', 'M", "BEATRIZ PENSIONISTA', '2024-05-" & pDia & "', 'F") & "', 1, 2, 'N', '1950-04-12', '105', '105', 'R', 'RUA A', '10', '20010000', '3304557', 'RJ')",
             "INSERT INTO ESO_CAD_BENEFICIARIO_DEP (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, NroDependente, tpDep, nomeDep, dtNascto, cpfDep, sexoDep, depIRRF, incFisMen) VALUES " &
-                "('2024-05-" & pDia & "', '10:00:00', '0001', 1, '" & sChave & "', 1, '03', 'CAIO FILHO', '2010-01-15', '94003000340', 'M', 'S', 'N')"}
+                "('2024-05-" & pDia & "', '10:00:00', '0001', 1, '" & sChave & "', 1, '03', 'CAIO FILHO', '2010-01-15', '94004000475', 'M', 'S', 'N')"}
     End Function
 
     ' A generation of May 2024 made on the day pDia at 10:00:00 with one event of each kind: the
