@@ -98,7 +98,7 @@ Resume_Erro:
     Private Sub Form_Load() Handles MyBase.Load
         setaHelpContextID(Me)
         Me.Icon = FMDI.Icon
-        CRTBAR1.CR_MostraTitulo(CR77LibLogin.HSIS.MostraTituloTBar())
+        CRTBAR1.CR_MostraTitulo(CR77LibLogin.HSIS.MostraTituloTBar)
         CRTBAR1.CR_SetBarra("0000000") 'Somente o de sair(saindo tudo)
 
         With oEsoMonitSauExames
