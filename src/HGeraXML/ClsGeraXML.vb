@@ -102,6 +102,7 @@ Namespace Global.HGeraXML
                 Case "evtAltContratual" : Return "S2206"
                 Case "evtMonit" : Return "S2220"
                 Case "evtToxic" : Return "S2221"
+                Case "evtCAT" : Return "S2210"
                 Case "evtAfastTemp" : Return "S2230"
                 Case "evtExpRisco" : Return "S2240"
                 Case "evtTreiCap" : Return "S2245"
