@@ -1,0 +1,25 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' Medical exams of the occupational-health programme (PCMSO) of the occupational-health register. The S-2220 and S-2245 screens hand it the connection
+''' and the database class when they load and read nothing from it.
+''' </summary>
+Class oExmMedicoPCNew
+
+    Private mCnx As ADODB.Connection
+    Private mTipoBanco As Short
+
+    Public WriteOnly Property BD() As ADODB.Connection
+        Set(ByVal value As ADODB.Connection)
+            mCnx = value
+        End Set
+    End Property
+
+    Public WriteOnly Property TipoBanco() As Short
+        Set(ByVal value As Short)
+            mTipoBanco = value
+        End Set
+    End Property
+
+End Class
