@@ -801,15 +801,15 @@ CREATE TABLE ESO_EXCLUSAO_EVENTOS (
 
 -- S-2210 work-accident communications (o77EsoAcidTrab) with their causing agents and body parts.
 CREATE TABLE ESO_ACID_TRABALHO (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
-  DtOcorrencia DATE NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
+  DtOcorrencia DATE NULL,
   matricula VARCHAR(30) NULL,
   ESTipoCategoria SMALLINT NULL,
   ESTipoVinculo SMALLINT NULL,
@@ -888,54 +888,54 @@ CREATE TABLE ESO_ACID_TRABALHO (
   tpLograd VARCHAR(60) NULL,
   nrReciboRetorno VARCHAR(44) NULL,
   ChaveAlteracao VARCHAR(100) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, DtOcorrencia)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, DtOcorrencia)
 );
 CREATE TABLE ESO_ACID_TRAB_AG_CAUSADOR (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
-  DtOcorrencia DATE NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
+  DtOcorrencia DATE NULL,
   matricula VARCHAR(30) NULL,
-  codAgenteCausador VARCHAR(30) NOT NULL,
+  codAgenteCausador VARCHAR(30) NULL,
   nomeAgenteCausador VARCHAR(100) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, DtOcorrencia, codAgenteCausador)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, DtOcorrencia, codAgenteCausador)
 );
 CREATE TABLE ESO_ACID_TRAB_PART_ATINGIDA (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
-  DtOcorrencia DATE NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
+  DtOcorrencia DATE NULL,
   matricula VARCHAR(30) NULL,
-  codParteAtingida VARCHAR(30) NOT NULL,
+  codParteAtingida VARCHAR(30) NULL,
   nomeParteAtingida VARCHAR(100) NULL,
   lateralidade SMALLINT NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, DtOcorrencia, codParteAtingida)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, DtOcorrencia, codParteAtingida)
 );
 
 -- S-2230 temporary leaves (o77EsoAfTemporario23): start, change of reason and return.
 CREATE TABLE ESO_AFAST_TEMPORARIO (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
   matricula VARCHAR(30) NULL,
-  DtOcorrencia DATE NOT NULL,
-  CodMotivo VARCHAR(30) NOT NULL,
-  TpOcrAfast SMALLINT NOT NULL,
+  DtOcorrencia DATE NULL,
+  CodMotivo VARCHAR(30) NULL,
+  TpOcrAfast SMALLINT NULL,
   ESTipoCategoria SMALLINT NULL,
   ESTipoVinculo SMALLINT NULL,
   DtInicioIntervGeracao DATE NULL,
@@ -979,19 +979,19 @@ CREATE TABLE ESO_AFAST_TEMPORARIO (
   codMotAfastamentoRet VARCHAR(30) NULL,
   nrReciboRetorno VARCHAR(44) NULL,
   ChaveAlteracao VARCHAR(100) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, DtOcorrencia, CodMotivo, TpOcrAfast)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, DtOcorrencia, CodMotivo, TpOcrAfast)
 );
 
 -- S-2220 health monitoring (o77EsoMonitSauTrab) with the exams of each ASO, and S-2221 toxicology exams.
 CREATE TABLE ESO_MONIT_SAU_TRAB (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
   matricula VARCHAR(30) NULL,
   ESTipoCategoria SMALLINT NULL,
   ESTipoVinculo SMALLINT NULL,
@@ -1010,8 +1010,8 @@ CREATE TABLE ESO_MONIT_SAU_TRAB (
   tpInscricao SMALLINT NULL,
   nrInscricao VARCHAR(40) NULL,
   nomeTrab VARCHAR(70) NULL,
-  dtASO DATE NOT NULL,
-  tpASO SMALLINT NOT NULL,
+  dtASO DATE NULL,
+  tpASO SMALLINT NULL,
   resultadoASO SMALLINT NULL,
   nisResponsavelMonit VARCHAR(11) NULL,
   nrCRMRespMonit VARCHAR(40) NULL,
@@ -1026,21 +1026,21 @@ CREATE TABLE ESO_MONIT_SAU_TRAB (
   cpfMedicoASO VARCHAR(11) NULL,
   nisMedicoASO VARCHAR(11) NULL,
   ChaveAlteracao VARCHAR(100) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, dtASO, tpASO)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, dtASO, tpASO)
 );
 CREATE TABLE ESO_MONIT_SAU_TRAB_EXAMES (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
   matricula VARCHAR(30) NULL,
-  dtASO DATE NOT NULL,
-  tpASO SMALLINT NOT NULL,
-  codExame VARCHAR(30) NOT NULL,
+  dtASO DATE NULL,
+  tpASO SMALLINT NULL,
+  codExame VARCHAR(30) NULL,
   dtExame DATE NULL,
   descExame VARCHAR(255) NULL,
   procRealizado VARCHAR(60) NULL,
@@ -1051,17 +1051,17 @@ CREATE TABLE ESO_MONIT_SAU_TRAB_EXAMES (
   ordemExame SMALLINT NULL,
   indResultado SMALLINT NULL,
   ChaveAlteracao VARCHAR(100) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, dtASO, tpASO, codExame)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, dtASO, tpASO, codExame)
 );
 CREATE TABLE ESO_EXAME_TOX_TRAB (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
   matricula VARCHAR(30) NULL,
   ESTipoCategoria SMALLINT NULL,
   ESTipoVinculo SMALLINT NULL,
@@ -1080,8 +1080,8 @@ CREATE TABLE ESO_EXAME_TOX_TRAB (
   tpInscricao SMALLINT NULL,
   nrInscricao VARCHAR(40) NULL,
   nomeTrab VARCHAR(70) NULL,
-  dtASO DATE NOT NULL,
-  tpASO SMALLINT NOT NULL,
+  dtASO DATE NULL,
+  tpASO SMALLINT NULL,
   nrReciboRetorno VARCHAR(44) NULL,
   codCateg VARCHAR(30) NULL,
   dtExameTox DATE NULL,
@@ -1092,19 +1092,19 @@ CREATE TABLE ESO_EXAME_TOX_TRAB (
   ufCRMTox VARCHAR(2) NULL,
   indRecusa VARCHAR(1) NULL,
   ChaveAlteracao VARCHAR(100) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, dtASO, tpASO)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, dtASO, tpASO)
 );
 
 -- S-2240 environmental conditions (o77EsoCnAmTr): environments and activities, risk factors, their protective equipment, responsibles.
 CREATE TABLE ESO_COND_AMB_TRAB (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
   matricula VARCHAR(30) NULL,
   CodCateg VARCHAR(30) NULL,
   ESTipoCategoria SMALLINT NULL,
@@ -1128,54 +1128,54 @@ CREATE TABLE ESO_COND_AMB_TRAB (
   dtIniCondicao DATE NULL,
   nrReciboRetorno VARCHAR(44) NULL,
   ChaveAlteracao VARCHAR(100) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao)
 );
 CREATE TABLE ESO_COND_AMB_TRAB_ATIV (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
   matricula VARCHAR(30) NULL,
-  CodAmbiente VARCHAR(30) NOT NULL,
-  nroSeql SMALLINT NOT NULL,
+  CodAmbiente VARCHAR(30) NULL,
+  nroSeql SMALLINT NULL,
   dscAtivDes VARCHAR(255) NULL,
   dscAtivDes1 VARCHAR(255) NULL,
   dscAtivDes2 VARCHAR(255) NULL,
   dscAtivDes3 VARCHAR(255) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, nroSeql)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, nroSeql)
 );
 CREATE TABLE ESO_COND_AMB_TRAB_COD_ATIV (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
   matricula VARCHAR(30) NULL,
-  CodAmbiente VARCHAR(30) NOT NULL,
-  codAtiv VARCHAR(30) NOT NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, codAtiv)
+  CodAmbiente VARCHAR(30) NULL,
+  codAtiv VARCHAR(30) NULL,
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, codAtiv)
 );
 CREATE TABLE ESO_COND_AMB_TRAB_RISCO (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
   matricula VARCHAR(30) NULL,
-  CodAmbiente VARCHAR(30) NOT NULL,
+  CodAmbiente VARCHAR(30) NULL,
   CodGrupoRisco SMALLINT NULL,
   CodRisco SMALLINT NULL,
-  codAgente VARCHAR(30) NOT NULL,
+  codAgente VARCHAR(30) NULL,
   intensidConcentracao DOUBLE NULL,
   limTolerancia DOUBLE NULL,
   tecMedicao VARCHAR(60) NULL,
@@ -1187,23 +1187,23 @@ CREATE TABLE ESO_COND_AMB_TRAB_RISCO (
   unMed SMALLINT NULL,
   insalubridade VARCHAR(60) NULL,
   periculosidade VARCHAR(60) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, codAgente)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, codAgente)
 );
 CREATE TABLE ESO_COND_AMB_TRAB_EPI (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
   matricula VARCHAR(30) NULL,
-  CodAmbiente VARCHAR(30) NOT NULL,
+  CodAmbiente VARCHAR(30) NULL,
   CodGrupoRisco SMALLINT NULL,
   CodRisco SMALLINT NULL,
-  codAgente VARCHAR(30) NOT NULL,
-  codEquipamento VARCHAR(30) NOT NULL,
+  codAgente VARCHAR(30) NULL,
+  codEquipamento VARCHAR(30) NULL,
   tpEpiEpc SMALLINT NULL,
   dscEpi1 VARCHAR(8) NULL,
   dscEpi2 VARCHAR(8) NULL,
@@ -1218,20 +1218,20 @@ CREATE TABLE ESO_COND_AMB_TRAB_EPI (
   higienizacao VARCHAR(60) NULL,
   usoIninterrupto VARCHAR(60) NULL,
   ChaveAlteracao VARCHAR(100) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, codAgente, codEquipamento)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, codAgente, codEquipamento)
 );
 CREATE TABLE ESO_COND_AMB_TRAB_RESP (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
   cpfTrab VARCHAR(11) NULL,
   nisTrab VARCHAR(11) NULL,
   CodPessoa INT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
   matricula VARCHAR(30) NULL,
-  CodAmbiente VARCHAR(30) NOT NULL,
-  nroSeql SMALLINT NOT NULL,
+  CodAmbiente VARCHAR(30) NULL,
+  nroSeql SMALLINT NULL,
   cpfResp VARCHAR(11) NULL,
   nisRespRegAmb VARCHAR(11) NULL,
   nmResp VARCHAR(70) NULL,
@@ -1248,18 +1248,18 @@ CREATE TABLE ESO_COND_AMB_TRAB_RESP (
   observacao3 VARCHAR(255) NULL,
   observacao4 VARCHAR(255) NULL,
   ChaveAlteracao VARCHAR(100) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, nroSeql)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, nroSeql)
 );
 
 -- S-2245 trainings (o77ESOS2245TreiCap) and their professionals.
 CREATE TABLE ESO_S2245_TREI_CAP (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
-  codTreiCap VARCHAR(30) NOT NULL,
-  dtTreiCap DATE NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
+  codTreiCap VARCHAR(30) NULL,
+  dtTreiCap DATE NULL,
   IndExportacao VARCHAR(1) NULL,
   Exportado VARCHAR(1) NULL,
   Evento VARCHAR(10) NULL,
@@ -1284,17 +1284,17 @@ CREATE TABLE ESO_S2245_TREI_CAP (
   observacao1 VARCHAR(255) NULL,
   observacao2 VARCHAR(255) NULL,
   observacao3 VARCHAR(255) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, codTreiCap, dtTreiCap)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, codTreiCap, dtTreiCap)
 );
 CREATE TABLE ESO_S2245_TREI_CAP_PROF (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
-  chvIdentificacao VARCHAR(60) NOT NULL,
-  codTreiCap VARCHAR(30) NOT NULL,
-  dtTreiCap DATE NOT NULL,
-  codInstrutor VARCHAR(30) NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
+  chvIdentificacao VARCHAR(60) NULL,
+  codTreiCap VARCHAR(30) NULL,
+  dtTreiCap DATE NULL,
+  codInstrutor VARCHAR(30) NULL,
   cpfProf VARCHAR(11) NULL,
   nomeProf VARCHAR(70) NULL,
   tpProf SMALLINT NULL,
@@ -1302,16 +1302,16 @@ CREATE TABLE ESO_S2245_TREI_CAP_PROF (
   formProf VARCHAR(60) NULL,
   nacProf SMALLINT NULL,
   codCBO VARCHAR(30) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, codTreiCap, dtTreiCap, codInstrutor)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, codTreiCap, dtTreiCap, codInstrutor)
 );
 
 -- SST events handed over by an outside occupational-health system, and the log of each hand-over (f77ESOIntegraSST).
 CREATE TABLE ESO_INTEGRA_SST (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
-  idEvento VARCHAR(44) NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
+  idEvento VARCHAR(44) NULL,
   Evento VARCHAR(10) NULL,
   tpAmb SMALLINT NULL,
   procEmi SMALLINT NULL,
@@ -1322,16 +1322,16 @@ CREATE TABLE ESO_INTEGRA_SST (
   CodPessoa INT NULL,
   idEventoTerc VARCHAR(44) NULL,
   nroRecibo VARCHAR(44) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, idEvento)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, idEvento)
 );
 CREATE TABLE ESO_INTEGRA_SST_LOG (
-  DataGeracao DATE NOT NULL,
-  HoraGeracao VARCHAR(15) NOT NULL,
-  CodEmpresa VARCHAR(15) NOT NULL,
-  NroFilial SMALLINT NOT NULL,
-  indexSeq INT NOT NULL,
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(15) NULL,
+  CodEmpresa VARCHAR(15) NULL,
+  NroFilial SMALLINT NULL,
+  indexSeq INT NULL,
   textoLog VARCHAR(255) NULL,
-  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, indexSeq)
+  KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, indexSeq)
 );
 
 -- The occupational-health and training registers the SST generations read.
