@@ -1,0 +1,401 @@
+Imports System.IO
+Imports System.Linq
+Imports System.Windows.Forms
+Imports Xunit
+Imports DraneRio
+
+''' <summary>
+''' The occupational health and safety events (S-2210, S-2230, S-2220, S-2221, S-2240, S-2245),
+''' opened from the main window's menu eSocial, Eventos (mnueSocEventos), and the SST integration
+''' screen, on data the tests enter for company 0001, branch 1: two workers (persons 93001 and
+''' 93002) with an accident, a leave, health exams, a risk map and a training.
+''' </summary>
+Public Class SstTests
+
+    Private Shared mDados As Boolean
+
+    ' The workers and the registers the generations read, entered once for the test database.
+    Private Shared ReadOnly aDados As String() = {
+        "INSERT IGNORE INTO ESO_CTR_GER_EVENTO (cgeCodEmpresa, cgeEvento, cgeDataGeracao, cgeAlterado) VALUES ('0001', 'S-1000', '2024-01-10', 0)",
+        "INSERT IGNORE INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES ('0001', 1, 3, 'Início da obrigação', '2024-01'), ('0001', 1, 20, 'Natureza Jurídica', '2062')",
+        "INSERT IGNORE INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppESParticipaESocial, tppESTipoVinculo, tppESTipoCategoria) VALUES ('SE', 'EMPREGADO SST', 1, 1, 1)",
+        "INSERT INTO MATRICULA_EXTERNA (mteCodEmpresa, mteCodPessoa, mteNomeExtenso, mteNroFilial, mteNroMatrExterno, mteCandidato, mteUltSituacao) VALUES " &
+            "('0001', 93001, 'ANA PEREIRA', 1, 3001, 0, '1'), ('0001', 93002, 'BRUNO COSTA', 1, 3002, 0, '1')",
+        "INSERT INTO PESSOA_PESS (pesCodPessoa, pesNomeExtenso, pesNroFilial, pesTipoPessoa) VALUES (93001, 'ANA PEREIRA', 1, 'SE'), (93002, 'BRUNO COSTA', 1, 'SE')",
+        "INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiPISNumeroDigito, pfiDataNascim, pfiSexo) VALUES " &
+            "(93001, '52998224725', '12065893125', '1985-05-17', '0'), (93002, '11144477735', '17033259504', '1990-02-10', '1')",
+        "INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffCodCargo) VALUES (93001, 3001, 'C01'), (93002, 3002, 'C01')",
+        "INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuESCodCateg, pfuDtInicioContrato, pfuCodLotacao) VALUES (93001, '101', '2015-03-02', 'L01'), (93002, '101', '2018-07-01', 'L01')",
+        "INSERT INTO MEDICO (medCodEmpresa, medCodMedico, medNome, medCPF, medNIS, medNrCRM, medUFCRM, medTpProfissional, medNroFilialResp) VALUES " &
+            "('0001', 9301, 'JOSE MEDICO', '39053344705', '10987654321', '12345', 'SP', 1, 1)",
+        "INSERT INTO TIPO_AFASTAMENTO (tafTipoAfastamento, tafDenominacao, tafESCodESocial, tafESContemplaCAT, tafESIntegraESocial) VALUES " &
+            "('10', 'ACIDENTE DE TRABALHO', '01', 1, 1), ('15', 'DOENCA', '03', 0, 1)",
+        "INSERT INTO HIST_ACIDTRAB_DOENCA_OCUP (hacCodPessoa, hacDataInicioAfast, hacTipoAfastamento, hacHoraAcidente, hacNroHorasTrab, hacEspecifTipoAcidente, hacTipoCAT, " &
+            "hacRegPolicial, hacESCodSitGeradora, hacESIniciativaCAT, hacESObservacao1, hacEspLocAcid, hacESTpLogradouro, hacESDescLogradouro, hacESNrLogradouro, hacESBairro, " &
+            "hacESCEP, hacCodMunicipio, hacEstadoAcid, hacLocalAtingido, hacAcidDoenca, hacAgCauAcid) VALUES " &
+            "(93001, '2024-11-05', '10', '08:30', '4:30', '1', 1, 0, '200004300', 1, 'QUEDA DA ESCADA', 'ESCADA DO DEPOSITO', 'R', 'RUA DAS FLORES', '12', 'CENTRO', " &
+            "'01001000', '3550308', 'SP', '753030000(12345E)-MAO&', 1, '302010300-ESCADA&')",
+        "INSERT INTO SAU_CONSULTA (sacCodEmpresa, sacCodPessoa, sacDataConsulta, sacHoraConsulta, sacCodCID, sacCodMedico, sacDataAfastamento, sacTipoAfastamento, sacMotivo, " &
+            "sacNroDiasAfastamento, sacInternacao, sacAfastamento, sacDescComplLesao, sacDiagnostico, sacESCodCNES) VALUES " &
+            "('0001', 93001, '2024-11-05', '09:15', 'S626', 9301, '2024-11-05', '10', '706050000-FRATURA', 5, 0, 1, 'FRATURA NO DEDO', 'FRATURA', '1234567')",
+        "INSERT INTO HIST_AFASTAMENTO (hafCodPessoa, hafDataInicioAfast, hafTipoAfastamento, hafDataRetorno, hafObservacao, hafESIntegraESocial, hafESEstIndEstabilidade) VALUES " &
+            "(93002, '2024-11-12', '15', '2024-11-20', 'REPOUSO', 1, 0)"}
+
+    ' The main window with company 0001 open, the test data entered and the environment of
+    ' branch parameter 630 made production (1): the tests' workers have no S-2200 accepted, which
+    ' the restricted-production environment requires.
+    Private Shared Function fMdi() As MDIPrevSocial
+        Dim f As MDIPrevSocial = Mdi()
+        Assert.True(EscolheEmpresa("0001"))
+        NaTela(Sub()
+                   If Not mDados Then
+                       For Each sSQL As String In aDados
+                           HSIS.BDConexao.Execute(sSQL)
+                       Next
+                       mDados = True
+                   End If
+                   HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '1' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
+                   CR77LibWS_eSocial.gTipoAmbAtualeSocial = 1
+               End Sub)
+        Return f
+    End Function
+
+#Region "S-2210 and S-2230 (f77ESOSAfastLegais)"
+
+    ' S-2210 from the accident history: the CAT of worker 93001 with its body part, causing agent
+    ' and the consultation that attended it; the generation listed and shown in the grid.
+    <Fact>
+    Public Sub S2210_Geracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   Try
+                       sGeraAfast(o, 0)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Assert.Equal("1", Valor("SELECT COUNT(*) FROM ESO_ACID_TRABALHO WHERE " & sGeracao))
+                       Assert.Equal("52998224725", Valor("SELECT cpfTrab FROM ESO_ACID_TRABALHO WHERE " & sGeracao))
+                       Assert.Equal("JOSE MEDICO", Valor("SELECT nomeMedico FROM ESO_ACID_TRABALHO WHERE " & sGeracao))
+                       Assert.Equal("0430", Valor("SELECT LPAD(horasTrabAntesAcidente, 4, '0') FROM ESO_ACID_TRABALHO WHERE " & sGeracao))
+                       Assert.Equal("753030000", Valor("SELECT codParteAtingida FROM ESO_ACID_TRAB_PART_ATINGIDA WHERE " & sGeracao))
+                       Assert.Equal("1", Valor("SELECT lateralidade FROM ESO_ACID_TRAB_PART_ATINGIDA WHERE " & sGeracao))
+                       Assert.Equal("302010300", Valor("SELECT codAgenteCausador FROM ESO_ACID_TRAB_AG_CAUSADOR WHERE " & sGeracao))
+                       ' The grid of the chosen generation (CmdBusca_Click): name in column 32, key in 9.
+                       Dim iLinha As Integer = Linha(o.GridHeader, 9, "93001")
+                       Assert.NotEqual(0, iLinha)
+                       Assert.Equal("ANA PEREIRA", o.GridHeader.TextMatrix(iLinha, 32))
+                       Assert.True(o.cmdExportacao.Enabled)
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' S-2230 from the leave history: the start and the return of worker 93002's leave.
+    <Fact>
+    Public Sub S2230_Geracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   Try
+                       sGeraAfast(o, 1)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Assert.Equal("03", Valor("SELECT codMotAfastamento FROM ESO_AFAST_TEMPORARIO WHERE TpOcrAfast = 1 AND chvIdentificacao = '93002' AND " & sGeracao))
+                       Assert.Equal("2024-11-20", Valor("SELECT DATE_FORMAT(dtRetorno, '%Y-%m-%d') FROM ESO_AFAST_TEMPORARIO WHERE TpOcrAfast = 3 AND chvIdentificacao = '93002' AND " & sGeracao))
+                       Dim iLinha As Integer = Linha(o.GridHeader, 9, "93002")
+                       Assert.NotEqual(0, iLinha)
+                       Assert.Equal("BRUNO COSTA", o.GridHeader.TextMatrix(iLinha, 31))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The return receipt of a CAT typed and saved.
+    <Fact>
+    Public Sub S2210_Edicao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   Try
+                       sGeraAfast(o, 0)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 9, "93001"))
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.txCampo(4).Text = "1.2.0000000000000000210"
+                       Clica(o.CRTBAR1, "SALVA")
+                       Assert.Equal("1.2.0000000000000000210", Valor("SELECT nrReciboRetorno FROM ESO_ACID_TRABALHO WHERE " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The whole generation chosen in the list deleted, after the confirmation, with its CAT's
+    ' body parts and causing agents.
+    <Fact>
+    Public Sub S2210_ExclusaoDaGeracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   Try
+                       sGeraAfast(o, 0)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_ACID_TRABALHO WHERE " & sGeracao))
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_ACID_TRAB_AG_CAUSADOR WHERE " & sGeracao))
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_ACID_TRAB_PART_ATINGIDA WHERE " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' S-3000: a leave with a return receipt ticked in the exclusion mode gives an exclusion event
+    ' and is marked excluded.
+    <Fact>
+    Public Sub S2230_Exclusao_S3000()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   Try
+                       sGeraAfast(o, 1)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       HSIS.BDConexao.Execute("UPDATE ESO_AFAST_TEMPORARIO SET Exportado = 'S', nrReciboRetorno = '1.2.0000000000000002230' WHERE TpOcrAfast = 1 AND " & sGeracao)
+                       HSIS.BDConexao.Execute("DELETE FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002230'")
+                       o.lstLista.ListIndex = -1
+                       o.lstLista.ListIndex = 0
+                       ' A row clicked enables the exclusion mode; in it a click ticks the row.
+                       Dim iLinha As Integer = Linha(o.GridHeader, 63, "1.2.0000000000000002230")
+                       ClicaLinha(o.GridHeader, iLinha)
+                       o.cmdExcluiEvento.PerformClick()
+                       ClicaLinha(o.GridHeader, iLinha)
+                       o.cmdGeraExclEvento.PerformClick()
+                       Assert.Equal("S-2230", Valor("SELECT Evento FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002230'"))
+                       Assert.Equal("E", Valor("SELECT Exportado FROM ESO_AFAST_TEMPORARIO WHERE TpOcrAfast = 1 AND " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Export of S-2210 (pGeraXML2210): a signed S2210_<id>.xml with the CAT's body part and causing
+    ' agent, and the row marked as sent.
+    <Fact>
+    Public Sub S2210_Exportacao()
+        fMdi()
+        Dim sPasta As String = fPastaXml()
+        Dim sId As String = Nothing
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   Try
+                       sGeraAfast(o, 0)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       sId = Valor("SELECT idEvento FROM ESO_ACID_TRABALHO WHERE " & sGeracao)
+                       o.cmdExportacao.PerformClick()
+                       Assert.Equal("S", Valor("SELECT Exportado FROM ESO_ACID_TRABALHO WHERE " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Dim sXml As String = File.ReadAllText(sPasta & "S2210_" & sId & ".xml")
+        Assert.Contains("<codParteAting>753030000</codParteAting>", sXml)
+        Assert.Contains("<codAgntCausador>302010300</codAgntCausador>", sXml)
+        Assert.Contains("<hrsTrabAntesAcid>0430</hrsTrabAntesAcid>", sXml)
+        Assert.Contains("<nmEmit>JOSE MEDICO</nmEmit>", sXml)
+        Assert.Contains("<Signature", sXml)
+    End Sub
+
+    ' Export of S-2230 (pGeraXML2230): one signed file per occurrence of the generation.
+    <Fact>
+    Public Sub S2230_Exportacao()
+        fMdi()
+        Dim sPasta As String = fPastaXml()
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   Try
+                       sGeraAfast(o, 1)
+                       o.cmdExportacao.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Dim aArquivos As String() = Directory.GetFiles(sPasta, "S2230_*.xml")
+        Assert.Equal(2, aArquivos.Length)
+        Assert.True(aArquivos.Any(Function(a) File.ReadAllText(a).Contains("<dtTermAfast>2024-11-20</dtTermAfast>")))
+    End Sub
+
+    ' The causing agents and the body parts of the CAT on the grid's row, in their dialogs.
+    <Fact>
+    Public Sub S2210_AgentesEPartesAtingidas()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   Try
+                       sGeraAfast(o, 0)
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 9, "93001"))
+                       NoDialogo(Of f77ESOSAfastLegaisAgCausador)(Sub() o.cmdAgenteCausador.PerformClick(),
+                                                                 Sub(f) Assert.Equal("302010300", f.grCot.TextMatrix(1, 0)))
+                       NoDialogo(Of f77ESOSAfastLegaisParteAting)(Sub() o.cmdParteAtingida.PerformClick(),
+                                                                 Sub(f)
+                                                                     Assert.Equal("753030000", f.grCot.TextMatrix(1, 0))
+                                                                     Assert.Equal("1 - Esquerda", f.grCot.TextMatrix(1, 2))
+                                                                 End Sub)
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' An interval across two months is refused before anything is generated.
+    <Fact>
+    Public Sub S2210_IntervaloEmDuasCompetencias_Recusa()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   Try
+                       sLimpa("ESO_ACID_TRABALHO", "ESO_AFAST_TEMPORARIO")
+                       Mensagens.Clear()
+                       o.SSTab1.Tab = 1
+                       o.txeDataInicial.Text = "01112024"
+                       o.txeDataFinal.Text = "05122024"
+                       o.cmdAtualizacao.PerformClick()
+                       Assert.Contains(Mensagens, Function(m) m.Contains("devem pertencer à mesma competência"))
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_ACID_TRABALHO WHERE CodEmpresa = '0001'"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Without the S-1000 generated for the company the SST events are not generated.
+    <Fact>
+    Public Sub S2210_SemS1000_Recusa()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   HSIS.BDConexao.Execute("UPDATE ESO_CTR_GER_EVENTO SET cgeDataGeracao = NULL WHERE cgeCodEmpresa = '0001' AND cgeEvento = 'S-1000'")
+                   Try
+                       sLimpa("ESO_ACID_TRABALHO", "ESO_AFAST_TEMPORARIO")
+                       Mensagens.Clear()
+                       o.SSTab1.Tab = 1
+                       o.txeDataInicial.Text = "01112024"
+                       o.txeDataFinal.Text = "30112024"
+                       o.cmdAtualizacao.PerformClick()
+                       Assert.Contains(Mensagens, Function(m) m.Contains("O evento S-1000 ainda não foi gerado"))
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_ACID_TRABALHO WHERE CodEmpresa = '0001'"))
+                   Finally
+                       HSIS.BDConexao.Execute("UPDATE ESO_CTR_GER_EVENTO SET cgeDataGeracao = '2024-01-10' WHERE cgeCodEmpresa = '0001' AND cgeEvento = 'S-1000'")
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    Private Shared Function fAbreAfast() As f77ESOSAfastLegais
+        Mdi().mnueSocEventos_006.PerformClick()
+        Return Aberta(Of f77ESOSAfastLegais)()
+    End Function
+
+    ' Generates S-2210 and S-2230 of November 2024 and shows the events of pTipo (0 S-2210,
+    ' 1 S-2230); the new generation is the first of the list, chosen.
+    Private Shared Sub sGeraAfast(ByVal o As f77ESOSAfastLegais, ByVal pTipo As Short)
+        sLimpa("ESO_ACID_TRABALHO", "ESO_ACID_TRAB_AG_CAUSADOR", "ESO_ACID_TRAB_PART_ATINGIDA", "ESO_AFAST_TEMPORARIO")
+        o.opTipoEvento(pTipo).Value = True
+        ' The generation's fields are on the second tab.
+        o.SSTab1.Tab = 1
+        o.txeDataInicial.Text = "01112024"
+        o.txeDataFinal.Text = "30112024"
+        o.cmdAtualizacao.PerformClick()
+        o.lstLista.ListIndex = 0
+    End Sub
+
+#End Region
+
+#Region "Helpers"
+
+    ' A new folder for the XML files, as company parameter 4 gives it, and the test certificate.
+    Private Shared Function fPastaXml() As String
+        Dim sPasta As String = Path.Combine(Path.GetTempPath(), "dranerio-sst-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(sPasta)
+        NaTela(Sub()
+                   CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = sPasta
+                   CR77LibWS_eSocial.vSerialCertificado = ""
+                   CR77LibWS_eSocial.vCaminhoCertificado = Environment.GetEnvironmentVariable("DRANERIO_CERTIFICADO")
+               End Sub)
+        Return sPasta
+    End Function
+
+    ' Empties the event's tables for the company, so that each test starts from the data alone.
+    Private Shared Sub sLimpa(ByVal ParamArray aTabelas() As String)
+        For Each sTabela As String In aTabelas
+            HSIS.BDConexao.Execute("DELETE FROM " & sTabela & " WHERE CodEmpresa = '0001'")
+        Next
+    End Sub
+
+    ' The condition of a generation listed as "dd/mm/yyyy - hh:mm:ss - ...".
+    Private Shared Function fGeracao(ByVal sLinha As String) As String
+        Return "CodEmpresa = '0001' AND DataGeracao = '" & CDate(Left(sLinha, 10)).ToString("yyyy-MM-dd") & "' AND HoraGeracao = '" & Mid(sLinha, 14, 8) & "'"
+    End Function
+
+    ' Clicks a toolbar button as a user does: nothing happens when it is hidden or disabled.
+    Private Shared Sub Clica(ByVal oBarra As CRToolBar80.CRTBAR, ByVal sChave As String)
+        oBarra.Controls.OfType(Of ToolStrip)().Single().Items(sChave).PerformClick()
+    End Sub
+
+    ' Raises a control's Click as a user's click does.
+    Private Shared Sub Clique(ByVal oControle As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oControle, New Object() {EventArgs.Empty})
+    End Sub
+
+    ' Clicks a grid row: the row becomes current and the grid raises Click.
+    Private Shared Sub ClicaLinha(ByVal oGrade As VBLibrary.VB6MSFlexGrid, ByVal iLinha As Integer)
+        oGrade.Row = iLinha
+        Clique(oGrade)
+    End Sub
+
+    ' The grid row whose column iCol holds sTexto, or 0.
+    Private Shared Function Linha(ByVal oGrade As VBLibrary.VB6MSFlexGrid, ByVal iCol As Integer, ByVal sTexto As String) As Integer
+        For i As Integer = 1 To oGrade.Rows - 1
+            If oGrade.TextMatrix(i, iCol) = sTexto Then Return i
+        Next
+        Return 0
+    End Function
+
+    ' Opens a modal dialog through pAbre and, while it is up, runs pLe on it and closes it.
+    Private Shared Sub NoDialogo(Of T As Form)(ByVal pAbre As Action, ByVal pLe As Action(Of T))
+        Dim tmr As New Timer
+        Dim oErro As Exception = Nothing
+        Dim bAberto As Boolean = False
+        tmr.Interval = 50
+        AddHandler tmr.Tick, Sub()
+                                 Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                 If f Is Nothing OrElse Not f.Visible Then Exit Sub
+                                 tmr.Stop()
+                                 bAberto = True
+                                 Try
+                                     pLe(f)
+                                 Catch ex As Exception
+                                     oErro = ex
+                                 End Try
+                                 f.Close()
+                             End Sub
+        tmr.Start()
+        pAbre()
+        tmr.Stop()
+        tmr.Dispose()
+        If oErro IsNot Nothing Then Throw oErro
+        Assert.True(bAberto)
+    End Sub
+
+    Private Shared Function Aberta(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().Single()
+    End Function
+
+    Private Shared Function Valor(ByVal sSQL As String) As String
+        Dim rs As ADODB.Recordset = HSIS.BDConexao.Execute(sSQL)
+        If rs.EOF Then Return Nothing
+        Return CStr(rs.Fields(0).Value)
+    End Function
+
+#End Region
+
+End Class
