@@ -39,7 +39,16 @@ Public Class SstTests
             "sacNroDiasAfastamento, sacInternacao, sacAfastamento, sacDescComplLesao, sacDiagnostico, sacESCodCNES) VALUES " &
             "('0001', 93001, '2024-11-05', '09:15', 'S626', 9301, '2024-11-05', '10', '706050000-FRATURA', 5, 0, 1, 'FRATURA NO DEDO', 'FRATURA', '1234567')",
         "INSERT INTO HIST_AFASTAMENTO (hafCodPessoa, hafDataInicioAfast, hafTipoAfastamento, hafDataRetorno, hafObservacao, hafESIntegraESocial, hafESEstIndEstabilidade) VALUES " &
-            "(93002, '2024-11-12', '15', '2024-11-20', 'REPOUSO', 1, 0)"}
+            "(93002, '2024-11-12', '15', '2024-11-20', 'REPOUSO', 1, 0)",
+        "INSERT IGNORE INTO CARACTERISTICA (carCodCarac, carCodigo, carDescricao, carCodPTE) VALUES ('PARECMED', 'AP', 'APTO', '1')",
+        "INSERT INTO EXAME_MEDICO (exmCodEmpresa, exmCodExameMedico, exmDenominacao, exmTipoExame) VALUES ('0001', 501, 'EXAME CLINICO', 1), ('0001', 502, 'AUDIOMETRIA', 2)",
+        "INSERT INTO EXAME_MEDICO_PESSOA (expCodPessoa, expCodExameMedico, expDataExame, expTipoExameOcup, expParecer, expESProcRealizado, expObsProcMedTerap, expExameRefSeq, expResNorAlt, expResEstAgr) VALUES " &
+            "(93001, 501, '2024-11-08', 4, 'AP', '0295', 'SEM ALTERACOES', 1, 1, 0), (93001, 502, '2024-11-07', NULL, NULL, '0281', 'PERDA LEVE', 2, 2, 1)",
+        "INSERT INTO SAU_ASO (asoCodEmpresa, asoCodPessoa, asoCodExameMedico, asoDataExame, asoTipoReg, asoCodExameMedicoCompl, asoDataExameCompl) VALUES " &
+            "('0001', 93001, 501, '2024-11-08', 1, 501, '2024-11-08'), ('0001', 93001, 501, '2024-11-08', 3, 502, '2024-11-07')",
+        "INSERT INTO SAU_AVALIACAO (avlCodPessoa, avlCodExameMedico, avlDataExame, avlCodMedico) VALUES (93001, 501, '2024-11-08', 9301)",
+        "INSERT INTO RGL_HIST_EXM_CAGED (rheCodPessoa, rheDataOcorrencia, rheOcorrencia, rheNroExame, rheDataExame, rheCNPJLab, rheUFCRM, rheCRM, rheCodSeqlExame, rheNmMedico, rheIndRecusa) VALUES " &
+            "(93002, '2024-11-10', '01', '1', '2024-11-09', '12345678000195', 'SP', '54321', 'AB123456789', 'DRA LABORATORIO', '0')"}
 
     ' The main window with company 0001 open, the test data entered and the environment of
     ' branch parameter 630 made production (1): the tests' workers have no S-2200 accepted, which
@@ -301,6 +310,175 @@ Public Class SstTests
         sLimpa("ESO_ACID_TRABALHO", "ESO_ACID_TRAB_AG_CAUSADOR", "ESO_ACID_TRAB_PART_ATINGIDA", "ESO_AFAST_TEMPORARIO")
         o.opTipoEvento(pTipo).Value = True
         ' The generation's fields are on the second tab.
+        o.SSTab1.Tab = 1
+        o.txeDataInicial.Text = "01112024"
+        o.txeDataFinal.Text = "30112024"
+        o.cmdAtualizacao.PerformClick()
+        o.lstLista.ListIndex = 0
+    End Sub
+
+#End Region
+
+#Region "S-2220 and S-2221 (f77ESOMonitSauTrab)"
+
+    ' S-2220 from the health register: the periodic ASO of worker 93001 with its reference exam
+    ' and its complementary exam, the examining and the responsible doctor.
+    <Fact>
+    Public Sub S2220_Geracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOMonitSauTrab = fAbreMonit()
+                   Try
+                       sGeraMonit(o, 0)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Assert.Equal("2", Valor("SELECT tpASO FROM ESO_MONIT_SAU_TRAB WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                       Assert.Equal("1", Valor("SELECT resultadoASO FROM ESO_MONIT_SAU_TRAB WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                       Assert.Equal("JOSE MEDICO", Valor("SELECT nomeMedico FROM ESO_MONIT_SAU_TRAB WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                       Assert.Equal("0295,0281", Valor("SELECT GROUP_CONCAT(procRealizado ORDER BY ordemExame) FROM ESO_MONIT_SAU_TRAB_EXAMES WHERE " & sGeracao))
+                       Assert.Equal("3", Valor("SELECT indResultado FROM ESO_MONIT_SAU_TRAB_EXAMES WHERE codExame = '502' AND " & sGeracao))
+                       Assert.NotEqual(0, Linha(o.GridHeader, 9, "93001"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' S-2221 from the toxicological exams of the history the CAGED keeps (worker 93002).
+    <Fact>
+    Public Sub S2221_Geracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOMonitSauTrab = fAbreMonit()
+                   Try
+                       sGeraMonit(o, 1)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Assert.Equal("S-2221", Valor("SELECT Evento FROM ESO_EXAME_TOX_TRAB WHERE chvIdentificacao = '93002' AND " & sGeracao))
+                       Assert.Equal("2024-11-09", Valor("SELECT DATE_FORMAT(dtASO, '%Y-%m-%d') FROM ESO_EXAME_TOX_TRAB WHERE chvIdentificacao = '93002' AND " & sGeracao))
+                       Assert.NotEqual(0, Linha(o.GridHeader, 9, "93002"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The receipt of the ASO being rectified typed and saved.
+    <Fact>
+    Public Sub S2220_Edicao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOMonitSauTrab = fAbreMonit()
+                   Try
+                       sGeraMonit(o, 0)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 9, "93001"))
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.txCampo(9).Text = "1.2.0000000000000000220"
+                       Clica(o.CRTBAR1, "SALVA")
+                       Assert.Equal("1.2.0000000000000000220", Valor("SELECT nrRecibo FROM ESO_MONIT_SAU_TRAB WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The whole generation deleted after the confirmation, with the ASOs' exams.
+    <Fact>
+    Public Sub S2220_ExclusaoDaGeracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOMonitSauTrab = fAbreMonit()
+                   Try
+                       sGeraMonit(o, 0)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_MONIT_SAU_TRAB WHERE " & sGeracao))
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_MONIT_SAU_TRAB_EXAMES WHERE " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' S-3000 of an ASO with a return receipt.
+    <Fact>
+    Public Sub S2220_Exclusao_S3000()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOMonitSauTrab = fAbreMonit()
+                   Try
+                       sGeraMonit(o, 0)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       HSIS.BDConexao.Execute("UPDATE ESO_MONIT_SAU_TRAB SET Exportado = 'S', nrReciboRetorno = '1.2.0000000000000002220' WHERE " & sGeracao)
+                       HSIS.BDConexao.Execute("DELETE FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002220'")
+                       o.lstLista.ListIndex = -1
+                       o.lstLista.ListIndex = 0
+                       Dim iLinha As Integer = Linha(o.GridHeader, 9, "93001")
+                       ClicaLinha(o.GridHeader, iLinha)
+                       o.cmdExcluiEvento.PerformClick()
+                       ClicaLinha(o.GridHeader, iLinha)
+                       o.cmdGeraExclEvento.PerformClick()
+                       Assert.Equal("S-2220", Valor("SELECT Evento FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002220'"))
+                       Assert.Equal("E", Valor("SELECT Exportado FROM ESO_MONIT_SAU_TRAB WHERE " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Export of S-2220 and S-2221: a signed file for the ASO and one for the toxicological exam.
+    <Fact>
+    Public Sub S2220_S2221_Exportacao()
+        fMdi()
+        Dim sPasta As String = fPastaXml()
+        NaTela(Sub()
+                   Dim o As f77ESOMonitSauTrab = fAbreMonit()
+                   Try
+                       sGeraMonit(o, 0)
+                       o.cmdExportacao.PerformClick()
+                       o.opTipoEvento(1).Value = True
+                       o.lstLista.ListIndex = 0
+                       o.cmdExportacao.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Dim sAso As String = File.ReadAllText(Directory.GetFiles(sPasta, "S2220_*.xml").Single())
+        Assert.Contains("<procRealizado>0281</procRealizado>", sAso)
+        Assert.Contains("<Signature", sAso)
+        Assert.Single(Directory.GetFiles(sPasta, "S2221_*.xml"))
+    End Sub
+
+    ' The exams of the ASO on the grid's row, in their dialog.
+    <Fact>
+    Public Sub S2220_Exames()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOMonitSauTrab = fAbreMonit()
+                   Try
+                       sGeraMonit(o, 0)
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 9, "93001"))
+                       NoDialogo(Of f77ESOMonitSauTrabExames)(Sub() o.cmdExames.PerformClick(),
+                                                              Sub(f)
+                                                                  Assert.Equal("501", f.grCot.TextMatrix(1, 0))
+                                                                  Assert.Equal("502", f.grCot.TextMatrix(2, 0))
+                                                                  Assert.Equal("3 - Estável", f.grCot.TextMatrix(2, 9))
+                                                              End Sub)
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    Private Shared Function fAbreMonit() As f77ESOMonitSauTrab
+        Mdi().mnueSocEventos_008.PerformClick()
+        Return Aberta(Of f77ESOMonitSauTrab)()
+    End Function
+
+    ' Generates S-2220 and S-2221 of November 2024 and shows the events of pTipo (0 S-2220,
+    ' 1 S-2221); the new generation is the first of the list, chosen.
+    Private Shared Sub sGeraMonit(ByVal o As f77ESOMonitSauTrab, ByVal pTipo As Short)
+        sLimpa("ESO_MONIT_SAU_TRAB", "ESO_MONIT_SAU_TRAB_EXAMES", "ESO_EXAME_TOX_TRAB")
+        o.opTipoEvento(pTipo).Value = True
         o.SSTab1.Tab = 1
         o.txeDataInicial.Text = "01112024"
         o.txeDataFinal.Text = "30112024"
