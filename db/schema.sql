@@ -1187,6 +1187,11 @@ CREATE TABLE ESO_COND_AMB_TRAB_RISCO (
   unMed SMALLINT NULL,
   insalubridade VARCHAR(60) NULL,
   periculosidade VARCHAR(60) NULL,
+  aposentEsp VARCHAR(60) NULL,
+  dscFatRisc1 VARCHAR(255) NULL,
+  dscFatRisc2 VARCHAR(255) NULL,
+  dscFatRisc3 VARCHAR(255) NULL,
+  dscFatRisc4 VARCHAR(255) NULL,
   KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, codAgente)
 );
 CREATE TABLE ESO_COND_AMB_TRAB_EPI (
@@ -1284,6 +1289,8 @@ CREATE TABLE ESO_S2245_TREI_CAP (
   observacao1 VARCHAR(255) NULL,
   observacao2 VARCHAR(255) NULL,
   observacao3 VARCHAR(255) NULL,
+  nrReciboRetorno VARCHAR(44) NULL,
+  indTreinAnt VARCHAR(1) NULL,
   KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, codTreiCap, dtTreiCap)
 );
 CREATE TABLE ESO_S2245_TREI_CAP_PROF (

@@ -15,6 +15,7 @@ Partial Friend Class f77ESOIntegraSST
     Private oIntegraSST As New o77EsoIntegraSST
     Private oIntegraSSTLog As New o77EsoIntegraSSTLog
     Private mIdEvento As String = ""
+    Private mIdListado As String = ""
     Private lsUsrPrivInd As String = ""
     Private X As Short
 
@@ -47,12 +48,12 @@ Partial Friend Class f77ESOIntegraSST
         txtIdEventoTerc.MaxLength = 40
         txtRecibo.MaxLength = 40
         Call sBloqueiaCampos(True)
-        Call sMontaGrid()
+        Call sCarregaLista()
     End Sub
 
     Private Sub Form_Activate() Handles Me.Activate
-        ' Each screen that opens the form names its own event, so the list follows the last one.
-        Call sCarregaLista()
+        ' Another screen may have named another event while the form stayed open.
+        If mIdEvento <> mIdListado Then Call sCarregaLista()
     End Sub
 
     Private Sub Form_Unload(ByRef Cancel As Short) Handles Me.Unload
@@ -68,6 +69,7 @@ Partial Friend Class f77ESOIntegraSST
 
         On Error GoTo Trata_Erro
 
+        mIdListado = mIdEvento
         lstLista.Clear()
         lstLog.Clear()
         Call sMontaGrid()

@@ -48,7 +48,28 @@ Public Class SstTests
             "('0001', 93001, 501, '2024-11-08', 1, 501, '2024-11-08'), ('0001', 93001, 501, '2024-11-08', 3, 502, '2024-11-07')",
         "INSERT INTO SAU_AVALIACAO (avlCodPessoa, avlCodExameMedico, avlDataExame, avlCodMedico) VALUES (93001, 501, '2024-11-08', 9301)",
         "INSERT INTO RGL_HIST_EXM_CAGED (rheCodPessoa, rheDataOcorrencia, rheOcorrencia, rheNroExame, rheDataExame, rheCNPJLab, rheUFCRM, rheCRM, rheCodSeqlExame, rheNmMedico, rheIndRecusa) VALUES " &
-            "(93002, '2024-11-10', '01', '1', '2024-11-09', '12345678000195', 'SP', '54321', 'AB123456789', 'DRA LABORATORIO', '0')"}
+            "(93002, '2024-11-10', '01', '1', '2024-11-09', '12345678000195', 'SP', '54321', 'AB123456789', 'DRA LABORATORIO', '0')",
+        "INSERT IGNORE INTO LOTACAO (lotCodEmpresa, lotCodLotacao, lotDenominacao, lotHabilitado) VALUES ('0001', 'L01', 'PRODUCAO', 0)",
+        "INSERT IGNORE INTO PARAMETRO_GLOBAL (parGloNroSequencial, parGloConteudoParam) VALUES (11, '3'), (12, '2')",
+        "INSERT IGNORE INTO EQUIPAMENTO (eqpCodEmpresa, eqpCodEquipamento, eqpTpEpiEpc) VALUES ('0001', 101, 1)",
+        "INSERT INTO SAU_CAD_RISCO (rscCodEmpresa, rscCodGrupoRisco, rscCodRisco, rscDenominacao) VALUES ('0001', 1, 1, 'RUIDO CONTINUO')",
+        "INSERT INTO SAU_LOT_CARGO_RISCO (lcrCodEmpresa, lcrNroFilial, lcrCodLotacao, lcrCodCargo, lcrCodGrupoRisco, lcrCodRisco, lcrDataRegistro, lcrCodFtRiscoAmb, lcrTpAval, " &
+            "lcrIntConc, lcrLimiteTolerancia, lcrUnMed, lcrTecMedicao, lcrInsalubridade, lcrPericulosidade, lcrAposentEsp, lcrUtilizaEPC, lcrEficaciaEpc, lcrUtilizaEPI) VALUES " &
+            "('0001', 1, 'L01', 'C01', 1, 1, '2024-01-15', '02.01.001', 1, 85.5, 85, 4, 'NHO-01', 1, 0, 0, 1, '', 2)",
+        "INSERT INTO SAU_LOT_CARGO_RISCO_EQP (lceCodEmpresa, lceNroFilial, lceCodLotacao, lceCodCargo, lceCodGrupoRisco, lceCodRisco, lceDataRegistro, lceCodEquipamento, lceNroCA, " &
+            "lceDescrEquipamento, lceESEficaciaEpiEpc, lceESReqEPIMedProtecao, lceESReqEPICodFuncionamento, lceESReqEPIPrazoValidade, lceESReqEPIPeriodoTroca, lceESReqEPIHigienizacao, " &
+            "lceESReqEPIUsoIninterrupto) VALUES ('0001', 1, 'L01', 'C01', 1, 1, '2024-01-15', '101', '12345', 'PROTETOR AURICULAR', 1, 1, 1, 1, 1, 1, 1)",
+        "INSERT INTO SAU_PPP_CAD_RESP (prcCodEmpresa, prcNroFilial, prcTipoResponsavel, prcDataInicio, prcCPF, prcNIT, prcNomeResponsavel, prcTpProfis, prcCRMCREA, prcUfOC, prcHabilitado) VALUES " &
+            "('0001', 1, 1, '2024-01-01', '39053344705', '10987654321', 'CARLA ENGENHEIRA', 2, '98765', 'SP', 0)",
+        "INSERT INTO SAU_REG_AMB_OBS (raoCodEmpresa, raoNroFilial, raoNroSeql, raoMetErg1, raoObs1) VALUES ('0001', 1, 0, 'RULA', 'AVALIACAO ANUAL')",
+        "INSERT INTO CRG_ATIV_PE_IN_AP (capCodEmpresa, capNroFilial, capCodLotacao, capCodCargo, capSequencia, capCodAtvPeInAp) VALUES ('0001', 1, 'L01', 'C01', 1, '01.001')",
+        "INSERT INTO RGL_ATIV_PE_IN_AP (rapCodPessoa, rapCodCargo, rapSequencia, rapCodAtvPeInAp) VALUES (93001, 'C01', 1, '02.003')",
+        "INSERT INTO TRN_CURSO (crsCodEmpresa, crsCodCurso, crscodTreiCap, crsCargaHoraria, crsmodTreiCap, crstpTreiCap, crsObservacao1) VALUES ('0001', 'CRS1', '1006', 8, 1, 2, 'NR-35')",
+        "INSERT INTO TRN_EVENTO (eveCodEmpresa, eveCodEvento, eveCodCurso, eveDataInicio) VALUES ('0001', 'EV1', 'CRS1', '2024-11-14')",
+        "INSERT INTO CRL_TREINAMENTO (CodEmpresa, CodEvento, CodCurso, CodPessoa) VALUES ('0001', 'EV1', 'CRS1', 93002)",
+        "INSERT INTO TRN_EVENTO_INSTRUTOR (eviCodEmpresa, eviCodCurso, eviCodEvento, eviCodDisciplina, eviSequencia, eviCodInstrutor) VALUES ('0001', 'CRS1', 'EV1', '00000000', 1, 'IN2')",
+        "INSERT INTO TRN_INSTRUTOR (insCodEmpresa, insCodInstrutor, insOrigem, insNome, insFormProf, insNacProf) VALUES ('0001', 'IN2', 1, 'PAULO INSTRUTOR', 'ENGENHEIRO DE SEGURANCA', 1)",
+        "INSERT INTO TRN_INSTRUTOR_DADO (indCodEmpresa, indCodInstrutor, indNumeroCPF, indCodCBO) VALUES ('0001', 'IN2', '86288366757', '214915')"}
 
     ' The main window with company 0001 open, the test data entered and the environment of
     ' branch parameter 630 made production (1): the tests' workers have no S-2200 accepted, which
@@ -484,6 +505,371 @@ Public Class SstTests
         o.txeDataFinal.Text = "30112024"
         o.cmdAtualizacao.PerformClick()
         o.lstLista.ListIndex = 0
+    End Sub
+
+#End Region
+
+#Region "S-2240 (f77ESOCondAmbFatRisco)"
+
+    ' S-2240 from the risk map: both workers of lotação L01 exposed to the noise of the map, with
+    ' its hearing protector, the activity codes (the worker's own ones for 93001, the cargo's for
+    ' 93002) and the responsible for the environmental records.
+    <Fact>
+    Public Sub S2240_Geracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOCondAmbFatRisco = fAbreCond()
+                   Try
+                       sGeraCond(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Assert.Equal("2", Valor("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB WHERE " & sGeracao))
+                       Assert.Equal("0001L01", Valor("SELECT CodAmbiente FROM ESO_COND_AMB_TRAB_ATIV WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                       Assert.Equal("02.003", Valor("SELECT codAtiv FROM ESO_COND_AMB_TRAB_COD_ATIV WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                       Assert.Equal("01.001", Valor("SELECT codAtiv FROM ESO_COND_AMB_TRAB_COD_ATIV WHERE chvIdentificacao = '93002' AND " & sGeracao))
+                       Assert.Equal("02.01.001", Valor("SELECT codAgente FROM ESO_COND_AMB_TRAB_RISCO WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                       Assert.Equal("12345", Valor("SELECT caEPI FROM ESO_COND_AMB_TRAB_EPI WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                       Assert.Equal("4", Valor("SELECT ideOC FROM ESO_COND_AMB_TRAB_RESP WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                       Assert.NotEqual(0, Linha(o.GridHeader, 9, "93002"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The receipt of the event being rectified typed and saved.
+    <Fact>
+    Public Sub S2240_Edicao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOCondAmbFatRisco = fAbreCond()
+                   Try
+                       sGeraCond(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 9, "93001"))
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.txCampo(9).Text = "1.2.0000000000000000240"
+                       Clica(o.CRTBAR1, "SALVA")
+                       Assert.Equal("1.2.0000000000000000240", Valor("SELECT nrRecibo FROM ESO_COND_AMB_TRAB WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The whole generation deleted after the confirmation, with the events' details.
+    <Fact>
+    Public Sub S2240_ExclusaoDaGeracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOCondAmbFatRisco = fAbreCond()
+                   Try
+                       sGeraCond(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB WHERE " & sGeracao))
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB_RISCO WHERE " & sGeracao))
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB_COD_ATIV WHERE " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' S-3000 of an S-2240 with a return receipt.
+    <Fact>
+    Public Sub S2240_Exclusao_S3000()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOCondAmbFatRisco = fAbreCond()
+                   Try
+                       sGeraCond(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       HSIS.BDConexao.Execute("UPDATE ESO_COND_AMB_TRAB SET Exportado = 'S', nrReciboRetorno = '1.2.0000000000000002240' WHERE chvIdentificacao = '93001' AND " & sGeracao)
+                       HSIS.BDConexao.Execute("DELETE FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002240'")
+                       o.lstLista.ListIndex = -1
+                       o.lstLista.ListIndex = 0
+                       Dim iLinha As Integer = Linha(o.GridHeader, 9, "93001")
+                       ClicaLinha(o.GridHeader, iLinha)
+                       o.cmdExcluiEvento.PerformClick()
+                       ClicaLinha(o.GridHeader, iLinha)
+                       o.cmdGeraExclEvento.PerformClick()
+                       Assert.Equal("S-2240", Valor("SELECT Evento FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002240'"))
+                       Assert.Equal("E", Valor("SELECT Exportado FROM ESO_COND_AMB_TRAB WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Export of S-2240: a signed file per worker with the risk factor and its EPI.
+    <Fact>
+    Public Sub S2240_Exportacao()
+        fMdi()
+        Dim sPasta As String = fPastaXml()
+        NaTela(Sub()
+                   Dim o As f77ESOCondAmbFatRisco = fAbreCond()
+                   Try
+                       sGeraCond(o)
+                       o.cmdExportacao.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Dim aArquivos As String() = Directory.GetFiles(sPasta, "S2240_*.xml")
+        Assert.Equal(2, aArquivos.Length)
+        Dim sXml As String = File.ReadAllText(aArquivos(0))
+        Assert.Contains("<codAgNoc>02.01.001</codAgNoc>", sXml)
+        Assert.Contains("<Signature", sXml)
+    End Sub
+
+    ' The environments and activities, the risk factors with their equipment and the
+    ' responsibles of the worker on the grid's row, in their dialogs.
+    <Fact>
+    Public Sub S2240_Dialogos()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOCondAmbFatRisco = fAbreCond()
+                   Try
+                       sGeraCond(o)
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 9, "93001"))
+                       NoDialogo(Of f77EsoCondAmbFatRiscoAtiv)(Sub() o.cmdAmbientes.PerformClick(),
+                                                              Sub(f)
+                                                                  Assert.Equal("0001L01", f.grCot.TextMatrix(1, 0))
+                                                                  Assert.Equal("02.003", f.grCot.TextMatrix(1, 2))
+                                                              End Sub)
+                       NoDialogo(Of f77ESOCondAmbFatRiscoRiscos)(Sub() o.cmdFatRisco.PerformClick(),
+                                                                Sub(f)
+                                                                    Assert.Equal("RUIDO CONTINUO", f.grCot.get_TextMatrix(1, 2))
+                                                                    ClicaLinha(f.grCot, 1)
+                                                                    NoDialogo(Of f77ESOCondAmbFatRiscoEpi)(Sub() f.cmdEpi.PerformClick(),
+                                                                                                          Sub(e)
+                                                                                                              Assert.Equal("101", e.grCot.TextMatrix(1, 0))
+                                                                                                              Assert.Equal("12345", e.grCot.TextMatrix(1, 3))
+                                                                                                          End Sub)
+                                                                End Sub)
+                       NoDialogo(Of f77ESOCondAmbFatRiscoReg)(Sub() o.cmdRespRegAmb.PerformClick(),
+                                                             Sub(f) Assert.Contains("CARLA ENGENHEIRA", Enumerable.Range(0, f.grCot.Cols).Select(Function(c) f.grCot.get_TextMatrix(1, c))))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    Private Shared Function fAbreCond() As f77ESOCondAmbFatRisco
+        Mdi().mnueSocEventos_010.PerformClick()
+        Return Aberta(Of f77ESOCondAmbFatRisco)()
+    End Function
+
+    ' Generates S-2240 of November 2024; the new generation is the first of the list, chosen.
+    Private Shared Sub sGeraCond(ByVal o As f77ESOCondAmbFatRisco)
+        sLimpa("ESO_COND_AMB_TRAB", "ESO_COND_AMB_TRAB_ATIV", "ESO_COND_AMB_TRAB_COD_ATIV", "ESO_COND_AMB_TRAB_RISCO", "ESO_COND_AMB_TRAB_EPI", "ESO_COND_AMB_TRAB_RESP")
+        o.SSTab1.Tab = 1
+        o.txeDataInicial.Text = "01112024"
+        o.txeDataFinal.Text = "30112024"
+        o.cmdAtualizacao.PerformClick()
+        o.lstLista.ListIndex = 0
+    End Sub
+
+#End Region
+
+#Region "S-2245 (f77ESOS2245TreiCap)"
+
+    ' S-2245 from the training register: worker 93002 took the course's event of 14/11/2024,
+    ' given by an external instructor.
+    <Fact>
+    Public Sub S2245_Geracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS2245TreiCap = fAbreTrei()
+                   Try
+                       sGeraTrei(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Assert.Equal("1006", Valor("SELECT codTreiCap FROM ESO_S2245_TREI_CAP WHERE chvIdentificacao = '93002' AND " & sGeracao))
+                       Assert.Equal("86288366757", Valor("SELECT cpfProf FROM ESO_S2245_TREI_CAP_PROF WHERE chvIdentificacao = '93002' AND " & sGeracao))
+                       Assert.Equal("2", Valor("SELECT tpProf FROM ESO_S2245_TREI_CAP_PROF WHERE chvIdentificacao = '93002' AND " & sGeracao))
+                       Assert.NotEqual(0, Linha(o.GridHeader, 9, "93002"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The receipt of the event being rectified typed and saved.
+    <Fact>
+    Public Sub S2245_Edicao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS2245TreiCap = fAbreTrei()
+                   Try
+                       sGeraTrei(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 9, "93002"))
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.txCampo(9).Text = "1.2.0000000000000000245"
+                       Clica(o.CRTBAR1, "SALVA")
+                       Assert.Equal("1.2.0000000000000000245", Valor("SELECT nrRecibo FROM ESO_S2245_TREI_CAP WHERE chvIdentificacao = '93002' AND " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' The whole generation deleted after the confirmation, with the professionals.
+    <Fact>
+    Public Sub S2245_ExclusaoDaGeracao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS2245TreiCap = fAbreTrei()
+                   Try
+                       sGeraTrei(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S2245_TREI_CAP WHERE " & sGeracao))
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S2245_TREI_CAP_PROF WHERE " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' S-3000 of a training with a return receipt.
+    <Fact>
+    Public Sub S2245_Exclusao_S3000()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS2245TreiCap = fAbreTrei()
+                   Try
+                       sGeraTrei(o)
+                       Dim sGeracao As String = fGeracao(o.lstLista.Text)
+                       HSIS.BDConexao.Execute("UPDATE ESO_S2245_TREI_CAP SET Exportado = 'S', nrReciboRetorno = '1.2.0000000000000002245' WHERE " & sGeracao)
+                       HSIS.BDConexao.Execute("DELETE FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002245'")
+                       o.lstLista.ListIndex = -1
+                       o.lstLista.ListIndex = 0
+                       Dim iLinha As Integer = Linha(o.GridHeader, 9, "93002")
+                       ClicaLinha(o.GridHeader, iLinha)
+                       o.cmdExcluiEvento.PerformClick()
+                       ClicaLinha(o.GridHeader, iLinha)
+                       o.cmdGeraExclEvento.PerformClick()
+                       Assert.Equal("S-2245", Valor("SELECT Evento FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002245'"))
+                       Assert.Equal("E", Valor("SELECT Exportado FROM ESO_S2245_TREI_CAP WHERE " & sGeracao))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Export of S-2245: a signed file with the training and its instructor.
+    <Fact>
+    Public Sub S2245_Exportacao()
+        fMdi()
+        Dim sPasta As String = fPastaXml()
+        NaTela(Sub()
+                   Dim o As f77ESOS2245TreiCap = fAbreTrei()
+                   Try
+                       sGeraTrei(o)
+                       o.cmdExportacao.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Dim sXml As String = File.ReadAllText(Directory.GetFiles(sPasta, "S2245_*.xml").Single())
+        Assert.Contains("<codTreiCap>1006</codTreiCap>", sXml)
+        Assert.Contains("<cpfProf>86288366757</cpfProf>", sXml)
+        Assert.Contains("<Signature", sXml)
+    End Sub
+
+    ' The professionals of the training on the grid's row, in their dialog.
+    <Fact>
+    Public Sub S2245_Profissionais()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS2245TreiCap = fAbreTrei()
+                   Try
+                       sGeraTrei(o)
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 9, "93002"))
+                       NoDialogo(Of f77ESOS2245TreiCapProf)(Sub() o.cmdExames.PerformClick(),
+                                                           Sub(f) Assert.Contains("PAULO INSTRUTOR", Enumerable.Range(0, f.grCot.Cols).Select(Function(c) f.grCot.get_TextMatrix(1, c))))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    Private Shared Function fAbreTrei() As f77ESOS2245TreiCap
+        Mdi().mnueSocEventos_012.PerformClick()
+        Return Aberta(Of f77ESOS2245TreiCap)()
+    End Function
+
+    ' Generates S-2245 of November 2024; the new generation is the first of the list, chosen.
+    Private Shared Sub sGeraTrei(ByVal o As f77ESOS2245TreiCap)
+        sLimpa("ESO_S2245_TREI_CAP", "ESO_S2245_TREI_CAP_PROF")
+        o.SSTab1.Tab = 1
+        o.txeDataInicial.Text = "01112024"
+        o.txeDataFinal.Text = "30112024"
+        o.cmdAtualizacao.PerformClick()
+        o.lstLista.ListIndex = 0
+    End Sub
+
+#End Region
+
+#Region "SST integration (f77ESOIntegraSST)"
+
+    ' The integration screen from the menu: the hand-overs of the company listed with their log,
+    ' a receipt corrected and saved, and an event deleted.
+    <Fact>
+    Public Sub IntegraSST_ListaEditaExclui()
+        fMdi()
+        NaTela(Sub()
+                   sLimpa("ESO_INTEGRA_SST", "ESO_INTEGRA_SST_LOG")
+                   HSIS.BDConexao.Execute("INSERT INTO ESO_INTEGRA_SST (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, idEvento, Evento, tpAmb, procEmi, verProc, cpfTrab, matricula, CodPessoa, idEventoTerc) VALUES " &
+                                          "('2024-11-20', '09:00:00', '0001', 1, 'ID1112223330001812024112009000000001', 'S2220', 1, 1, '1.0', '52998224725', '3001', 93001, 'SST-77'), " &
+                                          "('2024-11-20', '09:00:00', '0001', 1, 'ID1112223330001812024112009000000002', 'S2240', 1, 1, '1.0', '11144477735', '3002', 93002, 'SST-78')")
+                   HSIS.BDConexao.Execute("INSERT INTO ESO_INTEGRA_SST_LOG (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, indexSeq, textoLog) VALUES " &
+                                          "('2024-11-20', '09:00:00', '0001', 1, 1, 'ASO RECEBIDO'), ('2024-11-20', '09:00:00', '0001', 1, 2, 'CONDICAO AMBIENTAL RECEBIDA')")
+                   Mdi().mnueSocialTipoEventos_015.PerformClick()
+                   Dim o As f77ESOIntegraSST = Aberta(Of f77ESOIntegraSST)()
+                   Try
+                       o.lstLista.ListIndex = 0
+                       Assert.Equal("CONDICAO AMBIENTAL RECEBIDA", o.lstLog.List(1))
+                       Dim iLinha As Integer = Linha(o.GridHeader, 7, "SST-77")
+                       ClicaLinha(o.GridHeader, iLinha)
+                       Clica(o.CRTBAR1, "EDITA")
+                       o.txtRecibo.Text = "1.2.0000000000000007777"
+                       Clica(o.CRTBAR1, "SALVA")
+                       Assert.Equal("1.2.0000000000000007777", Valor("SELECT nroRecibo FROM ESO_INTEGRA_SST WHERE idEventoTerc = 'SST-77'"))
+                       ClicaLinha(o.GridHeader, Linha(o.GridHeader, 7, "SST-78"))
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Equal("1", Valor("SELECT COUNT(*) FROM ESO_INTEGRA_SST WHERE CodEmpresa = '0001'"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' Opened by an event screen whose events come from the outside system (company parameter 10),
+    ' it lists that event's hand-overs only.
+    <Fact>
+    Public Sub IntegraSST_PelaTelaDoEvento_SoOEvento()
+        fMdi()
+        NaTela(Sub()
+                   sLimpa("ESO_INTEGRA_SST")
+                   HSIS.BDConexao.Execute("INSERT INTO ESO_INTEGRA_SST (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, idEvento, Evento, idEventoTerc) VALUES " &
+                                          "('2024-11-21', '10:00:00', '0001', 1, 'ID1', 'S2210', 'SST-80'), ('2024-11-22', '10:00:00', '0001', 1, 'ID2', 'S2230', 'SST-81')")
+                   HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = 'S' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 10")
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   Try
+                       o.SSTab1.Tab = 1
+                       o.cmdAtualizacao.PerformClick()
+                       Dim f As f77ESOIntegraSST = Aberta(Of f77ESOIntegraSST)()
+                       Assert.Equal(1, f.lstLista.ListCount)
+                       f.lstLista.ListIndex = 0
+                       Assert.NotEqual(0, Linha(f.GridHeader, 7, "SST-80"))
+                       f.Close()
+                   Finally
+                       HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = 'N' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 10")
+                       o.Close()
+                   End Try
+               End Sub)
     End Sub
 
 #End Region
