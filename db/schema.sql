@@ -1176,7 +1176,7 @@ CREATE TABLE ESO_COND_AMB_TRAB_RISCO (
   CodGrupoRisco SMALLINT NULL,
   CodRisco SMALLINT NULL,
   codAgente VARCHAR(30) NULL,
-  intensidConcentracao DOUBLE NULL,
+  intensidConcentracao VARCHAR(20) NULL,
   limTolerancia DOUBLE NULL,
   tecMedicao VARCHAR(60) NULL,
   utilizacaoEPI SMALLINT NULL,

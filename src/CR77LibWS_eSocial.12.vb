@@ -98,8 +98,8 @@ Partial Module CR77LibWS_eSocial
                 objETreiCap.evtTreiCap.ideEmpregador.nrInsc = IIf(IsDBNull(rSet.Fields("nrInscricao").Value), "", rSet.Fields("nrInscricao").Value)
                 objETreiCap.evtTreiCap.ideVinculo.cpfTrab = IIf(IsDBNull(rSet.Fields("cpfTrab").Value), "", rSet.Fields("cpfTrab").Value)
                 ' A null value and an empty string both map to Empty6.
-                objETreiCap.evtTreiCap.ideVinculo.nisTrab = IIf(IsDBNull(rSet.Fields("nisTrab").Value), VBLibrary.VB6VariantMethods.Empty6, IIf(rSet.Fields("nisTrab").Value = "", VBLibrary.VB6VariantMethods.Empty6, rSet.Fields("nisTrab").Value))
-                objETreiCap.evtTreiCap.ideVinculo.matricula = IIf(IsDBNull(rSet.Fields("matricula").Value), VBLibrary.VB6VariantMethods.Empty6, IIf(rSet.Fields("matricula").Value = "", VBLibrary.VB6VariantMethods.Empty6, rSet.Fields("matricula").Value))
+                objETreiCap.evtTreiCap.ideVinculo.nisTrab = If(IsDBNull(rSet.Fields("nisTrab").Value), VBLibrary.VB6VariantMethods.Empty6, IIf(rSet.Fields("nisTrab").Value = "", VBLibrary.VB6VariantMethods.Empty6, rSet.Fields("nisTrab").Value))
+                objETreiCap.evtTreiCap.ideVinculo.matricula = If(IsDBNull(rSet.Fields("matricula").Value), VBLibrary.VB6VariantMethods.Empty6, IIf(rSet.Fields("matricula").Value = "", VBLibrary.VB6VariantMethods.Empty6, rSet.Fields("matricula").Value))
                 ' CodCateg is sent only when the link type number for chvIdentificacao is 2.
                 ' Otherwise it is Nothing.
                 If CR77Lib.oModObj.CR_f77GetNroTipoVinculo(Val(rSet.Fields("chvIdentificacao").Value)) = 2 Then
@@ -110,12 +110,12 @@ Partial Module CR77LibWS_eSocial
                 objETreiCap.evtTreiCap.treicap.codTreiCap = IIf(IsDBNull(rSet.Fields("codTreiCap").Value), "", ESO_Valida_Texto(CStr(VBLibrary.VB6SpecialMethods.ByVal6(rSet.Fields("codTreiCap").Value)), 4))
                 ' Observacao1 to Observacao3 are appended only when Observacao itself is
                 ' non-empty. If the first part is empty, the whole observation is Empty6.
-                objETreiCap.evtTreiCap.treicap.obsTreiCap = IIf(IsDBNull(rSet.Fields("Observacao").Value), VBLibrary.VB6VariantMethods.Empty6, IIf(rSet.Fields("Observacao").Value = "", VBLibrary.VB6VariantMethods.Empty6, ESO_Valida_Texto("" & rSet.Fields("Observacao").Value & "" & rSet.Fields("Observacao1").Value & "" & rSet.Fields("Observacao2").Value & "" & rSet.Fields("Observacao3").Value, 999)))
+                objETreiCap.evtTreiCap.treicap.obsTreiCap = If(IsDBNull(rSet.Fields("Observacao").Value), VBLibrary.VB6VariantMethods.Empty6, IIf(rSet.Fields("Observacao").Value = "", VBLibrary.VB6VariantMethods.Empty6, ESO_Valida_Texto("" & rSet.Fields("Observacao").Value & "" & rSet.Fields("Observacao1").Value & "" & rSet.Fields("Observacao2").Value & "" & rSet.Fields("Observacao3").Value, 999)))
                 objETreiCap.evtTreiCap.treicap.infoComplem.dtTreiCap = IIf(IsDBNull(rSet.Fields("dtTreiCap").Value), "", ESO_Valida_Data(rSet.Fields("dtTreiCap").Value))
                 objETreiCap.evtTreiCap.treicap.infoComplem.durTreiCap = IIf(IsDBNull(rSet.Fields("durTreiCap").Value), 0, rSet.Fields("durTreiCap").Value)
                 objETreiCap.evtTreiCap.treicap.infoComplem.modTreiCap = IIf(IsDBNull(rSet.Fields("modTreiCap").Value), 0, rSet.Fields("modTreiCap").Value)
                 objETreiCap.evtTreiCap.treicap.infoComplem.tpTreiCap = IIf(IsDBNull(rSet.Fields("tpTreiCap").Value), 0, rSet.Fields("tpTreiCap").Value)
-                objETreiCap.evtTreiCap.treicap.infoComplem.indTreinAnt = IIf(IsDBNull(rSet.Fields("indTreinAnt").Value), VBLibrary.VB6VariantMethods.Empty6, IIf(rSet.Fields("indTreinAnt").Value = "", VBLibrary.VB6VariantMethods.Empty6, rSet.Fields("indTreinAnt").Value))
+                objETreiCap.evtTreiCap.treicap.infoComplem.indTreinAnt = If(IsDBNull(rSet.Fields("indTreinAnt").Value), VBLibrary.VB6VariantMethods.Empty6, IIf(rSet.Fields("indTreinAnt").Value = "", VBLibrary.VB6VariantMethods.Empty6, rSet.Fields("indTreinAnt").Value))
 
                 ' Professionals are matched on the current row's own key fields, including branch,
                 ' training code and date, not on the method parameters.

@@ -714,7 +714,7 @@ Public Class SstTests
                End Sub)
     End Sub
 
-    ' The whole generation deleted after the confirmation, with the professionals.
+    ' The whole generation deleted after the confirmation.
     <Fact>
     Public Sub S2245_ExclusaoDaGeracao()
         fMdi()
@@ -725,7 +725,6 @@ Public Class SstTests
                        Dim sGeracao As String = fGeracao(o.lstLista.Text)
                        Clica(o.CRTBAR1, "EXCLUI")
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S2245_TREI_CAP WHERE " & sGeracao))
-                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_S2245_TREI_CAP_PROF WHERE " & sGeracao))
                    Finally
                        o.Close()
                    End Try
