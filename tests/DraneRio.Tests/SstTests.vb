@@ -11,6 +11,7 @@ Imports DraneRio
 ''' 93002) with an accident, a leave, health exams, a risk map and a training.
 ''' </summary>
 Public Class SstTests
+    Implements IDisposable
 
     Private Shared mDados As Boolean
 
@@ -71,10 +72,21 @@ Public Class SstTests
         "INSERT INTO TRN_INSTRUTOR (insCodEmpresa, insCodInstrutor, insOrigem, insNome, insFormProf, insNacProf) VALUES ('0001', 'IN2', 1, 'PAULO INSTRUTOR', 'ENGENHEIRO DE SEGURANCA', 1)",
         "INSERT INTO TRN_INSTRUTOR_DADO (indCodEmpresa, indCodInstrutor, indNumeroCPF, indCodCBO) VALUES ('0001', 'IN2', '86288366757', '214915')"}
 
+    ' The environment of branch parameter 630 while a test runs, given back when it ends.
+    Private mAmbiente As String
+
     ' The main window with company 0001 open, the test data entered and the environment of
     ' branch parameter 630 made production (1): the tests' workers have no S-2200 accepted, which
     ' the restricted-production environment requires.
-    Private Shared Function fMdi() As MDIPrevSocial
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If mAmbiente Is Nothing Then Exit Sub
+        NaTela(Sub()
+                   HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '" & mAmbiente & "' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
+                   CR77LibWS_eSocial.gTipoAmbAtualeSocial = Val(mAmbiente)
+               End Sub)
+    End Sub
+
+    Private Function fMdi() As MDIPrevSocial
         Dim f As MDIPrevSocial = Mdi()
         Assert.True(EscolheEmpresa("0001"))
         NaTela(Sub()
@@ -84,6 +96,7 @@ Public Class SstTests
                        Next
                        mDados = True
                    End If
+                   mAmbiente = Valor("SELECT FilConteudoParam FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
                    HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '1' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
                    CR77LibWS_eSocial.gTipoAmbAtualeSocial = 1
                End Sub)
@@ -270,6 +283,31 @@ Public Class SstTests
                                                                      Assert.Equal("753030000", f.grCot.TextMatrix(1, 0))
                                                                      Assert.Equal("1 - Esquerda", f.grCot.TextMatrix(1, 2))
                                                                  End Sub)
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' A CAT already accepted (exported, with its receipt) is generated again only as a
+    ' rectification of that receipt when the rectification option is chosen; otherwise it is left out.
+    <Fact>
+    Public Sub S2210_JaEnviada_SoComoRetificacao()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   Try
+                       sGeraAfast(o, 0)
+                       HSIS.BDConexao.Execute("UPDATE ESO_ACID_TRABALHO SET Exportado = 'S', nrReciboRetorno = '1.2.0000000000000000999' WHERE CodEmpresa = '0001'")
+                       o.SSTab1.Tab = 1
+                       o.opRet_000.Value = True
+                       o.cmdAtualizacao.PerformClick()
+                       Assert.Equal("1", Valor("SELECT COUNT(*) FROM ESO_ACID_TRABALHO WHERE CodEmpresa = '0001'"))
+                       o.SSTab1.Tab = 1
+                       o.opRet_001.Value = True
+                       o.cmdAtualizacao.PerformClick()
+                       Assert.Equal("2", Valor("SELECT indRetificacao FROM ESO_ACID_TRABALHO WHERE CodEmpresa = '0001' AND Exportado <> 'S'"))
+                       Assert.Equal("1.2.0000000000000000999", Valor("SELECT nrRecibo FROM ESO_ACID_TRABALHO WHERE CodEmpresa = '0001' AND Exportado <> 'S'"))
                    Finally
                        o.Close()
                    End Try
@@ -618,7 +656,8 @@ Public Class SstTests
         Dim aArquivos As String() = Directory.GetFiles(sPasta, "S2240_*.xml")
         Assert.Equal(2, aArquivos.Length)
         Dim sXml As String = File.ReadAllText(aArquivos(0))
-        Assert.Contains("<codAgNoc>02.01.001</codAgNoc>", sXml)
+        Assert.Contains("<codFatRis>02.01.001</codFatRis>", sXml)
+        Assert.Contains("<caEPI>12345</caEPI>", sXml)
         Assert.Contains("<Signature", sXml)
     End Sub
 
