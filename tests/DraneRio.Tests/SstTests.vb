@@ -306,8 +306,8 @@ Public Class SstTests
                        o.SSTab1.Tab = 1
                        o.opRet_001.Value = True
                        o.cmdAtualizacao.PerformClick()
-                       Assert.Equal("2", Valor("SELECT indRetificacao FROM ESO_ACID_TRABALHO WHERE CodEmpresa = '0001' AND Exportado <> 'S'"))
-                       Assert.Equal("1.2.0000000000000000999", Valor("SELECT nrRecibo FROM ESO_ACID_TRABALHO WHERE CodEmpresa = '0001' AND Exportado <> 'S'"))
+                       Assert.Equal("2", Valor("SELECT indRetificacao FROM ESO_ACID_TRABALHO WHERE CodEmpresa = '0001' AND Exportado IS NULL"))
+                       Assert.Equal("1.2.0000000000000000999", Valor("SELECT nrRecibo FROM ESO_ACID_TRABALHO WHERE CodEmpresa = '0001' AND Exportado IS NULL"))
                    Finally
                        o.Close()
                    End Try
