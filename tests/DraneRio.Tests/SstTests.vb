@@ -18,7 +18,6 @@ Public Class SstTests
     ' The workers and the registers the generations read, entered once for the test database.
     Private Shared ReadOnly aDados As String() = {
         "INSERT IGNORE INTO ESO_CTR_GER_EVENTO (cgeCodEmpresa, cgeEvento, cgeDataGeracao, cgeAlterado) VALUES ('0001', 'S-1000', '2024-01-10', 0)",
-        "INSERT IGNORE INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES ('0001', 1, 3, 'Início da obrigação', '2024-01'), ('0001', 1, 20, 'Natureza Jurídica', '2062')",
         "INSERT IGNORE INTO TIPO_PESSOA (tppCodTipoPessoa, tppDenominacao, tppESParticipaESocial, tppESTipoVinculo, tppESTipoCategoria) VALUES ('SE', 'EMPREGADO SST', 1, 1, 1)",
         "INSERT INTO MATRICULA_EXTERNA (mteCodEmpresa, mteCodPessoa, mteNomeExtenso, mteNroFilial, mteNroMatrExterno, mteCandidato, mteUltSituacao) VALUES " &
             "('0001', 93001, 'ANA PEREIRA', 1, 3001, 0, '1'), ('0001', 93002, 'BRUNO COSTA', 1, 3002, 0, '1')",
@@ -27,6 +26,8 @@ Public Class SstTests
             "(93001, '52998224725', '12065893125', '1985-05-17', '0'), (93002, '11144477735', '17033259504', '1990-02-10', '1')",
         "INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffCodCargo) VALUES (93001, 3001, 'C01'), (93002, 3002, 'C01')",
         "INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuESCodCateg, pfuDtInicioContrato, pfuCodLotacao) VALUES (93001, '101', '2015-03-02', 'L01'), (93002, '101', '2018-07-01', 'L01')",
+        "INSERT INTO ESO_CAD_TRABALHADOR (CodEmpresa, NroFilial, chvIdentificacao, cpfTrab, Evento, Exportado, nrReciboRetorno) VALUES " &
+            "('0001', 1, '93001', '52998224725', 'S-2200', 'S', '1.1.0000000000000093001'), ('0001', 1, '93002', '11144477735', 'S-2200', 'S', '1.1.0000000000000093002')",
         "INSERT INTO MEDICO (medCodEmpresa, medCodMedico, medNome, medCPF, medNIS, medNrCRM, medUFCRM, medTpProfissional, medNroFilialResp) VALUES " &
             "('0001', 9301, 'JOSE MEDICO', '39053344705', '10987654321', '12345', 'SP', 1, 1)",
         "INSERT INTO TIPO_AFASTAMENTO (tafTipoAfastamento, tafDenominacao, tafESCodESocial, tafESContemplaCAT, tafESIntegraESocial) VALUES " &
@@ -72,18 +73,16 @@ Public Class SstTests
         "INSERT INTO TRN_INSTRUTOR (insCodEmpresa, insCodInstrutor, insOrigem, insNome, insFormProf, insNacProf) VALUES ('0001', 'IN2', 1, 'PAULO INSTRUTOR', 'ENGENHEIRO DE SEGURANCA', 1)",
         "INSERT INTO TRN_INSTRUTOR_DADO (indCodEmpresa, indCodInstrutor, indNumeroCPF, indCodCBO) VALUES ('0001', 'IN2', '86288366757', '214915')"}
 
-    ' The environment of branch parameter 630 while a test runs, given back when it ends.
-    Private mAmbiente As String
+    ' Whether the test entered the branch's parameter 3 (the start of the obligations), which the
+    ' S-2240 generation requires; it is taken out again when the test ends.
+    Private mParametro3 As Boolean
 
-    ' The main window with company 0001 open, the test data entered and the environment of
-    ' branch parameter 630 made production (1): the tests' workers have no S-2200 accepted, which
-    ' the restricted-production environment requires.
+    ' The main window with company 0001 open and the test data entered. The company works in the
+    ' restricted-production environment of branch parameter 630 (2), where the SST events go only
+    ' for workers whose S-2200 was accepted.
     Public Sub Dispose() Implements IDisposable.Dispose
-        If mAmbiente Is Nothing Then Exit Sub
-        NaTela(Sub()
-                   HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '" & mAmbiente & "' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
-                   CR77LibWS_eSocial.gTipoAmbAtualeSocial = Val(mAmbiente)
-               End Sub)
+        If Not mParametro3 Then Exit Sub
+        NaTela(Sub() HSIS.BDConexao.Execute("DELETE FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 3"))
     End Sub
 
     Private Function fMdi() As MDIPrevSocial
@@ -96,9 +95,11 @@ Public Class SstTests
                        Next
                        mDados = True
                    End If
-                   mAmbiente = Valor("SELECT FilConteudoParam FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
-                   HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '1' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
-                   CR77LibWS_eSocial.gTipoAmbAtualeSocial = 1
+                   If Valor("SELECT COUNT(*) FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 3") = "0" Then
+                       HSIS.BDConexao.Execute("INSERT INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES ('0001', 1, 3, 'Início da obrigação', '2024-01')")
+                       mParametro3 = True
+                   End If
+                   CR77LibWS_eSocial.gTipoAmbAtualeSocial = Val(Valor("SELECT FilConteudoParam FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630"))
                End Sub)
         Return f
     End Function
@@ -309,6 +310,27 @@ Public Class SstTests
                        Assert.Equal("2", Valor("SELECT indRetificacao FROM ESO_ACID_TRABALHO WHERE CodEmpresa = '0001' AND Exportado IS NULL"))
                        Assert.Equal("1.2.0000000000000000999", Valor("SELECT nrRecibo FROM ESO_ACID_TRABALHO WHERE CodEmpresa = '0001' AND Exportado IS NULL"))
                    Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
+    ' In the restricted-production environment a worker whose S-2200 was not accepted is left out.
+    <Fact>
+    Public Sub S2230_TrabalhadorSemS2200Aceito_FicaDeFora()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   HSIS.BDConexao.Execute("UPDATE ESO_CAD_TRABALHADOR SET nrReciboRetorno = NULL WHERE CodEmpresa = '0001' AND cpfTrab = '11144477735'")
+                   Try
+                       sLimpa("ESO_AFAST_TEMPORARIO")
+                       o.SSTab1.Tab = 1
+                       o.txeDataInicial.Text = "01112024"
+                       o.txeDataFinal.Text = "30112024"
+                       o.cmdAtualizacao.PerformClick()
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_AFAST_TEMPORARIO WHERE CodEmpresa = '0001' AND chvIdentificacao = '93002'"))
+                   Finally
+                       HSIS.BDConexao.Execute("UPDATE ESO_CAD_TRABALHADOR SET nrReciboRetorno = '1.1.0000000000000093002' WHERE CodEmpresa = '0001' AND cpfTrab = '11144477735'")
                        o.Close()
                    End Try
                End Sub)
