@@ -387,7 +387,7 @@ Partial Class f77ESOS2299ImpressaoFecham
 11250:                          RegInc(i).vCodLot = pEvt.Fields("ideEstabLotCodLotacao").Value
 11255:                          RegInc(i).vChaveLoc = pEvt.Fields("ideChaveLocal").Value
 11260:                          RegInc(i).vmatricula = "" & pResp.Fields("matricula").Value
-11265:                          RegInc(i).vmatrMitadex = pResp.Fields("CodPessoa").Value
+11265:                          RegInc(i).vmatrHumanus = pResp.Fields("CodPessoa").Value
 11270:                          RegInc(i).vcodCateg = ""
 11275:                          RegInc(i).vindSimples = 0
 11280:                      End If
@@ -613,7 +613,7 @@ Partial Class f77ESOS2299ImpressaoFecham
 12080:                          RegInc(i).vCodLot = pEvt.Fields("ideEstabLotCodLotacao").Value
 12085:                          RegInc(i).vChaveLoc = pEvt.Fields("ideChaveLocal").Value
 12090:                          RegInc(i).vmatricula = "" & pResp.Fields("matricula").Value
-12095:                          RegInc(i).vmatrMitadex = pResp.Fields("CodPessoa").Value
+12095:                          RegInc(i).vmatrHumanus = pResp.Fields("CodPessoa").Value
 12100:                          RegInc(i).vcodCateg = ""
 12105:                          RegInc(i).vindSimples = 0
 12110:                      End If
@@ -890,7 +890,7 @@ Partial Class f77ESOS2299ImpressaoFecham
 13050:                      End If
 
 13055:                      sImport = sImport & ";" & RegInc(i).vTpInsc & "-" & RegInc(i).vNrInsc & ";" & RegInc(i).vCodLot
-13060:                      sImport = sImport & ";" & RegInc(i).vmatricula & ";" & RegInc(i).vmatrMitadex
+13060:                      sImport = sImport & ";" & RegInc(i).vmatricula & ";" & RegInc(i).vmatrHumanus
 
                             'TP CR por código de Rubrica
 13065:                      For y = 1 To 100
