@@ -137,7 +137,7 @@ L1:
         Dim oRs As ADODB.Recordset
         Dim sSQL As String = ""
         Dim I As Short
-        Dim sCompet As String = "", iMes_Inicio As Short, iAno_Inicio As Short, dData_Inicio, dData_Final, iUltimoDia As Short
+        Dim sCompet As String = "", iMes_Inicio As Short, iAno_Inicio As Short, dData_Inicio As Object = Nothing, dData_Final As Object = Nothing, iUltimoDia As Short
         On Error GoTo L1
         cmdExportacao.Enabled = False
         iExclGeracao = False
