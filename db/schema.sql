@@ -598,6 +598,22 @@ CREATE TABLE ESO_AGENTE_INTEGRACAO (
   PRIMARY KEY (CodAgenteIntegr)
 );
 
+-- The payroll's salary-change reasons and gratification history that S-2200/S-2205 read for a
+-- worker's last change (fGetDataAltHistCargoSalarioGratif, with RGL_HISTORICO_SALARIAL).
+CREATE TABLE HSTSALAR (
+  cadCodDetAssunto INT NOT NULL,
+  cadDenominacao VARCHAR(60) NULL,
+  cadCodRAIS INT NULL,
+  PRIMARY KEY (cadCodDetAssunto)
+);
+CREATE TABLE RGL_HISTORICO_GRATIFICACAO (
+  CodPessoa INT NOT NULL,
+  DataAlteracao DATE NOT NULL,
+  CodGratificacao VARCHAR(10) NOT NULL,
+  codMotivo INT NULL,
+  PRIMARY KEY (CodPessoa, DataAlteracao, CodGratificacao)
+);
+
 -- S-2299 (o77EsoS2299Rem and its children) and S-2399 (o77EsoS2399Rem and its children); UltEvtCompet is set by the closing reports.
 CREATE TABLE ESO_S2299_REMUN (
   DataGeracao DATE NULL,
