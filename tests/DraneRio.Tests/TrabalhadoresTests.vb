@@ -321,6 +321,30 @@ Public Class TrabalhadoresTests
         Assert.Equal("JOSE DOS SANTOS/E", Valor("SELECT GROUP_CONCAT(nomeTrab, '/', Exportado) FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2205'"))
     End Sub
 
+    <Fact>
+    Public Sub S2306_GeraAAlteracaoDoSemVinculoEExporta()
+        SemVinculo()
+        Dim f As f77ESOS2100CadInicialVinc = AbreCadastro(2)
+        NaTela(Sub()
+                   f.txeDataInicial.Text = "01/03/2024"
+                   f.txeDataFinal.Text = "31/03/2024"
+                   Chama(f, "cmdAtualizacao_Click")
+                   f.Close()
+               End Sub)
+        Sql("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S', nrReciboRetorno = CONCAT('1.1.', cpfTrab)")
+        Sql("UPDATE PESSOA_FIS_FUNC SET pffValorSalario = 1800 WHERE pffCodPessoa = 92001")
+        Dim g As f77ESOS2205AltCadVinc = Alteracoes()
+        NaTela(Sub()
+                   Opcao(g, 2)
+                   g.lstLista.ListIndex = 0
+                   Chama(g, "lstLista_Click")
+                   Chama(g, "cmdExportacao_Click")
+               End Sub)
+
+        Assert.Equal("MARIA DA SILVA/S-2306", Valor("SELECT GROUP_CONCAT(nomeTrab, '/', Evento) FROM ESO_CAD_TRABALHADOR WHERE Evento <> 'S-2300' AND " & Meus))
+        Assert.Single(Directory.GetFiles(mPasta, "S2306_ID*.xml"))
+    End Sub
+
     ' ---- S-2299: f77ESOS2299Deslig and f77ESOS2299ImpressaoFecham ---------------------------------
 
     <Fact>
