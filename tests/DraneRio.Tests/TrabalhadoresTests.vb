@@ -22,6 +22,7 @@ Public Class TrabalhadoresTests
         Directory.CreateDirectory(mPasta)
         For Each t In {"ESO_CAD_TRABALHADOR", "ESO_CAD_TRABALHADOR_DEP", "ESO_EXCLUSAO_EVENTOS", "ESO_CTR_GER_EVENTO WHERE cgeCodEmpresa = '" & mEmp & "'",
                        "ESO_S2299_REMUN", "ESO_S2299_REMUN_REC", "ESO_S2299_REMUN_REC_ITENS", "ESO_S2299_REMUN_PROC_JUDICIAL",
+                       "ESO_S2299_REMUN_OUTR_REM_MV", "ESO_S2299_REMUN_REC_PA", "ESO_S2299_REMUN_REC_ITENS_PA",
                        "ESO_S2399_REMUN", "ESO_S2399_REMUN_REC", "ESO_S2399_REMUN_REC_ITENS"}
             Sql("DELETE FROM " & If(t.Contains(" "), t, t & " WHERE CodEmpresa = '" & mEmp & "'"))
         Next
@@ -192,6 +193,22 @@ Public Class TrabalhadoresTests
 
         Assert.Equal("AAA 0001/JOSE DOS SANTOS", sPrimeira)
         Assert.Equal("MARIA DA SILVA/", sSegunda)
+    End Sub
+
+    <Fact>
+    Public Sub S2200_F4_LevaAGradeParaPlanilha()
+        Dim f As f77ESOS2100CadInicialVinc = Admissoes()
+        Dim sPlanilha As String = HSIS.DiretorioTemp & "S2200.xml"
+        File.Delete(sPlanilha)
+        NaTela(Sub()
+                   f.GridHeader.Row = 1
+                   f.GridHeader.Col = 29
+                   Chama(f, "Form_KeyDown", CShort(Keys.F4), 0S)
+               End Sub)
+
+        Dim sTexto As String = File.ReadAllText(sPlanilha)
+        Assert.Contains("JOSE DOS SANTOS", sTexto)
+        Assert.Contains("MARIA DA SILVA", sTexto)
     End Sub
 
     <Fact>
@@ -408,6 +425,44 @@ Public Class TrabalhadoresTests
         Assert.Equal("2100.5000", Valor("SELECT CONCAT(vrRubr) FROM ESO_S2299_REMUN_REC_ITENS WHERE chvIdentificacao = '92001'"))
         Assert.Equal("2-Contribuição Prev./00012345620244010001", sProcesso)
         Assert.Equal("92", Valor("SELECT ProcJudCodSusp FROM ESO_S2299_REMUN_PROC_JUDICIAL WHERE " & Meus))
+    End Sub
+
+    <Fact>
+    Public Sub S2299_OutrosVinculosEPeriodosAnteriores_AlteraNosDialogos()
+        Folha()
+        Dim f As f77ESOS2299Deslig = Desligamentos(20)
+        Dim sChave As String = "DataGeracao, HoraGeracao, CodEmpresa, Competencia, chvIdentificacao"
+        Sql("INSERT INTO ESO_S2299_REMUN_OUTR_REM_MV (" & sChave & ", OutrRemTpInsc, OutrRemNrInsc, OutrRemVlrRemunOE, CodCateg) SELECT " & sChave & ", 1, '99888777000155', 1500, '101' FROM ESO_S2299_REMUN WHERE chvIdentificacao = '92001'")
+        Sql("INSERT INTO ESO_S2299_REMUN_REC_PA (" & sChave & ", ideChavePeriodo, ideRecPgto, dtAcConv, tpAcConv) SELECT " & sChave & ", 'ACORDO1', 'REC1', '2024-02-10', 'E' FROM ESO_S2299_REMUN WHERE chvIdentificacao = '92001'")
+        Sql("INSERT INTO ESO_S2299_REMUN_REC_ITENS_PA (" & sChave & ", ideChavePeriodo, perRef, ideEstabLotTpInsc, ideEstabLotNrInsc, ideEstabLotCodLotacao, codRubr, vrRubr) SELECT " & sChave & ", 'ACORDO1', '2024-01', 1, '11222333000181', 'L01', '101', 120 FROM ESO_S2299_REMUN WHERE chvIdentificacao = '92001'")
+        Dim sVinculo As String = "", sPeriodo As String = ""
+        NaTela(Sub()
+                   ListaDesligamentos(f)
+                   Clica(f, 2)
+                   NoDialogo(Of f77EsoS2299OutrosVinculos)(Sub(d)
+                                                               sVinculo = d.grCot.TextMatrix(1, 1) & "/" & d.grCot.TextMatrix(1, 3)
+                                                               d.grCot.Row = 1
+                                                               Chama(d, "grCot_Click")
+                                                               d.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crBotaoEditar)
+                                                               d.txCampo(1).Text = "1600"
+                                                               d.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crBotaoSalvar)
+                                                           End Sub)
+                   Chama(f, "cmdOutrosVinc_Click")
+                   NoDialogo(Of f77EsoS2299RemRecPAnt)(Sub(d)
+                                                           sPeriodo = d.grCot.TextMatrix(1, 0) & "/" & d.grCot.TextMatrix(1, 2) & "/" & d.grCot.TextMatrix(1, 8)
+                                                           d.grCot.Row = 1
+                                                           Chama(d, "grCot_Click")
+                                                           d.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crBotaoEditar)
+                                                           d.txCampo(3).Text = "130"
+                                                           d.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crBotaoSalvar)
+                                                       End Sub)
+                   Chama(f, "cmdRemPerAnt_Click")
+               End Sub)
+
+        Assert.Equal("99888777000155/1.500,00", sVinculo)
+        Assert.Equal("1600.0000", Valor("SELECT CONCAT(OutrRemVlrRemunOE) FROM ESO_S2299_REMUN_OUTR_REM_MV WHERE " & Meus))
+        Assert.Equal("10/02/2024/2024-01/120,00", sPeriodo)
+        Assert.Equal("130.0000", Valor("SELECT CONCAT(vrRubr) FROM ESO_S2299_REMUN_REC_ITENS_PA WHERE " & Meus))
     End Sub
 
     <Fact>
