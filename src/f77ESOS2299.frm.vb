@@ -369,6 +369,7 @@ Partial Class f77ESOS2299ImpressaoFecham
 11195:                      Next i
 11200:                      If Not bAchei Then
 11205:                          VB6ArrayMethods.RedimPreserve6(RegInc, 0, i)
+                                RegInc(i).InitializeUDT()
 11210:                          RegInc(i).vCodEmpresa = CR77LibLogin.HSIS.CodEmpresa
 11215:                          RegInc(i).vNroFilial = pResp.Fields("NroFilial").Value
 11220:                          RegInc(i).vCompet = pResp.Fields("Competencia").Value
@@ -387,7 +388,7 @@ Partial Class f77ESOS2299ImpressaoFecham
 11250:                          RegInc(i).vCodLot = pEvt.Fields("ideEstabLotCodLotacao").Value
 11255:                          RegInc(i).vChaveLoc = pEvt.Fields("ideChaveLocal").Value
 11260:                          RegInc(i).vmatricula = "" & pResp.Fields("matricula").Value
-11265:                          RegInc(i).vmatrMitadex = pResp.Fields("CodPessoa").Value
+11265:                          RegInc(i).vmatrHumanus = pResp.Fields("CodPessoa").Value
 11270:                          RegInc(i).vcodCateg = ""
 11275:                          RegInc(i).vindSimples = 0
 11280:                      End If
@@ -595,6 +596,7 @@ Partial Class f77ESOS2299ImpressaoFecham
 12025:                      Next i
 12030:                      If Not bAchei Then
 12035:                          VB6ArrayMethods.RedimPreserve6(RegInc, 0, i)
+                                RegInc(i).InitializeUDT()
 12040:                          RegInc(i).vCodEmpresa = CR77LibLogin.HSIS.CodEmpresa
 12045:                          RegInc(i).vNroFilial = pResp.Fields("NroFilial").Value
 12050:                          RegInc(i).vCompet = pResp.Fields("Competencia").Value
@@ -613,7 +615,7 @@ Partial Class f77ESOS2299ImpressaoFecham
 12080:                          RegInc(i).vCodLot = pEvt.Fields("ideEstabLotCodLotacao").Value
 12085:                          RegInc(i).vChaveLoc = pEvt.Fields("ideChaveLocal").Value
 12090:                          RegInc(i).vmatricula = "" & pResp.Fields("matricula").Value
-12095:                          RegInc(i).vmatrMitadex = pResp.Fields("CodPessoa").Value
+12095:                          RegInc(i).vmatrHumanus = pResp.Fields("CodPessoa").Value
 12100:                          RegInc(i).vcodCateg = ""
 12105:                          RegInc(i).vindSimples = 0
 12110:                      End If
@@ -890,7 +892,7 @@ Partial Class f77ESOS2299ImpressaoFecham
 13050:                      End If
 
 13055:                      sImport = sImport & ";" & RegInc(i).vTpInsc & "-" & RegInc(i).vNrInsc & ";" & RegInc(i).vCodLot
-13060:                      sImport = sImport & ";" & RegInc(i).vmatricula & ";" & RegInc(i).vmatrMitadex
+13060:                      sImport = sImport & ";" & RegInc(i).vmatricula & ";" & RegInc(i).vmatrHumanus
 
                             'TP CR por código de Rubrica
 13065:                      For y = 1 To 100
