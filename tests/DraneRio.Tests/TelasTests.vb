@@ -130,24 +130,15 @@ Public Class TelasTests
     End Sub
 
     ' Every menu item of the main window that opens a screen, clicked as a user clicks it: a window
-    ' opens (a modal one is closed once it is up). The environment is production for item 13.
+    ' opens (a modal one is closed once it is up). Item 13 is clicked in the production environment.
     <Fact>
     Public Sub MenuAbreJanelas()
         Dim f As MDIPrevSocial = fMdi()
         Dim aSemJanela As New List(Of String)
-        Dim iAmbiente As Integer
 
-        NaTela(Sub()
-                   iAmbiente = CR77LibWS_eSocial.gTipoAmbAtualeSocial
-                   CR77LibWS_eSocial.gTipoAmbAtualeSocial = 1
-               End Sub)
-        Try
-            For Each sItem As String In aItens
-                If fAbreJanela(f, sItem) Is Nothing Then aSemJanela.Add(sItem)
-            Next
-        Finally
-            NaTela(Sub() CR77LibWS_eSocial.gTipoAmbAtualeSocial = iAmbiente)
-        End Try
+        For Each sItem As String In aItens
+            If fAbreJanela(f, sItem) Is Nothing Then aSemJanela.Add(sItem)
+        Next
         Assert.Empty(aSemJanela)
     End Sub
 
@@ -173,8 +164,12 @@ Public Class TelasTests
     ' fixture's).
     Private Shared Function fAbreJanela(ByVal f As MDIPrevSocial, ByVal sItem As String) As String
         Dim sJanela As String = Nothing
+        Dim iAmbiente As Integer
         NaTela(Sub()
                    sFechaJanelas(f)
+                   ' The main window's timer sets the environment again from parameter 630.
+                   iAmbiente = CR77LibWS_eSocial.gTipoAmbAtualeSocial
+                   If sItem = "mnueSocialTipoEventos_013" Then CR77LibWS_eSocial.gTipoAmbAtualeSocial = 1
                    f.BeginInvoke(New Action(Sub()
                                                 For Each d As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                                                     If d.Modal AndAlso d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance) Is Nothing AndAlso d.Name <> "DialogoAcesso" Then
@@ -184,6 +179,7 @@ Public Class TelasTests
                                                 Next
                                             End Sub))
                    CType(CallByName(f, sItem, CallType.Get), ToolStripItem).PerformClick()
+                   CR77LibWS_eSocial.gTipoAmbAtualeSocial = iAmbiente
                    If sJanela Is Nothing Then sJanela = Application.OpenForms.Cast(Of Form)().Where(Function(x) x IsNot f AndAlso x.Visible).Select(Function(x) x.GetType().Name).FirstOrDefault()
                End Sub)
         NaTela(Sub() sFechaJanelas(f))
