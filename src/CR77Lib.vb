@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 ''' <summary>
 ''' The program's shared library: the global helper objects (errors, SQL translation, formatting,
 ''' database lookups, audit, company reader, module options, progress window, security), the

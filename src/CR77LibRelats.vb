@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 ''' <summary>The program's report helpers.</summary>
 Module CR77LibRelats
 

@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 ''' <summary>
 ''' The main window as the screens see it: FMDI is MDIPrevSocial once its Load has called
 ''' CR_s76SetMDI; screens take its icon, centre themselves in it and switch its menus.

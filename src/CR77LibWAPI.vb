@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 ''' <summary>
 ''' The system calls the idle lock needs, on any system: the time of the last keyboard or mouse input
 ''' is taken from the program's own message loop (from the first call on), and the tick count is the

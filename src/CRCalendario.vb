@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 ''' <summary>
 ''' The calendar of the main window's toolbar (oCalend): a month calendar in a small dialog.
 ''' </summary>

@@ -1,6 +1,7 @@
 Option Strict Off
 Option Explicit On
 
+Imports System.Windows.Forms
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class f77ESOMonitSauTrabExames
 #Region "Windows Form Designer generated code "

@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Friend Class f77ESOS1010TabRubricas
     Inherits VBLibrary.VB6Form

@@ -1,5 +1,6 @@
 Option Strict Off
 Option Explicit On
+Imports System.Windows.Forms
 
 Imports VB6 = VBLibrary
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _

@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports VBLibrary
 
 Partial Class f77ESOS1207BenPrev

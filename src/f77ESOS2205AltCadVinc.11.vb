@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Partial Class f77ESOS2205AltCadVinc
     Inherits VBLibrary.VB6Form
 

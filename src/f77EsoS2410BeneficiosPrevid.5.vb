@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports VBLibrary
 
 Partial Friend Class f77EsoS2410BeneficiosPrevid

@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports CR77Lib
 Imports CR77Util
 Imports CR77Display

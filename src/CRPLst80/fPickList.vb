@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Namespace Global.CRPLst80
 
     ''' <summary>

@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports System.IO
 Imports System.Text
 

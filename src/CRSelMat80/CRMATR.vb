@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports System.ComponentModel
 Imports DraneRio.CR77LibLogin
 
