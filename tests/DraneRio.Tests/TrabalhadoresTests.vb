@@ -32,6 +32,12 @@ Public Class TrabalhadoresTests
         ' Branch 1: eSocial since 2018/01, periodic events since 2018/05, restricted environment,
         ' payroll items read from the payroll record (650 = 1); company: XML folder.
         Parametro(1, "201801") : Parametro(2, "201805") : Parametro(630, "2") : Parametro(650, "1")
+        mAntes.Add("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '" & mEmp & "' AND EmpNroSequencial = 4")
+        If Valor("SELECT COUNT(*) FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '" & mEmp & "' AND EmpNroSequencial = 4") <> "0" Then
+            mAntes.Add("INSERT INTO ESO_PARAMETRO_EMPRESA (EmpCodEmpresa, EmpNroSequencial, EmpNomeParam, EmpConteudoParam) VALUES ('" & mEmp & "', 4, '" &
+                       Valor("SELECT EmpNomeParam FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '" & mEmp & "' AND EmpNroSequencial = 4") & "', '" &
+                       Valor("SELECT EmpConteudoParam FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '" & mEmp & "' AND EmpNroSequencial = 4") & "')")
+        End If
         Sql("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '" & mEmp & "' AND EmpNroSequencial = 4")
         Sql("INSERT INTO ESO_PARAMETRO_EMPRESA (EmpCodEmpresa, EmpNroSequencial, EmpConteudoParam) VALUES ('" & mEmp & "', 4, '" & mPasta & "')")
         Sql("DELETE FROM TIPO_PESSOA WHERE tppCodTipoPessoa IN ('92', '93')")
@@ -58,12 +64,16 @@ Public Class TrabalhadoresTests
     End Sub
 
     ' The screens a test opened are closed after it, so that the next one opens them afresh.
+    ' The branch and company parameters go back to what they were.
     Public Sub Dispose() Implements IDisposable.Dispose
         NaTela(Sub()
                    For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not TypeOf x Is MDIPrevSocial).ToArray()
                        f.Close()
                    Next
                End Sub)
+        For Each oAntes In mAntes
+            Sql(oAntes)
+        Next
     End Sub
 
     ' ---- S-2190 / S-2200 / S-2300: f77ESOS2100CadInicialVinc --------------------------------------
@@ -605,7 +615,14 @@ Public Class TrabalhadoresTests
         Return "" & rs.Fields(0).Value
     End Function
 
+    ' Statements that put back what the test changed in the shared parameters.
+    Private ReadOnly mAntes As New List(Of String)
+
     Private Sub Parametro(ByVal pNro As Integer, ByVal pValor As String)
+        Dim sChave As String = " WHERE FilCodEmpresa = '" & mEmp & "' AND FilNroFilial = 1 AND FilNroSequencial = " & pNro
+        Dim rs As ADODB.Recordset = HSIS.BDConexao.Execute("SELECT * FROM ESO_PARAMETRO_FILIAL" & sChave)
+        mAntes.Add("DELETE FROM ESO_PARAMETRO_FILIAL" & sChave)
+        If Not rs.EOF Then mAntes.Add("INSERT INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilNomeParam, FilConteudoParam) VALUES ('" & mEmp & "', 1, " & pNro & ", '" & rs.Fields("FilNomeParam").Value & "', '" & rs.Fields("FilConteudoParam").Value & "')")
         Sql("DELETE FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '" & mEmp & "' AND FilNroFilial = 1 AND FilNroSequencial = " & pNro)
         Sql("INSERT INTO ESO_PARAMETRO_FILIAL (FilCodEmpresa, FilNroFilial, FilNroSequencial, FilConteudoParam) VALUES ('" & mEmp & "', 1, " & pNro & ", '" & pValor & "')")
     End Sub
