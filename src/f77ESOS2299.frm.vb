@@ -369,7 +369,6 @@ Partial Class f77ESOS2299ImpressaoFecham
 11195:                      Next i
 11200:                      If Not bAchei Then
 11205:                          VB6ArrayMethods.RedimPreserve6(RegInc, 0, i)
-                                RegInc(i).InitializeUDT()
 11210:                          RegInc(i).vCodEmpresa = CR77LibLogin.HSIS.CodEmpresa
 11215:                          RegInc(i).vNroFilial = pResp.Fields("NroFilial").Value
 11220:                          RegInc(i).vCompet = pResp.Fields("Competencia").Value
@@ -596,7 +595,6 @@ Partial Class f77ESOS2299ImpressaoFecham
 12025:                      Next i
 12030:                      If Not bAchei Then
 12035:                          VB6ArrayMethods.RedimPreserve6(RegInc, 0, i)
-                                RegInc(i).InitializeUDT()
 12040:                          RegInc(i).vCodEmpresa = CR77LibLogin.HSIS.CodEmpresa
 12045:                          RegInc(i).vNroFilial = pResp.Fields("NroFilial").Value
 12050:                          RegInc(i).vCompet = pResp.Fields("Competencia").Value

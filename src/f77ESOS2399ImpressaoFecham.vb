@@ -381,7 +381,6 @@ Friend Class f77ESOS2399ImpressaoFecham
 11200:             If Not bAchou Then
 
 11205:                RedimPreserve6(RegInc, 0, x)
-                      RegInc(x).InitializeUDT()
 
 11210:                RegInc(x).vCodEmpresa = HSIS.CodEmpresa
 11215:                RegInc(x).vNroFilial = Rst.Fields("NroFilial").Value

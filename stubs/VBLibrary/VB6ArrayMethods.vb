@@ -3,7 +3,8 @@
 ' makes u + 1 elements and indexes l to u work; ReDim x(0 To -1) makes an empty array (UBound
 ' -1). Typed arrays keep their element type; an Object variable gets an array of the element
 ' type it held before, or of Object. As with VB6 arrays of a Type, new slots of a class with a public
-' parameterless constructor hold a new object, so arr(i).field = x works right after a ReDim.
+' parameterless constructor hold a new object, so arr(i).field = x works right after a ReDim, and new slots
+' of a structure with InitializeUDT (fixed-size array fields) have it run.
 Namespace VBLibrary
 
     Public Module VB6ArrayMethods
@@ -53,10 +54,19 @@ Namespace VBLibrary
             Return Math.Max(-1, If(Bounds.Length = 1, Bounds(0), Bounds(1)))
         End Function
 
-        ''' <summary>New objects in the one-dimensional slots from First on, for class elements.</summary>
+        ''' <summary>New objects in the one-dimensional slots from First on, for class elements; InitializeUDT for structures.</summary>
         Private Sub FillNew(ByVal Arr As Array, ByVal First As Integer)
             If Arr Is Nothing OrElse Arr.Rank <> 1 Then Exit Sub
             Dim t As Type = Arr.GetType().GetElementType()
+            Dim init As Reflection.MethodInfo = If(t.IsValueType, t.GetMethod("InitializeUDT", Type.EmptyTypes), Nothing)
+            If init IsNot Nothing Then
+                For i As Integer = First To Arr.Length - 1
+                    Dim item As Object = Arr.GetValue(i)
+                    init.Invoke(item, Nothing)
+                    Arr.SetValue(item, i)
+                Next
+                Exit Sub
+            End If
             If Not t.IsClass OrElse t Is GetType(String) OrElse t Is GetType(Object) OrElse t.IsArray OrElse t.IsAbstract OrElse GetType(System.ComponentModel.Component).IsAssignableFrom(t) Then Exit Sub
             If t.GetConstructor(Type.EmptyTypes) Is Nothing Then Exit Sub
             For i As Integer = First To Arr.Length - 1
