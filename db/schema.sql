@@ -4645,7 +4645,7 @@ CREATE TABLE SELECAO_RESCISAO (
   rscConsNrContr4 VARCHAR(20) NULL,
   rscConsNrContr5 VARCHAR(20) NULL,
   rscESCausaRscESocial VARCHAR(2) NULL,
-  rscESDiretorNaoEmpregado SMALLINT NULL,
+  rscESDiretorNaoEmpregado VARCHAR(2) NULL,
   rscESDtFimQuarentena DATE NULL,
   rscESIndCumprAvPrevio SMALLINT NULL,
   rscESNrAtestadoObito VARCHAR(30) NULL,
@@ -4659,6 +4659,8 @@ CREATE TABLE RGL_HISTORICO_SALARIAL (
   CodPessoa INT NOT NULL,
   DataAlteracao DATE NOT NULL,
   CodCargo VARCHAR(10) NULL,
+  codMotivo INT NULL,
+  ValorSalario DECIMAL(15,2) NULL,
   PRIMARY KEY (CodEmpresa, CodPessoa, DataAlteracao)
 );
 

@@ -208,7 +208,7 @@ TrataErro:
         For Each c As Char In fTexto(pNrInscricao)
             If Char.IsDigit(c) Then sNumero &= c
         Next
-        If Val(pTipoInscricao) = 1 Then sNumero = Left(Right(New String("0"c, 14) & sNumero, 14), 8)
+        If Val(pTipoInscricao) = 1 And Len(sNumero) > 8 Then sNumero = Left(Right(New String("0"c, 14) & sNumero, 14), 8)
         sNumero = Left(sNumero & New String("0"c, 14), 14)
         sPrefixo = "ID" & CStr(CInt(Val(pTipoInscricao))) & sNumero & Now.ToString("yyyyMMddHHmmss")
         iSequencia = CInt(Val(fValor("SELECT COUNT(*) AS Valor FROM ESO_EVENTO_CONTROLE WHERE LEFT(Idchave, %" & Len(sPrefixo) & ") = $[" & sPrefixo & "]"))) + 1
