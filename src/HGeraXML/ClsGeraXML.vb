@@ -102,6 +102,7 @@ Namespace Global.HGeraXML
                 Case "evtAltContratual" : Return "S2206"
                 Case "evtMonit" : Return "S2220"
                 Case "evtToxic" : Return "S2221"
+                Case "evtCAT" : Return "S2210"
                 Case "evtAfastTemp" : Return "S2230"
                 Case "evtExpRisco" : Return "S2240"
                 Case "evtTreiCap" : Return "S2245"
@@ -110,6 +111,10 @@ Namespace Global.HGeraXML
                 Case "evtTSVAltContr" : Return "S2306"
                 Case "evtTSVTermino" : Return "S2399"
                 Case "evtCdBenPrRP" : Return "S2400"
+                Case "evtCdBenefAlt" : Return "S2405"
+                Case "evtCdBenIn" : Return "S2410"
+                Case "evtCdBenAlt" : Return "S2416"
+                Case "evtCdBenTerm" : Return "S2420"
             End Select
             Return ""
         End Function
