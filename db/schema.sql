@@ -4668,6 +4668,22 @@ CREATE TABLE ESO_TEMP_GRUPO1 (
   Operacao VARCHAR(1) NULL
 );
 
+-- S-2298 reinstatements: the panel's lists read them; the S-2299 screen opened by the panel looks its
+-- event up here. No screen of the program writes them.
+CREATE TABLE ESO_REINTEGRACAO (
+  DataGeracao DATETIME NOT NULL,
+  HoraGeracao VARCHAR(8) NOT NULL,
+  CodEmpresa VARCHAR(15) NOT NULL,
+  NroFilial SMALLINT NOT NULL,
+  IdEvento VARCHAR(40) NOT NULL PRIMARY KEY,
+  Evento VARCHAR(10) NULL,
+  Exportado VARCHAR(1) NULL,
+  tpAmb SMALLINT NULL,
+  cpfTrab VARCHAR(11) NULL,
+  Matricula VARCHAR(30) NULL,
+  nomeTrab VARCHAR(70) NULL
+);
+
 
 
 -- == CAGED, GFIP/SEFIP, GRRF ==

@@ -48,7 +48,7 @@ Friend Class f77ESOPainelComunicacaoResumo
             .Cols = 7
             .Rows = 2
             .ColWidth(0) = 2900
-            .ColWidth(1) = 2900
+            .ColWidth(1) = 3100
             .ColWidth(2) = 900
             .ColWidth(3) = 900
             .ColWidth(4) = 800
