@@ -269,8 +269,8 @@ Partial Class f77ESOPainelComunicacaoeSocial
 		ElseIf CR77LibLogin.HSIS.BDClasse = typBancoFB.fbSybase Then
 			lnVCpo = "to_varchar(" & ptexto & ")"
 		ElseIf CR77LibLogin.HSIS.BDClasse = typBancoFB.fbSqlServer Then
-			' Cast to varchar without a length gives at most 30 characters in SQL Server.
-			lnVCpo = "cast(" & ptexto & " as varchar)"
+			' Class 3 (MariaDB) takes a cast to char without a length, and keeps the whole text.
+			lnVCpo = "cast(" & ptexto & " as char)"
 		ElseIf CR77LibLogin.HSIS.BDClasse = typBancoFB.fbAccessOLE Then
 			lnVCpo = "Cstr(" & ptexto & ")"
 		End If
