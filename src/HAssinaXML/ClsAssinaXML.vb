@@ -90,12 +90,13 @@ Namespace Global.HAssinaXML
         End Function
 
         ' The certificate with a private key out of the .pfx file, or out of the user's store when no
-        ' file is named; with a serial, only the certificate of that serial. Nothing when none fits.
+        ' file is named (branch parameter 900 may hold the web service's address instead); with a
+        ' serial, only the certificate of that serial. Nothing when none fits.
         Private Function fCertificado(ByVal pSerial As String, ByVal pCaminhoCertificado As String) As X509Certificate2
             Dim oCerts As New X509Certificate2Collection
 
             Try
-                If pCaminhoCertificado <> "" Then
+                If pCaminhoCertificado <> "" AndAlso IO.File.Exists(pCaminhoCertificado) Then
                     oCerts.Import(pCaminhoCertificado, "", X509KeyStorageFlags.Exportable)
                 Else
                     Using oLoja As New X509Store(StoreName.My, StoreLocation.CurrentUser)
