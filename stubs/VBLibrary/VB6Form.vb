@@ -41,10 +41,27 @@ Namespace VBLibrary
         Protected Overridable Sub InitializeComponents()
         End Sub
 
+        ' The fonts the form and its controls were given are released here, on the form's own
+        ' thread: under Mono, fonts left to the finalizer thread can crash libgdiplus.
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            Dim fontes As New List(Of System.Drawing.Font)
             If disposing AndAlso ToolTip1 IsNot Nothing Then ToolTip1.Dispose()
+            If disposing Then
+                If Font IsNot Control.DefaultFont AndAlso (MdiParent Is Nothing OrElse Font IsNot MdiParent.Font) Then fontes.Add(Font)
+                ColetaFontes(Me, fontes)
+            End If
             ObjectIsInitializing = False
             MyBase.Dispose(disposing)
+            For Each f As System.Drawing.Font In fontes
+                f.Dispose()
+            Next
+        End Sub
+
+        Private Shared Sub ColetaFontes(ByVal pai As Control, ByVal fontes As List(Of System.Drawing.Font))
+            For Each filho As Control In pai.Controls
+                If filho.Font IsNot pai.Font AndAlso Not fontes.Contains(filho.Font) Then fontes.Add(filho.Font)
+                ColetaFontes(filho, fontes)
+            Next
         End Sub
 
         ' True while the form builds its controls: their Change/Click events stay quiet meanwhile.

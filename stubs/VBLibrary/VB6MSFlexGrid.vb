@@ -417,7 +417,14 @@ Namespace VBLibrary
             Return flags
         End Function
 
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso mBoldFont IsNot Nothing Then mBoldFont.Dispose()
+            mBoldFont = Nothing
+            MyBase.Dispose(disposing)
+        End Sub
+
         Protected Overrides Sub OnFontChanged(ByVal e As EventArgs)
+            If mBoldFont IsNot Nothing Then mBoldFont.Dispose()
             mBoldFont = Nothing
             MyBase.OnFontChanged(e)
             GridChanged()
