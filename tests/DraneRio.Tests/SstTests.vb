@@ -8,7 +8,9 @@ Imports DraneRio
 ''' The occupational health and safety events (S-2210, S-2230, S-2220, S-2221, S-2240, S-2245),
 ''' opened from the main window's menu eSocial, Eventos (mnueSocEventos), and the SST integration
 ''' screen, on data the tests enter for company 0001, branch 1: two workers (persons 93001 and
-''' 93002) with an accident, a leave, health exams, a risk map and a training.
+''' 93002, lotação LSST) with an accident, a leave, health exams, a risk map and a training. The
+''' generations are filtered on that lotação, as a user ticks it, so that the other parts' workers
+''' of the company stay out.
 ''' </summary>
 Public Class SstTests
     Implements IDisposable
@@ -25,7 +27,7 @@ Public Class SstTests
         "INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiPISNumeroDigito, pfiDataNascim, pfiSexo) VALUES " &
             "(93001, '52998224725', '12065893125', '1985-05-17', '0'), (93002, '11144477735', '17033259504', '1990-02-10', '1')",
         "INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffNroRegistro, pffCodCargo) VALUES (93001, 3001, 'C01'), (93002, 3002, 'C01')",
-        "INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuESCodCateg, pfuDtInicioContrato, pfuCodLotacao) VALUES (93001, '101', '2015-03-02', 'L01'), (93002, '101', '2018-07-01', 'L01')",
+        "INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuESCodCateg, pfuDtInicioContrato, pfuCodLotacao) VALUES (93001, '101', '2015-03-02', 'LSST'), (93002, '101', '2018-07-01', 'LSST')",
         "INSERT INTO ESO_CAD_TRABALHADOR (CodEmpresa, NroFilial, chvIdentificacao, cpfTrab, Evento, Exportado, nrReciboRetorno) VALUES " &
             "('0001', 1, '93001', '52998224725', 'S-2200', 'S', '1.1.0000000000000093001'), ('0001', 1, '93002', '11144477735', 'S-2200', 'S', '1.1.0000000000000093002')",
         "INSERT INTO MEDICO (medCodEmpresa, medCodMedico, medNome, medCPF, medNIS, medNrCRM, medUFCRM, medTpProfissional, medNroFilialResp) VALUES " &
@@ -51,20 +53,20 @@ Public Class SstTests
         "INSERT INTO SAU_AVALIACAO (avlCodPessoa, avlCodExameMedico, avlDataExame, avlCodMedico) VALUES (93001, 501, '2024-11-08', 9301)",
         "INSERT INTO RGL_HIST_EXM_CAGED (rheCodPessoa, rheDataOcorrencia, rheOcorrencia, rheNroExame, rheDataExame, rheCNPJLab, rheUFCRM, rheCRM, rheCodSeqlExame, rheNmMedico, rheIndRecusa) VALUES " &
             "(93002, '2024-11-10', '01', '1', '2024-11-09', '12345678000195', 'SP', '54321', 'AB123456789', 'DRA LABORATORIO', '0')",
-        "INSERT IGNORE INTO LOTACAO (lotCodEmpresa, lotCodLotacao, lotDenominacao, lotHabilitado) VALUES ('0001', 'L01', 'PRODUCAO', 0)",
+        "INSERT IGNORE INTO LOTACAO (lotCodEmpresa, lotCodLotacao, lotDenominacao, lotHabilitado) VALUES ('0001', 'LSST', 'SEGURANCA DO TRABALHO', 0)",
         "INSERT IGNORE INTO PARAMETRO_GLOBAL (parGloNroSequencial, parGloConteudoParam) VALUES (11, '3'), (12, '2')",
         "INSERT IGNORE INTO EQUIPAMENTO (eqpCodEmpresa, eqpCodEquipamento, eqpTpEpiEpc) VALUES ('0001', 101, 1)",
         "INSERT INTO SAU_CAD_RISCO (rscCodEmpresa, rscCodGrupoRisco, rscCodRisco, rscDenominacao) VALUES ('0001', 1, 1, 'RUIDO CONTINUO')",
         "INSERT INTO SAU_LOT_CARGO_RISCO (lcrCodEmpresa, lcrNroFilial, lcrCodLotacao, lcrCodCargo, lcrCodGrupoRisco, lcrCodRisco, lcrDataRegistro, lcrCodFtRiscoAmb, lcrTpAval, " &
             "lcrIntConc, lcrLimiteTolerancia, lcrUnMed, lcrTecMedicao, lcrInsalubridade, lcrPericulosidade, lcrAposentEsp, lcrUtilizaEPC, lcrEficaciaEpc, lcrUtilizaEPI) VALUES " &
-            "('0001', 1, 'L01', 'C01', 1, 1, '2024-01-15', '02.01.001', 1, 85.5, 85, 4, 'NHO-01', 1, 0, 0, 1, '', 2)",
+            "('0001', 1, 'LSST', 'C01', 1, 1, '2024-01-15', '02.01.001', 1, 85.5, 85, 4, 'NHO-01', 1, 0, 0, 1, '', 2)",
         "INSERT INTO SAU_LOT_CARGO_RISCO_EQP (lceCodEmpresa, lceNroFilial, lceCodLotacao, lceCodCargo, lceCodGrupoRisco, lceCodRisco, lceDataRegistro, lceCodEquipamento, lceNroCA, " &
             "lceDescrEquipamento, lceESEficaciaEpiEpc, lceESReqEPIMedProtecao, lceESReqEPICodFuncionamento, lceESReqEPIPrazoValidade, lceESReqEPIPeriodoTroca, lceESReqEPIHigienizacao, " &
-            "lceESReqEPIUsoIninterrupto) VALUES ('0001', 1, 'L01', 'C01', 1, 1, '2024-01-15', '101', '12345', 'PROTETOR AURICULAR', 1, 1, 1, 1, 1, 1, 1)",
+            "lceESReqEPIUsoIninterrupto) VALUES ('0001', 1, 'LSST', 'C01', 1, 1, '2024-01-15', '101', '12345', 'PROTETOR AURICULAR', 1, 1, 1, 1, 1, 1, 1)",
         "INSERT INTO SAU_PPP_CAD_RESP (prcCodEmpresa, prcNroFilial, prcTipoResponsavel, prcDataInicio, prcCPF, prcNIT, prcNomeResponsavel, prcTpProfis, prcCRMCREA, prcUfOC, prcHabilitado) VALUES " &
             "('0001', 1, 1, '2024-01-01', '39053344705', '10987654321', 'CARLA ENGENHEIRA', 2, '98765', 'SP', 0)",
         "INSERT INTO SAU_REG_AMB_OBS (raoCodEmpresa, raoNroFilial, raoNroSeql, raoMetErg1, raoObs1) VALUES ('0001', 1, 0, 'RULA', 'AVALIACAO ANUAL')",
-        "INSERT INTO CRG_ATIV_PE_IN_AP (capCodEmpresa, capNroFilial, capCodLotacao, capCodCargo, capSequencia, capCodAtvPeInAp) VALUES ('0001', 1, 'L01', 'C01', 1, '01.001')",
+        "INSERT INTO CRG_ATIV_PE_IN_AP (capCodEmpresa, capNroFilial, capCodLotacao, capCodCargo, capSequencia, capCodAtvPeInAp) VALUES ('0001', 1, 'LSST', 'C01', 1, '01.001')",
         "INSERT INTO RGL_ATIV_PE_IN_AP (rapCodPessoa, rapCodCargo, rapSequencia, rapCodAtvPeInAp) VALUES (93001, 'C01', 1, '02.003')",
         "INSERT INTO TRN_CURSO (crsCodEmpresa, crsCodCurso, crscodTreiCap, crsCargaHoraria, crsmodTreiCap, crstpTreiCap, crsObservacao1) VALUES ('0001', 'CRS1', '1006', 8, 1, 2, 'NR-35')",
         "INSERT INTO TRN_EVENTO (eveCodEmpresa, eveCodEvento, eveCodCurso, eveDataInicio) VALUES ('0001', 'EV1', 'CRS1', '2024-11-14')",
@@ -327,6 +329,7 @@ Public Class SstTests
                        o.SSTab1.Tab = 1
                        o.txeDataInicial.Text = "01112024"
                        o.txeDataFinal.Text = "30112024"
+                       sFiltraLotacao(o.lstDados(1))
                        o.cmdAtualizacao.PerformClick()
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_AFAST_TEMPORARIO WHERE CodEmpresa = '0001' AND chvIdentificacao = '93002'"))
                    Finally
@@ -394,6 +397,7 @@ Public Class SstTests
         o.SSTab1.Tab = 1
         o.txeDataInicial.Text = "01112024"
         o.txeDataFinal.Text = "30112024"
+        sFiltraLotacao(o.lstDados(1))
         o.cmdAtualizacao.PerformClick()
         o.lstLista.ListIndex = 0
     End Sub
@@ -563,6 +567,7 @@ Public Class SstTests
         o.SSTab1.Tab = 1
         o.txeDataInicial.Text = "01112024"
         o.txeDataFinal.Text = "30112024"
+        sFiltraLotacao(o.lstDados(1))
         o.cmdAtualizacao.PerformClick()
         o.lstLista.ListIndex = 0
     End Sub
@@ -571,7 +576,7 @@ Public Class SstTests
 
 #Region "S-2240 (f77ESOCondAmbFatRisco)"
 
-    ' S-2240 from the risk map: both workers of lotação L01 exposed to the noise of the map, with
+    ' S-2240 from the risk map: both workers of lotação LSST exposed to the noise of the map, with
     ' its hearing protector, the activity codes (the worker's own ones for 93001, the cargo's for
     ' 93002) and the responsible for the environmental records.
     <Fact>
@@ -583,7 +588,7 @@ Public Class SstTests
                        sGeraCond(o)
                        Dim sGeracao As String = fGeracao(o.lstLista.Text)
                        Assert.Equal("2", Valor("SELECT COUNT(*) FROM ESO_COND_AMB_TRAB WHERE " & sGeracao))
-                       Assert.Equal("0001L01", Valor("SELECT CodAmbiente FROM ESO_COND_AMB_TRAB_ATIV WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                       Assert.Equal("0001LSST", Valor("SELECT CodAmbiente FROM ESO_COND_AMB_TRAB_ATIV WHERE chvIdentificacao = '93001' AND " & sGeracao))
                        Assert.Equal("02.003", Valor("SELECT codAtiv FROM ESO_COND_AMB_TRAB_COD_ATIV WHERE chvIdentificacao = '93001' AND " & sGeracao))
                        Assert.Equal("01.001", Valor("SELECT codAtiv FROM ESO_COND_AMB_TRAB_COD_ATIV WHERE chvIdentificacao = '93002' AND " & sGeracao))
                        Assert.Equal("02.01.001", Valor("SELECT codAgente FROM ESO_COND_AMB_TRAB_RISCO WHERE chvIdentificacao = '93001' AND " & sGeracao))
@@ -695,7 +700,7 @@ Public Class SstTests
                        ClicaLinha(o.GridHeader, Linha(o.GridHeader, 9, "93001"))
                        NoDialogo(Of f77EsoCondAmbFatRiscoAtiv)(Sub() o.cmdAmbientes.PerformClick(),
                                                               Sub(f)
-                                                                  Assert.Equal("0001L01", f.grCot.TextMatrix(1, 0))
+                                                                  Assert.Equal("0001LSST", f.grCot.TextMatrix(1, 0))
                                                                   Assert.Equal("02.003", f.grCot.TextMatrix(1, 2))
                                                               End Sub)
                        NoDialogo(Of f77ESOCondAmbFatRiscoRiscos)(Sub() o.cmdFatRisco.PerformClick(),
@@ -727,6 +732,7 @@ Public Class SstTests
         o.SSTab1.Tab = 1
         o.txeDataInicial.Text = "01112024"
         o.txeDataFinal.Text = "30112024"
+        sFiltraLotacao(o.lstDados(1))
         o.cmdAtualizacao.PerformClick()
         o.lstLista.ListIndex = 0
     End Sub
@@ -866,6 +872,7 @@ Public Class SstTests
         o.SSTab1.Tab = 1
         o.txeDataInicial.Text = "01112024"
         o.txeDataFinal.Text = "30112024"
+        sFiltraLotacao(o.lstDados(1))
         o.cmdAtualizacao.PerformClick()
         o.lstLista.ListIndex = 0
     End Sub
@@ -935,6 +942,13 @@ Public Class SstTests
 #End Region
 
 #Region "Helpers"
+
+    ' Ticks the tests' lotação in a generation's lotação filter (lstDados(1)).
+    Private Shared Sub sFiltraLotacao(ByVal pLista As VBLibrary.VB6CheckedListBox)
+        For i As Integer = 0 To pLista.ListCount - 1
+            pLista.Selected(i) = pLista.List(i).StartsWith("LSST ")
+        Next
+    End Sub
 
     ' A new folder for the XML files, as company parameter 4 gives it, and the test certificate.
     Private Shared Function fPastaXml() As String
