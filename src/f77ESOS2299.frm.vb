@@ -387,7 +387,7 @@ Partial Class f77ESOS2299ImpressaoFecham
 11250:                          RegInc(i).vCodLot = pEvt.Fields("ideEstabLotCodLotacao").Value
 11255:                          RegInc(i).vChaveLoc = pEvt.Fields("ideChaveLocal").Value
 11260:                          RegInc(i).vmatricula = "" & pResp.Fields("matricula").Value
-11265:                          RegInc(i).vmatrMitadex = pResp.Fields("CodPessoa").Value
+11265:                          RegInc(i).vmatrHumanus = pResp.Fields("CodPessoa").Value
 11270:                          RegInc(i).vcodCateg = ""
 11275:                          RegInc(i).vindSimples = 0
 11280:                      End If
@@ -613,7 +613,7 @@ Partial Class f77ESOS2299ImpressaoFecham
 12080:                          RegInc(i).vCodLot = pEvt.Fields("ideEstabLotCodLotacao").Value
 12085:                          RegInc(i).vChaveLoc = pEvt.Fields("ideChaveLocal").Value
 12090:                          RegInc(i).vmatricula = "" & pResp.Fields("matricula").Value
-12095:                          RegInc(i).vmatrMitadex = pResp.Fields("CodPessoa").Value
+12095:                          RegInc(i).vmatrHumanus = pResp.Fields("CodPessoa").Value
 12100:                          RegInc(i).vcodCateg = ""
 12105:                          RegInc(i).vindSimples = 0
 12110:                      End If
@@ -890,7 +890,7 @@ Partial Class f77ESOS2299ImpressaoFecham
 13050:                      End If
 
 13055:                      sImport = sImport & ";" & RegInc(i).vTpInsc & "-" & RegInc(i).vNrInsc & ";" & RegInc(i).vCodLot
-13060:                      sImport = sImport & ";" & RegInc(i).vmatricula & ";" & RegInc(i).vmatrMitadex
+13060:                      sImport = sImport & ";" & RegInc(i).vmatricula & ";" & RegInc(i).vmatrHumanus
 
                             'TP CR por código de Rubrica
 13065:                      For y = 1 To 100
@@ -1183,7 +1183,7 @@ L2:
         Resume
     End Function
 
-    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
         Call CR77Lib.oErr.CR_ExibeErros(CodErro, Descricao, enumTipoErro.crErro, "Seleção de Matrícula", Tipo)
     End Sub
 
@@ -1192,7 +1192,7 @@ L2:
     ''' option is switched on. That option filters the report by sCodCPF and skips the re-marking
     ''' pass.
     ''' </summary>
-    Private Sub CRMATR1_Resposta(ByVal Status As Boolean)
+    Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
         ' A failed lookup leaves sCodCPF and the option as they were.
         On Error Resume Next
         ' Lets pending window messages run before the CPF lookup.

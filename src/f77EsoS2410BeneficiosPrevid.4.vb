@@ -46,8 +46,15 @@ Partial Class f77EsoS2410BeneficiosPrevid
     Private Sub cmdExportacao_Click() Handles cmdExportacao.Click
 
         ' Export runs only when the user's privilege string grants the export privilege.
+        ' Each event of the chosen generation is written by its own writer.
         If CR_f76ChecaUsrPriv(lsUsrPrivInd, CR_PrivExportaNor, 0) Then
-            pGeraXML2400()
+            If mTipoAlteracao = 1 Then
+                pGeraXML2410()
+            ElseIf mTipoAlteracao = 2 Then
+                pGeraXML2416()
+            Else
+                pGeraXML2420()
+            End If
         End If
     End Sub
 
@@ -310,13 +317,13 @@ Partial Class f77EsoS2410BeneficiosPrevid
         sMarcaDesmarcaTodos(lstDados(Index), True)
     End Sub
 
-    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
         Dim X As Short
 
         X = oErr.CR_ExibeErros(CodErro, Descricao, 16, "Seleção de Matrícula", Tipo)
     End Sub
 
-    Private Sub CRMATR1_Resposta(ByVal Status As Boolean)
+    Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
         Dim Cont As Short
         ' Any runtime error in this handler moves on to the next statement instead of being
         ' raised.
