@@ -4738,6 +4738,7 @@ CREATE TABLE HIST_MOVIMENTACAO (
   hmvTipoMovimentacao VARCHAR(2) NOT NULL,
   hmvCodEmpresa VARCHAR(15) NULL,
   hmvNroFilial SMALLINT NULL,
+  hmvCodLotacao VARCHAR(30) NULL,
   hmvNroMatrExterno INT NULL,
   hmvCodMovimCAGED VARCHAR(2) NULL,
   hmvCodMovimREMAG VARCHAR(2) NULL,
