@@ -1,4 +1,4 @@
-Imports System.IO
+﻿Imports System.IO
 Imports System.Linq
 Imports System.Windows.Forms
 Imports Xunit
@@ -323,6 +323,10 @@ Public Class SstTests
         fMdi()
         NaTela(Sub()
                    Dim o As f77ESOSAfastLegais = fAbreAfast()
+                   ' The check runs in the restricted-production environment (branch parameter
+                   ' 630 = 2) only; other tests may have entered another, restored at the end.
+                   Dim sAmbiente As String = Valor("SELECT FilConteudoParam FROM ESO_PARAMETRO_FILIAL WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
+                   HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '2' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
                    HSIS.BDConexao.Execute("UPDATE ESO_CAD_TRABALHADOR SET nrReciboRetorno = NULL WHERE CodEmpresa = '0001' AND cpfTrab = '11144477735'")
                    Try
                        sLimpa("ESO_AFAST_TEMPORARIO")
@@ -334,6 +338,7 @@ Public Class SstTests
                        Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_AFAST_TEMPORARIO WHERE CodEmpresa = '0001' AND chvIdentificacao = '93002'"))
                    Finally
                        HSIS.BDConexao.Execute("UPDATE ESO_CAD_TRABALHADOR SET nrReciboRetorno = '1.1.0000000000000093002' WHERE CodEmpresa = '0001' AND cpfTrab = '11144477735'")
+                       HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '" & sAmbiente & "' WHERE FilCodEmpresa = '0001' AND FilNroFilial = 1 AND FilNroSequencial = 630")
                        o.Close()
                    End Try
                End Sub)
