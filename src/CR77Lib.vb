@@ -268,11 +268,11 @@ Module CR77Lib
     End Function
 
     ''' <summary>
-    ''' A date for the eSocial XML (yyyy-MM-dd); "" for NULL or an invalid date.
+    ''' A date for the eSocial XML (yyyy-MM-dd); Nothing (read as "", or as no date by CDate) for NULL or an invalid date.
     ''' </summary>
     Public Function ESO_Valida_Data(ByVal pData As Object) As String
         Dim dtData As Date
-        If Not oLib.CR_fLeData(pData, dtData) Then Return ""
+        If Not oLib.CR_fLeData(pData, dtData) Then Return Nothing
         Return dtData.ToString("yyyy-MM-dd")
     End Function
 
