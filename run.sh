@@ -59,6 +59,7 @@ case "${1:-}" in
     install
     database
     db/create.sh dranerio_test
+    db/create.sh dranerio_test_base
     certificate
     webservice tests/DraneRio.Tests/app.config
     build tests/DraneRio.Tests/DraneRio.Tests.vbproj

@@ -666,7 +666,7 @@ TrataErro:
     ''' </summary>
     Public Function CR_f77BuscaTransfEntradaLotacao(ByVal pCodEmpresa As String, ByVal pNroFilial As Object, ByVal pCodLotacao As Object, ByVal pCodPessoa As Object, ByVal pDataReferencia As Object, ByRef pDataEntrada As Object) As Short
         Return fEntrada("SELECT hmvDataMovimentacao AS Data, hmvNroFilial AS Filial FROM HIST_MOVIMENTACAO WHERE hmvCodEmpresa = $[" & pCodEmpresa & "] AND hmvCodPessoa = %" & CLng(Val(pCodPessoa)) &
-                        " AND hmvCodLotacao = %" & CLng(Val(pCodLotacao)), pDataReferencia, pDataEntrada)
+                        " AND hmvCodLotacao = $[" & Trim(fTexto(pCodLotacao)) & "]", pDataReferencia, pDataEntrada)
     End Function
 
     Private Function fEntrada(ByVal pSql As String, ByVal pDataReferencia As Object, ByRef pDataEntrada As Object) As Short

@@ -140,6 +140,8 @@ Namespace Global.CRToolBar80
         End Sub
 
         Private Sub sBotao_Click(ByVal sender As Object, ByVal e As EventArgs)
+            ' A user can't click a hidden or disabled button (Mono raises its Click all the same).
+            If Not (CType(sender, ToolStripItem).Available AndAlso CType(sender, ToolStripItem).Enabled) Then Exit Sub
             RaiseEvent Clicado(fBotaoVB6(CType(sender, ToolStripItem)))
         End Sub
 

@@ -6,6 +6,7 @@ Imports DraneRio
 ''' reads in order, alters and deletes its rows with its own SQL (CR_Traduz macros).
 ''' </summary>
 Public Class AdodbTests
+    Implements IClassFixture(Of BaseLimpa)
 
     Private Const ctEmpresa As String = "T20"
 

@@ -14,6 +14,7 @@ Imports DraneRio
 ''' register.
 ''' </summary>
 Public Class BeneficiosTests
+    Implements IClassFixture(Of BaseLimpa)
 
     Private Const Cpf1 As String = "94001000199"
     Private Const Cpf2 As String = "94002000214"

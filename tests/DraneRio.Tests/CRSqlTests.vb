@@ -7,6 +7,7 @@ Imports Xunit
 ''' program's culture (pt-BR: decimal comma, dd/mm/yyyy dates).
 ''' </summary>
 Public Class CRSqlTests
+    Implements IClassFixture(Of BaseLimpa)
     Implements IDisposable
 
     Private ReadOnly mCultura As CultureInfo = Thread.CurrentThread.CurrentCulture

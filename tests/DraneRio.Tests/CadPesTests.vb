@@ -7,6 +7,7 @@ Imports DraneRio.CR77LibLogin
 ''' way the worker screens read them. Each test enters its own rows (persons 91xxx, company "T9").
 ''' </summary>
 Public Class CadPesTests
+    Implements IClassFixture(Of BaseLimpa)
 
     Private Const Emp As String = "T9"
 

@@ -9,6 +9,7 @@ Imports DraneRio
 ' The dismissed one has no FGTS termination cause and the hired one no cargo, which the code
 ' reports as occurrences.
 Public Class CagedGfipTests
+    Implements IClassFixture(Of BaseLimpa)
 
     <Fact>
     Public Sub Caged_GravaArquivoComCabecalhoEstabelecimentoEMovimentos()

@@ -7,6 +7,7 @@ Imports DraneRio
 
 ''' <summary>The maker's shared controls: toolbar, worker selector, generation summary.</summary>
 Public Class ControlsTests
+    Implements IClassFixture(Of BaseLimpa)
 
     ' The parameter editor in insert mode: typing enables Salvar (the screen's Change handler sets
     ' the bar), Salvar without a number is refused and the screen stays, Cancelar closes it with

@@ -7,6 +7,7 @@ Imports DraneRio
 ''' and the events' generation control.
 ''' </summary>
 Public Class CoreTests
+    Implements IClassFixture(Of BaseLimpa)
 
     Private Const ctEmpresa As String = "T6"
 

@@ -15,6 +15,7 @@ Imports DraneRio
 ''' address of branch parameter 900.
 ''' </summary>
 Public Class PainelTests
+    Implements IClassFixture(Of BaseLimpa)
 
     ' The panel's web-service calls pass five seconds after the panel is created or after the last
     ' call.

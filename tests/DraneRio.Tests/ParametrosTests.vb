@@ -8,6 +8,7 @@ Imports DraneRio
 ''' screens opened from the main window's menu (Cadastros, Parâmetros eSocial).
 ''' </summary>
 Public Class ParametrosTests
+    Implements IClassFixture(Of BaseLimpa)
 
     ' A branch parameter saved, read back and deleted as the event screens and the branch screen
     ' use o77ParametroFilialEsocial; number 0 reads all the branch's parameters in order.

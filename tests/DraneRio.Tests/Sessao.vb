@@ -164,3 +164,39 @@ Module Sessao
     End Sub
 
 End Module
+
+''' <summary>
+''' The test database put back to its start-up rows before a class's first test, so that no class
+''' finds another's rows: run.sh loads the same schema and rows into a second database (its name with
+''' "_base"), copied here table by table. Each class that uses the database implements
+''' IClassFixture(Of BaseLimpa).
+''' </summary>
+Public Class BaseLimpa
+
+    Public Sub New()
+        Dim cn As New ADODB.Connection
+        Dim rs As ADODB.Recordset
+        Dim aTabelas As New List(Of String)
+        Dim sBase As String
+
+        NaTela(Sub()
+               End Sub)
+        cn.ConnectionString = CStr(Global.DraneRio.My.MySettings.Default("BDCnxString"))
+        cn.Open()
+        sBase = CStr(cn.Execute("SELECT DATABASE()").Fields(0).Value) & "_base"
+        rs = cn.Execute("SELECT TABLE_NAME FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_TYPE = 'BASE TABLE'")
+        Do While Not rs.EOF
+            aTabelas.Add(CStr(rs.Fields(0).Value))
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        cn.Execute("SET FOREIGN_KEY_CHECKS = 0")
+        For Each sTabela As String In aTabelas
+            cn.Execute("DELETE FROM `" & sTabela & "`")
+            cn.Execute("INSERT INTO `" & sTabela & "` SELECT * FROM `" & sBase & "`.`" & sTabela & "`")
+        Next
+        cn.Execute("SET FOREIGN_KEY_CHECKS = 1")
+        cn.Close()
+    End Sub
+
+End Class

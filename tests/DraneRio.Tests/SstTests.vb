@@ -13,6 +13,7 @@ Imports DraneRio
 ''' of the company stay out.
 ''' </summary>
 Public Class SstTests
+    Implements IClassFixture(Of BaseLimpa)
     Implements IDisposable
 
     Private Shared mDados As Boolean

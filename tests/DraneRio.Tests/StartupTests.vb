@@ -3,6 +3,7 @@ Imports DraneRio
 
 ''' <summary>Start-up: sign-in, company selection, licence.</summary>
 Public Class StartupTests
+    Implements IClassFixture(Of BaseLimpa)
 
     ' A wrong password is refused: the start says no and nobody is signed in by it.
     <Fact>

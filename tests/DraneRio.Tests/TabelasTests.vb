@@ -10,6 +10,7 @@ Imports DraneRio
 ''' employer's parameters and a software house, payroll rubrics and event rows of each table.
 ''' </summary>
 Public Class TabelasTests
+    Implements IClassFixture(Of BaseLimpa)
 
     ' The data of the tests, entered once for the test database: the branch's parameters (the
     ' S-1000 reads them all), a software house, rubrics of the payroll with a judicial process, and

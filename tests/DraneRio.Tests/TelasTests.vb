@@ -10,6 +10,7 @@ Imports DraneRio
 ''' S-2260 over their data classes, the GRRF file, and a walk over every menu item that opens a window.
 ''' </summary>
 Public Class TelasTests
+    Implements IClassFixture(Of BaseLimpa)
 
     ' S-1260 from the menu: the generation of two invoices listed, one chosen, its receipt typed and
     ' saved.

@@ -11,6 +11,7 @@ Imports DraneRio.CR77LibLogin
 ' reports, opened from the main window's menus and driven through their own handlers. Each test
 ' enters its workers (persons 92001..92004, person types 92/93, payroll 0301 of 2024/04).
 Public Class TrabalhadoresTests
+    Implements IClassFixture(Of BaseLimpa)
     Implements IDisposable
 
     Private ReadOnly mPasta As String = Path.Combine(Path.GetTempPath(), "dranerio-trab-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar

@@ -10,6 +10,7 @@ Imports DraneRio
 ' company parameter 4, and the signer refuses a certificate that is not the branch's. (The batch
 ' builder's refusal without a licence is StartupTests.LoteSemLicencaERecusado.)
 Public Class XmlTests
+    Implements IClassFixture(Of BaseLimpa)
 
     ' The throw-away A1 certificate (no password) that run.sh makes for the tests.
     Private ReadOnly mCertificado As String = Environment.GetEnvironmentVariable("DRANERIO_CERTIFICADO")
