@@ -45,4 +45,46 @@ Public Class StartupTests
         Assert.Contains(Mensagens, Function(m) m.EndsWith("Licença de uso do Painel de Comunicação do eSocial inválida!"))
     End Sub
 
+    ' Arquivo > Bloqueia Módulo: menus off and status BLOQUEADO; a cancelled sign-in leaves it locked,
+    ' the user's password unlocks it.
+    <Fact>
+    Public Sub BloqueioEDesbloqueioDoModulo()
+        Dim f As MDIPrevSocial = Mdi()
+        Assert.True(EscolheEmpresa("0001"))
+        NaTela(Sub()
+                   f.mnuArqOpc_003.PerformClick()
+                   Assert.Equal("BLOQUEADO", f.stBar_Panel3.Text)
+                   Assert.False(f.mnuArqOpc_000.Enabled)
+                   Acesso = Nothing
+                   Try
+                       f.mnuArqOpc_003.PerformClick()
+                   Finally
+                       Acesso = {UsuarioTeste, SenhaTeste}
+                   End Try
+                   Assert.Equal("BLOQUEADO", f.stBar_Panel3.Text)
+                   f.mnuArqOpc_003.PerformClick()
+                   Assert.Equal("ATIVO", f.stBar_Panel3.Text)
+                   Assert.True(f.mnuArqOpc_000.Enabled)
+               End Sub)
+    End Sub
+
+    ' Arquivo > Troca de Senha: the new password is stored (and the old one put back the same way).
+    <Fact>
+    Public Sub TrocaDeSenha()
+        Dim f As MDIPrevSocial = Mdi()
+        Dim sHash As Func(Of String) = Function() CStr(CR77LibLogin.HSIS.BDConexao.Execute("SELECT usrSenha = SHA2('nova', 256) FROM USUARIO WHERE usrCodUsuario = 'ADMIN'").Fields(0).Value)
+        NaTela(Sub()
+                   Acesso = {UsuarioTeste, SenhaTeste, "nova"}
+                   Try
+                       f.mnuArqOpc_002.PerformClick()
+                       Assert.Equal("1", sHash())
+                       Acesso = {UsuarioTeste, "nova", SenhaTeste}
+                       f.mnuArqOpc_002.PerformClick()
+                       Assert.Equal("0", sHash())
+                   Finally
+                       Acesso = {UsuarioTeste, SenhaTeste}
+                   End Try
+               End Sub)
+    End Sub
+
 End Class
