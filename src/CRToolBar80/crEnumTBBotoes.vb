@@ -16,9 +16,10 @@ Namespace Global.CRToolBar80
         crBotaoLocalizar = 8
         crBotaoImprimir = 9
 
-        ' Names the screens use for Include, Edit and Save.
+        ' Names the screens use for Include, Edit, Delete and Save.
         CRTBch_Add = crBotaoIncluir
         tbEdita = crBotaoEditar
+        tbCancela = crBotaoExcluir
         CRTBch_Save = crBotaoSalvar
         cr3_Salvar = crBotaoSalvar
 
@@ -33,7 +34,6 @@ Namespace Global.CRToolBar80
         CRTBch_Cancel = crBotaoCancelar
         cTBBTN_CANCELAR = crBotaoCancelar
         CR_Cancela = crBotaoCancelar
-        tbCancela = crBotaoCancelar
         tbLimpar = crBotaoCancelar
         tbBarra = crBotaoCancelar
         crProximo = crBotaoCancelar

@@ -888,7 +888,7 @@ Public Class SstTests
 #Region "SST integration (f77ESOIntegraSST)"
 
     ' The integration screen from the menu: the hand-overs of the company listed with their log,
-    ' a receipt corrected and saved, and an event deleted.
+    ' a receipt corrected and saved, and an event deleted (Excluir is enabled once Alterar is clicked).
     <Fact>
     Public Sub IntegraSST_ListaEditaExclui()
         fMdi()
@@ -911,6 +911,7 @@ Public Class SstTests
                        Clica(o.CRTBAR1, "SALVA")
                        Assert.Equal("1.2.0000000000000007777", Valor("SELECT nroRecibo FROM ESO_INTEGRA_SST WHERE idEventoTerc = 'SST-77'"))
                        ClicaLinha(o.GridHeader, Linha(o.GridHeader, 7, "SST-78"))
+                       Clica(o.CRTBAR1, "EDITA")
                        Clica(o.CRTBAR1, "EXCLUI")
                        Assert.Equal("1", Valor("SELECT COUNT(*) FROM ESO_INTEGRA_SST WHERE CodEmpresa = '0001'"))
                    Finally
