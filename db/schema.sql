@@ -4684,6 +4684,31 @@ CREATE TABLE ESO_REINTEGRACAO (
   nomeTrab VARCHAR(70) NULL
 );
 
+-- S-5001 returns (the worker's contribution bases, by receipt of the event they answer): the closing
+-- reports of S-1200, S-2299 and S-2399 read them into their files; the panel lists them.
+CREATE TABLE ESO_S5001_BASETRAB (
+  DataGeracao DATE NULL,
+  HoraGeracao VARCHAR(8) NULL,
+  idEvento VARCHAR(40) NULL,
+  Exportado VARCHAR(1) NULL,
+  nrRecArqBase VARCHAR(40) NOT NULL,
+  ChaveSequencia INT NOT NULL,
+  GrupoRetorno VARCHAR(20) NULL,
+  tpInscEstab SMALLINT NULL,
+  nrInscEstab VARCHAR(20) NULL,
+  CodLotacao VARCHAR(30) NULL,
+  matricula VARCHAR(30) NULL,
+  tpCR VARCHAR(10) NULL,
+  tpCREstab VARCHAR(10) NULL,
+  vrCPSeg DECIMAL(14,2) NULL,
+  vrDescSeg DECIMAL(14,2) NULL,
+  vrCSSegTerc DECIMAL(14,2) NULL,
+  vrDescTerc DECIMAL(14,2) NULL,
+  tpValor SMALLINT NULL,
+  Valor DECIMAL(14,2) NULL,
+  PRIMARY KEY (nrRecArqBase, ChaveSequencia)
+);
+
 
 
 -- == CAGED, GFIP/SEFIP, GRRF ==
