@@ -61,7 +61,7 @@ Namespace VBLibrary
             Dim init As Reflection.MethodInfo = If(t.IsValueType, t.GetMethod("InitializeUDT", Type.EmptyTypes), Nothing)
             If init IsNot Nothing Then
                 For i As Integer = First To Arr.Length - 1
-                    Dim item As Object = Arr.GetValue(i)
+                    Dim item As ValueType = CType(Arr.GetValue(i), ValueType) ' typed so: an Object would reach Invoke as a copy of the box
                     init.Invoke(item, Nothing)
                     Arr.SetValue(item, i)
                 Next
