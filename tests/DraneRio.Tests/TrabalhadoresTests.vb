@@ -16,6 +16,7 @@ Public Class TrabalhadoresTests
 
     Private ReadOnly mPasta As String = Path.Combine(Path.GetTempPath(), "dranerio-trab-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
     Private mEmp As String
+    Private mTemp As String
 
     Public Sub New()
         Mdi()
@@ -61,13 +62,20 @@ Public Class TrabalhadoresTests
                    CR77LibWS_eSocial.gTipoAmbAtualeSocial = 2
                    CR77LibWS_eSocial.vSerialCertificado = ""
                    CR77LibWS_eSocial.vCaminhoCertificado = Environment.GetEnvironmentVariable("DRANERIO_CERTIFICADO")
+                   ' The session's temp folder (where the save dialogs open and the reports go) is the
+                   ' test's own: the system's holds thousands of entries that Mono's dialog lists.
+                   mTemp = HSIS.DiretorioTemp
+                   HSIS.DiretorioTemp = mPasta
                End Sub)
     End Sub
 
-    ' The screens a test opened are closed after it, so that the next one opens them afresh.
-    ' The branch and company parameters go back to what they were.
+    ' The screens a test opened are closed after it, so that the next one opens them afresh; a save
+    ' dialog it waited for in vain is not answered in another test. The branch and company
+    ' parameters and the temp folder go back to what they were.
     Public Sub Dispose() Implements IDisposable.Dispose
         NaTela(Sub()
+                   If tmrArquivo IsNot Nothing Then tmrArquivo.Stop()
+                   HSIS.DiretorioTemp = mTemp
                    For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not TypeOf x Is MDIPrevSocial).ToArray()
                        f.Close()
                    Next
