@@ -100,6 +100,17 @@ Module Sessao
         oTela.IsBackground = True
         oTela.Start()
         oPronto.WaitOne()
+        ' When the runner unloads the tests, the windows go and the thread ends first: aborted while
+        ' painting, it kept the unload from finishing.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
+                                                             mControle.Invoke(Sub()
+                                                                                  For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                                                                      f.Dispose()
+                                                                                  Next
+                                                                                  Application.ExitThread()
+                                                                              End Sub)
+                                                             oTela.Join(10000)
+                                                         End Sub
     End Sub
 
     ' Answers each modal dialog once, after the tick: answering may open the next dialog.
