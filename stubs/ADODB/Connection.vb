@@ -60,21 +60,24 @@ Namespace ADODB
         End Property
 
         ' Runs the command and keeps the first result that has columns; the results that follow
-        ' (a batch) are run through so that every statement takes effect.
+        ' (a batch) are run through so that every statement takes effect. A call from another thread
+        ' waits its turn, as COM queues calls into the connection's apartment.
         Friend Shared Function Executa(ByVal pCmd As MySqlCommand, ByRef pRecordsAffected As Object) As Recordset
             Dim lRs As New Recordset
-            Using lReader As MySqlDataReader = pCmd.ExecuteReader()
-                Do
-                    If lReader.FieldCount > 0 AndAlso lRs.State = ObjectStateEnum.adStateClosed Then
-                        lRs.Carrega(lReader)
-                    Else
-                        Do While lReader.Read()
-                        Loop
-                    End If
-                Loop While lReader.NextResult()
-                lReader.Close()
-                pRecordsAffected = lReader.RecordsAffected
-            End Using
+            SyncLock pCmd.Connection
+                Using lReader As MySqlDataReader = pCmd.ExecuteReader()
+                    Do
+                        If lReader.FieldCount > 0 AndAlso lRs.State = ObjectStateEnum.adStateClosed Then
+                            lRs.Carrega(lReader)
+                        Else
+                            Do While lReader.Read()
+                            Loop
+                        End If
+                    Loop While lReader.NextResult()
+                    lReader.Close()
+                    pRecordsAffected = lReader.RecordsAffected
+                End Using
+            End SyncLock
             Return lRs
         End Function
 
