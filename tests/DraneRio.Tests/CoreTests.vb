@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Xunit
 Imports DraneRio
 
@@ -15,18 +16,37 @@ Public Class CoreTests
         CR77LibLogin.HSIS.BDConexao.Execute(pSql)
     End Sub
 
-    ' Module options reach the screens through L_sCarregaOpcoes: "0" is off, anything else on.
+    ' Module options, changed by the master user in the Opções dialog, reach the screens through
+    ' L_sCarregaOpcoes: "0" is off, anything else on. Arquivo > Mostra Título toggles the toolbar
+    ' captions setting.
     <Fact>
     Public Sub OpcoesDoModulo_LidasPeloCarregaOpcoes()
-        Mdi()
+        Dim f As MDIPrevSocial = Mdi()
         NaTela(Sub()
+                   Dim bTitulo As Boolean = CR77LibLogin.HSIS.MostraTituloTBar
+                   Dim tmr As New System.Windows.Forms.Timer
+                   tmr.Interval = 100
+                   AddHandler tmr.Tick, Sub()
+                                            Dim frm As Form = Application.OpenForms("frmOpcoes")
+                                            If frm Is Nothing Then Exit Sub
+                                            tmr.Stop()
+                                            For Each oLinha As DataGridViewRow In CType(frm.Controls("grdOpcoes"), DataGridView).Rows
+                                                If CStr(oLinha.Cells(0).Value) = "3" Then oLinha.Cells(2).Value = "1"
+                                            Next
+                                            CType(frm.Controls("cmdOk"), Button).PerformClick()
+                                        End Sub
                    Try
-                       sExecuta("UPDATE OPCAO_MODULO SET opmConteudo = '1' WHERE opmNroModulo = 6 AND opmNroOpcao = 3")
-                       L_LIB.L_sCarregaOpcoes()
+                       tmr.Start()
+                       f.mnuOpcoes.PerformClick()
                        Assert.True(L_LIB.F_Opcoes.ProcGfipFolhaEncerrada)
                        Assert.False(L_LIB.F_Opcoes.RetencaoGpsCompet)
+                       f.mnuArqOpc_004.PerformClick()
+                       Assert.Equal(Not bTitulo, CR77LibLogin.HSIS.MostraTituloTBar)
                    Finally
+                       tmr.Dispose()
+                       If CR77LibLogin.HSIS.MostraTituloTBar <> bTitulo Then f.mnuArqOpc_004.PerformClick()
                        sExecuta("UPDATE OPCAO_MODULO SET opmConteudo = '0' WHERE opmNroModulo = 6 AND opmNroOpcao = 3")
+                       L_LIB.L_sCarregaOpcoes()
                    End Try
                End Sub)
     End Sub
