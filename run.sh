@@ -64,9 +64,15 @@ case "${1:-}" in
     webservice tests/DraneRio.Tests/app.config
     build tests/DraneRio.Tests/DraneRio.Tests.vbproj
     runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
-    rm -f /tmp/dranerio-tests.xml
-    MONO_IOMAP=all xvfb-run -a mono "$runner" tests/DraneRio.Tests/bin/Debug/net48/DraneRio.Tests.dll \
-      -noshadow -parallel none -xml /tmp/dranerio-tests.xml "${@:2}"
+    # Now and then the virtual display is not yet there for the first window: then the run starts again.
+    for _ in 1 2 3; do
+      rm -f /tmp/dranerio-tests.xml
+      status=0
+      MONO_IOMAP=all xvfb-run -a -e "${TMPDIR:-/tmp}/dranerio-xvfb.log" mono "$runner" tests/DraneRio.Tests/bin/Debug/net48/DraneRio.Tests.dll \
+        -noshadow -parallel none -xml /tmp/dranerio-tests.xml "${@:2}" 2>&1 | tee "${TMPDIR:-/tmp}/dranerio-tests.log" || status=$?
+      grep -q "initializer for 'System.Windows.Forms.XplatUI'" "${TMPDIR:-/tmp}/dranerio-tests.log" || break
+    done
+    exit $status
     ;;
   start)
     install
