@@ -17,21 +17,21 @@ Module Sessao
     Public Const UsuarioTeste As String = "ADMIN"
     Public Const SenhaTeste As String = "dranerio"
 
-  '''  <summary>How the next sign-in dialogs are answered: user, password and, to change the
-  '''  password, the new one. Nothing cancels the dialog.</summary>
+    ''' <summary>How the next sign-in dialogs are answered: user, password and, to change the
+    ''' password, the new one. Nothing cancels the dialog.</summary>
     Public Acesso As String() = {UsuarioTeste, SenhaTeste}
 
-  '''  <summary>Answers a message box from its text; by default its first button (OK, Yes).</summary>
+    ''' <summary>Answers a message box from its text; by default its first button (OK, Yes).</summary>
     Public Responde As Func(Of String, DialogResult) = Nothing
 
-  '''  <summary>The texts of the message boxes answered, as "title: text".</summary>
+    ''' <summary>The texts of the message boxes answered, as "title: text".</summary>
     Public ReadOnly Mensagens As New List(Of String)
 
     Private mControle As Control
     Private WithEvents tmrResponde As System.Windows.Forms.Timer
     Private ReadOnly mRespondidos As New HashSet(Of Form)
 
-  '''  <summary>Runs f on the program's thread and gives its result.</summary>
+    ''' <summary>Runs f on the program's thread and gives its result.</summary>
     Public Function NaTela(Of T)(ByVal f As Func(Of T)) As T
         If mControle Is Nothing Then sIniciaTela()
         Try
@@ -49,8 +49,8 @@ Module Sessao
                End Function)
     End Sub
 
-  '''  <summary>The main window, signed in with the test user and with the first company open.
-  '''  Opened on first use and kept open for the tests that follow.</summary>
+    ''' <summary>The main window, signed in with the test user and with the first company open.
+    ''' Opened on first use and kept open for the tests that follow.</summary>
     Public Function Mdi() As MDIPrevSocial
         Return NaTela(Function()
                           Dim f As MDIPrevSocial = Global.DraneRio.My.MyProject.Forms.MDIPrevSocial
@@ -63,8 +63,8 @@ Module Sessao
                       End Function)
     End Function
 
-  '''  <summary>Chooses the company pCodigo in the main window's picker, as a user does: its Click
-  '''  (cbEmpresa_Click) opens it. False when the picker doesn't list it.</summary>
+    ''' <summary>Chooses the company pCodigo in the main window's picker, as a user does: its Click
+    ''' (cbEmpresa_Click) opens it. False when the picker doesn't list it.</summary>
     Public Function EscolheEmpresa(ByVal pCodigo As String) As Boolean
         Dim f As MDIPrevSocial = Mdi()
         Return NaTela(Function()
@@ -190,6 +190,7 @@ Public Class BaseLimpa
         Dim aTabelas As New List(Of String)
         Dim sBase As String
 
+        ' The first NaTela gives the program its test connection string (sIniciaTela).
         NaTela(Sub()
                End Sub)
         cn.ConnectionString = CStr(Global.DraneRio.My.MySettings.Default("BDCnxString"))
