@@ -1,5 +1,6 @@
 #!/usr/bin/env bash
-# Creates (or re-creates) a DraneRio database and its user, then loads the schema and the start-up rows.
+# Creates (or re-creates) a DraneRio database and its user, then loads the schema and the start-up rows,
+# and makes the folders that those rows name (company parameters 4, 5, 8 and 9).
 # Usage: db/create.sh [database]   (default: dranerio; the tests use dranerio_test)
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
@@ -16,3 +17,4 @@ GRANT ALL ON \`$name\`.* TO 'dranerio'@'::1';
 SQL
 mariadb -uroot "$name" < "$here/schema.sql"
 mariadb -uroot "$name" < "$here/seed.sql"
+mkdir -p /var/lib/dranerio/eSocial/XML /var/lib/dranerio/eSocial/Lote /var/lib/dranerio/eSocial/Importa /var/lib/dranerio/eSocial/Importado

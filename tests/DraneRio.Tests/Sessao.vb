@@ -101,14 +101,16 @@ Module Sessao
         oTela.Start()
         oPronto.WaitOne()
         ' When the runner unloads the tests, the windows go and the thread ends first: aborted while
-        ' painting, it kept the unload from finishing.
+        ' painting, it kept the unload from finishing. The unload waits for it ten seconds at most:
+        ' a thread that no longer runs its messages (after a failed test) kept the runner alive.
         AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
-                                                             mControle.Invoke(Sub()
-                                                                                  For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                                                                      f.Dispose()
-                                                                                  Next
-                                                                                  Application.ExitThread()
-                                                                              End Sub)
+                                                             If Not oTela.IsAlive Then Exit Sub
+                                                             mControle.BeginInvoke(Sub()
+                                                                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                                                                           f.Dispose()
+                                                                                       Next
+                                                                                       Application.ExitThread()
+                                                                                   End Sub)
                                                              oTela.Join(10000)
                                                          End Sub
     End Sub
