@@ -291,9 +291,10 @@ Module CR77Lib
     End Function
 
     ''' <summary>
-    ''' A value for the eSocial XML rounded to pDecimais places; NULL gives 0.
+    ''' A value for the eSocial XML rounded to pDecimais places (0 keeps its decimals); NULL gives 0.
     ''' </summary>
     Public Function ESO_Valida_Valor(ByVal pValor As Object, ByVal pDecimais As Integer) As Double
+        If pDecimais = 0 Then Return oLib.CR_fFormataValor(pValor)
         Return Math.Round(oLib.CR_fFormataValor(pValor), pDecimais, MidpointRounding.AwayFromZero)
     End Function
 

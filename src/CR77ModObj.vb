@@ -350,22 +350,22 @@ TrataErro:
     End Sub
 
     ''' <summary>
-    ''' True when the user may work now: a running generation is never interrupted, a user with
-    ''' no hours in USUARIO_HORARIO has no restriction, else the current time of the weekday must
-    ''' fall in one of the user's intervals (HH:mm).
+    ''' True when the user is in restricted hours (False: the user may work now): a running
+    ''' generation is never interrupted, a user with no hours in USUARIO_HORARIO has no restriction,
+    ''' else the current time of the weekday must fall in one of the user's intervals (HH:mm).
     ''' </summary>
     Public Function CR_f77VerificaRestrHorario(ByVal pCodUsuario As String, ByVal pProcAtivo As Short) As Boolean
         Dim rs As ADODB.Recordset
         Dim sAgora As String = Now.ToString("HH:mm")
-        If pProcAtivo > 0 Then Return True
+        If pProcAtivo > 0 Then Return False
         rs = CR77Lib.CR_fConsulta("SELECT uhoDiaSemana, uhoHoraInicio, uhoHoraFim FROM USUARIO_HORARIO WHERE uhoCodUsuario = $[" & pCodUsuario & "]", "CR_f77VerificaRestrHorario")
-        If rs Is Nothing Then Return True
-        If rs.EOF Then rs.Close() : Return True
-        CR_f77VerificaRestrHorario = False
+        If rs Is Nothing Then Return False
+        If rs.EOF Then rs.Close() : Return False
+        CR_f77VerificaRestrHorario = True
         Do While Not rs.EOF
             If CInt(Val("" & rs.Fields("uhoDiaSemana").Value)) = Weekday(Today) AndAlso
                sAgora >= Trim("" & rs.Fields("uhoHoraInicio").Value) AndAlso sAgora <= Trim("" & rs.Fields("uhoHoraFim").Value) Then
-                CR_f77VerificaRestrHorario = True
+                CR_f77VerificaRestrHorario = False
             End If
             rs.MoveNext()
         Loop

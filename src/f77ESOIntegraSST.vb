@@ -243,6 +243,7 @@ Trata_Erro:
                 End With
 
             Case "EXCLUI"
+                If Trim(GridHeader.TextMatrix(GridHeader.RowSel, 1)) = "" Then Exit Sub
                 If CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.crPrvExc, 0) = False Then Exit Sub
                 If oErr.CR_Msg(12, 292, "Exclusão") <> vbYes Then Exit Sub
 

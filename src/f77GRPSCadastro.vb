@@ -2,7 +2,7 @@
 ''' Guias Recolhimento Previdência Social: MDIPrevSocial's Cadastros menu opens it (mnuCadOpc item
 ''' 0). Nothing in the program says how the guides are kept, so it is the plainest screen over what
 ''' it is named after: it lists the company's GPS guides of the payroll's register (GPRS), the table
-''' oGRPS reads.
+''' oGRPS reads. A double-click on a guide opens its group's rural-production acquisitions.
 ''' </summary>
 Friend Class f77GRPSCadastro
     Inherits VBLibrary.VB6Form
@@ -52,6 +52,16 @@ Friend Class f77GRPSCadastro
         Exit Sub
 TrataErro:
         oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Guias Recolhimento Previdência Social", 0)
+    End Sub
+
+    ''' <summary>A double-click on a guide's row opens the rural-production acquisitions of that group.</summary>
+    Private Sub grdGRPS_DblClick() Handles grdGRPS.DblClick
+        Dim f As f77EsoGpsAqsProducao
+        If grdGRPS.Row < 1 Then Exit Sub
+        f = New f77EsoGpsAqsProducao
+        f.CR_CodGps = CShort(grdGRPS.TextMatrix(grdGRPS.Row, 0))
+        f.CR_DenGps = grdGRPS.TextMatrix(grdGRPS.Row, 1)
+        f.Show()
     End Sub
 
 End Class

@@ -1023,7 +1023,7 @@ L5:
             ' included. For example, "C:\DADOS\AQUISPROD.TXT" with title "AQUISPROD.TXT" gives
             ' "C:\DADOS\". The trailing separator matters because every path here is built as
             ' TxtCaminho.Text & "AquisProd.TXT", with nothing in between.
-            TxtCaminho.Text = UCase(Mid(.FileName, 1, InStr(.FileName, .FileTitle) - 1))
+            TxtCaminho.Text = Mid(.FileName, 1, InStr(.FileName, .FileTitle) - 1)
         End With
 L0:
         Exit Sub
@@ -1069,8 +1069,8 @@ trata:
 
         CRTBAR1.CR_SetBarra("000000000")
 
-        ' The folder starts as the system's temporary directory in upper case.
-        TxtCaminho.Text = UCase(HSIS.DiretorioTemp)
+        ' The folder starts as the system's temporary directory.
+        TxtCaminho.Text = HSIS.DiretorioTemp
 
     End Sub
 

@@ -1450,7 +1450,7 @@ TrataErro:
             mPFIESDeficDeIntelectual = fCampo(pDset, "pfiESDeficDeIntelectual", 0)
             mPFIESDeficReabilitado = fCampo(pDset, "pfiESDeficReabilitado", 0)
             mPFIESDeficObservacao = fCampo(pDset, "pfiESDeficObservacao", "")
-            mPFIESIncFisMen = fCampo(pDset, "pfiESIncFisMen", "")
+            mPFIESIncFisMen = fCampo(pDset, "pfiESIncFisMen", "0")
             mPFIESDtIncFisMen = fCampo(pDset, "pfiESDtIncFisMen", "")
         End Sub
 

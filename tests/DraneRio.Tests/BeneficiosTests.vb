@@ -177,8 +177,8 @@ Public Class BeneficiosTests
     End Sub
 
     ' S-2400 from the menu, on the reference date 20/05/2024 for the two beneficiaries picked in
-    ' the selector: the servant, never sent, gets an S-2400; the pensioner, sent before under her
-    ' former name, gets an S-2405 with her dependant.
+    ' the selector: the servant, never sent and marked incapable by nothing, gets an S-2400; the
+    ' pensioner, sent before under her former name, gets an S-2405 with her dependant.
     <Fact>
     Public Sub S2400_Geracao()
         Dim f As MDIPrevSocial = fMdi()
@@ -202,7 +202,7 @@ Public Class BeneficiosTests
                        o.Close()
                    End Try
                End Sub)
-        Assert.Equal("S-2400|" & Cpf1 & "|ANTONIO APOSENTADO|M|1", Valor("SELECT CONCAT_WS('|', Evento, cpfTrab, nomeTrab, sexo, indRetificacao) FROM ESO_CAD_BENEFICIARIO WHERE chvIdentificacao = '94001'"))
+        Assert.Equal("S-2400|" & Cpf1 & "|ANTONIO APOSENTADO|M|1|N", Valor("SELECT CONCAT_WS('|', Evento, cpfTrab, nomeTrab, sexo, indRetificacao, incFisMen) FROM ESO_CAD_BENEFICIARIO WHERE chvIdentificacao = '94001'"))
         Assert.Equal("S-2405|BEATRIZ PENSIONISTA|F|2024-05-20", Valor("SELECT CONCAT_WS('|', Evento, nomeTrab, sexo, dtAlteracao) FROM ESO_CAD_BENEFICIARIO WHERE chvIdentificacao = '94002' AND Exportado IS NULL"))
         Assert.Equal("03|CAIO FILHO|94004000475|M|S", Valor("SELECT CONCAT_WS('|', tpDep, nomeDep, cpfDep, sexoDep, depIRRF) FROM ESO_CAD_BENEFICIARIO_DEP WHERE chvIdentificacao = '94002'"))
         Assert.Empty(Mensagens)

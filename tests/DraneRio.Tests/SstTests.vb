@@ -60,7 +60,7 @@ Public Class SstTests
         "INSERT INTO SAU_CAD_RISCO (rscCodEmpresa, rscCodGrupoRisco, rscCodRisco, rscDenominacao) VALUES ('0001', 1, 1, 'RUIDO CONTINUO')",
         "INSERT INTO SAU_LOT_CARGO_RISCO (lcrCodEmpresa, lcrNroFilial, lcrCodLotacao, lcrCodCargo, lcrCodGrupoRisco, lcrCodRisco, lcrDataRegistro, lcrCodFtRiscoAmb, lcrTpAval, " &
             "lcrIntConc, lcrLimiteTolerancia, lcrUnMed, lcrTecMedicao, lcrInsalubridade, lcrPericulosidade, lcrAposentEsp, lcrUtilizaEPC, lcrEficaciaEpc, lcrUtilizaEPI) VALUES " &
-            "('0001', 1, 'LSST', 'C01', 1, 1, '2024-01-15', '02.01.001', 1, 85.5, 85, 4, 'NHO-01', 1, 0, 0, 1, '', 2)",
+            "('0001', 1, 'LSST', 'C01', 1, 1, '2024-01-15', '02.01.001', 1, 85.5, 82.5, 4, 'NHO-01', 1, 0, 0, 1, '', 2)",
         "INSERT INTO SAU_LOT_CARGO_RISCO_EQP (lceCodEmpresa, lceNroFilial, lceCodLotacao, lceCodCargo, lceCodGrupoRisco, lceCodRisco, lceDataRegistro, lceCodEquipamento, lceNroCA, " &
             "lceDescrEquipamento, lceESEficaciaEpiEpc, lceESReqEPIMedProtecao, lceESReqEPICodFuncionamento, lceESReqEPIPrazoValidade, lceESReqEPIPeriodoTroca, lceESReqEPIHigienizacao, " &
             "lceESReqEPIUsoIninterrupto) VALUES ('0001', 1, 'LSST', 'C01', 1, 1, '2024-01-15', '101', '12345', 'PROTETOR AURICULAR', 1, 1, 1, 1, 1, 1, 1)",
@@ -605,6 +605,7 @@ Public Class SstTests
                        o.Close()
                    End Try
                End Sub)
+                       Assert.Equal("PROTETOR AURICULAR", Valor("SELECT dscEpi1 FROM ESO_COND_AMB_TRAB_EPI WHERE chvIdentificacao = '93001' AND " & sGeracao))
     End Sub
 
     ' The receipt of the event being rectified typed and saved.
@@ -672,7 +673,8 @@ Public Class SstTests
                End Sub)
     End Sub
 
-    ' Export of S-2240: a signed file per worker with the risk factor and its EPI.
+    ' Export of S-2240: a signed file per worker with the risk factor (its tolerance limit with
+    ' its decimals) and its EPI.
     <Fact>
     Public Sub S2240_Exportacao()
         fMdi()
@@ -697,6 +699,7 @@ Public Class SstTests
     ' The environments and activities, the risk factors with their equipment and the
     ' responsibles of the worker on the grid's row, in their dialogs.
     <Fact>
+        Assert.Contains("<limTol>82.5</limTol>", sXml)
     Public Sub S2240_Dialogos()
         fMdi()
         NaTela(Sub()
@@ -888,7 +891,8 @@ Public Class SstTests
 #Region "SST integration (f77ESOIntegraSST)"
 
     ' The integration screen from the menu: the hand-overs of the company listed with their log,
-    ' a receipt corrected and saved, and an event deleted (Excluir is enabled once Alterar is clicked).
+    ' a receipt corrected and saved, and an event deleted (Excluir is enabled once Alterar is clicked);
+    ' Excluir again, with no row chosen, does nothing.
     <Fact>
     Public Sub IntegraSST_ListaEditaExclui()
         fMdi()
@@ -921,6 +925,10 @@ Public Class SstTests
     End Sub
 
     ' Opened by an event screen whose events come from the outside system (company parameter 10),
+                       ' Pressed again, with no row chosen, Excluir does nothing.
+                       Mensagens.Clear()
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Empty(Mensagens)
     ' it lists that event's hand-overs only.
     <Fact>
     Public Sub IntegraSST_PelaTelaDoEvento_SoOEvento()

@@ -68,6 +68,40 @@ Public Class StartupTests
                End Sub)
     End Sub
 
+    ' A user with access hours (OPER1, level 1): inside today's interval Timer1's tick leaves the
+    ' module active; on another weekday it locks it, and the master's sign-in at a tick unlocks it.
+    <Fact>
+    Public Sub RestricaoDeHorario_BloqueiaSoForaDoIntervalo()
+        Dim f As MDIPrevSocial = Mdi()
+        Dim oTick As Reflection.MethodInfo = GetType(MDIPrevSocial).GetMethod("Timer1_Timer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.True(EscolheEmpresa("0001"))
+        NaTela(Sub()
+                   Dim sUsuario As String = CR77LibLogin.HSIS.UsrNome
+                   Dim iNivel As Short = CR77LibLogin.HSIS.UsrNivel
+                   CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO USUARIO (usrCodUsuario, usrNome, usrSenha, usrNivel, usrRestricaoHorario) VALUES ('OPER1', 'OPERADOR', SHA2('oper1', 256), 1, 1)")
+                   CR77LibLogin.HSIS.BDConexao.Execute("INSERT INTO USUARIO_HORARIO (uhoCodUsuario, uhoDiaSemana, uhoHoraInicio, uhoHoraFim) VALUES ('OPER1', " & Weekday(Today) & ", '00:00', '23:59')")
+                   Try
+                       CR77LibLogin.HSIS.UsrNome = "OPER1"
+                       CR77LibLogin.HSIS.UsrNivel = 1
+                       CR77LibLogin.PS_sCarregaOpcoes()
+                       ' A tick that locks asks for a sign-in at once: cancelled, the module stays locked.
+                       Acesso = Nothing
+                       oTick.Invoke(f, Nothing)
+                       Assert.Equal("ATIVO", f.stBar_Panel3.Text)
+                       CR77LibLogin.HSIS.BDConexao.Execute("UPDATE USUARIO_HORARIO SET uhoDiaSemana = " & (Weekday(Today) Mod 7 + 1) & " WHERE uhoCodUsuario = 'OPER1'")
+                       oTick.Invoke(f, Nothing)
+                       Assert.Equal("BLOQUEADO", f.stBar_Panel3.Text)
+                   Finally
+                       Acesso = {UsuarioTeste, SenhaTeste}
+                       CR77LibLogin.HSIS.UsrNome = sUsuario
+                       CR77LibLogin.HSIS.UsrNivel = iNivel
+                       oTick.Invoke(f, Nothing)
+                       CR77LibLogin.PS_sCarregaOpcoes()
+                   End Try
+                   Assert.Equal("ATIVO", f.stBar_Panel3.Text)
+               End Sub)
+    End Sub
+
     ' Arquivo > Troca de Senha: the new password is stored (and the old one put back the same way).
     <Fact>
     Public Sub TrocaDeSenha()
