@@ -177,6 +177,10 @@ Partial Module CR77LibWS_eSocial
         strSQL1 += " WHERE DataGeracao = @" & rsMonitSauTrab.Fields("DataGeracao").Value
         strSQL1 += " AND HoraGeracao = $[" & rsMonitSauTrab.Fields("HoraGeracao").Value & "]"
         strSQL1 += " AND CodEmpresa = $[" & rsMonitSauTrab.Fields("CodEmpresa").Value & "]"
+        strSQL1 += " AND NroFilial = %" & rsMonitSauTrab.Fields("NroFilial").Value
+        strSQL1 += " AND chvIdentificacao = $[" & rsMonitSauTrab.Fields("chvIdentificacao").Value & "]"
+        strSQL1 += " AND dtASO = @" & rsMonitSauTrab.Fields("dtASO").Value
+        strSQL1 += " AND tpASO = %" & rsMonitSauTrab.Fields("tpASO").Value
 
         If oSQL.CR_Traduz(strSQL1, False) Then
           rsMonitSauTrabExame = ZENTATRA.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)

@@ -131,7 +131,7 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
             ElseIf rs.Fields("Evento").Value = "S-2399" Then
                 lsTabela = "ESO_S2399_REMUN"
             ElseIf rs.Fields("Evento").Value = "S-2400" Then
-                lsTabela = "ESO_S2400_BENEF_PREVID"
+                lsTabela = "ESO_CAD_BENEFICIARIO"
             ElseIf rs.Fields("Evento").Value = "S-3000" Then
                 lsTabela = "ESO_EXCLUSAO_EVENTOS"
             End If

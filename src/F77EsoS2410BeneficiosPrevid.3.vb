@@ -579,6 +579,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                             ' Verifica se já existe o S-2410 para a matrícula... desde que não foi gerado inicialmente na competência atual (será gerada a retificação)...
                             oEsoS2410BnPrv.Competencia = 0
                             oEsoS2410BnPrv.VerifExistenciaRecAnterior(sRecAnterior)
+                            oEsoS2410BnPrv.Competencia = iCompet
                             If sRecAnterior = "" Then
                                 iIncluirS2410 = 1
                             End If

@@ -332,7 +332,7 @@ Erro:
                 ElseIf sEvento = "S-2399" Then
                     sTabela = "ESO_S2399_REMUN"
 				ElseIf sEvento = "S-2400" Then 
-					sTabela = "ESO_S2400_BENEF_PREVID"
+					sTabela = "ESO_CAD_BENEFICIARIO"
 				ElseIf sEvento = "S-3000" Then 
 					sTabela = "ESO_EXCLUSAO_EVENTOS"
 				End If

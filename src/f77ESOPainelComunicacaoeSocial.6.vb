@@ -263,9 +263,9 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
                     sCampoAux2 = "ESO_S2399_REMUN.NomeTrab"
 
                 ElseIf aEvento(i) = "S-2400" Then
-                    sTabela = "ESO_S2400_BENEF_PREVID"
-                    sCampoAux = "ESO_S2400_BENEF_PREVID.Matricula"
-                    sCampoAux2 = "ESO_S2400_BENEF_PREVID.NomeTrab"
+                    sTabela = "ESO_CAD_BENEFICIARIO"
+                    sCampoAux = "ESO_CAD_BENEFICIARIO.Matricula"
+                    sCampoAux2 = "ESO_CAD_BENEFICIARIO.NomeTrab"
 
                 ElseIf aEvento(i) = "S-3000" Then
                     sTabela = "ESO_EXCLUSAO_EVENTOS"

@@ -228,7 +228,7 @@ Partial Class f77ESOPainelComunicacaoeSocial
                     vAux_CampoChave1 = vAux_TabCpf & ".Matricula"
                     vAux_CampoChave2 = vAux_TabCpf & ".NomeTrab"
                 ElseIf vAux_ListaEventos(x) = "S-2400" Then
-                    vAux_TabCpf = "ESO_S2400_BENEF_PREVID"
+                    vAux_TabCpf = "ESO_CAD_BENEFICIARIO"
                     vAux_CampoChave1 = vAux_TabCpf & ".Matricula"
                     vAux_CampoChave2 = vAux_TabCpf & ".NomeTrab"
                 ElseIf vAux_ListaEventos(x) = "S-3000" Then

@@ -2638,7 +2638,8 @@ Goto_Proximo:
 
         Next
 
-        ' The change list is reloaded once, after all three passes.
+        ' The change list is reloaded once, after all three passes, in the S-2205 option's state.
+        mTipoAlteracao = 1
         Call sCarregaListaAltCad()
 
         SSTab1.Tab = 0

@@ -396,7 +396,7 @@ Public Class BeneficiosTests
     ' S-2410/S-2416/S-2420 from the menu for May 2024 and the two beneficiaries picked in the
     ' selector: the servant's benefit began in May (S-2410); the pension, begun before the first
     ' month of the events (an initial register), was suspended and ended in May (S-2410, S-2416,
-    ' S-2420).
+    ' S-2420), each row in the month's competence.
     <Fact>
     Public Sub S2410_Geracao()
         Dim f As MDIPrevSocial = fMdi()
@@ -421,7 +421,7 @@ Public Class BeneficiosTests
                    End Try
                End Sub)
         Assert.Equal("S-2410|" & Cpf1 & "|N|5550001|2024-05-02|0101|5200.0000|1", Valor("SELECT CONCAT_WS('|', Evento, cpfBenef, cadIni, nrBenef, dtBenef, tpBenef, vrBenef, tpPlanRP) FROM ESO_S2410_BENEF_PREVID WHERE chvIdentificacao = '94001'"))
-        Assert.Equal("S|1|52998224725", Valor("SELECT CONCAT_WS('|', cadIni, tpPenMorte, cpfInst) FROM ESO_S2410_BENEF_PREVID WHERE chvIdentificacao = '94002'"))
+        Assert.Equal("S|1|52998224725|202405", Valor("SELECT CONCAT_WS('|', cadIni, tpPenMorte, cpfInst, Competencia) FROM ESO_S2410_BENEF_PREVID WHERE chvIdentificacao = '94002'"))
         Assert.Equal("S-2416|2024-05-10|S|01|RECADASTRAMENTO", Valor("SELECT CONCAT_WS('|', Evento, dtBenef, indSuspensao, mtvSuspensao, dscSuspensao) FROM ESO_S2416_BENEF_PREVID WHERE chvIdentificacao = '94002'"))
         Assert.Equal("S-2420|2024-05-25|01", Valor("SELECT CONCAT_WS('|', Evento, dtBenef, mtvTermino) FROM ESO_S2420_BENEF_PREVID WHERE chvIdentificacao = '94002'"))
         Assert.Null(Valor("SELECT Evento FROM ESO_S2416_BENEF_PREVID WHERE chvIdentificacao = '94001'"))

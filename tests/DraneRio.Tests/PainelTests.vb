@@ -226,6 +226,30 @@ Public Class PainelTests
         End Try
     End Sub
 
+    ' An S-2400 of the beneficiaries' screen (ESO_CAD_BENEFICIARIO) not yet sent: listed under its
+    ' event with the beneficiary's registration and name.
+    <Fact>
+    Public Sub NaoEnviados_S2400DoBeneficiario()
+        Dim sId As String = fId(7)
+        Mdi()
+        sExecuta("INSERT INTO ESO_CAD_BENEFICIARIO (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, cpfTrab, chvIdentificacao, matricula, Evento, idEvento, tpAmb, nomeTrab) " &
+                 "VALUES (CURDATE(), '10:00:00', '0001', 1, '94001000199', '94001', '9941', 'S-2400', ?, 2, 'ANTONIO APOSENTADO')", sId)
+        sExecuta("INSERT INTO ESO_EVENTO_CONTROLE (Idchave, Evento, CodEmpresa, DataGeracao) VALUES (?, 'S-2400', '0001', CURDATE())", sId)
+        Dim f As f77ESOPainelComunicacaoeSocial = fAbrePainel()
+        Try
+            NaTela(Sub()
+                       f.SSTab1.Tab = 3
+                       Dim i As Integer = Enumerable.Range(0, f.lstNaoEnviado.ListCount).First(Function(n) f.lstNaoEnviado.List(n) = "S-2400")
+                       f.lstNaoEnviado.Selected(i) = True
+                       f.lstNaoEnviado.ListIndex = i
+                       i = Linha(f.grdNaoEnviado, 3, sId)
+                       Assert.Equal("9941 - ANTONIO APOSENTADO", f.grdNaoEnviado.TextMatrix(i, 4))
+                   End Sub)
+        Finally
+            NaTela(Sub() f.Close())
+        End Try
+    End Sub
+
     ' History: the events sent in the period with their receipts; F4 exports them to the
     ' spreadsheet "HistPainel"; a double-click opens the origin screen.
     <Fact>

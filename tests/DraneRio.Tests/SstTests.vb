@@ -48,10 +48,11 @@ Public Class SstTests
         "INSERT IGNORE INTO CARACTERISTICA (carCodCarac, carCodigo, carDescricao, carCodPTE) VALUES ('PARECMED', 'AP', 'APTO', '1')",
         "INSERT INTO EXAME_MEDICO (exmCodEmpresa, exmCodExameMedico, exmDenominacao, exmTipoExame) VALUES ('0001', 501, 'EXAME CLINICO', 1), ('0001', 502, 'AUDIOMETRIA', 2)",
         "INSERT INTO EXAME_MEDICO_PESSOA (expCodPessoa, expCodExameMedico, expDataExame, expTipoExameOcup, expParecer, expESProcRealizado, expObsProcMedTerap, expExameRefSeq, expResNorAlt, expResEstAgr) VALUES " &
-            "(93001, 501, '2024-11-08', 4, 'AP', '0295', 'SEM ALTERACOES', 1, 1, 0), (93001, 502, '2024-11-07', NULL, NULL, '0281', 'PERDA LEVE', 2, 2, 1)",
+            "(93001, 501, '2024-11-08', 4, 'AP', '0295', 'SEM ALTERACOES', 1, 1, 0), (93001, 502, '2024-11-07', NULL, NULL, '0281', 'PERDA LEVE', 2, 2, 1), " &
+            "(93002, 501, '2024-11-11', 4, 'AP', '0211', 'SEM ALTERACOES', 1, 1, 0)",
         "INSERT INTO SAU_ASO (asoCodEmpresa, asoCodPessoa, asoCodExameMedico, asoDataExame, asoTipoReg, asoCodExameMedicoCompl, asoDataExameCompl) VALUES " &
-            "('0001', 93001, 501, '2024-11-08', 1, 501, '2024-11-08'), ('0001', 93001, 501, '2024-11-08', 3, 502, '2024-11-07')",
-        "INSERT INTO SAU_AVALIACAO (avlCodPessoa, avlCodExameMedico, avlDataExame, avlCodMedico) VALUES (93001, 501, '2024-11-08', 9301)",
+            "('0001', 93001, 501, '2024-11-08', 1, 501, '2024-11-08'), ('0001', 93001, 501, '2024-11-08', 3, 502, '2024-11-07'), ('0001', 93002, 501, '2024-11-11', 1, 501, '2024-11-11')",
+        "INSERT INTO SAU_AVALIACAO (avlCodPessoa, avlCodExameMedico, avlDataExame, avlCodMedico) VALUES (93001, 501, '2024-11-08', 9301), (93002, 501, '2024-11-11', 9301)",
         "INSERT INTO RGL_HIST_EXM_CAGED (rheCodPessoa, rheDataOcorrencia, rheOcorrencia, rheNroExame, rheDataExame, rheCNPJLab, rheUFCRM, rheCRM, rheCodSeqlExame, rheNmMedico, rheIndRecusa) VALUES " &
             "(93002, '2024-11-10', '01', '1', '2024-11-09', '12345678000195', 'SP', '54321', 'AB123456789', 'DRA LABORATORIO', '0')",
         "INSERT IGNORE INTO LOTACAO (lotCodEmpresa, lotCodLotacao, lotDenominacao, lotHabilitado) VALUES ('0001', 'LSST', 'SEGURANCA DO TRABALHO', 0)",
@@ -425,7 +426,7 @@ Public Class SstTests
                        Assert.Equal("2", Valor("SELECT tpASO FROM ESO_MONIT_SAU_TRAB WHERE chvIdentificacao = '93001' AND " & sGeracao))
                        Assert.Equal("1", Valor("SELECT resultadoASO FROM ESO_MONIT_SAU_TRAB WHERE chvIdentificacao = '93001' AND " & sGeracao))
                        Assert.Equal("JOSE MEDICO", Valor("SELECT nomeMedico FROM ESO_MONIT_SAU_TRAB WHERE chvIdentificacao = '93001' AND " & sGeracao))
-                       Assert.Equal("0295,0281", Valor("SELECT GROUP_CONCAT(procRealizado ORDER BY ordemExame) FROM ESO_MONIT_SAU_TRAB_EXAMES WHERE " & sGeracao))
+                       Assert.Equal("0295,0281", Valor("SELECT GROUP_CONCAT(procRealizado ORDER BY ordemExame) FROM ESO_MONIT_SAU_TRAB_EXAMES WHERE chvIdentificacao = '93001' AND " & sGeracao))
                        Assert.Equal("3", Valor("SELECT indResultado FROM ESO_MONIT_SAU_TRAB_EXAMES WHERE codExame = '502' AND " & sGeracao))
                        Assert.NotEqual(0, Linha(o.GridHeader, 9, "93001"))
                    Finally
@@ -509,14 +510,15 @@ Public Class SstTests
                        ClicaLinha(o.GridHeader, iLinha)
                        o.cmdGeraExclEvento.PerformClick()
                        Assert.Equal("S-2220", Valor("SELECT Evento FROM ESO_EXCLUSAO_EVENTOS WHERE nrReciboEvento = '1.2.0000000000000002220'"))
-                       Assert.Equal("E", Valor("SELECT Exportado FROM ESO_MONIT_SAU_TRAB WHERE " & sGeracao))
+                       Assert.Equal("E", Valor("SELECT Exportado FROM ESO_MONIT_SAU_TRAB WHERE chvIdentificacao = '93001' AND " & sGeracao))
                    Finally
                        o.Close()
                    End Try
                End Sub)
     End Sub
 
-    ' Export of S-2220 and S-2221: a signed file for the ASO and one for the toxicological exam.
+    ' Export of S-2220 and S-2221: a signed file for each worker's ASO, with that ASO's exams only,
+    ' and one for the toxicological exam.
     <Fact>
     Public Sub S2220_S2221_Exportacao()
         fMdi()
@@ -533,9 +535,14 @@ Public Class SstTests
                        o.Close()
                    End Try
                End Sub)
-        Dim sAso As String = File.ReadAllText(Directory.GetFiles(sPasta, "S2220_*.xml").Single())
+        Dim aAso As String() = Directory.GetFiles(sPasta, "S2220_*.xml").Select(Function(f) File.ReadAllText(f)).ToArray()
+        Dim sAso As String = aAso.Single(Function(x) x.Contains("<cpfTrab>52998224725</cpfTrab>"))
         Assert.Contains("<procRealizado>0281</procRealizado>", sAso)
+        Assert.DoesNotContain("<procRealizado>0211</procRealizado>", sAso)
         Assert.Contains("<Signature", sAso)
+        sAso = aAso.Single(Function(x) x.Contains("<cpfTrab>11144477735</cpfTrab>"))
+        Assert.Contains("<procRealizado>0211</procRealizado>", sAso)
+        Assert.DoesNotContain("<procRealizado>0281</procRealizado>", sAso)
         Assert.Single(Directory.GetFiles(sPasta, "S2221_*.xml"))
     End Sub
 
@@ -598,6 +605,7 @@ Public Class SstTests
                        Assert.Equal("02.003", Valor("SELECT codAtiv FROM ESO_COND_AMB_TRAB_COD_ATIV WHERE chvIdentificacao = '93001' AND " & sGeracao))
                        Assert.Equal("01.001", Valor("SELECT codAtiv FROM ESO_COND_AMB_TRAB_COD_ATIV WHERE chvIdentificacao = '93002' AND " & sGeracao))
                        Assert.Equal("02.01.001", Valor("SELECT codAgente FROM ESO_COND_AMB_TRAB_RISCO WHERE chvIdentificacao = '93001' AND " & sGeracao))
+                       Assert.Equal("PROTETOR AURICULAR", Valor("SELECT dscEpi1 FROM ESO_COND_AMB_TRAB_EPI WHERE chvIdentificacao = '93001' AND " & sGeracao))
                        Assert.Equal("12345", Valor("SELECT caEPI FROM ESO_COND_AMB_TRAB_EPI WHERE chvIdentificacao = '93001' AND " & sGeracao))
                        Assert.Equal("4", Valor("SELECT ideOC FROM ESO_COND_AMB_TRAB_RESP WHERE chvIdentificacao = '93001' AND " & sGeracao))
                        Assert.NotEqual(0, Linha(o.GridHeader, 9, "93002"))
@@ -605,7 +613,6 @@ Public Class SstTests
                        o.Close()
                    End Try
                End Sub)
-                       Assert.Equal("PROTETOR AURICULAR", Valor("SELECT dscEpi1 FROM ESO_COND_AMB_TRAB_EPI WHERE chvIdentificacao = '93001' AND " & sGeracao))
     End Sub
 
     ' The receipt of the event being rectified typed and saved.
@@ -692,6 +699,7 @@ Public Class SstTests
         Assert.Equal(2, aArquivos.Length)
         Dim sXml As String = File.ReadAllText(aArquivos(0))
         Assert.Contains("<codFatRis>02.01.001</codFatRis>", sXml)
+        Assert.Contains("<limTol>82.5</limTol>", sXml)
         Assert.Contains("<caEPI>12345</caEPI>", sXml)
         Assert.Contains("<Signature", sXml)
     End Sub
@@ -699,7 +707,6 @@ Public Class SstTests
     ' The environments and activities, the risk factors with their equipment and the
     ' responsibles of the worker on the grid's row, in their dialogs.
     <Fact>
-        Assert.Contains("<limTol>82.5</limTol>", sXml)
     Public Sub S2240_Dialogos()
         fMdi()
         NaTela(Sub()
@@ -918,6 +925,10 @@ Public Class SstTests
                        Clica(o.CRTBAR1, "EDITA")
                        Clica(o.CRTBAR1, "EXCLUI")
                        Assert.Equal("1", Valor("SELECT COUNT(*) FROM ESO_INTEGRA_SST WHERE CodEmpresa = '0001'"))
+                       ' Pressed again, with no row chosen, Excluir does nothing.
+                       Mensagens.Clear()
+                       Clica(o.CRTBAR1, "EXCLUI")
+                       Assert.Empty(Mensagens)
                    Finally
                        o.Close()
                    End Try
@@ -925,10 +936,6 @@ Public Class SstTests
     End Sub
 
     ' Opened by an event screen whose events come from the outside system (company parameter 10),
-                       ' Pressed again, with no row chosen, Excluir does nothing.
-                       Mensagens.Clear()
-                       Clica(o.CRTBAR1, "EXCLUI")
-                       Assert.Empty(Mensagens)
     ' it lists that event's hand-overs only.
     <Fact>
     Public Sub IntegraSST_PelaTelaDoEvento_SoOEvento()

@@ -331,7 +331,7 @@ Public Class TrabalhadoresTests
         Sql("UPDATE PESSOA_PESS SET pesEndRua = 'AVENIDA BRASIL' WHERE pesCodPessoa IN (92001, 92002)")
         Dim g As f77ESOS2205AltCadVinc = Alteracoes()
         NaTela(Sub()
-                   Opcao(g, 0)
+                   ' Right after the generation the list is the S-2205 option's, as the screen shows it.
                    g.lstLista.ListIndex = 0
                    Chama(g, "lstLista_Click")
                    Clica(g, 1)

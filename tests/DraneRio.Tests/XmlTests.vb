@@ -26,14 +26,14 @@ Public Class XmlTests
         sExecuta("DELETE FROM ESO_MONIT_SAU_TRAB WHERE CodEmpresa = ?", HSIS.CodEmpresa)
         sExecuta("DELETE FROM ESO_MONIT_SAU_TRAB_EXAMES WHERE CodEmpresa = ?", HSIS.CodEmpresa)
         For Each sId As String In New String() {"ID1112223330001812024011510000000001", "ID1112223330001812024011510000000002"}
-            sExecuta("INSERT INTO ESO_MONIT_SAU_TRAB (CodEmpresa, DataGeracao, HoraGeracao, Evento, idEvento, indRetificacao, tpAmb, procEmi, verProc, " &
+            sExecuta("INSERT INTO ESO_MONIT_SAU_TRAB (CodEmpresa, DataGeracao, HoraGeracao, NroFilial, chvIdentificacao, Evento, idEvento, indRetificacao, tpAmb, procEmi, verProc, " &
                      "tpInscricao, nrInscricao, cpfTrab, ESTipoVinculo, matricula, tpASO, dtASO, resultadoASO, nomeMedico, nrCRM, ufCRM) " &
-                     "VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
-                     HSIS.CodEmpresa, "2024-01-15", "10:00:00", "S-2220", sId, "1", "2", "1", "8.0", "1", "11222333", "12345678909", "1", "MAT01",
+                     "VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
+                     HSIS.CodEmpresa, "2024-01-15", "10:00:00", "1", Right(sId, 4), "S-2220", sId, "1", "2", "1", "8.0", "1", "11222333", "12345678909", "1", "MAT01",
                      "0", "2024-01-10", "1", "ANA MEDICA", "12345", "SP")
         Next
-        sExecuta("INSERT INTO ESO_MONIT_SAU_TRAB_EXAMES (CodEmpresa, DataGeracao, HoraGeracao, dtExame, procRealizado, ordemExame, indResultado) " &
-                 "VALUES (?, ?, ?, ?, ?, ?, ?)", HSIS.CodEmpresa, "2024-01-15", "10:00:00", "2024-01-10", "295", "1", "0")
+        sExecuta("INSERT INTO ESO_MONIT_SAU_TRAB_EXAMES (CodEmpresa, DataGeracao, HoraGeracao, NroFilial, chvIdentificacao, dtASO, tpASO, dtExame, procRealizado, ordemExame, indResultado) " &
+                 "VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", HSIS.CodEmpresa, "2024-01-15", "10:00:00", "1", "0001", "2024-01-10", "0", "2024-01-10", "295", "1", "0")
         sExecuta("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = ? AND EmpNroSequencial = 4", HSIS.CodEmpresa)
         sExecuta("INSERT INTO ESO_PARAMETRO_EMPRESA (EmpCodEmpresa, EmpNroSequencial, EmpConteudoParam) VALUES (?, 4, ?)", HSIS.CodEmpresa, sPasta)
 
