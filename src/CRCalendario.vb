@@ -7,12 +7,14 @@ Public Class CRCalendario
     ''' <summary>Shows the calendar at pData (today when it isn't a date). Returns the chosen date,
     ''' or "" when closed without choosing.</summary>
     Public Function CR_GetData(ByVal pData As String) As Object
-        Using frm As New Form, oCal As New MonthCalendar, cmdOk As New Button
+        Using frm As New Form, oCal As New MonthCalendar, cmdOk As New Button, oFonte As New Font("Microsoft Sans Serif", 8.0!)
             frm.Text = "Calendário"
             frm.FormBorderStyle = FormBorderStyle.FixedDialog
             frm.MaximizeBox = False : frm.MinimizeBox = False
             frm.StartPosition = FormStartPosition.CenterScreen
             oCal.MaxSelectionCount = 1
+            ' The forms' font; with Mono's default (8.25 pt) the month calendar draws no days.
+            oCal.Font = oFonte
             If IsDate(pData) Then oCal.SetDate(CDate(pData))
             oCal.Location = New Point(8, 8)
             cmdOk.Text = "OK" : cmdOk.DialogResult = DialogResult.OK

@@ -12,7 +12,7 @@ Namespace My
         End Property
 
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),
-         Global.System.Configuration.DefaultSettingValueAttribute("Server=localhost;Port=3306;Database=dranerio;Uid=dranerio;Pwd=dranerio;SslMode=None;AllowUserVariables=True;ConvertZeroDateTime=True;TreatTinyAsBoolean=False")>
+         Global.System.Configuration.DefaultSettingValueAttribute("Server=localhost;Port=3306;Database=dranerio;Uid=dranerio;Pwd=dranerio;SslMode=None;AllowUserVariables=True;ConvertZeroDateTime=True;TreatTinyAsBoolean=False;NoBackslashEscapes=True")>
         Public ReadOnly Property BDCnxString() As String
             Get
                 Return CType(Me("BDCnxString"), String)

@@ -19,6 +19,8 @@ Namespace VBLibrary
         Private mFechaPorCodigo As Boolean
         Private mDescarregado As Boolean
         Private mCarregado As Boolean
+        Private mCarregando As Boolean
+        Private mFechaAoCarregar As Boolean
 
         ' The Designer of each form calls Me.ToolTip1.SetToolTip, so it exists before that runs.
         Protected ToolTip1 As ToolTip
@@ -121,9 +123,14 @@ Namespace VBLibrary
         End Sub
 
         ' Close from code is VB6's Unload (UnloadMode vbFormCode); a Close asked for while the form
-        ' is already running its QueryUnload/Unload is the same unload and is not started again.
+        ' is already running its QueryUnload/Unload is the same unload and is not started again. An
+        ' Unload inside Form_Load takes place once the form is up: the runtime is still showing it.
         Public Shadows Sub Close()
             If mFechando Then Exit Sub
+            If mCarregando Then
+                mFechaAoCarregar = True
+                Exit Sub
+            End If
             mFechaPorCodigo = True
             Try
                 MyBase.Close()
@@ -165,8 +172,17 @@ Namespace VBLibrary
         End Function
 
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
-            MyBase.OnLoad(e)
+            mCarregando = True
+            Try
+                MyBase.OnLoad(e)
+            Finally
+                mCarregando = False
+            End Try
             mCarregado = True
+            If mFechaAoCarregar Then
+                BeginInvoke(New MethodInvoker(AddressOf Close))
+                Exit Sub
+            End If
             If Not IsDisposed Then RaiseEvent Resize(Me, EventArgs.Empty)
         End Sub
 

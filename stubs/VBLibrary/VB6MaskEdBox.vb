@@ -1,8 +1,8 @@
 ' Stand-in for the VB6 migration runtime (VBLibrary), written from the program's callers.
 ' VB6MaskEdBox: the VB6 masked edit box on a MaskedTextBox. Text follows TextMaskFormat (the
 ' Designer mostly leaves the literals and prompts out, so a date box reads "30112017", or "" when
-' empty); FormattedText is the text with its literals and prompts ("30/11/2017"); ClipText only
-' what was typed. Change follows every change of the text once the box sits on a form, and
+' empty); FormattedText is the text with its literals, unfilled places as spaces ("  /  /    ");
+' ClipText only what was typed. Change follows every change of the text once the box sits on a form, and
 ' KeyPress/KeyDown have the VB6 signatures: a handler may change KeyAscii, or set it (or KeyCode)
 ' to 0 to swallow the key.
 Imports System.Windows.Forms
@@ -23,6 +23,12 @@ Namespace VBLibrary
         Public Property Format As String = ""
 
         Private mTextMaskFormat As MaskFormat = MaskFormat.IncludeLiterals
+
+        Public Sub New()
+            MyBase.New()
+            ' As in VB6, a character typed writes over the place at the cursor.
+            InsertKeyMode = InsertKeyMode.Overwrite
+        End Sub
 
         ''' <summary>What Text includes; kept here as well, since a new Mask may reset the box's own setting.</summary>
         Public Shadows Property TextMaskFormat As MaskFormat
@@ -48,11 +54,16 @@ Namespace VBLibrary
             End Set
         End Property
 
-        ''' <summary>The text as shown, with the mask's literals and prompts.</summary>
+        ''' <summary>The text with the mask's literals, unfilled places as spaces (as VB6 gives it).</summary>
         Public ReadOnly Property FormattedText As String
             Get
                 If Mask = "" Then Return MyBase.Text
-                Return MaskedTextProvider.ToString(True, True)
+                Dim provider As System.ComponentModel.MaskedTextProvider = MaskedTextProvider
+                Dim texto As Char() = provider.ToString(True, True).ToCharArray()
+                For i As Integer = 0 To texto.Length - 1
+                    If provider.IsAvailablePosition(i) Then texto(i) = " "c
+                Next
+                Return New String(texto)
             End Get
         End Property
 

@@ -137,30 +137,31 @@ Public Class ParametrosTests
         Assert.Contains(Mensagens, Function(m) m.Contains("exclusivamente com 'S' ou 'N'"))
     End Sub
 
-    ' Company parameters from the menu: parameter 6 altered through the dialog is saved for the
-    ' open company.
+    ' Company parameters from the menu: parameter 5 (the batch folder) altered through the dialog
+    ' is saved for the open company, and the audit row holds the folder as typed.
     <Fact>
     Public Sub ParametroDeEmpresaAlteradoPelaTela()
         Dim f As MDIPrevSocial = Mdi()
         Assert.True(EscolheEmpresa("0001"))
         NaTela(Sub()
-                   Dim sAntes As String = Valor("SELECT EmpConteudoParam FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 6")
+                   Dim sAntes As String = Valor("SELECT EmpConteudoParam FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 5")
                    f.mnuCadOpcParam_001.PerformClick()
                    Dim oLista As f77ParametroEmpresaESocial = Aberta(Of f77ParametroEmpresaESocial)()
                    Try
-                       ClicaLinha(oLista.grCot, Linha(oLista.grCot, "6"))
+                       ClicaLinha(oLista.grCot, Linha(oLista.grCot, "5"))
                        NoDialogo(Of f77ParametroEmpresaESocialEdita)(oLista, Sub(d)
                            Assert.False(d.txNroParam.Enabled)
-                           d.txContParam.Text = "S"
+                           d.txContParam.Text = "\tmp\dranerio\Lote\"
                            Clica(d.CRTBAR1, "SALVA")
                        End Sub)
                        Clica(oLista.CRTBAR1, "EDITA")
                        Falhou()
-                       Assert.Equal("S", Valor("SELECT EmpConteudoParam FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 6"))
-                       Assert.Equal("S", oLista.grCot.TextMatrix(Linha(oLista.grCot, "6"), 2))
+                       Assert.Equal("\tmp\dranerio\Lote\", Valor("SELECT EmpConteudoParam FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 5"))
+                       Assert.Equal("\tmp\dranerio\Lote\", oLista.grCot.TextMatrix(Linha(oLista.grCot, "5"), 2))
+                       Assert.EndsWith("Conteúdo: \tmp\dranerio\Lote\", Valor("SELECT audTexto FROM AUDITORIA WHERE audTexto LIKE 'Parâmetros eSocial Empresa/%' ORDER BY audDataHora DESC LIMIT 1"))
                    Finally
                        oLista.Close()
-                       CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = '" & sAntes & "' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 6")
+                       CR77LibLogin.HSIS.BDConexao.Execute("UPDATE ESO_PARAMETRO_EMPRESA SET EmpConteudoParam = '" & sAntes & "' WHERE EmpCodEmpresa = '0001' AND EmpNroSequencial = 5")
                    End Try
                End Sub)
     End Sub

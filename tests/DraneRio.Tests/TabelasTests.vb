@@ -246,7 +246,8 @@ Public Class TabelasTests
                End Sub)
     End Sub
 
-    ' A rubric of the grid, its return receipt typed and saved on the row.
+    ' A rubric of the grid, its return receipt typed and saved on the row; the validity end left
+    ' empty stays empty (no mask prompts).
     <Fact>
     Public Sub S1010_Edicao()
         fMdi()
@@ -260,6 +261,7 @@ Public Class TabelasTests
                        o.txCampo(15).Text = "1.1.0000000000000001010"
                        Clica(o.CRTBAR1, "SALVA")
                        Assert.Equal("1.1.0000000000000001010", Valor("SELECT nroRecibo FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7050 AND " & sGeracao))
+                       Assert.Equal("1", Valor("SELECT COUNT(*) FROM ESO_S1010_TAB_RUBRICA WHERE CodRubrica = 7050 AND dtFimValidade IS NULL AND " & sGeracao))
                    Finally
                        o.Close()
                    End Try
