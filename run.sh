@@ -65,7 +65,7 @@ case "${1:-}" in
     build tests/DraneRio.Tests/DraneRio.Tests.vbproj
     runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
     # The test runner ends with this script too, whatever way it ends.
-    trap 'kill $ws_pid 2>/dev/null; pkill -f "$runner" 2>/dev/null' EXIT
+    trap 'kill $ws_pid 2>/dev/null; pkill -f "$runner" 2>/dev/null || true' EXIT
     # Now and then the virtual display is not yet there for the first window: then the run starts again.
     for _ in 1 2 3; do
       rm -f /tmp/dranerio-tests.xml
