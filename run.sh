@@ -66,13 +66,17 @@ case "${1:-}" in
     runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
     # The test runner ends with this script too, whatever way it ends.
     trap 'kill $ws_pid 2>/dev/null; pkill -f "$runner" 2>/dev/null || true' EXIT
-    # Now and then the virtual display is not yet there for the first window: then the run starts again.
+    # Now and then the virtual display is not yet there for the first window, or libgdiplus aborts the
+    # runner (a double free in its fonts) before it writes the results: then the run starts again.
+    # Mono's crash dump is off (no-gdb-backtrace), as it could hang the aborted runner; a run that
+    # hangs all the same ends after 20 minutes.
     for _ in 1 2 3; do
       rm -f /tmp/dranerio-tests.xml
       status=0
-      MONO_IOMAP=all xvfb-run -a -e "${TMPDIR:-/tmp}/dranerio-xvfb.log" mono "$runner" tests/DraneRio.Tests/bin/Debug/net48/DraneRio.Tests.dll \
-        -noshadow -parallel none -xml /tmp/dranerio-tests.xml "${@:2}" 2>&1 | tee "${TMPDIR:-/tmp}/dranerio-tests.log" || status=$?
-      grep -q "initializer for 'System.Windows.Forms.XplatUI'" "${TMPDIR:-/tmp}/dranerio-tests.log" || break
+      MONO_DEBUG=no-gdb-backtrace MONO_IOMAP=all xvfb-run -a -e "${TMPDIR:-/tmp}/dranerio-xvfb.log" timeout -k 10 1200 mono "$runner" \
+        tests/DraneRio.Tests/bin/Debug/net48/DraneRio.Tests.dll -noshadow -parallel none -xml /tmp/dranerio-tests.xml "${@:2}" 2>&1 \
+        | tee "${TMPDIR:-/tmp}/dranerio-tests.log" || status=$?
+      [ -f /tmp/dranerio-tests.xml ] && ! grep -q "initializer for 'System.Windows.Forms.XplatUI'" "${TMPDIR:-/tmp}/dranerio-tests.log" && break
     done
     exit $status
     ;;
