@@ -7,7 +7,7 @@ Public Class CRCalendario
     ''' <summary>Shows the calendar at pData (today when it isn't a date). Returns the chosen date,
     ''' or "" when closed without choosing.</summary>
     Public Function CR_GetData(ByVal pData As String) As Object
-        Using frm As New Form, oCal As New MonthCalendar, cmdOk As New Button, oFonte As New Font("Microsoft Sans Serif", 8.0!)
+        Using oFonte As New Font("Microsoft Sans Serif", 8.0!), frm As New Form, oCal As New MonthCalendar, cmdOk As New Button
             frm.Text = "Calendário"
             frm.FormBorderStyle = FormBorderStyle.FixedDialog
             frm.MaximizeBox = False : frm.MinimizeBox = False
