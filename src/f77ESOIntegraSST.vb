@@ -255,6 +255,9 @@ Trata_Erro:
                     If .Retorno = 0 Then
                         oAudit.CR_Registra("Integração SST " & .Evento & "/Exclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /CPF: " & .cpfTrab)
                         Call sCarregaLista()
+                        Call sBloqueiaCampos(True)
+                        Call sLimpaCampos()
+                        CRTBAR1.CR_SetBarra("0222200")
                     End If
                 End With
         End Select

@@ -65,7 +65,7 @@ Partial Friend Class f77ESOMonitSauTrab
 
         With oResumo
             .CR_DirTemp = HSIS.DiretorioTemp
-            .CR_NomeArquivo = "Log_S2220_S2221"
+            .CR_NomeArquivo = "Log_S2220_S2221_"
             .CR_Formato = CRResMgr80.crEnumRESNomeArquivo.CR_RES_SEM_CODPROG
             .CR_NroEstacao = HSIS.NroEstacao
             .CR_Titulo = "Resumo de Geração do Evento S-2220 e S-2221"

@@ -975,7 +975,8 @@ LbNxEvento_S2299:
                                     ' non-numeric parameter leaves the pension fields at 0.
                                     If VB6Methods.IsNumeric6(Trim(sNroCmpUs)) Then
                                         If oEstCUs.BuscaValorCmpUsr(F_LEGAIS.oCadPes.CR_EEMCodPessoa, Val(Trim(sNroCmpUs))) Then
-                                            If InStr(UCase(oEstCUs.VcuString), "P") <> 0 Then
+                                            Dim sTpPensao As String = UCase(oEstCUs.VcuString)
+                                            If InStr(sTpPensao, "P") <> 0 Then
                                                 .idPensaoAlim = 1
                                                 sNroCmpUs = CR77Lib.oModObj.CR_fGetParamGlobal(10)
                                                 If VB6Methods.IsNumeric6(Trim(sNroCmpUs)) Then
@@ -991,7 +992,7 @@ LbNxEvento_S2299:
                                                     End If
                                                 End If
                                             End If
-                                            If InStr(UCase(oEstCUs.VcuString), "V") <> 0 Then
+                                            If InStr(sTpPensao, "V") <> 0 Then
                                                 .idPensaoAlim = 2
                                                 sNroCmpUs = CR77Lib.oModObj.CR_fGetParamGlobal(46)
                                                 If VB6Methods.IsNumeric6(Trim(sNroCmpUs)) Then
@@ -1008,7 +1009,7 @@ LbNxEvento_S2299:
                                             ' pair ends with indicator 3 and keeps both the
                                             ' percentage and the amount read above. "VP" contains
                                             ' both letters but not the pair and ends with 2.
-                                            If InStr(UCase(oEstCUs.VcuString), "PV") <> 0 Then
+                                            If InStr(sTpPensao, "PV") <> 0 Then
                                                 .idPensaoAlim = 3
                                             End If
                                         End If

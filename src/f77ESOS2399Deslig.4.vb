@@ -753,7 +753,8 @@ Prox_Desl:
                         If oEstCUs.BuscaValorCmpUsr( _
                                 oCadPes.CR_EEMCodPessoa, _
                                 Val(Trim(sNroCmpUs))) Then
-                            If InStr(UCase(oEstCUs.VcuString), "P") <> 0 Then
+                            Dim sTpPensao As String = UCase(oEstCUs.VcuString)
+                            If InStr(sTpPensao, "P") <> 0 Then
                                 .idPensaoAlim = 1
                                 sNroCmpUs = oModObj.CR_fGetParamGlobal(10)
                                 If IsNumeric6(Trim(sNroCmpUs)) Then
@@ -772,7 +773,7 @@ Prox_Desl:
                             ' test below runs last. For example, a field holding "VP" contains
                             ' both letters but not "PV", so it ends as 2 with both percentage and
                             ' value filled.
-                            If InStr(UCase(oEstCUs.VcuString), "V") <> 0 Then
+                            If InStr(sTpPensao, "V") <> 0 Then
                                 .idPensaoAlim = 2
                                 sNroCmpUs = oModObj.CR_fGetParamGlobal(46)
                                 If IsNumeric6(Trim(sNroCmpUs)) Then
@@ -789,7 +790,7 @@ Prox_Desl:
                             End If
                             ' Only the exact sequence "PV" gives 3, and that result comes after
                             ' both amounts have been read.
-                            If InStr(UCase(oEstCUs.VcuString), "PV") <> 0 Then
+                            If InStr(sTpPensao, "PV") <> 0 Then
                                 .idPensaoAlim = 3
                             End If
                         End If

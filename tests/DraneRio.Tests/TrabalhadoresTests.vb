@@ -500,6 +500,26 @@ Public Class TrabalhadoresTests
         Assert.Contains("<vrRubr>2001</vrRubr>", sXml)
     End Sub
 
+    ' A "PV" pension (user field of global parameter 45) keeps the percentage (parameter 10's
+    ' field) and the amount (parameter 46's field) with indicator 3.
+    <Fact>
+    Public Sub S2299_PensaoPV_ExportaPercentualEValor()
+        Folha()
+        mAntes.Add("DELETE FROM PARAMETRO_GLOBAL WHERE parGloNroSequencial IN (10, 45, 46)")
+        mAntes.Add("DELETE FROM VALOR_CAMPO_USUARIO WHERE vcuCodPessoa = 92001")
+        Sql("DELETE FROM PARAMETRO_GLOBAL WHERE parGloNroSequencial IN (10, 45, 46)")
+        Sql("INSERT INTO PARAMETRO_GLOBAL (parGloNroSequencial, parGloConteudoParam) VALUES (45, '801'), (10, '802'), (46, '803')")
+        Sql("INSERT INTO VALOR_CAMPO_USUARIO (vcuCodPessoa, vcuNroCampo, vcuString, vcuValorDbl) VALUES (92001, 801, 'PV', 0), (92001, 802, '', 30), (92001, 803, '', 450.5)")
+        Dim f As f77ESOS2299Deslig = Desligamentos(20)
+        NaTela(Sub()
+                   ListaDesligamentos(f)
+                   Chama(f, "cmdExportacao_Click")
+               End Sub)
+
+        Dim sXml As String = File.ReadAllText(Directory.GetFiles(mPasta, "S2299_" & Valor("SELECT idEvento FROM ESO_S2299_REMUN WHERE chvIdentificacao = '92001'") & ".xml")(0))
+        Assert.Contains("<pensAlim>3</pensAlim><percAliment>30</percAliment><vrAlim>450.5</vrAlim>", sXml)
+    End Sub
+
     <Fact>
     Public Sub S2299_S3000ERetorno5001()
         Folha()
