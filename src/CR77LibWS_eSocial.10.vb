@@ -74,27 +74,6 @@ Partial Module CR77LibWS_eSocial
       totalAtual = 0
       Do While Not rsMonitSauTrab.EOF
 
-        ' Marca o evento no Bd como exportado
-
-        strSQL = ""
-        ' The mark is written before the XML is built or signed, so a record whose generation or
-        ' signing fails still ends up with Exportado = S.
-        strSQL += " UPDATE ESO_MONIT_SAU_TRAB SET "
-        strSQL += " Exportado = $[S] "
-        strSQL += " WHERE DataGeracao = @" & pDataGeracao
-        strSQL += " AND HoraGeracao = $[" & pHoraGeracao & "]"
-        strSQL += " AND CodEmpresa = $[" & ZENTATRA.CodEmpresa & "]"
-        strSQL += " AND Evento = $[S-2220]"
-        strSQL += " AND idEvento = $[" & rsMonitSauTrab.Fields("idEvento").Value & "]"
-
-        If oSQL.CR_Traduz(strSQL, False) Then
-          ZENTATRA.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-        Else
-          intRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-          ' Leaving here abandons the remaining records, while the current one is not yet marked.
-          Exit Sub
-        End If
-
         'Monta cabeçalho do arquivo
         oEvento = New HGeraXML.ns_evtMonit.eSocial
         ' totalAtual is a Short, so a batch above 32767 records overflows and ends in TrataErro.
@@ -221,9 +200,9 @@ Partial Module CR77LibWS_eSocial
             s2220Exame(UBound6(s2220Exame, 1)).ordExame = If(IsDBNull(rsMonitSauTrabExame.Fields("ordemExame").Value), 0, _
                                                 rsMonitSauTrabExame.Fields("ordemExame").Value)
 
-            ' A zero indResultado clears the Specified flag so the serializer leaves indResult
+            ' A zero or null indResultado clears the Specified flag so the serializer leaves indResult
             ' out, and indResult itself is set to Empty6 below.
-            If rsMonitSauTrabExame.Fields("indResultado").Value = 0 Then
+            If IsDBNull(rsMonitSauTrabExame.Fields("indResultado").Value) OrElse rsMonitSauTrabExame.Fields("indResultado").Value = 0 Then
               s2220Exame(UBound6(s2220Exame, 1)).indResultSpecified = False
             Else
               s2220Exame(UBound6(s2220Exame, 1)).indResultSpecified = True
@@ -309,6 +288,27 @@ Partial Module CR77LibWS_eSocial
         ElseIf intRetornoAss <> 0 Then
           gerouXml = False
           vMsgFim = vMsgFim & " " & rsMonitSauTrab.Fields("idEvento").Value & " - HASSINA " & intRetornoAss
+        Else
+          ' Marca o evento no Bd como exportado
+
+          strSQL = ""
+          ' The mark is written only after the XML is built and signed, so a record whose
+          ' generation or signing fails keeps its previous Exportado value.
+          strSQL += " UPDATE ESO_MONIT_SAU_TRAB SET "
+          strSQL += " Exportado = $[S] "
+          strSQL += " WHERE DataGeracao = @" & pDataGeracao
+          strSQL += " AND HoraGeracao = $[" & pHoraGeracao & "]"
+          strSQL += " AND CodEmpresa = $[" & ZENTATRA.CodEmpresa & "]"
+          strSQL += " AND Evento = $[S-2220]"
+          strSQL += " AND idEvento = $[" & rsMonitSauTrab.Fields("idEvento").Value & "]"
+
+          If oSQL.CR_Traduz(strSQL, False) Then
+            ZENTATRA.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+          Else
+            intRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+            ' Leaving here abandons the remaining records, while the current one is not yet marked.
+            Exit Sub
+          End If
         End If
 
         rsMonitSauTrab.MoveNext()
