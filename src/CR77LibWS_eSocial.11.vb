@@ -67,24 +67,6 @@ Partial Module CR77LibWS_eSocial
             vTemXML = True
             vQtdTrab = 0
             Do While Not rs.EOF
-                'Atualiza registro com campo Exportado = "S"
-                sSQL = ""
-                ' The row is flagged as exported before its XML is generated or signed. The WHERE
-                ' repeats the batch filter of the SELECT, narrowed to this row's idEvento.
-                sSQL = sSQL & " UPDATE ESO_EXAME_TOX_TRAB SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & pDataGeracao
-                sSQL = sSQL & " AND HoraGeracao = $[" & pHoraGeracao & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[S-2221]"
-                sSQL = sSQL & " AND idEvento = $[" & rs("idEvento").Value & "]"
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 XML_eSocial = New HGeraXML.ns_evtToxic.eSocial
 
                 ' This counter is a Short. A batch over 32767 rows overflows here and goes to
@@ -153,6 +135,7 @@ Partial Module CR77LibWS_eSocial
                 ''------ Valida se foram preenchidos os parâmetros gerais de empresa para criação da pasta eSocial ---------------------
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                    If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
                     Exit Sub
                 Else
                     ' The target folder is created when it does not exist. This check runs again
@@ -185,6 +168,25 @@ Partial Module CR77LibWS_eSocial
                 ElseIf iRetAssina <> 0 Then
                     vTemXML = False
                     sAvisos = sAvisos & " " & rs("idEvento").Value & " - HASSINA " & iRetAssina
+                Else
+                    'Atualiza registro com campo Exportado = "S"
+                    sSQL = ""
+                    ' The row is flagged as exported only after its XML was generated and signed. The WHERE
+                    ' repeats the batch filter of the SELECT, narrowed to this row's idEvento.
+                    sSQL = sSQL & " UPDATE ESO_EXAME_TOX_TRAB SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & pDataGeracao
+                    sSQL = sSQL & " AND HoraGeracao = $[" & pHoraGeracao & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND Evento = $[S-2221]"
+                    sSQL = sSQL & " AND idEvento = $[" & rs("idEvento").Value & "]"
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                    Else
+                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
+                        Exit Sub
+                    End If
                 End If
 
                 rs.MoveNext()
@@ -206,11 +208,13 @@ Partial Module CR77LibWS_eSocial
                 MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sAvisos, MsgBoxStyle.Exclamation)
             End If
         End If
+        If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
         rs = Nothing
 
 Exit Sub
 Trata_Erro:
 iRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
 End Sub
 
 End Module
