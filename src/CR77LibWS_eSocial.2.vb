@@ -50,7 +50,7 @@ Partial Module CR77LibWS_eSocial
         Dim sDataHoraBanco As String = ""
         Dim sSQL As String = ""
 
-        ' Any error shows a message and leaves through Fim, so the progress window is not closed.
+        ' Any error shows a message and leaves through Fim, where the progress window is closed.
         On Error GoTo ErrP
         lLimite = 50
 
@@ -217,9 +217,10 @@ Partial Module CR77LibWS_eSocial
                 End If
             End If
 
+            lAux2 = 0
             If sTipoEvento = "S1000" Then
 
-                ' An event type outside all lists leaves lAux2 as it is.
+                ' An event type outside all lists leaves lAux2 at 0.
                 lAux2 = 1
 
             ElseIf sTipoEvento = "S1005" Or sTipoEvento = "S1010" Or sTipoEvento = "S1020" Or sTipoEvento = "S1030" Or _
@@ -356,6 +357,7 @@ Partial Module CR77LibWS_eSocial
                 HSIS.BDConexao.Execute(sSQL)
 
                 For lLoop = 0 To UBound6(vEventoGrupo1)
+                    sSQL = ""
                     If CR_77GetOperacaoEvento(vEventoGrupo1(lLoop)) = "E" Then
                         sSQL = "INSERT INTO ESO_TEMP_GRUPO1 (NroEstacao, CodEmpresa, idEvento, Operacao) VALUES (" & HSIS.NroEstacao & ", '" & Replace(HSIS.CodEmpresa, "'", "''") & "', '" & Replace(vEventoGrupo1(lLoop), "'", "''") & "', 'E')"
                     ElseIf CR_77GetOperacaoEvento(vEventoGrupo1(lLoop)) = "A" Then
@@ -363,15 +365,20 @@ Partial Module CR77LibWS_eSocial
                     ElseIf CR_77GetOperacaoEvento(vEventoGrupo1(lLoop)) = "I" Then
                         sSQL = "INSERT INTO ESO_TEMP_GRUPO1 (NroEstacao, CodEmpresa, idEvento, Operacao) VALUES (" & HSIS.NroEstacao & ", '" & Replace(HSIS.CodEmpresa, "'", "''") & "', '" & Replace(vEventoGrupo1(lLoop), "'", "''") & "', 'I')"
                     End If
-                    HSIS.BDConexao.Execute(sSQL)
+                    If sSQL <> "" Then HSIS.BDConexao.Execute(sSQL)
                 Next
 
                 Redim6(vEventoGrupo1, 0, -1)
 
                 ' When the work table exists, the order comes from the query instead: event id
                 ' descending, then operation ascending.
-                sSQL = "SELECT * FROM ESO_TEMP_GRUPO1 ORDER BY idEvento DESC, Operacao ASC"
-                Dim oRS As ADODB.Recordset = HSIS.BDConexao.Execute(sSQL, , 0)
+                Dim oCmd As New ADODB.Command
+                oCmd.ActiveConnection = HSIS.BDConexao
+                oCmd.CommandText = "SELECT * FROM ESO_TEMP_GRUPO1 WHERE NroEstacao = ? AND CodEmpresa = ? ORDER BY idEvento DESC, Operacao ASC"
+                oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
+                oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Len(CStr(HSIS.NroEstacao)), CStr(HSIS.NroEstacao)))
+                oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(HSIS.CodEmpresa)), HSIS.CodEmpresa))
+                Dim oRS As ADODB.Recordset = oCmd.Execute()
 
                 If Not oRS.EOF Then
                     While Not oRS.EOF
@@ -380,6 +387,7 @@ Partial Module CR77LibWS_eSocial
                         oRS.MoveNext()
                     End While
                 End If
+                oRS.Close()
 
                 sSQL = "DELETE FROM ESO_TEMP_GRUPO1 " & _
                        "WHERE NroEstacao = " & HSIS.NroEstacao & " AND CodEmpresa = '" & Replace(HSIS.CodEmpresa, "'", "''") & "'"
@@ -624,7 +632,7 @@ LimpaLote:
 
                 If Dir6(CR_77BuscaArquivoEvento(vEventoGrupo1(lLoop))) = "" Then
                     lTempo = Timer6()
-                    While Dir6(gCaminhoGeraLOTEeSocial & sSearchName) = ""
+                    While Dir6(CR_77BuscaArquivoEvento(vEventoGrupo1(lLoop))) = ""
                         DoEvents6()
                         If Timer6() > lTempo + 60 Then
                             If pExibe Then
@@ -647,7 +655,7 @@ LimpaLote:
 
                 If Dir6(CR_77BuscaArquivoEvento(vEventoGrupo2(lLoop))) = "" Then
                     lTempo = Timer6()
-                    While Dir6(gCaminhoGeraLOTEeSocial & sSearchName) = ""
+                    While Dir6(CR_77BuscaArquivoEvento(vEventoGrupo2(lLoop))) = ""
                         DoEvents6()
                         If Timer6() > lTempo + 60 Then
                             If pExibe Then
@@ -670,7 +678,7 @@ LimpaLote:
 
                 If Dir6(CR_77BuscaArquivoEvento(vEventoGrupo3(lLoop))) = "" Then
                     lTempo = Timer6()
-                    While Dir6(gCaminhoGeraLOTEeSocial & sSearchName) = ""
+                    While Dir6(CR_77BuscaArquivoEvento(vEventoGrupo3(lLoop))) = ""
                         DoEvents6()
                         If Timer6() > lTempo + 60 Then
                             If pExibe Then
@@ -698,6 +706,8 @@ Sair:
         Exit Sub
 
 Fim:
+        On Error Resume Next
+        If pExibe Then oProgresso.CR_Termina()
         Exit Sub
 
 ErrP:
