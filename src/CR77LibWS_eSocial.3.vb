@@ -212,6 +212,7 @@ Partial Module CR77LibWS_eSocial
                     ' sixth character is never read.
                     oCtrlEnvioEvento = UCase(Left(oNomeArquivoXML, 5))
                     oNomeArquivoLote = UCase(Mid(oNomeArquivoXML, 7, 36))
+                    iGrupo = 0
 
                     If oCtrlEnvioEvento = "S1000" Then
                         iGrupo = 1
@@ -453,6 +454,7 @@ Partial Module CR77LibWS_eSocial
                                     .MoveNext()
                                 Loop
                             End If
+                            .Close()
                         End With
 
                         ' Removes this run's rows once read, leaving the table empty for this
