@@ -219,6 +219,7 @@ Partial Module CR77LibWS_eSocial
                     ' character and then the 36-character event id starting at position 7.
                     sIdEvento = UCase(Mid(sNomeArq, 7, 36))
                     '
+                    iTipoArquivo = 0
                     If sTipoArq = "S1000" Then
                         iTipoArquivo = 1
                     ElseIf sTipoArq = "S1005" Or sTipoArq = "S1010" Or sTipoArq = "S1020" Or sTipoArq = "S1030" Or sTipoArq = "S1035" Or sTipoArq = "S1040" Or sTipoArq = "S1050" Or sTipoArq = "S1060" Or sTipoArq = "S1065" Or sTipoArq = "S1070" Or sTipoArq = "S1080" Then
@@ -283,6 +284,7 @@ Partial Module CR77LibWS_eSocial
                             End If
                         End If
                         VB6Methods.DoEvents6()
+                        If VB6Methods.Timer6() < nInicio - 1 Then nInicio = nInicio - 86400
                         ' On timeout, the message shows only when pExibe is True, and processing
                         ' continues to the delete below.
                         If VB6Methods.Timer6() > nInicio + 60 Then
@@ -391,6 +393,7 @@ Partial Module CR77LibWS_eSocial
                                 rs.MoveNext()
                             End While
                         End If
+                        rs.Close()
                         '------------------
                         'Dá ruim com muito lote, mas mantive APENAS para testes futuros 121212
                         'Usar a operação para enviar os LOTES em S1000
