@@ -283,6 +283,10 @@ L1:
         End If
 
 L0:
+        If Not rsEvento Is Nothing Then
+            rsEvento.Close()
+        End If
+        rsEvento = Nothing
         If Not rs Is Nothing Then
             rs.Close()
         End If
@@ -653,7 +657,7 @@ L1:
             Case 2 'BD_SQLOLEDB
                 sSql = "SELECT CONVERT (date, GETDATE()) as DataBanco, CONVERT(VARCHAR(11),GETDATE(),114) as HoraBanco"
             Case 1 'BD_ORACLE
-                sSql = "SELECT to_char(sysdate, 'dd/mm/yyyy') as DataBanco,  to_char(sysdate, 'hh24:mm:ss') as HoraBanco FROM DUAL"
+                sSql = "SELECT to_char(sysdate, 'dd/mm/yyyy') as DataBanco,  to_char(sysdate, 'hh24:mi:ss') as HoraBanco FROM DUAL"
             Case 3 'BD_DB2
                 sSql = "SELECT CURRENT_DATE as DataBanco, CURRENT_TIME as HoraBanco"
             Case 4 'BD_HANA
@@ -681,6 +685,10 @@ L1:
 
         BuscaDataHoraBanco = 0
 L1:
+        If Not rs Is Nothing Then
+            rs.Close()
+        End If
+        rs = Nothing
         oCmd = Nothing
         Exit Function
 L2:
