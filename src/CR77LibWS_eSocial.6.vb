@@ -10,6 +10,8 @@ Partial Module CR77LibWS_eSocial
         Dim sSql As String = ""
         Dim oRs As ADODB.Recordset
         Dim sRet As String
+        Dim sErrSource As String
+        Dim sErrDesc As String
 
         On Error GoTo trataerro
 
@@ -28,13 +30,17 @@ Partial Module CR77LibWS_eSocial
                 ' into an empty string.
                 sRet = "" & oRs.Fields("chavecript").Value
             End If
+            oRs.Close()
         End If
         '---------------------------------------------------------------------------------------
         GoTo trata_final
 trataerro:
         ' Errors are re-raised as 29501 with this routine's name before the source, so no value is
         ' returned.
-        Err.Raise(29501, SUB_NAME & "." & Err.Source, Err.Description)
+        sErrSource = Err.Source
+        sErrDesc = Err.Description
+        If oRs IsNot Nothing AndAlso oRs.State = ADODB.ObjectStateEnum.adStateOpen Then oRs.Close()
+        Err.Raise(29501, SUB_NAME & "." & sErrSource, sErrDesc)
 
 trata_final:
         BuscaSerialCertificado = sRet
