@@ -77,23 +77,10 @@ Partial Module CR77LibWS_eSocial
         If Not rs.EOF Then
             vSucesso = True
             vConta = 0
-            ' Each row is marked Exportado = S before its file is generated or signed, so a row
-            ' whose generation or signing fails stays marked. With vtpAmb "1" the next run will
-            ' not select it again.
+            ' Each row is marked Exportado = S only after its file has been generated and signed,
+            ' so a row whose generation or signing fails stays unmarked and is selected again by
+            ' the next run.
             Do Until rs.EOF
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S1060_TAB_AMB_TRABALHO SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & pDataGeracao
-                sSQL = sSQL & " AND HoraGeracao = $[" & pHoraGeracao & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    CR77LibLogin.HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    resGeraArquivo = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
                 ' Fresh objects for each record keep values from the previous row out of this
                 ' event.
                 objEvtTab = New HGeraXML.ns_evtTabAmbiente.eSocial
@@ -186,11 +173,11 @@ Partial Module CR77LibWS_eSocial
                         .evtTabAmbiente.infoAmbiente.Item = objEvtTabExclusao
                     End If
                 End With
-                ' The folder setting is checked inside the loop, after the first row's update has
-                ' run. An empty setting ends the method there, without closing the progress window
-                ' or the recordset.
+                ' The folder setting is checked inside the loop, before the row is marked. An empty
+                ' setting ends the method there, closing the recordset.
                 If gCaminhoGeraXMLeSocial = "" Then
                     VBLibrary.VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", vbOKOnly + vbInformation)
+                    rs.Close()
                     Exit Sub
                 End If
                 If VBLibrary.VB6Methods.Dir6(gCaminhoGeraXMLeSocial, 16) = "" Then
@@ -217,6 +204,21 @@ Partial Module CR77LibWS_eSocial
                 ElseIf assinaRetorno <> 0 Then
                     vSucesso = False
                     msgErro = msgErro & " " & rs.Fields("idEvento").Value & " - HASSINA " & assinaRetorno
+                Else
+                    sSQL = ""
+                    sSQL = sSQL & " UPDATE ESO_S1060_TAB_AMB_TRABALHO SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & pDataGeracao
+                    sSQL = sSQL & " AND HoraGeracao = $[" & pHoraGeracao & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        CR77LibLogin.HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                    Else
+                        resGeraArquivo = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        rs.Close()
+                        Exit Sub
+                    End If
                 End If
                 rs.MoveNext()
             Loop
@@ -236,12 +238,17 @@ Partial Module CR77LibWS_eSocial
                 VBLibrary.VB6Methods.MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & msgErro, vbOKOnly + vbExclamation)
             End If
         End If
-        ' The recordset is closed only on this path; the error handler leaves it open.
+        ' The recordset is closed here; the error handler closes it as well.
         rs.Close()
         rs = Nothing
         Exit Sub
 CR_Erro:
         resGeraArquivo = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        CR77Lib.oProgresso.CR_Termina()
+        If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then
+            rs.Close()
+        End If
+        rs = Nothing
     End Sub
 
 End Module
