@@ -5,8 +5,8 @@ Imports VBLibrary.VB6ArrayMethods
 Partial Module CR77LibWS_eSocial
     ''' <summary>
     ''' Reads the S-2230 rows for the given generation date, time and company, and builds, writes
-    ''' and signs one XML file per row. Each row is marked Exportado = 'S' before its XML is built.
-    ''' A row whose file or signature fails therefore stays marked, and is only listed in the final
+    ''' and signs one XML file per row. Each row is marked Exportado = 'S' only after its XML is built
+    ''' and signed. A row whose file or signature fails stays unmarked, and is listed in the final
     ''' message.
     ''' </summary>
     Public Sub pGeraXML2230(ByVal pDataGeracao As String, _
@@ -104,23 +104,6 @@ Partial Module CR77LibWS_eSocial
 10230:      nCnt = 0
 10235:      Do While Not rsESocial.EOF
 
-10240:          zSql = ""
-                'Monta o Update para informar que já foi gerado
-10245:          zSql += " UPDATE ESO_AFAST_TEMPORARIO SET "
-10250:          zSql += " Exportado = $[S] "
-10255:          zSql += " WHERE DataGeracao = @" & pDataGeracao
-10260:          zSql += " AND HoraGeracao = $[" & pHoraGeracao & "]"
-10265:          zSql += " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-10270:          zSql += " AND Evento = $[S-2230]"
-10275:          zSql += " AND idEvento = $[" & rsESocial.Fields("idEvento").Value & "]"
-
-10280:          If oSQL.CR_Traduz(zSql, False) Then
-10285:              HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-10295:              nRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-10300:              Exit Sub
-                End If
-
                 'Instanciar o Objeto Evento gerado pela Biblioteca
 10310:          oESocial = New HGeraXML.ns_evtAfastTemp.eSocial
 
@@ -212,12 +195,12 @@ Partial Module CR77LibWS_eSocial
                         End If
 
 
-10460:                  If Not IsDBNull(rsESocial.Fields("infoMesmoMtv").Value) AndAlso _
-                           rsESocial.Fields("infoMesmoMtv").Value = "01" _
-                        OrElse Not IsDBNull(rsESocial.Fields("infoMesmoMtv").Value) AndAlso rsESocial.Fields("infoMesmoMtv").Value = "03" Then
+10460:                  If Not IsDBNull(rsESocial.Fields("codMotAfastamento").Value) AndAlso _
+                           rsESocial.Fields("codMotAfastamento").Value = "01" _
+                        OrElse Not IsDBNull(rsESocial.Fields("codMotAfastamento").Value) AndAlso rsESocial.Fields("codMotAfastamento").Value = "03" Then
 
                             'ACESSA A TAG tpAcidTransito em iniAfastamento
-10465:                      .evtAfastTemp.infoafastamento.iniAfastamento.tpAcidTransito = If(IsDBNull(rsESocial.Fields("tpAcidenteTransito").Value), 0, rsESocial.Fields("tpAcidenteTransito").Value)
+10465:                      .evtAfastTemp.infoafastamento.iniAfastamento.tpAcidTransito = If(IsDBNull(rsESocial.Fields("tpAcidenteTransito").Value), Empty6, If(rsESocial.Fields("tpAcidenteTransito").Value = 0, Empty6, rsESocial.Fields("tpAcidenteTransito").Value))
                         Else
 10475:                      .evtAfastTemp.infoafastamento.iniAfastamento.tpAcidTransito = Empty6
                         End If
@@ -304,7 +287,7 @@ Partial Module CR77LibWS_eSocial
                             Else
                                 .evtAfastTemp.infoafastamento.infoRetif.tpProcspecified = False
                             End If
-10630:                      .evtAfastTemp.infoafastamento.infoRetif.tpProc = rsESocial.Fields("RetifTpProc").Value
+10630:                      .evtAfastTemp.infoafastamento.infoRetif.tpProc = If(IsDBNull(rsESocial.Fields("RetifTpProc").Value), 0, rsESocial.Fields("RetifTpProc").Value)
                             'ACESSA A TAG nrProc em infoRetif 
 10635:                      .evtAfastTemp.infoafastamento.infoRetif.nrProc = If(IsDBNull(rsESocial.Fields("RetifNrProc").Value), Empty6, If(rsESocial.Fields("RetifNrProc").Value = "", Empty6, rsESocial.Fields("RetifNrProc").Value))
                         Else
@@ -330,6 +313,9 @@ Partial Module CR77LibWS_eSocial
 
 10700:              If gCaminhoGeraXMLeSocial = "" Then
 10705:                  MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
+                        rsESocial.Close()
+                        rsESocial = Nothing
+                        oProgresso.CR_Termina()
 10710:                  Exit Sub
                     End If
 
@@ -372,6 +358,23 @@ Partial Module CR77LibWS_eSocial
                 ElseIf nRetornoAssinatura <> 0 Then
 10780:              lGerouTodosOsArquivos = False
 10785:              zMsg = zMsg & " " & rsESocial.Fields("idEvento").Value & " - HASSINA " & nRetornoAssinatura
+                Else
+10240:              zSql = ""
+                    'Monta o Update para informar que já foi gerado
+10245:              zSql += " UPDATE ESO_AFAST_TEMPORARIO SET "
+10250:              zSql += " Exportado = $[S] "
+10255:              zSql += " WHERE DataGeracao = @" & pDataGeracao
+10260:              zSql += " AND HoraGeracao = $[" & pHoraGeracao & "]"
+10265:              zSql += " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+10270:              zSql += " AND Evento = $[S-2230]"
+10275:              zSql += " AND idEvento = $[" & rsESocial.Fields("idEvento").Value & "]"
+
+10280:              If oSQL.CR_Traduz(zSql, False) Then
+10285:                  HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+10295:                  nRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+10300:                  Exit Sub
+                    End If
                 End If
 
 
@@ -395,6 +398,7 @@ Partial Module CR77LibWS_eSocial
             End If
         End If
 
+        rsESocial.Close()
 10855:  rsESocial = Nothing
 
 10860:  Exit Sub
@@ -403,6 +407,8 @@ Partial Module CR77LibWS_eSocial
 ' already updated before the error stay marked as exported.
 L1:
 10870:  nRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        If rsESocial IsNot Nothing AndAlso rsESocial.State = ADODB.ObjectStateEnum.adStateOpen Then rsESocial.Close()
+        rsESocial = Nothing
 
     End Sub
 
