@@ -7,7 +7,7 @@ Partial Module CR77LibWS_eSocial
 
     ''' <summary>
     ''' Builds one S-2240 eSocial XML file per record in ESO_COND_AMB_TRAB for this generation date,
-    ''' time and company, and signs it. Each record is marked exported as it is read. A final
+    ''' time and company, and signs it. Each record is marked exported once its file is signed. A final
     ''' message is shown only when pMsgFim is True. Any database or SQL translation error shows
     ''' error 1019 and leaves the sub.
     ''' </summary>
@@ -77,23 +77,6 @@ Partial Module CR77LibWS_eSocial
             vSimExp = True
             xCont = 0
             Do While Not RX.EOF 'Início do Laço de Gravação ("Gravação Verdadeira")
-                ' The record is marked exported before its XML is built. A later failure in
-                ' generation, signing or the folder check still leaves it marked "S".
-                wAux = ""
-                wAux = wAux & " UPDATE ESO_COND_AMB_TRAB SET "
-                wAux = wAux & " Exportado = $[S] "
-                wAux = wAux & " WHERE DataGeracao = @" & pDataGeracao
-                wAux = wAux & " AND HoraGeracao = $[" & pHoraGeracao & "]"
-                wAux = wAux & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                wAux = wAux & " AND Evento = $[S-2240]"
-                wAux = wAux & " AND idEvento = $[" & RX.Fields("idEvento").Value & "]"
-                If oSQL.CR_Traduz(wAux, False) = True Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    vRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 'Montagem do Recordset e CAMPOS a serem gravados
                 xEsocial = New HGeraXML.ns_evtExpRisco.eSocial
                 xCont = xCont + 1
@@ -177,6 +160,7 @@ Partial Module CR77LibWS_eSocial
                         RXAmb.MoveNext()
                     Loop
                 End If
+                RXAmb.Close()
 
                 'Campo dscAtivDes "Descrição das atividades realizadas"
                 xEsocial.evtExpRisco.infoExpRisco.infoAmb = xEvtExpRiscoInfoAmb
@@ -288,6 +272,7 @@ Partial Module CR77LibWS_eSocial
                                 RXRisco_EPI.MoveNext()
                             Loop
                         End If
+                        RXRisco_EPI.Close()
 
                         ' epi is assigned only when at least one EPI row exists. A clone is stored
                         ' because the same array variable is reset and reused for the next agent.
@@ -298,6 +283,7 @@ Partial Module CR77LibWS_eSocial
                         RXRisco.MoveNext()
                     Loop
                 End If
+                RXRisco.Close()
 
                 xEsocial.evtExpRisco.infoExpRisco.fatRisco = xEvtExpRiscoFatRisco
 
@@ -325,7 +311,7 @@ Partial Module CR77LibWS_eSocial
                     'Os campos de métodos de medições e observações são obrigatórios. 
                     'Portanto, precisam ser preenchidos, independentemente se houver riscos.
                     xEsocial.evtExpRisco.infoExpRisco.obs.metErg = If(IsDBNull(RXResp.Fields("metErg1").Value), Empty6, ESO_Valida_Texto("" & RXResp.Fields("metErg1").Value & "" & RXResp.Fields("metErg2").Value & "" & RXResp.Fields("metErg3").Value & "" & RXResp.Fields("metErg4").Value, 999))
-                    xEsocial.evtExpRisco.infoExpRisco.obs.obsCompl = If(IsDBNull(RXResp.Fields("metErg1").Value), Empty6, ESO_Valida_Texto("" & RXResp.Fields("Observacao1").Value & "" & RXResp.Fields("Observacao2").Value & "" & RXResp.Fields("Observacao3").Value & "" & RXResp.Fields("Observacao4").Value, 999))
+                    xEsocial.evtExpRisco.infoExpRisco.obs.obsCompl = If(IsDBNull(RXResp.Fields("Observacao1").Value), Empty6, ESO_Valida_Texto("" & RXResp.Fields("Observacao1").Value & "" & RXResp.Fields("Observacao2").Value & "" & RXResp.Fields("Observacao3").Value & "" & RXResp.Fields("Observacao4").Value, 999))
 
                     Do While Not RXResp.EOF
                         RedimPreserve6(xEvtExpRiscoResp, 0, UBound6(xEvtExpRiscoResp, 1) + 1)
@@ -340,6 +326,7 @@ Partial Module CR77LibWS_eSocial
                     Loop
 
                 End If
+                RXResp.Close()
 
                 ' Empty observation fields are turned into Nothing, and obs itself is dropped when
                 ' both are empty.
@@ -360,6 +347,7 @@ Partial Module CR77LibWS_eSocial
                 'Se o objeto estiver vazio, então o campo será Nothing
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
+                    RX.Close()
                     Exit Sub
                 Else
                     ' MkDir creates only the last folder of the path. The parent folders must
@@ -399,6 +387,22 @@ Partial Module CR77LibWS_eSocial
                     vSimExp = False
 
                     vMsgGerados = vMsgGerados & " " & RX.Fields("idEvento").Value & " - HASSINA " & vRetornoAss
+                Else
+                    ' The record is marked exported only after its XML was built and signed.
+                    wAux = ""
+                    wAux = wAux & " UPDATE ESO_COND_AMB_TRAB SET "
+                    wAux = wAux & " Exportado = $[S] "
+                    wAux = wAux & " WHERE DataGeracao = @" & pDataGeracao
+                    wAux = wAux & " AND HoraGeracao = $[" & pHoraGeracao & "]"
+                    wAux = wAux & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    wAux = wAux & " AND Evento = $[S-2240]"
+                    wAux = wAux & " AND idEvento = $[" & RX.Fields("idEvento").Value & "]"
+                    If oSQL.CR_Traduz(wAux, False) = True Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        vRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
                 RX.MoveNext()
 
@@ -425,6 +429,7 @@ Partial Module CR77LibWS_eSocial
         End If
 
         'Fechamento dos Objetos RecordSet criados para processar o evento
+        RX.Close()
         RX = Nothing
         RXAmb = Nothing
         RXRisco = Nothing
@@ -435,6 +440,11 @@ Partial Module CR77LibWS_eSocial
 
 TrataErro:
         vRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
+        If RX IsNot Nothing AndAlso RX.State = ADODB.ObjectStateEnum.adStateOpen Then RX.Close()
+        If RXAmb IsNot Nothing AndAlso RXAmb.State = ADODB.ObjectStateEnum.adStateOpen Then RXAmb.Close()
+        If RXRisco IsNot Nothing AndAlso RXRisco.State = ADODB.ObjectStateEnum.adStateOpen Then RXRisco.Close()
+        If RXRisco_EPI IsNot Nothing AndAlso RXRisco_EPI.State = ADODB.ObjectStateEnum.adStateOpen Then RXRisco_EPI.Close()
+        If RXResp IsNot Nothing AndAlso RXResp.State = ADODB.ObjectStateEnum.adStateOpen Then RXResp.Close()
         Exit Sub
         Resume
     End Sub
