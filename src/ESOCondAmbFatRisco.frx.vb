@@ -527,9 +527,9 @@ L1:
 
         sCodFuncao = 0
         If sParG12 = "1" Then
-            ' CShort(pCodEmpresa) requires a numeric company code; otherwise the error handler
-            ' returns "".
-            CR77Lib.CR_fGetFuncao(pCodEmpresa, CShort(pCodEmpresa), pCodLotacao, pCodcargo, 0, sCodFuncao, sDescrCargo_Funcao)
+            ' The function is looked up for the given company and branch; an error in the lookup
+            ' makes the error handler return "".
+            CR77Lib.CR_fGetFuncao(pCodEmpresa, pNroFilial, pCodLotacao, pCodcargo, 0, sCodFuncao, sDescrCargo_Funcao)
         End If
 
         sDescrCargo = ""
