@@ -141,6 +141,8 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
             lsSql = ""
             lsSql = lsSql & " SELECT tpAmb FROM " & lsTabela & " WHERE idevento = '" & rs.Fields("idChave").Value & "'"
 
+            rs.Close()
+            rs = Nothing
             rs = HSIS.BDConexao.Execute(lsSql)
 
             If Not rs.EOF Then
