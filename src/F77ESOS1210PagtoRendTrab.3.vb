@@ -253,6 +253,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
 
                         'DETPGTOFER
                         VBLibrary.VB6ArrayMethods.Redim6(tiInfoPgtoDetPgtoFer, 0, -1)
+                        VBLibrary.VB6ArrayMethods.Redim6(tiInfoPgtoDetPgtoAnt, 0, -1)
 
                         If Not tiRsB.EOF Then
                             Do While Not tiRsB.EOF
@@ -401,6 +402,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                 ElseIf tiRsC.Fields("tpPgto").Value = 6 Then
                                     'INFO PGTO BEN PR
                                     'preenchendo xml
+                                    tiPgtosBrem = New HGeraXML.ns_evtPgtos.EvtPgtosIdeBenefInfoPgtoDetPgtoBenPr
                                     tiPgtosBrem.perRef = If(IsDBNull(tiRsB.Fields("perRefFol").Value), "", tiRsB.Fields("perRefFol").Value)
                                     tiPgtosBrem.ideDmDev = If(IsDBNull(tiRsB.Fields("ideRecPgtoFol").Value), "", tiRsB.Fields("ideRecPgtoFol").Value)
                                     ' Here a null indPgtoTt becomes "", 1 becomes "S" and any
@@ -605,7 +607,6 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                     End If
 
                                     'carrega informações dentro do array
-                                    VBLibrary.VB6ArrayMethods.Redim6(tiInfoPgtoDetPgtoAnt, 0, -1)
 
                                     If Not tiRsA.EOF Then
                                         Do While Not tiRsA.EOF
@@ -675,6 +676,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                 'NÃO RESIDENTE
                                 'preenchendo xml
                                 If Not IsDBNull(tiRsB.Fields("codPaisExt").Value) AndAlso tiRsB.Fields("codPaisExt").Value <> "" Then
+                                    tiPgtosAlim = New HGeraXML.ns_evtPgtos.TNaoResid
                                     tiPgtosAlim.idePais.codPais = If(IsDBNull(tiRsB.Fields("codPaisExt").Value), "", tiRsB.Fields("codPaisExt").Value)
                                     tiPgtosAlim.idePais.indNIF = If(IsDBNull(tiRsB.Fields("indNIFExt").Value), 0, tiRsB.Fields("indNIFExt").Value)
 
@@ -705,9 +707,6 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
 
                                     tiInfoPgto(UBound(tiInfoPgto)).idePgtoExt = tiPgtosAlim
                                 Else
-                                    tiPgtosAlim.endExt = Nothing
-                                    tiPgtosAlim.idePais = Nothing
-
                                     tiInfoPgto(UBound(tiInfoPgto)).idePgtoExt = Nothing
                                 End If
 
