@@ -293,7 +293,9 @@ Friend Class F77ESOS1295SolTotPagCont
         ' lstLista only by date, time and filial.
         dTime = Timer6()
 
-        Do Until Timer6() > dTime + 1
+        Do Until Timer6() > dTime + 1 Or Timer6() < dTime
+
+            System.Threading.Thread.Sleep(10)
 
         Loop
 
@@ -344,7 +346,7 @@ Friend Class F77ESOS1295SolTotPagCont
 
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
 
-            Exit Sub
+            GoTo Sai_Rotina
 
         End If
 
@@ -457,7 +459,13 @@ Friend Class F77ESOS1295SolTotPagCont
 
         sSQL = sSQL & " AND competencia = " & CRBiblioteca.GetTextBoxValue(txeCompet)
 
-        HSIS.BDConexao.Execute(sSQL, , 0)
+        sSQL = sSQL & " AND CodEmpresa = ?"
+
+        Dim oCmd As New ADODB.Command
+        oCmd.ActiveConnection = HSIS.BDConexao
+        oCmd.CommandText = sSQL
+        oCmd.Parameters.Append(oCmd.CreateParameter("CodEmpresa", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Len(HSIS.CodEmpresa) + 1, HSIS.CodEmpresa))
+        oCmd.Execute()
 
         'Cria elentos de log
 
@@ -953,36 +961,6 @@ Trata_Erro:
 
             lFlGeraDoc = True
 
-            sSQL = ""
-
-            sSQL = sSQL & " UPDATE ESO_S1295_SOL_TOT_PAG SET "
-
-            sSQL = sSQL & " Exportado = $[S] "
-
-            sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-
-            sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-
-            sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-
-            sSQL = sSQL & " AND Evento = $[" & "S-1295" & "]"
-
-            ' Limits the update to the row being exported, identified by its idEvento within the
-            ' generation.
-            sSQL = sSQL & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
-
-            If oSQL.CR_Traduz(sSQL, False) Then
-
-                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-
-            Else
-
-                lErros = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-
-                Exit Sub
-
-            End If
-
             Dim lNrEvento As Short = 0
 
             Raiz1295 = New HGeraXML.ns_evtTotConting.eSocial
@@ -1021,6 +999,8 @@ Trata_Erro:
             oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", iTotaliza * lNrEvento)
 
             If gCaminhoGeraXMLeSocial = "" Then
+
+                oProgresso.CR_Termina()
 
                 MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
 
@@ -1073,6 +1053,36 @@ Trata_Erro:
         ' lFlGeraDoc is False when no row was found or when either step failed.
         If lFlGeraDoc Then
 
+            sSQL = ""
+
+            sSQL = sSQL & " UPDATE ESO_S1295_SOL_TOT_PAG SET "
+
+            sSQL = sSQL & " Exportado = $[S] "
+
+            sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+
+            sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+
+            sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+
+            sSQL = sSQL & " AND Evento = $[" & "S-1295" & "]"
+
+            ' Limits the update to the row being exported, identified by its idEvento within the
+            ' generation.
+            sSQL = sSQL & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
+
+            If oSQL.CR_Traduz(sSQL, False) Then
+
+                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+
+            Else
+
+                lErros = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+
+                Exit Sub
+
+            End If
+
             MsgBox6("Arquivos XML gerados com sucesso em " & gCaminhoGeraXMLeSocial & " ", MsgBoxStyle.Information)
 
             oModObj.CR_f77CtrGerEventoSet("S-1295")
@@ -1099,6 +1109,11 @@ TrataErro:
     ''' </summary>
     Private Sub cmdGeraExclEvento_Click() Handles cmdGeraExclEvento.Click
 
+        'Verifica o Privilegio do Usuário
+        If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.PrivAltera, 0) Then
+            Exit Sub
+        End If
+
         Dim y As Short
 
         Dim dTime As Double
@@ -1108,7 +1123,9 @@ TrataErro:
         ' click get a time stamp distinct from any taken before it.
         Do
 
-        Loop Until Timer6() > dTime + 1
+            System.Threading.Thread.Sleep(10)
+
+        Loop Until Timer6() > dTime + 1 Or Timer6() < dTime
 
         Dim sData As Date
         sData = CDate(Format6(Today, "dd/mm/yyyy", 0, 0))
