@@ -140,7 +140,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
                         End If
 
 
-                        If oDep.ESIncapFisicaMental = 1 Then 'campo é 1 - Deficiente físico; 2 - deficiente mental; 3 - deficiente físico e mental
+                        If oDep.ESIncapFisicaMental = 1 Or oDep.ESIncapFisicaMental = 2 Or oDep.ESIncapFisicaMental = 3 Then 'campo é 1 - Deficiente físico; 2 - deficiente mental; 3 - deficiente físico e mental
                             .incTrab = "S"
                         Else
                             .incTrab = "N"
@@ -277,6 +277,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
                 vBusca = vBusca & " AND " & "(sitDataFim >" & CR77Lib.oLib.CR_FormatData(pDataI, HSIS.BDClasse)
                 vBusca = vBusca & " OR sitDataFim is Null)"
 
+                RegistroSitPessoa.Close()
                 RegistroSitPessoa = HSIS.BDConexao.Execute(vBusca)
                 If Not RegistroSitPessoa.EOF Then
                     pDataAfastRetorno = RegistroSitPessoa("sitDatainicio").Value
