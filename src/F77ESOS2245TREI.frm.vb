@@ -116,6 +116,10 @@ Partial Class f77ESOS2245TreiCap
 L0:
 
         '================================================
+        If Not RD Is Nothing Then
+            RD.Close()
+        End If
+        RD = Nothing
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 ' The error is shown, then execution resumes at L0 so the cursor is restored.
