@@ -42,6 +42,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 
         Dim iCont001, iCont002, iCont003 As Integer
         Dim iContReg As Integer
+        Dim sPessVistas As String = ";"
         Dim vDtBaseFim As Object
 
 
@@ -298,7 +299,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
             .CR_GravaTexto(HSIS.CodEmpresa + " - " + HSIS.NomeEmpresa)
             .CR_GravaTexto("Data Corrente: " + CStr(Today))
             .CR_GravaTexto("Hora Corrente: " + CStr(TimeOfDay))
-            .CR_GravaTexto("Arquivo: " & HSIS.DiretorioTemp & "Log_S2410_S2416_S2420_" & VB.Right("0000" & CStr(HSIS.NroEstacao), 4) & ".txt")
+            .CR_GravaTexto("Arquivo: " & HSIS.DiretorioTemp & "Log_S2410_Log_S2416_Log_S2420_" & VB.Right("0000" & CStr(HSIS.NroEstacao), 4) & ".txt")
             .CR_GravaTexto("----------------------------------------------------------------------------------------------------------------------------------------------------")
             .CR_GravaTexto(" ")
         End With
@@ -335,7 +336,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                 iNroSets = 0
             End If
 
-            ' iContReg counts rows over every branch and is never reset per branch, which the
+            ' iContReg counts distinct people over every branch and is never reset per branch, which the
             ' early exit below relies on.
             iContReg = 0
             .CodEmpresa = HSIS.CodEmpresa
@@ -418,7 +419,10 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                 End If
                 Do While Not oRs.EOF
 
-                    iContReg += 1
+                    If InStr(sPessVistas, ";" & CStr(oRs.Fields("mteCodPessoa").Value) & ";") = 0 Then
+                        iContReg += 1
+                        sPessVistas = sPessVistas & CStr(oRs.Fields("mteCodPessoa").Value) & ";"
+                    End If
 
                     With F_LEGAIS.oCadPes
                         .CR_iPessoaFisica = True
@@ -689,8 +693,8 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                             .dscSuspensao = "" & oRs.Fields("cbpDescrSuspensao").Value
 
                             If (opRet_001.Value) Then
-                                ' Verifica se já existe o S-2410 para a matrícula/mês/ano de competência...
-                                oEsoS2410BnPrv.VerifExistenciaRecAnterior(sRecAnterior)
+                                ' Verifica se já existe o S-2416 para a matrícula/mês/ano de competência...
+                                .VerifExistenciaRecAnterior(sRecAnterior)
                                 If sRecAnterior <> "" Then
                                     .indRetificacao = 2
                                     .nrRecibo = sRecAnterior
@@ -726,8 +730,8 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                             .mtvTermino = "" & oRs.Fields("cbpMotivoFim").Value
 
                             If (opRet_001.Value) Then
-                                ' Verifica se já existe o S-2410 para a matrícula/mês/ano de competência...
-                                oEsoS2410BnPrv.VerifExistenciaRecAnterior(sRecAnterior)
+                                ' Verifica se já existe o S-2420 para a matrícula/mês/ano de competência...
+                                .VerifExistenciaRecAnterior(sRecAnterior)
                                 If sRecAnterior <> "" Then
                                     .indRetificacao = 2
                                     .nrRecibo = sRecAnterior
@@ -756,12 +760,13 @@ Proximo:
                 Loop
 
 ProxFilial:
+                oRs.Close()
 
                 iNroSets = iNroSets + 1
                 oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & CStr(oFilial.NroFilial)
                 oProgresso.CR_SetProgresso("Cad. Benefícios Previdenciários...", iNroSets * vPercAtu)
 
-                ' Once the running row count over all branches equals the number of selected
+                ' Once the count of distinct people found over all branches equals the number of selected
                 ' people, the progress bar jumps to 100 and the remaining branches are not read.
                 ' With no person selected the count is compared to 0, so this exit never happens.
                 If iContReg <> 0 And iContReg = UBound6(aEmpresas, 1) Then
@@ -806,6 +811,10 @@ ProxFilial:
 ' Every exit after the screen checks comes here to restore the button, progress bar and mouse
 ' pointer.
 Saida:
+
+        If Not oRs Is Nothing AndAlso oRs.State = ADODB.ObjectStateEnum.adStateOpen Then
+            oRs.Close()
+        End If
 
         '   Habilita cmdAtualizacao
         cmdAtualizacao.Enabled = True
