@@ -122,6 +122,7 @@ Module L_LIB
                 F_Opcoes.ProcGfipFolhaEncerrada = True
         End Select
 
+        sRetOpc = ""
         CR77Lib.oFAD.CR_fGetOpcaoModulo(6, 7, sRetOpc)
         Select Case sRetOpc
             Case "", "0"
