@@ -134,13 +134,19 @@ Partial Class MDIPrevSocial
 
 
             ' Item 15 and its separator start hidden. They appear only when company parameters 10
-            ' and 11 are both exactly "S" after trimming. No CustomID check follows here.
+            ' and 11 are both exactly "S" after trimming, and only for CST0004 and DMS0000.
             mnueSocialTipoEventos_014.Visible = False
             mnueSocialTipoEventos(15).Visible = False
             If (Trim(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 10)) = "S" AndAlso Trim(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 11)) = "S") Then
                 mnueSocialTipoEventos_014.Visible = True
                 mnueSocialTipoEventos(15).Visible = True
             End If
+            Select Case HSIS.CustomID
+                Case "CST0004", "DMS0000"
+                Case Else
+                    mnueSocialTipoEventos_014.Visible = False
+                    mnueSocialTipoEventos(15).Visible = False
+            End Select
 
             fVerificaChaveCripto()
             picSelEmp.Visible = False
@@ -284,6 +290,7 @@ Partial Class MDIPrevSocial
                 If recPES.EOF Then
                     VB6Methods.MsgBox6("ATENÇÃO - Execute a rotina de geração de matrículas do eSocial! Após, reinicie o módulo!", MsgBoxStyle.Exclamation, Nothing)
                 End If
+                recPES.Close()
 
             End If
         End If
@@ -396,6 +403,7 @@ ErroLoad:
 ' Any error in the query or the date checks ends the routine silently. Normal flow also passes
 ' through this label.
 TrataErro:
+        If rsCert IsNot Nothing AndAlso rsCert.State = ADODB.ObjectStateEnum.adStateOpen Then rsCert.Close()
 
 
     End Sub
