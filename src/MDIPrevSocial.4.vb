@@ -59,7 +59,7 @@ TrataErro:
 
         Dim ObtendoTempoOciosidade As LASTINPUTINFO
 
-        Dim cOciosidade As Short
+        Dim cOciosidade As Integer
         Dim oP As VB6Form
 
         ' GetLastInputInfo reads cbSize, so it must be set before the call.
