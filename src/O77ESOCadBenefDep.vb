@@ -438,6 +438,9 @@ MontaSetAnt_Erro:
 		mBuscaChave = True
 		
 BuscaChave_Fim: 
+		If Not pRegistros Is Nothing Then
+			If (pRegistros.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then pRegistros.Close()
+		End If
 		pRegistros = Nothing
 		Exit Function
 BuscaChave_Erro: 
@@ -569,6 +572,7 @@ Salva_Monta:
 				mCnx.Execute(.CR_SQLGerado)
 			Else 
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With 
