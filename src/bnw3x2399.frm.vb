@@ -106,6 +106,8 @@ Partial Friend Class f77ESOS2399Deslig
 		Loop 
 		
 EndSub: 
+		If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+		rs = Nothing
 		MousePointer = VBRUN.MousePointerConstants.vbDefault
 		Exit Sub
 		
