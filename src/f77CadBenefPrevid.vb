@@ -68,7 +68,7 @@ Partial Friend Class f77CadBenefPrevid
 
 	Private Sub sMostraTela()
 		' Any failing statement is skipped and the next one runs, so one bad field leaves its
-		' control unchanged while the rest still load and lfLoading still returns to False.
+		' control cleared while the rest still load and lfLoading still returns to False.
 		On Error Resume Next
 		' Each load opens on the first tab, whichever tab was showing before.
 		SSTab1.Tab = 0
@@ -82,6 +82,7 @@ Partial Friend Class f77CadBenefPrevid
             ' A nonzero Retorno from MontaSet means no record was loaded, and the screen is
             ' cleared instead.
             If .Retorno = 0 Then
+                sLimpaTela()
                 ' Held True across every field assignment below and set back to False only at the
                 ' end of a successful load.
                 lfLoading = True
@@ -103,7 +104,7 @@ Partial Friend Class f77CadBenefPrevid
                 txVlrBenef.Text = VB6Methods.Format6(.VlrBenef, "#,###,##0.00", 0, 0)
 
                 ' Codes 0 to 3 map straight to combo rows 0 to 3. Any other value leaves the combo
-                ' as it was, since the screen is not cleared first.
+                ' with no row selected, since the screen is cleared first.
                 Select Case .TpPlanRP
                     Case 0 'RP0=Servidores com Plano de Previdência do RPPS
                         cbTpPlanRP.ListIndex = 0
