@@ -118,7 +118,7 @@ TrataErro:
             TD_Caged40_A.cgaAltera.Value = "1"
         End If
         '
-        TD_Caged40_A.cgaNumSeq.Value = Format6(vrNrSeq, "000000", 0, 0)
+        TD_Caged40_A.cgaNumSeq.Value = Format6(vrNrSeq, "00000", 0, 0)
         '
         If opTpProc(0).Value = True Then
             TD_Caged40_A.cgaTpIdent.Value = tipo_inscr
@@ -158,6 +158,7 @@ TrataErro:
                 rs = HSIS.BDConexao.Execute(sSql, , 0)
                 If rs.EOF = True Then
                     MsgBox6("Parâmetro Global 87 inválido! Empresa/Filial inexistente (" & sFilial & ")", vbCritical, "Crítica")
+                    rs.Close()
                     fGeraRegA = -1
                     Exit Function
                 End If
@@ -169,11 +170,14 @@ TrataErro:
                 rs1 = HSIS.BDConexao.Execute(sSql, , 0)
                 If rs1.EOF Then
                     MsgBox6("Parâmetros de Filial inexistentes! CAGED - PesquisaParFilial  " & sCodEmpresa & "-" & iNrFilial, vbCritical, "Crítica")
+                    rs1.Close()
+                    rs.Close()
                     fGeraRegA = -1
                     Exit Function
                 End If
                 '
                 alt_ender = VB.Trim(rs1.Fields("parFilConteudoParam").Value)
+                rs1.Close()
                 If alt_ender = "1" Then
                     TD_Caged40_A.cgaAltera.Value = "2"
                 Else
@@ -197,6 +201,7 @@ TrataErro:
                 estado = Trim("" & rs.Fields("filEndEstado").Value)
                 ramalTelef = "" & rs.Fields("filRamal").Value
                 sTelefone = rs.Fields("filTelefone").Value
+                rs.Close()
                 ' The phone must be "ddd-number" with both sides numeric. Otherwise message 360 is
                 ' shown and -1 is returned.
                 j = VB.InStr(sTelefone, "-") 'Formato Esperado => dddtelef"-"nrotelef
@@ -239,6 +244,8 @@ TrataErro:
             Case 5
                 Resume Next
         End Select
+        If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        If Not rs1 Is Nothing AndAlso rs1.State = ADODB.ObjectStateEnum.adStateOpen Then rs1.Close()
         fGeraRegA = -1
 
     End Function
