@@ -367,6 +367,7 @@ FimRegC:
                 Sql = Sql & " AND hmvCodEmpresa ='" & Replace(sCodEmp, "'", "''") & "' and hmvNroFilial = " & dsetcgo.Fields("cgtNroFilial").Value
                 Sql = Sql & " AND hmvDataMovimentacao <= " & CR77Lib.oLib.CR_FormatData(dtFim, CR77LibLogin.ZENTATRA.BDClasse)
                 Sql = Sql & " ORDER BY hmvDataMovimentacao DESC"
+                If Not rsCAGED Is Nothing Then rsCAGED.Close() : rsCAGED = Nothing
                 rsCAGED = CR77LibLogin.ZENTATRA.BDConexao.Execute(Sql, , 0)
                 If Not rsCAGED.EOF Then
                     If rsCAGED.Fields("hmvTipoMovimentacao").Value = "CS" _
@@ -477,6 +478,7 @@ FimRegC:
                 Sql = Sql & " AND (hmvTipoMovimentacao ='CS' OR hmvTipoMovimentacao ='FS'"
                 Sql = Sql & " Or hmvTipoMovimentacao ='IS' OR hmvTipoMovimentacao ='TS')"
                 Sql = Sql & " ORDER BY hmvDataMovimentacao DESC"
+                If Not rsCAGED Is Nothing Then rsCAGED.Close() : rsCAGED = Nothing
                 rsCAGED = CR77LibLogin.ZENTATRA.BDConexao.Execute(Sql, , 0)
 
                 If Not rsCAGED.EOF Then
