@@ -249,6 +249,9 @@ L3:
 
         fGetVlrFicha = 0
 L0:
+        If Not rs Is Nothing Then
+            rs.Close()
+        End If
         rs = Nothing
         Exit Function
 L1:
@@ -437,17 +440,16 @@ L1:
 
         sCarregaTpPess(lstTpPes, 4)
 
-        ' When RGL_HIST_EXM_CAGED is absent, the drug-test routine is unchecked and locked. Only
-        ' when it exists is the active-generation counter incremented.
+        ' When RGL_HIST_EXM_CAGED is absent, the drug-test routine is unchecked and locked. The
+        ' active-generation counter is incremented in either case.
         If Not CR77Lib.oModObj.CR_f77ExisteColunaTabela("RGL_HIST_EXM_CAGED", "*") Then
             VB6Methods.MsgBox6(
                 "Execute o Serviço de Atualização nº 764! Rotina de exames toxicológicos para motoristas desativada",
                 MsgBoxStyle.Information, "Exames Médicos CAGED")
             chkRotExmCaged.Value = VBLibrary.VBRUN.CheckBoxConstants.vbUnchecked
             chkRotExmCaged.Enabled = False
-        Else
-            CR77Lib.I_ProcGeracaoAtivo = CR77Lib.I_ProcGeracaoAtivo + 1
         End If
+        CR77Lib.I_ProcGeracaoAtivo = CR77Lib.I_ProcGeracaoAtivo + 1
 
     End Sub
 
