@@ -96,6 +96,7 @@ Ler_Filial:
 				' the message shown.
 				For i = i + 1 To VBLibrary.VB6ArrayMethods.UBound6(tbEmpUnif, 1)
 					lsCodEmp = tbEmpUnif(i)
+					RsFil.Close()
 					GoTo Ler_Filial
 				Next i
 				VBLibrary.VB6Methods.MsgBox6("Filial inexistente no Cadastro de Filiais! CAGED - PesquisaFilial " & pTpFl & " " & lsCodEmp & "-" & pNroFilial, MsgBoxStyle.Critical, "Crítica")
@@ -289,6 +290,7 @@ Ler_Par_Fil_CAGED:
 			If chkProcUnif.Value = VBLibrary.VBRUN.CheckBoxConstants.vbChecked Then
 				For i = i + 1 To VBLibrary.VB6ArrayMethods.UBound6(tbEmpUnif, 1)
 					lsCodEmp = tbEmpUnif(i)
+					RsParFil.Close()
 					GoTo Ler_Par_Fil_CAGED
 				Next i
 				VBLibrary.VB6Methods.MsgBox6("Parâmetros de Filial inexistentes! CAGED - PesquisaParFilial  " & lsCodEmp & "-" & pNroFilial, MsgBoxStyle.Critical, "Crítica")
@@ -370,6 +372,9 @@ VB6Added80:
 			RsTpPess.MoveNext()
 		Loop 
 Fim: 
+		If Not RsTpPess Is Nothing Then
+			RsTpPess.Close()
+		End If
 		RsTpPess = Nothing
 		Exit Sub
 		
