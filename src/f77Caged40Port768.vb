@@ -111,6 +111,7 @@ Partial Friend Class f77Caged40Port768
         ' current company's own row matches too, so at least one row is expected.
         Sql = Sql & " AND parEmpConteudoParam='" & Replace(sCodEmpUnif, "'", "''") & "'"
 
+        If dsetaux7 IsNot Nothing Then dsetaux7.Close() : dsetaux7 = Nothing
         dsetaux7 = HSIS.BDConexao.Execute(Sql)
         IndUni = 0
         Do While dsetaux7.EOF = False
@@ -144,6 +145,7 @@ Partial Friend Class f77Caged40Port768
         Sql = Sql & " AND parFilNroSequencial = 39"
         Sql = Sql & " ORDER BY parFilCodEmpresa, parFilNroFilial"
 
+        If dsetaux7 IsNot Nothing Then dsetaux7.Close() : dsetaux7 = Nothing
         dsetaux7 = HSIS.BDConexao.Execute(Sql)
         If dsetaux7.EOF = False Then
             IndUni = 0
@@ -241,6 +243,7 @@ l040:
             Sql = Sql & " AND DataAlteracao < " & oLib.CR_FormatData(dtMovim, HSIS.BDClasse)
             Sql = Sql & " ORDER BY DataAlteracao DESC"
 
+            If rsCargo IsNot Nothing Then rsCargo.Close() : rsCargo = Nothing
             rsCargo = HSIS.BDConexao.Execute(Sql)
             If rsCargo.EOF = False Then
                 ' 0 becomes "0" in this String, which is why the check below looks for "0" as well
@@ -283,6 +286,7 @@ l040:
                 Sql = Sql & " AND CodEmpresa = '" & Replace(vrEmpCargo, "'", "''") & "'"
             End If
 
+            If rsCargo IsNot Nothing Then rsCargo.Close() : rsCargo = Nothing
             rsCargo = HSIS.BDConexao.Execute(Sql)
             If rsCargo.EOF = False Then
                 fGetCBOHistCargo = "" & rsCargo.Fields("CodCBO").Value
