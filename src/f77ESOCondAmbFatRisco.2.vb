@@ -197,9 +197,9 @@ Erro_Sub:
     End Sub
 
     Private Sub cmdRespRegAmb_Click() Handles cmdRespRegAmb.Click
-        ' Any failing assignment below is skipped and the detail form still opens. With no data
-        ' rows, reading row 1 fails silently.
-        On Error Resume Next
+        ' Any failing assignment below ends the handler without opening the detail form. With no
+        ' data rows, reading row 1 fails silently.
+        On Error GoTo Sair_Click
 
         ' Row 0 is the header, so a missing selection falls back to the first data row.
         If GridHeader.RowSel <= 0 Then
@@ -218,6 +218,7 @@ Erro_Sub:
 
         ' Opened modally, so this handler waits until the detail form is closed.
         f77ESOCondAmbFatRiscoReg.Show(1, Nothing)
+Sair_Click:
     End Sub
 
 #Region " Evento S-2240 - Exclusão "
