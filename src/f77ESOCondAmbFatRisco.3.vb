@@ -54,6 +54,7 @@ Partial Class f77ESOCondAmbFatRisco
         Dim sAmbiente As String
 
         Dim sFiltroEvento As String
+        Dim sSQLExportado As String
 
         sAmbiente = ""
         sMsgErro = ""
@@ -116,9 +117,8 @@ Partial Class f77ESOCondAmbFatRisco
 
                 lsEvento = ""
 
-                ' The row is marked exported before its XML is built, so a later failure in
-                ' generation, signing, a query or the error handler still leaves it as 'S'. With
-                ' filter "1" it is then skipped on the next run.
+                ' The UPDATE that marks the row exported is prepared here but run only after its
+                ' XML has been generated and signed, so a failed event is not left as 'S'.
                 lsEvento = lsEvento & " UPDATE ESO_COND_AMB_TRAB SET "
                 lsEvento = lsEvento & " Exportado = $[S] "
                 lsEvento = lsEvento & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
@@ -128,7 +128,7 @@ Partial Class f77ESOCondAmbFatRisco
                 ' idEvento limits the UPDATE to the current row of the selected batch.
                 lsEvento = lsEvento & " AND idEvento = $[" & rsESO_Eventos.Fields.Item("idEvento").Value & "]"
                 If oSQL.CR_Traduz(lsEvento, False) = True Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                    sSQLExportado = oSQL.CR_SQLGerado
                 Else
                     iRetGeraArq = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
                     Exit Sub
@@ -556,7 +556,7 @@ Partial Class f77ESOCondAmbFatRisco
                 'ASSINATURA E GERAÇÃO DO XML EVENTO S-2240 AMBIENTE DO ESOCIAL
                 '#################################################################
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
-                    ' Leaving here stops mid-batch, and the current and earlier rows are already
+                    ' Leaving here stops mid-batch, and earlier rows that succeeded are already
                     ' marked exported.
                     MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
                     Exit Sub
@@ -596,6 +596,8 @@ Partial Class f77ESOCondAmbFatRisco
                 ElseIf Not iRetAssinaArq = 0 Then
                     bGerou_Arquivo = False
                     sMsgErro = sMsgErro & " " & rsESO_Eventos.Fields.Item("idEvento").Value & " - HASSINA " & iRetAssinaArq
+                Else
+                    HSIS.BDConexao.Execute(sSQLExportado, , -1)
                 End If
 
                 rsESO_Eventos.MoveNext()
