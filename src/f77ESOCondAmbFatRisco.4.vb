@@ -5,6 +5,7 @@ Partial Class f77ESOCondAmbFatRisco
     '========================================================================================="
     Private Sub cmdFatRisco_Click() Handles cmdFatRisco.Click
         ' Row 0 is the header, so with no data row selected the first data row is used.
+        If GridHeader.Rows <= 1 Then Exit Sub
         If GridHeader.RowSel <= 0 Then GridHeader.RowSel = 1
         f77ESOCondAmbFatRiscoRiscos.CR_DataGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 1)
         f77ESOCondAmbFatRiscoRiscos.CR_HoraGeracao = GridHeader.TextMatrix(GridHeader.RowSel, 2)
@@ -17,14 +18,9 @@ Partial Class f77ESOCondAmbFatRisco
     End Sub
     '========================================================================================="
     Private Sub cmdGeraExclEvento_Click() Handles cmdGeraExclEvento.Click
-        ' Spins until Timer6 reports more than one second past the value read on entry, so the
+        ' Waits one second before reading the generation time, so the
         ' form does not respond during that time.
-        Dim wv_Segundos01 As Double = Timer6()
-        Do While True
-            If Timer6() > wv_Segundos01 + 1 Then
-                Exit Do
-            End If
-        Loop
+        System.Threading.Thread.Sleep(1000)
         Dim wr_DtHoraGerEsoc As Date
         Dim wr_hora As String = ""
         '==========================================================
