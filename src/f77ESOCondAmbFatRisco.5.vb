@@ -217,7 +217,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
 		iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
 		If iFilialResp = 0 Then
 			MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-			Exit Sub
+			GoTo saidaFinal
 		End If
 		'     Verificando a existência da filial responsável
 		oFilial.CodEmpresa = HSIS.CodEmpresa
@@ -536,12 +536,12 @@ Partial Friend Class f77ESOCondAmbFatRisco
 										' slot.
 										nPosTemp = i
 									End If
-									' dtMaior is only reassigned here when admission is later than
-									' the risk registration. Otherwise it keeps the value left by
-									' the previous risk. It is then raised to at least
-									' dtIniCorrigida.
+									' dtMaior is the later of admission and the risk registration.
+									' It is then raised to at least dtIniCorrigida.
 									If Format6(dtAdmFunc, "yyyy/mm/dd") > Format6(oEsoSLCRisco.DataRegistro, "yyyy/mm/dd") Then
 										dtMaior = dtAdmFunc
+									Else
+										dtMaior = oEsoSLCRisco.DataRegistro
 									End If
 									If Format6(dtMaior, "yyyy/mm/dd") < Format6(dtIniCorrigida, "yyyy/mm/dd") Then
 										dtMaior = dtIniCorrigida
@@ -597,7 +597,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
 										.TotalSet = False
 										.MontaSet()
 										If .Retorno = 0 Then
-											oEsoSLCRisco.eficaciaEpc = ""
+											vSSTCodRisco(nPosTemp).vEficaciaEPC = ""
 											' GerEpiNaoUsado 2 or 3 forces EPC use 1. Otherwise
 											' GerProtecaoEpiEpc decides: 0, 3 or 6 give 2 with
 											' eficácia "N". 1, 2 or 8 give 2 with "S". Any other
@@ -606,12 +606,12 @@ Partial Friend Class f77ESOCondAmbFatRisco
 												vSSTCodRisco(nPosTemp).vUtilizaEPC = 1
 											ElseIf oSauMpRscIndiv.GerProtecaoEpiEpc = 0 Or oSauMpRscIndiv.GerProtecaoEpiEpc = 6 Or oSauMpRscIndiv.GerProtecaoEpiEpc = 3 Then
 												vSSTCodRisco(nPosTemp).vUtilizaEPC = 2
-												oEsoSLCRisco.eficaciaEpc = "N"
+												vSSTCodRisco(nPosTemp).vEficaciaEPC = "N"
 											ElseIf oSauMpRscIndiv.GerProtecaoEpiEpc = 4 Or oSauMpRscIndiv.GerProtecaoEpiEpc = 5 Or oSauMpRscIndiv.GerProtecaoEpiEpc = 7 Then
 												vSSTCodRisco(nPosTemp).vUtilizaEPC = 0
 											ElseIf oSauMpRscIndiv.GerProtecaoEpiEpc = 2 Or oSauMpRscIndiv.GerProtecaoEpiEpc = 8 Or oSauMpRscIndiv.GerProtecaoEpiEpc = 1 Then
 												vSSTCodRisco(nPosTemp).vUtilizaEPC = 2
-												oEsoSLCRisco.eficaciaEpc = "S"
+												vSSTCodRisco(nPosTemp).vEficaciaEPC = "S"
 											Else
 												vSSTCodRisco(nPosTemp).vUtilizaEPC = 0
 											End If
@@ -815,7 +815,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
 														Else
 															vSSTCodRiscoEpi(nPosExTrabEq).vUsoIninterrupto = ""
 														End If
-														sEpisAtual = sEpisAtual & vSSTCodRiscoEpi(nPosExTrabEq).vCodFatorRisco & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vCodEquipamento & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vcaEPI & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vDscEpi1 & vSSTCodRiscoEpi(nPosExTrabEq).vDscEpi2 & vSSTCodRiscoEpi(nPosExTrabEq).vDscEpi4 & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vEficaciaEPI & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vMedProtecao & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vCondFuncto & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vPrzValid & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vPeriodicTroca & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vHigienizacao & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vUsoIninterrupto
+														sEpisAtual = sEpisAtual & vSSTCodRiscoEpi(nPosExTrabEq).vCodFatorRisco & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vCodEquipamento & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vcaEPI & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vDscEpi1 & vSSTCodRiscoEpi(nPosExTrabEq).vDscEpi2 & vSSTCodRiscoEpi(nPosExTrabEq).vDscEpi3 & vSSTCodRiscoEpi(nPosExTrabEq).vDscEpi4 & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vEficaciaEPI & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vMedProtecao & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vCondFuncto & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vPrzValid & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vPeriodicTroca & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vHigienizacao & "@" & vSSTCodRiscoEpi(nPosExTrabEq).vUsoIninterrupto
 13705:
 													End If
 													.LeProximo()
@@ -1210,6 +1210,10 @@ semAmbiente:
 					MsgBox6("Colaborador sem ambiente criado no mapa de riscos! " & rs!mteNroMatrExterno & "-" & rs!mteNomeExtenso & " (Cód.Pessoa: " & rs!mteCodPessoa & ")", MsgBoxStyle.Critical, "Crítica  Cód.Ambiente: " & sLotacao)
 					GoTo saidaFinal
 proximoReg:
+					If Not rs2 Is Nothing Then
+						rs2.Close()
+						rs2 = Nothing
+					End If
 					rs.MoveNext()
 				Loop
 			End If
