@@ -79,9 +79,9 @@ Partial Friend Class f77ESOCondAmbFatRisco
 			cmdRespRegAmb.Enabled = False
 			
 		End With
-		GridHeader.Redraw = True
 		
 Saida: 
+		GridHeader.Redraw = True
 		MousePointer = VBRUN.MousePointerConstants.vbDefault
 		Exit Sub
 Erro_Renamed: 
