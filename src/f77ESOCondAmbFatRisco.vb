@@ -79,9 +79,8 @@ Partial Friend Class f77ESOCondAmbFatRisco
 	Public cmdTodSel As VBLibrary.VB6ControlArray(Of VBLibrary.VB6CommandButton)
 
 	Private Sub cmdAmbientes_Click() Handles cmdAmbientes.Click
-		' A failing conversion here is skipped and leaves that property as it was. The detail form
-		' still opens.
-		On Error Resume Next
+		' A failing conversion here ends the routine, and the detail form is not opened.
+		On Error GoTo Sair
 
 
 		' Row 0 is the grid header. With no data row selected, the first data row is used.
@@ -104,6 +103,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
 		f77EsoCondAmbFatRiscoAtiv.Show(1, Nothing)
 
 
+Sair:
 	End Sub
 
 
@@ -163,6 +163,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
 			Call CmdBusca_Click()
 
 		End If
+		rsCAT.Close()
 
 	End Sub
 
@@ -260,6 +261,9 @@ L1:
 
 		' Reached after a normal load, an empty result and an error, so the pointer is always
 		' restored.
+		If Not rsCAT Is Nothing AndAlso (rsCAT.State And ObjectStateEnum.adStateOpen) <> 0 Then
+			rsCAT.Close()
+		End If
 		MousePointer = VBRUN.MousePointerConstants.vbDefault
 
 		Exit Sub
