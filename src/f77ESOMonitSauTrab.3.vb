@@ -87,28 +87,6 @@ Partial Friend Class f77ESOMonitSauTrab
 			Dim iContador As Short
 			iContador = 0
 			While Not oRs.EOF
-				'************
-				' altera os dados no registro PRINCIPAL para caracterizar que xml ja foi criado
-				' e o mesmo ja foi exportado por alguem
-				sSqlX = ""
-				' The record is marked exported before its XML is built or signed. A record whose
-				' generation fails therefore stays marked, and it is not selected again when
-				' parameter 630 is "1".
-				sSqlX = sSqlX & " UPDATE ESO_MONIT_SAU_TRAB SET "
-				sSqlX = sSqlX & " Exportado = $[S] "
-				sSqlX = sSqlX & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-				sSqlX = sSqlX & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-				sSqlX = sSqlX & " AND CodEmpresa = $[" & CR77LibLogin.ZENTATRA.CodEmpresa & "]"
-				sSqlX = sSqlX & " AND Evento = $[S-2220]"
-				sSqlX = sSqlX & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
-				If CR77Lib.oSQL.CR_Traduz(sSqlX, False) Then
-					CR77LibLogin.ZENTATRA.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , -1)
-				Else
-					iErros = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, MsgBoxStyle.Critical, "Método: MontaSet", 0)
-					Exit Sub
-				End If
-
-
 				' A fresh object per record keeps optional fields from the previous record out of
 				' this file.
 				oEvtMonit = New HGeraXML.ns_evtMonit.eSocial
@@ -157,10 +135,12 @@ Partial Friend Class f77ESOMonitSauTrab
 				sSqlX = sSqlX & " WHERE DataGeracao = @" & oRs.Fields("DataGeracao").Value
 				sSqlX = sSqlX & " AND HoraGeracao = $[" & oRs.Fields("HoraGeracao").Value & "]"
 				sSqlX = sSqlX & " AND CodEmpresa = $[" & oRs.Fields("CodEmpresa").Value & "]"
+				pFechaRs(rsExames)
 				If CR77Lib.oSQL.CR_Traduz(sSqlX, False) Then
 					rsExames = CR77LibLogin.ZENTATRA.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , 0)
 				Else
 					iErros = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, MsgBoxStyle.Critical, "Método: MontaSet", 0)
+					pFechaRs(oRs)
 					Exit Sub
 				End If
 
@@ -184,7 +164,7 @@ Partial Friend Class f77ESOMonitSauTrab
 						lExames(VB6ArrayMethods.UBound6(lExames, 1)).ordExame = If(IsDBNull(rsExames.Fields("ordemExame").Value), 0, rsExames.Fields("ordemExame").Value)
 						' indResultado 0 clears the Specified flag, so indResult is left out of
 						' the XML.
-						If rsExames.Fields("indResultado").Value = 0 Then
+						If IsDBNull(rsExames.Fields("indResultado").Value) OrElse rsExames.Fields("indResultado").Value = 0 Then
 							lExames(VB6ArrayMethods.UBound6(lExames, 1)).indResultSpecified = False
 						Else
 							lExames(VB6ArrayMethods.UBound6(lExames, 1)).indResultSpecified = True
@@ -219,6 +199,8 @@ Partial Friend Class f77ESOMonitSauTrab
 
 				If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
 					VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+					pFechaRs(oRs)
+					pFechaRs(rsExames)
 					Exit Sub
 				End If
 				If VB6Methods.Dir6(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then
@@ -253,6 +235,28 @@ Partial Friend Class f77ESOMonitSauTrab
 
 					sIntegracao = sIntegracao & " " & oRs.Fields("idEvento").Value & " - HASSINA " & iRetorno22202
 
+				Else
+					'************
+					' altera os dados no registro PRINCIPAL para caracterizar que xml ja foi criado
+					' e o mesmo ja foi exportado por alguem
+					sSqlX = ""
+					' The record is marked exported only after its XML is built and signed, so a
+					' record whose generation fails is selected again when parameter 630 is "1".
+					sSqlX = sSqlX & " UPDATE ESO_MONIT_SAU_TRAB SET "
+					sSqlX = sSqlX & " Exportado = $[S] "
+					sSqlX = sSqlX & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+					sSqlX = sSqlX & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+					sSqlX = sSqlX & " AND CodEmpresa = $[" & CR77LibLogin.ZENTATRA.CodEmpresa & "]"
+					sSqlX = sSqlX & " AND Evento = $[S-2220]"
+					sSqlX = sSqlX & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
+					If CR77Lib.oSQL.CR_Traduz(sSqlX, False) Then
+						CR77LibLogin.ZENTATRA.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , -1)
+					Else
+						iErros = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, MsgBoxStyle.Critical, "Método: MontaSet", 0)
+						pFechaRs(oRs)
+						pFechaRs(rsExames)
+						Exit Sub
+					End If
 				End If
 
 				oRs.MoveNext()
@@ -273,12 +277,19 @@ Partial Friend Class f77ESOMonitSauTrab
 		Else
 			VB6Methods.MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sIntegracao, MsgBoxStyle.Exclamation, Nothing)
 		End If
-		oRs = Nothing
-		rsExames = Nothing
+		pFechaRs(oRs)
+		pFechaRs(rsExames)
 		Exit Sub
 TrataErro:
 		' Erl puts the failing line number in the error title.
 		iErros = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, MsgBoxStyle.Critical, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+		pFechaRs(oRs)
+		pFechaRs(rsExames)
+	End Sub
+
+	Private Sub pFechaRs(ByRef rs As ADODB.Recordset)
+		If Not rs Is Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+		rs = Nothing
 	End Sub
 
 End Class
