@@ -90,22 +90,6 @@ Partial Friend Class f77ESOMonitSauTrab
 			iCont2 = 0
 			Do While Not rsMonitSau.EOF
 				
-				sSQL = ""
-				sSQL = sSQL & " UPDATE ESO_EXAME_TOX_TRAB SET "
-				sSQL = sSQL & " Exportado = $[S] "
-				sSQL = sSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-				sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-				sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-				sSQL = sSQL & " AND Evento = $[S-2221]"
-				sSQL = sSQL & (" AND idEvento = $[" & rsMonitSau("idEvento").Value & "]")
-				
-				If oSQL.CR_Traduz(sSQL, False) Then
-					HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-				Else
-					Ret = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: " & "MontaSet", 0)
-					Exit Sub
-				End If
-				
 				S2221 = New HGeraXML.ns_evtToxic.eSocial
 				
 				iCont2 = iCont2 + 1
@@ -175,6 +159,7 @@ Partial Friend Class f77ESOMonitSauTrab
 				' does not exist.
 				If gCaminhoGeraXMLeSocial = "" Then
                     VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                    BKPpFechaRs(rsMonitSau)
                     Exit Sub
 				Else
 					If VB6Methods.Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then
@@ -206,6 +191,23 @@ Partial Friend Class f77ESOMonitSauTrab
 				ElseIf iRetAss <> 0 Then 
 					lGerouXML = False
 					sLogRetorno = sLogRetorno & (" " & rsMonitSau("idEvento").Value & " - HASSINA " & iRetAss)
+				Else
+					sSQL = ""
+					sSQL = sSQL & " UPDATE ESO_EXAME_TOX_TRAB SET "
+					sSQL = sSQL & " Exportado = $[S] "
+					sSQL = sSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+					sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+					sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+					sSQL = sSQL & " AND Evento = $[S-2221]"
+					sSQL = sSQL & (" AND idEvento = $[" & rsMonitSau("idEvento").Value & "]")
+					
+					If oSQL.CR_Traduz(sSQL, False) Then
+						HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+					Else
+						Ret = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: " & "MontaSet", 0)
+						BKPpFechaRs(rsMonitSau)
+						Exit Sub
+					End If
 				End If
 				
 				rsMonitSau.MoveNext()
@@ -225,10 +227,18 @@ Partial Friend Class f77ESOMonitSauTrab
 			VB6Methods.MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sLogRetorno, MsgBoxStyle.Exclamation)
 		End If
 		
+		BKPpFechaRs(rsMonitSau)
 		rsMonitSau = Nothing
 		Exit Sub
 L0: 
+		BKPpFechaRs(rsMonitSau)
 		Ret = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+	End Sub
+	
+	Private Sub BKPpFechaRs(ByRef rs As ADODB.Recordset)
+		If Not rs Is Nothing Then
+			If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+		End If
 	End Sub
 	
 	''' <summary>
