@@ -33,6 +33,7 @@ Partial Friend Class f77ESOMonitSauTrab
         Dim sCodPtcTmp() As Integer
         Dim hArq As Short
         Dim bNumItmPres As Integer
+        Dim bPesLido() As Boolean
         Dim iNumRegS2220, iNumRegS2221 As Integer
         Dim lCodMedResp, lCodMedAt As Integer
         Dim bNomeMedResp As String = ""
@@ -45,8 +46,8 @@ Partial Friend Class f77ESOMonitSauTrab
         Dim iMesAno As Short, iAnoMes As Short
 
         ' Errors show a message titled after the current pass and then resume at the exit label,
-        ' so the button is enabled again and the progress window is closed. An error raised before
-        ' the first pass, while X is still 0, shows no message.
+        ' so the button is enabled again and the progress window is closed. An error raised outside
+        ' the two passes shows the message under a general title.
         On Error GoTo Erro_Atualizacao_S2220_S2221
 
         ' Without the maintenance privilege nothing is changed, not even the summary log.
@@ -205,6 +206,7 @@ Partial Friend Class f77ESOMonitSauTrab
         iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
         If iFilialResp = 0 Then
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Crítica")
+            MousePointer = VBRUN.MousePointerConstants.vbDefault
             Exit Sub
         End If
 
@@ -309,9 +311,10 @@ Partial Friend Class f77ESOMonitSauTrab
                 iPosLin = 0
             End If
 
-            ' Counts the rows handled in this pass across all branches. It is used below to stop
-            ' early when specific persons were selected.
+            ' Counts the selected persons found in this pass across all branches. It is used below
+            ' to stop early when specific persons were selected.
             bNumItmPres = 0
+            ReDim bPesLido(UBound6(sCodPtcTmp, 1))
 
             oFilial.CodEmpresa = HSIS.CodEmpresa
             oFilial.Habilitado = 9
@@ -423,7 +426,12 @@ Partial Friend Class f77ESOMonitSauTrab
 
                 Do While oRsSqlQry.EOF = False
 
-                    bNumItmPres = bNumItmPres + 1
+                    For iCont = 1 To UBound6(sCodPtcTmp, 1)
+                        If sCodPtcTmp(iCont) = oRsSqlQry.Fields("mteCodPessoa").Value And Not bPesLido(iCont) Then
+                            bPesLido(iCont) = True
+                            bNumItmPres = bNumItmPres + 1
+                        End If
+                    Next iCont
 
                     oCadPes.CR_iPessoaFisica = True
                     oCadPes.CR_EEMCodEmpresa = oFilial.CodEmpresa
@@ -616,6 +624,9 @@ Partial Friend Class f77ESOMonitSauTrab
                             ' These fields are reset so that a failed lookup does not carry values
                             ' over from the previous exam.
                             .ObsProc = ""
+                            .ObsProc1 = ""
+                            .ObsProc2 = ""
+                            .ObsProc3 = ""
                             .ordemExame = 0
                             .indResultado = 0
 
@@ -696,6 +707,9 @@ Partial Friend Class f77ESOMonitSauTrab
                                         oExMdPes.MontaSet(P_EmpExMed, "", 0, 0)
 
                                         .ObsProc = ""
+                                        .ObsProc1 = ""
+                                        .ObsProc2 = ""
+                                        .ObsProc3 = ""
                                         .ordemExame = 0
                                         .indResultado = 0
 
@@ -823,6 +837,7 @@ Proximo_Registro:
                 Loop
 
 Proximo_Fil_Empresa:
+                oRsSqlQry.Close()
                 iPosLin = iPosLin + 1
                 oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & oFilial.NroFilial
                 If X = 1 Then
@@ -832,7 +847,7 @@ Proximo_Fil_Empresa:
                 Else
                     oProgresso.CR_SetProgresso("Exame Toxicológico do Trabalhador (S-2221)...", iPosLin * dPercentual)
                 End If
-                ' When persons were selected and the rows handled equal their count, the remaining
+                ' When persons were selected and the persons found equal their count, the remaining
                 ' branches are skipped and the bar is set to 100. With no persons selected,
                 ' UBound6 is 0, so the bar is never forced to 100 early.
                 If bNumItmPres <> 0 And bNumItmPres = UBound6(sCodPtcTmp, 1) Then
@@ -889,6 +904,8 @@ Erro_Atualizacao_S2220_S2221:
             iErro = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Atestado de Saúde Ocupacional (S-2220)", 0)
         ElseIf X = 2 Then
             iErro = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exame Toxicológico do Trabalhador (S-2221)", 0)
+        Else
+            iErro = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Crítica", 0)
         End If
         Resume Exit_cmdAtualizacao_Click_Error
         Resume
