@@ -89,6 +89,8 @@ Partial Friend Class f77ESOMonitSauTrab
             lstLista.AddItem(rs.Fields("DataGeracao").Value & " - " & rs.Fields("HoraGeracao").Value & " - " & VBLibrary.VB6Methods.Format6(rs.Fields("NroFilial").Value, "000#", 0, 0), -1)
             lstLista.Selected(0) = True
         End If
+        rs.Close()
+        rs = Nothing
 
 
     End Sub
@@ -181,6 +183,10 @@ Partial Friend Class f77ESOMonitSauTrab
         End If
 
 Trata_Fim:
+        If Not rs Is Nothing Then
+            rs.Close()
+        End If
+        rs = Nothing
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
