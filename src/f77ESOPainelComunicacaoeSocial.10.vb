@@ -319,7 +319,7 @@ Trata_Erro:
         End If
 
         If Me.grdEventoProcessado.Rows > 50 Then
-            Me.grdEventoProcessado.Rows = 50
+            Me.grdEventoProcessado.Rows = Math.Max(50, iLin)
         End If
 
 FechaTabela:
