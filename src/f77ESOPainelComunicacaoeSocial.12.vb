@@ -186,8 +186,8 @@ Partial Class f77ESOPainelComunicacaoeSocial
 			Else
 				fESOPainelComunicacaoResumo = New f77ESOPainelComunicacaoResumo
 				VB6Methods.Load6(fESOPainelComunicacaoResumo)
-				f77ESOPainelComunicacaoResumo.CR_IdEvento = psIDEvento
-				f77ESOPainelComunicacaoResumo.Show()
+				fESOPainelComunicacaoResumo.CR_IdEvento = psIDEvento
+				fESOPainelComunicacaoResumo.Show()
 			End If
 
 
