@@ -14,7 +14,7 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
 
         Try
 
-            RSAux = Bdao.Execute("SELECT " & pCAmpo & " FROM ESO_PROT_CONT WHERE " & pWhere & " ORDER BY " & pCAmpo & " DESC")
+            RSAux = Bdao.Execute("SELECT " & pCAmpo & " FROM ESO_PROT_CONT" & If(pWhere = "", "", " WHERE " & pWhere) & " ORDER BY " & pCAmpo & " DESC")
 
             Do While Not RSAux.EOF
 
@@ -38,6 +38,7 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
 
         Finally
 
+            If RSAux IsNot Nothing AndAlso RSAux.State = ADODB.ObjectStateEnum.adStateOpen Then RSAux.Close()
             RSAux = Nothing
             Bdao = Nothing
 
