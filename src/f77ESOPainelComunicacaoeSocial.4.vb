@@ -362,6 +362,9 @@ Erro:
                     Loop
 				End If
 				
+				rsEvento.Close()
+				rsEvento = Nothing
+				
 			End If
 			
 		End If
@@ -505,10 +508,10 @@ Erro:
 
                     rs.MoveNext()
                 Loop
-
-                ' When no rows come back, pTxt is left unchanged in this branch.
-                pTxt = attr
             End If
+
+            ' When no rows come back, the count written is 0.
+            pTxt = attr
         End If
 
 Saida:  
