@@ -238,6 +238,7 @@ Ending:
         rs = Nothing
         Exit Sub
 ErrorHandler:
+        MsgBox(Err.Description, MsgBoxStyle.Critical)
         Resume Ending
         Resume
     End Sub
