@@ -25,8 +25,8 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
 
         Dim startRow As Integer
 
-        ' Any error jumps to TrataErro, which resumes at Finaliza. The method then ends without a
-        ' message, after restoring grid redraw and closing the recordset.
+        ' Any error jumps to TrataErro, which shows the error message and resumes at Finaliza. The
+        ' method then ends after restoring grid redraw and closing the recordset.
         On Error GoTo TrataErro
         ' With no events in the list, nothing is queried and the grid is left as it was.
         If Me.lstEventos.ListCount <> 0 Then
@@ -379,6 +379,7 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
 
             ' The first order option sorts oldest reception first; any other choice sorts newest
             ' first.
+            If tSQL = "" Then GoTo Finaliza
             If Me.optOrdem(0).Value = True Then
                 tSQL = tSQL & " ORDER BY 6 ASC, 7 ASC "
             Else
@@ -487,6 +488,7 @@ Finaliza:
         Exit Sub
 
 TrataErro:
+        VB.MsgBox("Erro ao carregar o histórico de eventos: " & VB.Err.Description, VB.MsgBoxStyle.Exclamation)
         Resume Finaliza
 
     End Sub
