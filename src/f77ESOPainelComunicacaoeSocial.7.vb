@@ -278,6 +278,7 @@ Partial Class f77ESOPainelComunicacaoeSocial
             ' ORDER BY uses column positions (3 = Evento, 1 = DataG, 2 = HoraG) and sits after the
             ' loop so it sorts the whole UNION rather than the last branch. Reordering the SELECT
             ' list changes the sort.
+            If sSQL = "" Then GoTo Final
             sSQL = sSQL & " ORDER BY 3 ASC, 1 ASC, 2 ASC "
 
             rs = ZENTATRA.BDConexao.Execute(sSQL, , 0)
@@ -298,7 +299,7 @@ Partial Class f77ESOPainelComunicacaoeSocial
                     grdNaoEnviado.TextMatrix(RowGrd, 2) = If(IsDBNull(rs.Fields("Evento").Value), "", rs.Fields("Evento").Value)
                     grdNaoEnviado.TextMatrix(RowGrd, 3) = If(IsDBNull(rs.Fields("idEvento").Value), "", rs.Fields("idEvento").Value)
                     vAux_TabNome = ""
-                    vAux_TabNome = vAux_TabNome & Trim(rs.Fields("Campo1").Value)
+                    vAux_TabNome = vAux_TabNome & If(IsDBNull(rs.Fields("Campo1").Value), "", Trim(rs.Fields("Campo1").Value))
                     ' The separator and Campo2 are added only when Campo2 is neither null nor
                     ' empty. For example, "123" and "Salário" give "123 - Salário", while "123"
                     ' and "" give "123".
