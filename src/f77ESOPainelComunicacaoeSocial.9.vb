@@ -154,6 +154,7 @@ Trata_Erro:
         If Not rs.EOF Then
             lblTotalEvento.Caption &= "  " & rs.Fields("TotalEventos").Value
         End If
+        rs.Close()
 
         wsql = ""
         wsql = wsql & " SELECT * "
@@ -213,7 +214,7 @@ Trata_Erro:
         End If
 
         If grdEventosLote.Rows > 50 Then
-            grdEventosLote.Rows = 50
+            grdEventosLote.Rows = wvl_cont + 1
         End If
 
 endsub:
@@ -255,6 +256,7 @@ Trata_Erro:
                 lblOcorrenciaEnvioLote.Caption &= "  " & rs.Fields("TotalEventos").Value
             End If
         End If
+        rs.Close()
 
         wsql = ""
         wsql = wsql & " SELECT * "
