@@ -78,6 +78,8 @@ Partial Class f77ESOS1000TabInfEmpregador
             'Joga na Tela...
             Call CmdBusca_Click()
         End If
+        rs.Close()
+        rs = Nothing
     End Sub
 
 
@@ -287,14 +289,14 @@ Partial Class f77ESOS1000TabInfEmpregador
         rs = cmd.Execute()
         If rs.EOF Then
             bHistAnterior = False
-            Exit Sub
+            GoTo FimRotina
         Else
 
             ' When the newest exported row has Operacao "E" or "A", there is no baseline, even if
             ' older rows exist.
             If rs.Fields("Operacao").Value = "E" Or rs.Fields("Operacao").Value = "A" Then
                 bHistAnterior = False
-                Exit Sub
+                GoTo FimRotina
             Else
                 bHistAnterior = True
 
