@@ -229,6 +229,7 @@ Erro:
                                     objRec = HSIS.BDConexao.Execute(.CR_SQLGerado, , 0)
                                 Else
                                     iResp = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                                    Me.MousePointer = 0
                                     Exit Function
                                 End If
                             End With
@@ -245,6 +246,7 @@ Erro:
                                     oEsoS1000SH.ChaveAlteracao = "0"
                                 End If
                             End If
+                            objRec.Close()
                             nCont += 1
                         End If
                     End If
@@ -257,6 +259,7 @@ Erro:
             ' nCont below.
             sSQL = ""
             sSQL = sSQL & " SELECT * FROM ESO_S1000_TAB_EMPR_SHOUSE"
+            sSQL = sSQL & " WHERE CodEmpresa = $[" & HSIS.CodEmpresa & "]"
             sSQL = sSQL & " ORDER BY DataGeracao DESC, HoraGeracao DESC  "
             With oSQL
                 If .CR_Traduz(sSQL, False) Then
@@ -282,6 +285,7 @@ Erro:
                 sSQL = sSQL & " WHERE "
                 sSQL = sSQL & " DataGeracao = @" & DtGera
                 sSQL = sSQL & " AND HoraGeracao =$[" & HrGera & "]"
+                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
                 With oSQL
                     If .CR_Traduz(sSQL, False) Then
                         objRec = HSIS.BDConexao.Execute(.CR_SQLGerado, , 0)
@@ -305,6 +309,7 @@ Erro:
                         End If
                     End If
                 End If
+                objRec.Close()
             End If
 Fim:
         End With
