@@ -94,11 +94,12 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                     ' reads only the leading number, giving 1, and a blank field gives 0.
                     .esferaOP = Val(txcampo(52).Text)
                     .poderOP = Val(txcampo(53).Text)
-                    ' A blank ceiling field leaves vrTetoRem unassigned, so the object keeps
-                    ' whatever value it already held. The loader shows zero as blank, so zero and
-                    ' blank save the same way.
+                    ' A blank ceiling field sets vrTetoRem to zero. The loader shows zero as
+                    ' blank, so zero and blank save the same way.
                     If txcampo(54).Text <> "" Then
                         .vrTetoRem = txcampo(54).Text
+                    Else
+                        .vrTetoRem = 0
                     End If
                     .dtIniValidade = txeCampo(0).FormattedText
                     .dtFimValidade = txeCampo(1).FormattedText
