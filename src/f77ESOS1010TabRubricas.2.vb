@@ -282,6 +282,7 @@ Partial Class f77ESOS1010TabRubricas
         ' when date and time are equal does the higher nroRecibo decide.
         sSql = sSql & " ORDER BY DataGeracao DESC, HoraGeracao DESC, nroRecibo DESC"
 
+        bHistAnterior = False
         Dim voRs As ADODB.Recordset
         ' Only the current row is read and the cursor is never moved, so at most one record is
         ' loaded however many rows match.
@@ -290,7 +291,7 @@ Partial Class f77ESOS1010TabRubricas
         ' No matching row: the flag is cleared and every field keeps its reset value.
         If voRs.EOF = True Then
             bHistAnterior = False
-            Exit Sub
+            GoTo TrataSaida
         End If
 
         ' Only the newest matching row is judged, because the cursor is never moved past it. If
@@ -298,7 +299,7 @@ Partial Class f77ESOS1010TabRubricas
         ' All fields then keep the blanks and zeros from the reset.
         If voRs.Fields("Operacao").Value = "E" Or voRs.Fields("Operacao").Value = "A" Then
             bHistAnterior = False
-            Exit Sub
+            GoTo TrataSaida
         Else
             ' The flag is set before any column is read. It therefore stays True if a later read
             ' fails and the error handler ends the routine early.
