@@ -302,6 +302,9 @@ Partial Friend Class f77ESOS1010TabRubricas
 
 ' Every exit, including errors, passes through here so the mouse pointer returns to default.
 FimRotina:
+        If Not hRs Is Nothing Then
+            If hRs.State = ADODB.ObjectStateEnum.adStateOpen Then hRs.Close()
+        End If
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 Erro:
