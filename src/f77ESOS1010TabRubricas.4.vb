@@ -106,7 +106,7 @@ Partial Friend Class f77ESOS1010TabRubricas
         ' message.
         If iFilialResp = 0 Then
             VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo NaoExisteEmpresa
         End If
 
 
