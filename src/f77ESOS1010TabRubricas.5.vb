@@ -12,8 +12,8 @@ Partial Friend Class f77ESOS1010TabRubricas
 
     ''' <summary>
     ''' Writes one signed S-1010 XML file per row of the selected generation batch and marks each
-    ''' row with Exportado = S. The mark is set before that row's file is built. Progress is shown
-    ''' per row, and failures are collected into a single message at the end.
+    ''' row with Exportado = S. The mark is set once that row's file is built and signed. Progress
+    ''' is shown per row, and failures are collected into a single message at the end.
     ''' </summary>
     Private Sub cmdExportacao_Click() Handles cmdExportacao.Click
         Dim oXML As New HGeraXML.ClsGeraXML
@@ -124,10 +124,15 @@ Partial Friend Class f77ESOS1010TabRubricas
                 If Not oSQL.CR_Traduz(sSQL, False) Then
                     iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, _
                         16, "Método: MontaSet", 0)
+                    oRs.Close()
+                    oRs = Nothing
+                    oProgresso.CR_SetProgresso( _
+                            "Gerando envio do Evento ao Ambiente do eSocial...", 100)
+                    oProgresso.CR_Termina()
                     Exit Sub
                 End If
 
-                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                sSQL = oSQL.CR_SQLGerado
                 ' New event and operation objects are created for every row, so nothing set for
                 ' the previous row is carried into this event. That covers a process list, an end
                 ' date or the chosen operation block.
@@ -334,9 +339,8 @@ Partial Friend Class f77ESOS1010TabRubricas
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoCP11").Value), "", oRs.Fields("nrProcessoCP11").Value)
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).extDecisao = If(IsDBNull(oRs.Fields("extDecisaoCP11").Value), 0, oRs.Fields("extDecisaoCP11").Value)
                             ' From slot 11 onward, codSusp is assigned whenever the process number
-                            ' is filled. A null value gives 0, and there is no separate
-                            ' empty-string test as in slots 0 to 10.
-                            aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspCP11").Value), 0, If(oRs.Fields("codSuspCP11").Value = 0, 0, oRs.Fields("codSuspCP11").Value))
+                            ' is filled. A null or empty value gives 0.
+                            aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspCP11").Value) OrElse oRs.Fields("codSuspCP11").Value = "", 0, If(oRs.Fields("codSuspCP11").Value = 0, 0, oRs.Fields("codSuspCP11").Value))
                         End If
                     End If
 
@@ -346,7 +350,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).tpProc = If(IsDBNull(oRs.Fields("tpProcessoCP12").Value), 0, If(oRs.Fields("tpProcessoCP12").Value = "A", 1, 2))
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoCP12").Value), "", oRs.Fields("nrProcessoCP12").Value)
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).extDecisao = If(IsDBNull(oRs.Fields("extDecisaoCP12").Value), 0, oRs.Fields("extDecisaoCP12").Value)
-                            aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspCP12").Value), 0, If(oRs.Fields("codSuspCP12").Value = 0, 0, oRs.Fields("codSuspCP12").Value))
+                            aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspCP12").Value) OrElse oRs.Fields("codSuspCP12").Value = "", 0, If(oRs.Fields("codSuspCP12").Value = 0, 0, oRs.Fields("codSuspCP12").Value))
                         End If
                     End If
 
@@ -356,7 +360,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).tpProc = If(IsDBNull(oRs.Fields("tpProcessoCP13").Value), 0, If(oRs.Fields("tpProcessoCP13").Value = "A", 1, 2))
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoCP13").Value), "", oRs.Fields("nrProcessoCP13").Value)
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).extDecisao = If(IsDBNull(oRs.Fields("extDecisaoCP13").Value), 0, oRs.Fields("extDecisaoCP13").Value)
-                            aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspCP13").Value), 0, If(oRs.Fields("codSuspCP13").Value = 0, 0, oRs.Fields("codSuspCP13").Value))
+                            aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspCP13").Value) OrElse oRs.Fields("codSuspCP13").Value = "", 0, If(oRs.Fields("codSuspCP13").Value = 0, 0, oRs.Fields("codSuspCP13").Value))
                         End If
                     End If
 
@@ -366,7 +370,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).tpProc = If(IsDBNull(oRs.Fields("tpProcessoCP14").Value), 0, If(oRs.Fields("tpProcessoCP14").Value = "A", 1, 2))
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoCP14").Value), "", oRs.Fields("nrProcessoCP14").Value)
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).extDecisao = If(IsDBNull(oRs.Fields("extDecisaoCP14").Value), 0, oRs.Fields("extDecisaoCP14").Value)
-                            aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspCP14").Value), 0, If(oRs.Fields("codSuspCP14").Value = 0, 0, oRs.Fields("codSuspCP14").Value))
+                            aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspCP14").Value) OrElse oRs.Fields("codSuspCP14").Value = "", 0, If(oRs.Fields("codSuspCP14").Value = 0, 0, oRs.Fields("codSuspCP14").Value))
                         End If
                     End If
 
@@ -376,7 +380,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).tpProc = If(IsDBNull(oRs.Fields("tpProcessoCP15").Value), 0, If(oRs.Fields("tpProcessoCP15").Value = "A", 1, 2))
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoCP15").Value), "", oRs.Fields("nrProcessoCP15").Value)
                             aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).extDecisao = If(IsDBNull(oRs.Fields("extDecisaoCP15").Value), 0, oRs.Fields("extDecisaoCP15").Value)
-                            aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspCP15").Value), 0, If(oRs.Fields("codSuspCP15").Value = 0, 0, oRs.Fields("codSuspCP15").Value))
+                            aIdeProcessoCP(UBound6(aIdeProcessoCP, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspCP15").Value) OrElse oRs.Fields("codSuspCP15").Value = "", 0, If(oRs.Fields("codSuspCP15").Value = 0, 0, oRs.Fields("codSuspCP15").Value))
                         End If
                     End If
 
@@ -390,7 +394,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     If oRs.Fields("nrProcessoIRRF0").Value <> "" Then
                         RedimPreserve6(aIdeProcessoIRRF, 0, UBound6(aIdeProcessoIRRF, 1) + 1)
                         aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoIRRF0").Value), "", oRs.Fields("nrProcessoIRRF0").Value)
-                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF0").Value), 0, If(oRs.Fields("codSuspIRRF0").Value = 0, 0, oRs.Fields("codSuspIRRF0").Value))
+                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF0").Value) OrElse oRs.Fields("codSuspIRRF0").Value = "", 0, If(oRs.Fields("codSuspIRRF0").Value = 0, 0, oRs.Fields("codSuspIRRF0").Value))
                     End If
                 End If
 
@@ -398,7 +402,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     If oRs.Fields("nrProcessoIRRF1").Value <> "" Then
                         RedimPreserve6(aIdeProcessoIRRF, 0, UBound6(aIdeProcessoIRRF, 1) + 1)
                         aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoIRRF1").Value), "", oRs.Fields("nrProcessoIRRF1").Value)
-                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF1").Value), 0, If(oRs.Fields("codSuspIRRF1").Value = 0, 0, oRs.Fields("codSuspIRRF1").Value))
+                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF1").Value) OrElse oRs.Fields("codSuspIRRF1").Value = "", 0, If(oRs.Fields("codSuspIRRF1").Value = 0, 0, oRs.Fields("codSuspIRRF1").Value))
                     End If
                 End If
 
@@ -406,7 +410,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     If oRs.Fields("nrProcessoIRRF2").Value <> "" Then
                         RedimPreserve6(aIdeProcessoIRRF, 0, UBound6(aIdeProcessoIRRF, 1) + 1)
                         aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoIRRF2").Value), "", oRs.Fields("nrProcessoIRRF2").Value)
-                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF2").Value), 0, If(oRs.Fields("codSuspIRRF2").Value = 0, 0, oRs.Fields("codSuspIRRF2").Value))
+                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF2").Value) OrElse oRs.Fields("codSuspIRRF2").Value = "", 0, If(oRs.Fields("codSuspIRRF2").Value = 0, 0, oRs.Fields("codSuspIRRF2").Value))
                     End If
                 End If
 
@@ -414,7 +418,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     If oRs.Fields("nrProcessoIRRF3").Value <> "" Then
                         RedimPreserve6(aIdeProcessoIRRF, 0, UBound6(aIdeProcessoIRRF, 1) + 1)
                         aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoIRRF3").Value), "", oRs.Fields("nrProcessoIRRF3").Value)
-                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF3").Value), 0, If(oRs.Fields("codSuspIRRF3").Value = 0, 0, oRs.Fields("codSuspIRRF3").Value))
+                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF3").Value) OrElse oRs.Fields("codSuspIRRF3").Value = "", 0, If(oRs.Fields("codSuspIRRF3").Value = 0, 0, oRs.Fields("codSuspIRRF3").Value))
                     End If
                 End If
 
@@ -422,7 +426,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     If oRs.Fields("nrProcessoIRRF4").Value <> "" Then
                         RedimPreserve6(aIdeProcessoIRRF, 0, UBound6(aIdeProcessoIRRF, 1) + 1)
                         aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoIRRF4").Value), "", oRs.Fields("nrProcessoIRRF4").Value)
-                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF4").Value), 0, If(oRs.Fields("codSuspIRRF4").Value = 0, 0, oRs.Fields("codSuspIRRF4").Value))
+                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF4").Value) OrElse oRs.Fields("codSuspIRRF4").Value = "", 0, If(oRs.Fields("codSuspIRRF4").Value = 0, 0, oRs.Fields("codSuspIRRF4").Value))
                     End If
                 End If
 
@@ -430,7 +434,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     If oRs.Fields("nrProcessoIRRF5").Value <> "" Then
                         RedimPreserve6(aIdeProcessoIRRF, 0, UBound6(aIdeProcessoIRRF, 1) + 1)
                         aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoIRRF5").Value), "", oRs.Fields("nrProcessoIRRF5").Value)
-                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF5").Value), 0, If(oRs.Fields("codSuspIRRF5").Value = 0, 0, oRs.Fields("codSuspIRRF5").Value))
+                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF5").Value) OrElse oRs.Fields("codSuspIRRF5").Value = "", 0, If(oRs.Fields("codSuspIRRF5").Value = 0, 0, oRs.Fields("codSuspIRRF5").Value))
                     End If
                 End If
 
@@ -438,7 +442,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     If oRs.Fields("nrProcessoIRRF6").Value <> "" Then
                         RedimPreserve6(aIdeProcessoIRRF, 0, UBound6(aIdeProcessoIRRF, 1) + 1)
                         aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoIRRF6").Value), "", oRs.Fields("nrProcessoIRRF6").Value)
-                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF6").Value), 0, If(oRs.Fields("codSuspIRRF6").Value = 0, 0, oRs.Fields("codSuspIRRF6").Value))
+                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF6").Value) OrElse oRs.Fields("codSuspIRRF6").Value = "", 0, If(oRs.Fields("codSuspIRRF6").Value = 0, 0, oRs.Fields("codSuspIRRF6").Value))
                     End If
                 End If
 
@@ -446,7 +450,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     If oRs.Fields("nrProcessoIRRF7").Value <> "" Then
                         RedimPreserve6(aIdeProcessoIRRF, 0, UBound6(aIdeProcessoIRRF, 1) + 1)
                         aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoIRRF7").Value), "", oRs.Fields("nrProcessoIRRF7").Value)
-                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF7").Value), 0, If(oRs.Fields("codSuspIRRF7").Value = 0, 0, oRs.Fields("codSuspIRRF7").Value))
+                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF7").Value) OrElse oRs.Fields("codSuspIRRF7").Value = "", 0, If(oRs.Fields("codSuspIRRF7").Value = 0, 0, oRs.Fields("codSuspIRRF7").Value))
                     End If
                 End If
 
@@ -454,7 +458,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     If oRs.Fields("nrProcessoIRRF8").Value <> "" Then
                         RedimPreserve6(aIdeProcessoIRRF, 0, UBound6(aIdeProcessoIRRF, 1) + 1)
                         aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoIRRF8").Value), "", oRs.Fields("nrProcessoIRRF8").Value)
-                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF8").Value), 0, If(oRs.Fields("codSuspIRRF8").Value = 0, 0, oRs.Fields("codSuspIRRF8").Value))
+                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF8").Value) OrElse oRs.Fields("codSuspIRRF8").Value = "", 0, If(oRs.Fields("codSuspIRRF8").Value = 0, 0, oRs.Fields("codSuspIRRF8").Value))
                     End If
                 End If
 
@@ -462,7 +466,7 @@ Partial Friend Class f77ESOS1010TabRubricas
                     If oRs.Fields("nrProcessoIRRF9").Value <> "" Then
                         RedimPreserve6(aIdeProcessoIRRF, 0, UBound6(aIdeProcessoIRRF, 1) + 1)
                         aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).nrProc = If(IsDBNull(oRs.Fields("nrProcessoIRRF9").Value), "", oRs.Fields("nrProcessoIRRF9").Value)
-                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF9").Value), 0, If(oRs.Fields("codSuspIRRF9").Value = 0, 0, oRs.Fields("codSuspIRRF9").Value))
+                        aIdeProcessoIRRF(UBound6(aIdeProcessoIRRF, 1)).codSusp = If(IsDBNull(oRs.Fields("codSuspIRRF9").Value) OrElse oRs.Fields("codSuspIRRF9").Value = "", 0, If(oRs.Fields("codSuspIRRF9").Value = 0, 0, oRs.Fields("codSuspIRRF9").Value))
                     End If
                 End If
 
@@ -708,9 +712,14 @@ Partial Friend Class f77ESOS1010TabRubricas
 
                 ' Company parameter 4 is the output directory, and it is read again for every row.
                 ' When it is empty, the export stops at this row; earlier rows stay marked and
-                ' their files stay written, and the current row has already been marked.
+                ' their files stay written.
                 If oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 4) = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                    oRs.Close()
+                    oRs = Nothing
+                    oProgresso.CR_SetProgresso( _
+                            "Gerando envio do Evento ao Ambiente do eSocial...", 100)
+                    oProgresso.CR_Termina()
                     Exit Sub
                 Else
                     ' MkDir creates a single directory level. If the parent is missing it raises
@@ -732,6 +741,9 @@ Partial Friend Class f77ESOS1010TabRubricas
                     iErroAss = oAss.AssinarArquivo(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 4) & "S1010_" & _
                         If(IsDBNull(oRs.Fields("idEvento").Value), "", oRs.Fields("idEvento").Value) & ".xml", _
                         vSerialCertificado, vCaminhoCertificado)
+                    If iErroAss = 0 Then
+                        HSIS.BDConexao.Execute(sSQL)
+                    End If
                 End If
 
                 ' The progress window titles are set on every row. The bar position is the step
@@ -786,6 +798,13 @@ TrataErro:
         iErro = oErr.CR_ExibeErros(Err.Number, Err.Description, _
                                    16, "Exportação XML ambiente eSocial " & _
                                    "Lin.: " & Erl, 0)
+        If Not oRs Is Nothing Then
+            If oRs.State <> ADODB.ObjectStateEnum.adStateClosed Then oRs.Close()
+            oRs = Nothing
+        End If
+        oProgresso.CR_SetProgresso( _
+                "Gerando envio do Evento ao Ambiente do eSocial...", 100)
+        oProgresso.CR_Termina()
         Exit Sub
         Resume
 
