@@ -209,6 +209,7 @@ Err_CRTBAR1_Clicado:
         Dim dtDataGeracao As Date = VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0)
         Dim sHoraGeracao As String = VB6Methods.Format6(TimeOfDay, "hh:mm:ss", 0, 0)
         Dim lsEsoS1010 As String = ""
+        Dim bErroSalva As Boolean = False
 
         ' This function has no handler of its own, so error 13 goes to the caller's handler, which
         ' shows it and restores the cursor.
@@ -255,6 +256,9 @@ Err_CRTBAR1_Clicado:
 
                         .idEvento = oModObj.CR_f77GetIdEvento(.tpInscricao, .nrInscricao, CStr(VB6SpecialMethods.ByVal6(Rst.Fields("Evento").Value)))
                         Call .Salva(1)
+                        If .Retorno <> 0 Then
+                            bErroSalva = True
+                        End If
                         Rst.MoveNext()
                     Loop
 
@@ -277,13 +281,18 @@ Err_CRTBAR1_Clicado:
                         lsEsoS1010 = lsEsoS1010 & " dtFimNovaValidadeAlt: " & .dtFimNovaValidadeAlt
                     End If
 
-                    Call oAudit.CR_Registra(lsEsoS1010)
+                    If bErroSalva = False Then
+                        Call oAudit.CR_Registra(lsEsoS1010)
+                    End If
                 End If
             End With
 
             Call sCarregaLista()
-            Call sLimpaCampos()
+            If bErroSalva = False Then
+                Call sLimpaCampos()
+            End If
         End If
+        Rst.Close()
 
 SaiSelEnv:
     End Function
