@@ -151,6 +151,7 @@ Partial Friend Class f77ESOS1010TabRubricas
 
             End If
         End With
+        RecordSet.Close()
 
     End Sub
 
