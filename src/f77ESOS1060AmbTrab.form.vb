@@ -135,7 +135,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
         iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
         If iFilialResp = 0 Then
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", 16, "Crítica")
-            Exit Sub
+            GoTo PULASAIDA
         End If
 
         With oFilial
@@ -213,6 +213,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
             MsgBox6("Não há mapa de riscos a ser processado para esta competência!", 16, "Crítica")
         Else
             ' The query is run again because the counting pass left the recordset at EOF.
+            oRs.Close()
             oRs = HSIS.BDConexao.Execute(lsSql)
             Do While Not oRs.EOF
                 'carrega o gestor
@@ -443,16 +444,17 @@ Partial Friend Class f77ESOS1060AmbTrabalho
                     End With
 
                     'INCREMENTA PROGRESSO
-                    iConta = iConta + 1
                     oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & oEsoSLCRisco.NroFilial
-                    Call oProgresso.CR_SetProgresso("Atualização Estabelecimentos (S-1060)...", iConta * lfPercent)
+                    Call oProgresso.CR_SetProgresso("Atualização Estabelecimentos (S-1060)...", (iConta + 1) * lfPercent)
                     DoEvents6()
 
                     oEsoSLCRisco.LeProximo()
                 Loop
+                iConta = iConta + 1
 
                 oRs.MoveNext()
             Loop
+            oRs.Close()
             ' The counters and this flag change even when BuscaChave found an existing record and
             ' nothing was saved.
             If lbNaoGerado = True Then
