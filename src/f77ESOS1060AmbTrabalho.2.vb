@@ -44,10 +44,10 @@ Partial Friend Class f77ESOS1060AmbTrabalho
         rs = HSIS.BDConexao.Execute(SQL)
         If rs.EOF Then
             bHistAnterior = False
-            Exit Sub
+            GoTo ProximoRegistro
         ElseIf rs.Fields("Operacao").Value = "E" Or rs.Fields("Operacao").Value = "A" Then
             bHistAnterior = False
-            Exit Sub
+            GoTo ProximoRegistro
         Else
             bHistAnterior = True
             ' Re-reads the rows of that same generation batch, matched by DataGeracao and
@@ -66,6 +66,8 @@ Partial Friend Class f77ESOS1060AmbTrabalho
                 SQL = SQL & " AND nroRecibo <> '' "
             End If
             SQL = SQL & " ORDER BY DataGeracao DESC, HoraGeracao DESC, nroRecibo DESC"
+            rs.Close()
+            rs = Nothing
             rs = HSIS.BDConexao.Execute(SQL)
             If IsDBNull(rs.Fields("dtIniValidade").Value) Then
                 HdtIniValidade = ""
@@ -248,6 +250,10 @@ TrataErro:
         End If
 ProximoRegistro:
         ' Invalid input and errors also arrive here, so the mouse pointer is always restored.
+        If Not rs Is Nothing Then
+            rs.Close()
+        End If
+        rs = Nothing
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 TrataErro:
