@@ -31,6 +31,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
 
         Dim sParExpTrab As String = ""
         Dim bOk As Boolean
+        Dim bProgresso As Boolean
         Dim sListaErro As String = ""
 
         Dim sIDEEVENTO As String = ""
@@ -102,29 +103,6 @@ Partial Friend Class f77ESOS1060AmbTrabalho
             '-- Carrega Todo o Recordset de Objetos
                 vi = 0
                 Do While Not rs.EOF
-
-                    '--- SETA O VALOR "S" PARA O CAMPO EXPORTADO
-                    sSQL = ""
-                    ' The row is marked exported before its XML is built or signed, so a row whose
-                    ' generation or signing fails stays marked. When branch parameter 630 is "1",
-                    ' a later run of the same batch skips it.
-                    sSQL = sSQL & " UPDATE ESO_S1060_TAB_AMB_TRABALHO SET "
-                    sSQL = sSQL & " Exportado = $[S] "
-                    sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid$(lstLista.Text, 14, 8) & "]"
-                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                    ' The UPDATE key repeats the batch date, time and company and adds idEvento,
-                    ' so only the current row is marked.
-                    sSQL = sSQL & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
-
-                    ' A translation failure here stops the export with earlier rows already marked
-                    ' and their files already written.
-                    If Not oSQL.CR_Traduz(sSQL, False) Then
-                        vi = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                        Exit Sub
-                    End If
-
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
 
                     ' New event and block objects are created for every record, so values from the
                     ' previous row cannot carry over into this one.
@@ -313,6 +291,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
                 '---------------------------------------------------------------------------------------------------------,-
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+                    EncerraExportacao(rs, bProgresso)
                     Exit Sub
                 End If
 
@@ -338,6 +317,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
                 oProgresso.CR_iTituloProcesso = "Processando... "
                 oProgresso.CR_iTituloJanela = "Gerando Dados para Emissão do XML"
                 oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", vi * cT)
+                bProgresso = True
                 '--'---------------------------------------------------------------------------------------------------------,-
 
                 If vlRetGera <> 0 Then
@@ -346,6 +326,30 @@ Partial Friend Class f77ESOS1060AmbTrabalho
                 ElseIf vlRetAssinatura <> 0 Then
                     bOk = False
                     sListaErro = sListaErro & " " & rs.Fields("idEvento").Value & " - HASSINA " & vlRetAssinatura
+                Else
+                    '--- SETA O VALOR "S" PARA O CAMPO EXPORTADO
+                    sSQL = ""
+                    ' The row is marked exported only after its XML is built and signed, so a row
+                    ' whose generation or signing fails stays unmarked and a later run of the same
+                    ' batch exports it again.
+                    sSQL = sSQL & " UPDATE ESO_S1060_TAB_AMB_TRABALHO SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid$(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    ' The UPDATE key repeats the batch date, time and company and adds idEvento,
+                    ' so only the current row is marked.
+                    sSQL = sSQL & " AND idEvento = $[" & rs.Fields("idEvento").Value & "]"
+
+                    ' A translation failure here stops the export with earlier rows already marked
+                    ' and their files already written.
+                    If Not oSQL.CR_Traduz(sSQL, False) Then
+                        vi = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        EncerraExportacao(rs, bProgresso)
+                        Exit Sub
+                    End If
+
+                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
                 End If
 
                 rs.MoveNext()
@@ -371,8 +375,8 @@ Partial Friend Class f77ESOS1060AmbTrabalho
             MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sListaErro, MsgBoxStyle.Exclamation, Nothing)
         End If
 
-        ' The recordset is closed only on the normal path. Every Exit Sub above and the error
-        ' handler return without closing it.
+        ' The recordset is closed here on the normal path. The exits inside the loop and the
+        ' error handler close it through EncerraExportacao.
         rs.Close()
         rs = Nothing
         Exit Sub
@@ -380,8 +384,17 @@ Trata_Erro:
         ' Any run-time error shows one message and ends the export. Rows already marked stay
         ' marked.
         vi = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        EncerraExportacao(rs, bProgresso)
 
         Exit Sub
 
+    End Sub
+
+    Private Sub EncerraExportacao(ByRef rs As ADODB.Recordset, ByVal bProgresso As Boolean)
+        If Not rs Is Nothing Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            rs = Nothing
+        End If
+        If bProgresso Then oProgresso.CR_Termina()
     End Sub
 End Class
