@@ -83,16 +83,15 @@ Partial Friend Class f77ESOS1060AmbTrabalho
                                     ' typed on screen is used only by the update branch.
                                     .nroRecibo = ""
                                     ' The insert runs only when no record exists with this key. If
-                                    ' one exists, nothing is saved, but the audit line below is
-                                    ' still written.
+                                    ' one exists, nothing is saved and nothing is audited.
                                     If .BuscaChave = False Then
                                         ' The event id is derived from the company type, the
                                         ' registration number already held by the object and the
                                         ' event code.
                                         .idEvento = oModObj.CR_f77GetIdEvento(Val(sTipoEmpresa), .nrInscricao, VBLibrary.VB6SpecialMethods.ByVal6(.Evento))
                                         .Salva(1)  'Inclusao
+                                        oAudit.CR_Registra("S1060 Ambientes de Trabalho/Evento Inclusão/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Ambiente " & .CodAmbiente)
                                     End If
-                                    oAudit.CR_Registra("S1060 Ambientes de Trabalho/Evento Exclusão/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Ambiente " & .CodAmbiente)
                                     ' This reloads the grid, then simulates the cancel button so
                                     ' the toolbar and fields return to their idle state.
                                     CmdBusca_Click()
