@@ -317,6 +317,8 @@ Partial Friend Class f77ESOS1060AmbTrabalho
         End If
 
 
+        oRs1.Close()
+
     End Function
 
     Private Sub Me_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
