@@ -138,5 +138,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
 
         End If
 
+        prs.Close()
+
     End Sub
 End Class
