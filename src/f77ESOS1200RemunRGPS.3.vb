@@ -92,6 +92,10 @@ Partial Friend Class f77ESOS1200RemunRGPS
 I_Continua:
         ' This point is reached on success, on an empty result and after an error, so the pointer
         ' is always restored.
+        If rs Is Nothing = False Then
+            rs.Close()
+        End If
+        rs = Nothing
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
