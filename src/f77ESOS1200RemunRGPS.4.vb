@@ -46,10 +46,12 @@ Partial Friend Class f77ESOS1200RemunRGPS
 
         Dim bFlagDeuCerto As Boolean
         Dim bFlagAgNocivo As Boolean
+        Dim bFlagAgNocivoAnt As Boolean
 
         On Error GoTo Trata_Erro
 
         Dim sSQL As String = ""
+        Dim sSQLExportado As String = ""
         Dim oAssinaXML As New HAssinaXML.ClsAssinaXML
         Dim oGeraXML As New HGeraXML.ClsGeraXML
         Dim eSocial As HGeraXML.ns_evtRemun.eSocial
@@ -146,7 +148,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
                 ' S-1200 row of the run would be marked at once.
                 sSQL = sSQL & " AND idEvento = $[" & oRs("idEvento").Value & "]"
                 If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
+                    sSQLExportado = oSQL.CR_SQLGerado
                 Else
                     iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
                     Exit Sub
@@ -401,9 +403,9 @@ Partial Friend Class f77ESOS1200RemunRGPS
 
                                 '-> Entrar nas tags de remuneração do item para trazer
                                 sSQL = ""
-                                ' This item query filters by establishment/lotação but not by
-                                ' qtdDiasAv. Every ideEstabLot entry built from the same
-                                ' lotação therefore receives the same full set of items.
+                                ' This item query filters by establishment/lotação and by
+                                ' qtdDiasAv, so each ideEstabLot entry receives only its own
+                                ' items.
                                 sSQL = sSQL & " SELECT * FROM ESO_S1200_REMUN_REC_ITENS "
                                 sSQL = sSQL & " WHERE DataGeracao = @" & oRsDmDev("DataGeracao").Value
                                 sSQL = sSQL & " AND HoraGeracao = $[" & oRsDmDev("HoraGeracao").Value & "]"
@@ -415,6 +417,11 @@ Partial Friend Class f77ESOS1200RemunRGPS
                                 sSQL = sSQL & " AND ideEstabLotTpInsc = %" & oRsRemunPerApur("ideEstabLotTpInsc").Value
                                 sSQL = sSQL & " AND ideEstabLotNrInsc = $[" & oRsRemunPerApur("ideEstabLotNrInsc").Value & "]"
                                 sSQL = sSQL & " AND ideEstabLotCodLotacao = $[" & oRsRemunPerApur("ideEstabLotCodLotacao").Value & "]"
+                                If IsDBNull(oRsRemunPerApur("qtdDiasAv").Value) Then
+                                    sSQL = sSQL & " AND qtdDiasAv Is Null"
+                                Else
+                                    sSQL = sSQL & " AND qtdDiasAv = %" & oRsRemunPerApur("qtdDiasAv").Value
+                                End If
                                 sSQL = sSQL & " ORDER BY Competencia, cpfTrab, CodPessoa, ideRecPgto, IdeChaveLocal, CodRubr "
 
                                 If oSQL.CR_Traduz(sSQL, False) Then
@@ -440,6 +447,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
                                         If oRsItemRemun("grauExp").Value <> 0 Then
                                             If Not IsDBNull(oRsDmDev("codCateg").Value) Then
                                                 If Not VB.Left(oRsDmDev("codCateg").Value, 1) = "4" Then
+                                                    oInfoAgNocivo = New HGeraXML.ns_evtRemun.EvtRemunDmDevIdeEstabLotRemunPerApurInfoAgNocivo
                                                     oInfoAgNocivo.grauExp = If(IsDBNull(oRsItemRemun("grauExp").Value), 0, oRsItemRemun("grauExp").Value)
                                                     bFlagAgNocivo = True
                                                 Else
@@ -758,7 +766,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 
                                 ' dtAcConv is sent only when it is a valid date and tpAcConv
                                 ' is not "F".
-                                If IsDate6(oRsComp("dtAcConv").Value) And oRsComp("tpAcConv").Value <> "F" Then
+                                If IsDate6(oRsComp("dtAcConv").Value) AndAlso (IsDBNull(oRsComp("tpAcConv").Value) OrElse oRsComp("tpAcConv").Value <> "F") Then
                                     oADC(UBound6(oADC, 1)).dtAcConvSpecified = True
                                     oADC(UBound6(oADC, 1)).dtAcConv = CDate(If(IsDBNull(oRsComp("dtAcConv").Value), Empty6, ESO_Valida_Data(oRsComp("dtAcConv").Value)))
                                 Else
@@ -768,7 +776,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
                                 oADC(UBound6(oADC, 1)).tpAcConv = If(IsDBNull(oRsComp("tpAcConv").Value), "", oRsComp("tpAcConv").Value)
                                 ' compAcConv is left empty for tpAcConv "E" and "F", and also
                                 ' when it is null.
-                                If Not IsDBNull(oRsComp("compAcConv").Value) AndAlso oRsComp("tpAcConv").Value <> "E" AndAlso oRsComp("tpAcConv").Value <> "F" Then
+                                If Not IsDBNull(oRsComp("compAcConv").Value) AndAlso (IsDBNull(oRsComp("tpAcConv").Value) OrElse (oRsComp("tpAcConv").Value <> "E" AndAlso oRsComp("tpAcConv").Value <> "F")) Then
                                     oADC(UBound6(oADC, 1)).compAcConv = If(IsDBNull(oRsComp("compAcConv").Value), "", oRsComp("compAcConv").Value)
                                 Else
                                     oADC(UBound6(oADC, 1)).compAcConv = Empty6
@@ -916,6 +924,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
                                                         End If
                                                     End If
 
+                                                    bFlagAgNocivoAnt = False
                                                     Do While Not oRsItemRemun.EOF
                                                         RedimPreserve6(oItensRemun, 0, UBound6(oItensRemun, 1) + 1)
 
@@ -964,6 +973,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
                                                             If Not IsDBNull(oRsComp("codCateg").Value) Then
                                                                 If Not VB.Left(oRsComp("codCateg").Value, 1) = "4" Then
                                                                     oRemunPerAnt(UBound6(oRemunPerAnt, 1)).infoAgNocivo.grauExp = If(IsDBNull(oRsItemRemun("grauExp").Value), 0, oRsItemRemun("grauExp").Value)
+                                                                    bFlagAgNocivoAnt = True
                                                                 Else
                                                                     oRemunPerAnt(UBound6(oRemunPerAnt, 1)).infoAgNocivo = Nothing
                                                                 End If
@@ -971,11 +981,14 @@ Partial Friend Class f77ESOS1200RemunRGPS
                                                                 oRemunPerAnt(UBound6(oRemunPerAnt, 1)).infoAgNocivo = Nothing
                                                             End If
                                                         Else
-                                                            oRemunPerAnt(UBound6(oRemunPerAnt, 1)).infoAgNocivo = Nothing
+                                                            bFlagAgNocivoAnt = False
                                                         End If
 
                                                         oRsItemRemun.MoveNext()
                                                     Loop
+                                                    If Not bFlagAgNocivoAnt Then
+                                                        oRemunPerAnt(UBound6(oRemunPerAnt, 1)).infoAgNocivo = Nothing
+                                                    End If
                                                     oRemunPerAnt(UBound6(oRemunPerAnt, 1)).itensRemun = CloneArray6(oItensRemun, False)
                                                 End If
 
@@ -1010,9 +1023,9 @@ Partial Friend Class f77ESOS1200RemunRGPS
 
                 eSocial.evtRemun.dmDev = oDmDev
 
-                ' This check runs inside the loop, after the current row's Exportado update.
-                ' When parameter 4 is blank, that row is already marked when the method exits,
-                ' and earlier rows have already been written.
+                ' This check runs inside the loop. When parameter 4 is blank, the current row
+                ' is left unmarked when the method exits, and earlier rows have already been
+                ' written.
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
                     Exit Sub
@@ -1057,6 +1070,8 @@ Partial Friend Class f77ESOS1200RemunRGPS
                     '-> Mostrando erros do componente de Assinatura Eletrônica
                     bFlagDeuCerto = False
                     sMsg = sMsg & " " & oRs("idEvento").Value & " - HASSINA " & iRetAssina
+                Else
+                    HSIS.BDConexao.Execute(sSQLExportado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
                 End If
 
                 oRs.MoveNext()
