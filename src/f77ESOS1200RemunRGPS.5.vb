@@ -13,13 +13,14 @@ Partial Friend Class f77ESOS1200RemunRGPS
         Dim lD As DateTime
         Dim lH As String = ""
         Dim lTotSel As Short = 0
-        Dim lIni As Double = VB6Methods.Timer6()
+        Dim lIni As System.Diagnostics.Stopwatch = System.Diagnostics.Stopwatch.StartNew()
         Dim lGerou As Boolean = False
 
-        ' Spins until more than one second has passed since entry, so the date and time below are
+        ' Waits until more than one second has passed since entry, so the date and time below are
         ' taken at least a second after the click.
         Do
-        Loop Until VB6Methods.Timer6() > lIni + 1
+            System.Threading.Thread.Sleep(10)
+        Loop Until lIni.ElapsedMilliseconds > 1000
         ' Date and time are read once, so every exclusion created by this click shares the same
         ' DataGeracao and HoraGeracao.
         lD = VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0)
