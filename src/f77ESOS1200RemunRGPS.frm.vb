@@ -10,7 +10,7 @@ Partial Class f77ESOS1200RemunRGPS
         Dim lsTVin As String = ""
         Dim lsTpApura As String = ""
         GridHeader.Redraw = False
-        If Me.lstLista.Text = "" Then Exit Sub
+        If Me.lstLista.Text = "" Then GoTo L0
         sMontaGrid()
         X = 0
         SSTab1.Tab = 0
@@ -68,10 +68,11 @@ Partial Class f77ESOS1200RemunRGPS
                     .LeProximo()
                 End While
 
-                ' With fewer than 30 records the row count becomes the grid height divided by 230.
+                ' With fewer than 30 records the row count becomes the grid height divided by 230,
+                ' when that still leaves a row for every record.
                 ' For example, a height of 4600 gives 20 rows, the rows after the records being
                 ' blank.
-                If X < 30 Then GridHeader.Rows = GridHeader.Height / 230
+                If X < 30 And CInt(GridHeader.Height / 230) > X Then GridHeader.Rows = GridHeader.Height / 230
 
                 ' Export is possible only when the search returned at least one record.
                 If X > 0 Then
