@@ -114,6 +114,7 @@ L1:
 		rs = ZENTATRA.BDConexao.Execute(sSQL)
 		
 		If rs.EOF = True Then
+			rs.Close()
 			Exit Sub
 		End If
 		
@@ -133,11 +134,15 @@ L1:
 			rs.MoveNext()
 		Loop 
 		
+		rs.Close()
 		Exit Sub
 		
 L0: 
 		' On failure the array keeps whatever rows were loaded before the error.
 		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Carrega Rubricas Depara", 0)
+		If Not rs Is Nothing Then
+			If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+		End If
 	End Sub
 	
 	''' <summary>
@@ -197,6 +202,7 @@ L0:
 			cmdRemPerAnt.Enabled = False
 		End If
 		
+		rs.Close()
 	End Sub
 	
 	''' <summary>
