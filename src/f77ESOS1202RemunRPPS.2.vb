@@ -68,6 +68,8 @@ Partial Friend Class f77ESOS1202RemunRPPS
 			cmdRemPerApur.Enabled = False
 			cmdRemPerAnt.Enabled = False
 		End If
+		oAux.Close()
+		oAux = Nothing
 	End Sub
 
     ''' <summary>
