@@ -334,6 +334,12 @@ Err_Busca:
         End If
         '
 L_Final:
+        If Not tRst Is Nothing Then
+            tRst.Close()
+        End If
+        '
+        tRst = Nothing
+        '
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         '
         Exit Sub
