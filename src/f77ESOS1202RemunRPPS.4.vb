@@ -19,7 +19,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
     ''' <summary>
     ''' Builds one signed evtRmnRPPS XML file for each worker row of the generation chosen in
     ''' lstLista. Each file holds the current-period pay items with health-plan costs and the
-    ''' back-pay periods. Each row is marked as exported as it is processed.
+    ''' back-pay periods. Each row is marked as exported once its file is generated and signed.
     ''' </summary>
     Private Sub pGeraXML1202()
 
@@ -64,8 +64,8 @@ Partial Friend Class f77ESOS1202RemunRPPS
         Dim vaInfoPerApur() As EvtRmnRPPSDmDevIdeEstab
         Dim vaRemunPerApur() As EvtRmnRPPSDmDevIdeEstabRemunPerApur
         Dim vaItensRemun() As ns_evtRmnRPPS.TItemRemunRPPS
-        Dim vaInfoSaudeColet() As Object
-        Dim vaDetPlano() As Object
+        Dim vaInfoSaudeColet() As ns_evtRmnRPPS.TSaudeColDetOper
+        Dim vaDetPlano() As ns_evtRmnRPPS.TSaudeColDetOperDetPlano
 
         'Dmdev - Versao 2.4
         Dim vaInfoPerAnt() As EvtRmnRPPSDmDevIdeADC
@@ -161,28 +161,6 @@ Partial Friend Class f77ESOS1202RemunRPPS
             iContArqXML = 0
 
             Do Until vRstRemunRPPS.EOF
-
-                ' The row is marked as exported before its XML is built, and nothing below clears
-                ' the mark. When parameter 630 is "1", the selection above skips marked rows, so a
-                ' row marked here is left out of any later run, whatever happens while its file is
-                ' built or signed.
-                vSQLCommand = ""
-                vSQLCommand = vSQLCommand & " UPDATE ESO_S1202_RMRPPS SET "
-                vSQLCommand = vSQLCommand & " Exportado = $[S] "
-                vSQLCommand = vSQLCommand & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-                vSQLCommand = vSQLCommand & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                vSQLCommand = vSQLCommand & " AND CodEmpresa = $[" & CR77LibLogin.ZENTATRA.CodEmpresa & "]"
-                vSQLCommand = vSQLCommand & " AND Evento = $[S-1202]"
-                vSQLCommand = vSQLCommand & " AND idEvento = $[" & vRstRemunRPPS.Fields("idEvento").Value & "]"
-
-
-
-                If CR77Lib.oSQL.CR_Traduz(vSQLCommand, False) Then
-                    CR77LibLogin.ZENTATRA.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , -1)
-                Else
-                    iRet = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
 
                 'Limpando o objeto
                 oXML = New ns_evtRmnRPPS.eSocial
@@ -302,10 +280,9 @@ Partial Friend Class f77ESOS1202RemunRPPS
                 End If
 
 
-                ' vaDmDev and vaRemunPerApur are reset once per worker row, not per receipt.
-                ' vaRemunPerApur gains one entry for every receipt row read below.
+                ' vaDmDev is reset once per worker row and vaRemunPerApur once per receipt, so
+                ' each dmDev entry carries only its own receipt's remunPerApur entry.
                 VB6ArrayMethods.Redim6(vaDmDev, 0, -1)
-                VB6ArrayMethods.Redim6(vaRemunPerApur, 0, -1)
 
                 If Not vRstRemunReceber.EOF Then
 
@@ -313,6 +290,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                         'Inicio - Repetição de DmDev
                         VB6ArrayMethods.RedimPreserve6(vaDmDev, 0, VB6ArrayMethods.UBound6(vaDmDev, 1) + 1)
+                        VB6ArrayMethods.Redim6(vaRemunPerApur, 0, -1)
 
                         ' Each receipt row of ESO_S1202_RMRPPS_REC becomes one dmDev entry,
                         ' identified by its ideRecPgto. The ORDER BY above keeps the entries in
@@ -503,6 +481,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                                         vSQLCommand = vSQLCommand & " AND ideEstabLotTpInsc = %" & vRstRemunReceberItens.Fields("ideEstabLotTpInsc").Value
                                         vSQLCommand = vSQLCommand & " AND ideEstabLotNrInsc = $[" & vRstRemunReceberItens.Fields("ideEstabLotNrInsc").Value & "]"
                                         vSQLCommand = vSQLCommand & " AND cnpjOper = $[" & vRstRemunReceberPlSauOp.Fields("cnpjOper").Value & "]"
+                                        vSQLCommand = vSQLCommand & " AND ideRecPgto = $[" & vRstRemunReceberPlSauOp.Fields("ideRecPgto").Value & "]"
                                         vSQLCommand = vSQLCommand & " ORDER BY Competencia, cpfTrab, CodPessoa, ideRecPgto "
 
                                         If CR77Lib.oSQL.CR_Traduz(vSQLCommand, False) Then
@@ -538,8 +517,8 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                                         vRstRemunReceberPlSauOp.MoveNext()
                                     Loop
-                                    ' vaInfoSaudeColet is declared As Object, so the copy has to
-                                    ' be cast to the operator array type the XML class expects.
+                                    ' The copy is cast to the operator array type the XML class
+                                    ' expects.
                                     vaRemunPerApur(VB6ArrayMethods.UBound6(vaRemunPerApur, 1)).infoSaudeColet = CType(VB6Support.CloneArray6(vaInfoSaudeColet, False), ns_evtRmnRPPS.TSaudeColDetOper())
                                 End If
 
@@ -551,9 +530,9 @@ Partial Friend Class f77ESOS1202RemunRPPS
                             vaInfoPerApur(VB6ArrayMethods.UBound6(vaInfoPerApur, 1)).remunPerApur = VB6Support.CloneArray6(vaRemunPerApur, False)
                         End If
 
+                        vaDmDev(VB6ArrayMethods.UBound6(vaDmDev, 1)).infoPerApur = VB6Support.CloneArray6(vaInfoPerApur, False)
                         vRstRemunReceber.MoveNext()
                     Loop
-                    vaDmDev(VB6ArrayMethods.UBound6(vaDmDev, 1)).infoPerApur = VB6Support.CloneArray6(vaInfoPerApur, False)
 
                 End If
 
@@ -593,6 +572,11 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                 If Not vRstRemunReceberPA.EOF Then
 
+                    If VB6ArrayMethods.UBound6(vaDmDev, 1) < 0 Then
+                        VB6ArrayMethods.RedimPreserve6(vaDmDev, 0, 0)
+                        vaDmDev(0).ideDmDev = If(IsDBNull(vRstRemunReceberPA.Fields("ideRecPgto").Value), "", vRstRemunReceberPA.Fields("ideRecPgto").Value)
+                    End If
+
                     Do Until vRstRemunReceberPA.EOF
 
                         'Inicio - Repetição de DmDev
@@ -603,17 +587,6 @@ Partial Friend Class f77ESOS1202RemunRPPS
                         vaInfoPerAnt(VB6ArrayMethods.UBound6(vaInfoPerAnt, 1)).dtLei = If(IsDBNull(vRstRemunReceberPA.Fields("dtLei").Value), VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(vRstRemunReceberPA.Fields("dtLei").Value))
                         vaInfoPerAnt(VB6ArrayMethods.UBound6(vaInfoPerAnt, 1)).nrLei = If(IsDBNull(vRstRemunReceberPA.Fields("NrLei").Value), "", vRstRemunReceberPA.Fields("NrLei").Value)
                         vaInfoPerAnt(VB6ArrayMethods.UBound6(vaInfoPerAnt, 1)).dtEf = If(IsDBNull(vRstRemunReceberPA.Fields("dtEfLei").Value), VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(vRstRemunReceberPA.Fields("dtEfLei").Value))
-
-
-                        If Not IsDBNull(vRstRemunReceberPA.Fields("codCateg").Value) AndAlso Strings.Left(vRstRemunReceberPA.Fields("codCateg").Value, 1) <> "4" Then 'Diferente de Servidor Estadistico conforme regra do eSocial
-                            VB6ArrayMethods.RedimPreserve6(vaRemunPerAnt, 0, VB6ArrayMethods.UBound6(vaRemunPerAnt, 1) + 1)
-                            vaRemunPerAnt(VB6ArrayMethods.UBound6(vaRemunPerAnt, 1)).matricula = If(IsDBNull(vRstRemunReceberPA.Fields("matricula").Value), VB6VariantMethods.Empty6, If(vRstRemunReceberPA.Fields("matricula").Value = "", VB6VariantMethods.Empty6, vRstRemunReceberPA.Fields("matricula").Value))
-                            vaRemunPerAnt(VB6ArrayMethods.UBound6(vaRemunPerAnt, 1)).codCateg = If(IsDBNull(vRstRemunReceberPA.Fields("codCateg").Value), 0, vRstRemunReceberPA.Fields("codCateg").Value)
-                        Else
-                            VB6ArrayMethods.RedimPreserve6(vaRemunPerAnt, 0, VB6ArrayMethods.UBound6(vaRemunPerAnt, 1) + 1)
-                            vaRemunPerAnt(VB6ArrayMethods.UBound6(vaRemunPerAnt, 1)).matricula = VB6VariantMethods.Empty6 'V1.1.2
-                            vaRemunPerAnt(VB6ArrayMethods.UBound6(vaRemunPerAnt, 1)).codCateg = If(IsDBNull(vRstRemunReceberPA.Fields("codCateg").Value), 0, vRstRemunReceberPA.Fields("codCateg").Value)
-                        End If
 
                         'InfoPerApur
                         '    ideEstabLot
@@ -703,6 +676,18 @@ Partial Friend Class f77ESOS1202RemunRPPS
                                         VB6ArrayMethods.RedimPreserve6(vaIdePeriodoIdeEstab, 0, VB6ArrayMethods.UBound6(vaIdePeriodoIdeEstab, 1) + 1)
                                         vaIdePeriodoIdeEstab(VB6ArrayMethods.UBound6(vaIdePeriodoIdeEstab, 1)).tpInsc = If(IsDBNull(vRstRemunPerAntEstab.Fields("ideEstabLotTpInsc").Value), 0, vRstRemunPerAntEstab.Fields("ideEstabLotTpInsc").Value)
                                         vaIdePeriodoIdeEstab(VB6ArrayMethods.UBound6(vaIdePeriodoIdeEstab, 1)).nrInsc = If(IsDBNull(vRstRemunPerAntEstab.Fields("ideEstabLotNrInsc").Value), "", vRstRemunPerAntEstab.Fields("ideEstabLotNrInsc").Value)
+                                        ' Each establishment gets its own remunPerAnt entry, with the
+                                        ' matricula and category of the back-pay row and its own items.
+                                        VB6ArrayMethods.Redim6(vaRemunPerAnt, 0, -1)
+                                        If Not IsDBNull(vRstRemunReceberPA.Fields("codCateg").Value) AndAlso Strings.Left(vRstRemunReceberPA.Fields("codCateg").Value, 1) <> "4" Then 'Diferente de Servidor Estadistico conforme regra do eSocial
+                                            VB6ArrayMethods.RedimPreserve6(vaRemunPerAnt, 0, VB6ArrayMethods.UBound6(vaRemunPerAnt, 1) + 1)
+                                            vaRemunPerAnt(VB6ArrayMethods.UBound6(vaRemunPerAnt, 1)).matricula = If(IsDBNull(vRstRemunReceberPA.Fields("matricula").Value), VB6VariantMethods.Empty6, If(vRstRemunReceberPA.Fields("matricula").Value = "", VB6VariantMethods.Empty6, vRstRemunReceberPA.Fields("matricula").Value))
+                                            vaRemunPerAnt(VB6ArrayMethods.UBound6(vaRemunPerAnt, 1)).codCateg = If(IsDBNull(vRstRemunReceberPA.Fields("codCateg").Value), 0, vRstRemunReceberPA.Fields("codCateg").Value)
+                                        Else
+                                            VB6ArrayMethods.RedimPreserve6(vaRemunPerAnt, 0, VB6ArrayMethods.UBound6(vaRemunPerAnt, 1) + 1)
+                                            vaRemunPerAnt(VB6ArrayMethods.UBound6(vaRemunPerAnt, 1)).matricula = VB6VariantMethods.Empty6 'V1.1.2
+                                            vaRemunPerAnt(VB6ArrayMethods.UBound6(vaRemunPerAnt, 1)).codCateg = If(IsDBNull(vRstRemunReceberPA.Fields("codCateg").Value), 0, vRstRemunReceberPA.Fields("codCateg").Value)
+                                        End If
 
 
                                         vSQLCommand = ""
@@ -766,6 +751,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                                             Loop
                                             vaRemunPerAnt(VB6ArrayMethods.UBound6(vaRemunPerAnt, 1)).itensRemun = VB6Support.CloneArray6(vaItensRemun, False)
                                         End If
+                                        vaIdePeriodoIdeEstab(VB6ArrayMethods.UBound6(vaIdePeriodoIdeEstab, 1)).remunPerAnt = VB6Support.CloneArray6(vaRemunPerAnt, False)
 
                                         vRstRemunPerAntEstab.MoveNext()
                                     Loop  'Próximo itens à receber remuneração.
@@ -782,7 +768,6 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
                     Loop  'Próximo itens à receber remuneração.
 
-                    vaIdePeriodoIdeEstab(VB6ArrayMethods.UBound6(vaIdePeriodoIdeEstab, 1)).remunPerAnt = VB6Support.CloneArray6(vaRemunPerAnt, False)
                     vaDmDev(VB6ArrayMethods.UBound6(vaDmDev, 1)).infoPerAnt = VB6Support.CloneArray6(vaInfoPerAnt, False)
                 End If
 
@@ -791,7 +776,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                 'Inclui todos itens do array no objeto
                 oXML.evtRmnRPPS.dmDev = vaDmDev
 
-                ' This check runs for every worker, after that worker's row was already marked.
+                ' This check runs for every worker, before that worker's row is marked.
                 ' When it exits, the progress window is left open and no summary message is shown.
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
                     VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
@@ -830,6 +815,25 @@ Partial Friend Class f77ESOS1202RemunRPPS
                 ElseIf iRetAssinatura <> 0 Then
                     bGeraArquivoOK = False
                     sMsgErro = sMsgErro & " " & vRstRemunRPPS.Fields("idEvento").Value & " - HASSINA " & iRetAssinatura
+                Else
+                    ' The row is marked as exported only after its file was generated and signed.
+                    ' When parameter 630 is "1", the selection above skips marked rows, so a row
+                    ' whose file failed is selected again by a later run.
+                    vSQLCommand = ""
+                    vSQLCommand = vSQLCommand & " UPDATE ESO_S1202_RMRPPS SET "
+                    vSQLCommand = vSQLCommand & " Exportado = $[S] "
+                    vSQLCommand = vSQLCommand & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+                    vSQLCommand = vSQLCommand & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    vSQLCommand = vSQLCommand & " AND CodEmpresa = $[" & CR77LibLogin.ZENTATRA.CodEmpresa & "]"
+                    vSQLCommand = vSQLCommand & " AND Evento = $[S-1202]"
+                    vSQLCommand = vSQLCommand & " AND idEvento = $[" & vRstRemunRPPS.Fields("idEvento").Value & "]"
+
+                    If CR77Lib.oSQL.CR_Traduz(vSQLCommand, False) Then
+                        CR77LibLogin.ZENTATRA.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , -1)
+                    Else
+                        iRet = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
 
