@@ -101,6 +101,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
             If oLib.CR_fValidaCompetencia(sCompet) <> 0 Then
                 oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
         End If
 
@@ -964,6 +965,9 @@ Partial Friend Class f77ESOS1202RemunRPPS
                     RsRat = HSIS.BDConexao.Execute(sSQL)
                     If Not RsRat.EOF Then
 
+' L3 runs once per distinct branch/cost-center pair in RsRat; GoTo L3 moves to the next
+' pair.
+L3:
                         ' Method 1 finds the GPS through GPS_MAPA by branch and cost center;
                         ' otherwise the cost-center code itself is used as the GPS code.
                         If iMetodoRateio = 1 Then
@@ -996,9 +1000,6 @@ Partial Friend Class f77ESOS1202RemunRPPS
                             End If
                         End If
 
-' L3 runs once per distinct branch/cost-center pair in RsRat; GoTo L3 at 947 moves to the next
-' pair.
-L3:
                         sSQL = "SELECT * FROM RATEIO_LOTAC,RUBRICA"
                         sSQL = sSQL & " WHERE rtlCodPessoa = " & RsE.Fields("fihCodPessoa").Value
                         sSQL = sSQL & " AND rtlCodEmpresa = '" & RsE.Fields("fihCodEmpresa").Value & "'"
@@ -1328,6 +1329,8 @@ L5:
                                 RsRat = HSIS.BDConexao.Execute(sSQL)
                                 If Not RsRat.EOF Then
 
+' L2 runs once per branch/cost-center pair of the original-period header, in the same way as L3.
+L2:
                                     If iMetodoRateio = 1 Then
                                         sSQL = "SELECT * FROM GPRS, FILIAL, GPS_MAPA"
                                         sSQL = sSQL & " WHERE GPS_MAPA.CodEmpresa = '" & RsRem.Fields("fihCodEmpresa").Value & "'"
@@ -1354,8 +1357,6 @@ L5:
                                             GoTo L1
                                         End If
                                     End If
-' L2 runs once per branch/cost-center pair of the original-period header, in the same way as L3.
-L2:
                                     sSQL = "SELECT * FROM RATEIO_LOTAC,RUBRICA"
                                     sSQL = sSQL & " WHERE rtlCodPessoa = " & RsRem.Fields("fihCodPessoa").Value
                                     sSQL = sSQL & " AND rtlCodEmpresa = '" & RsRem.Fields("fihCodEmpresa").Value & "'"
