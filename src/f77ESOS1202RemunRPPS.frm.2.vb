@@ -704,6 +704,7 @@ L1:
             If CR77Lib.oLib.CR_fValidaCompetencia((sCompet)) Then
                 X = CR77Lib.oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
             sBuscaFolhas()
         End If
