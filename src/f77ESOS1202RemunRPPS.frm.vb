@@ -128,7 +128,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
                 ' With fewer than 30 records the grid is padded with blank rows to fill its
                 ' height. For example, a height of 4600 gives 20 rows. Padding rows have an empty
                 ' column 1.
-                If i < 30 Then
+                If i < 30 And GridHeader.Height / 230 > GridHeader.Rows Then
                     GridHeader.Rows = GridHeader.Height / 230
                 End If
 
