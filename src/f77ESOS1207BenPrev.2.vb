@@ -384,6 +384,10 @@ Erro:
 
         End If
 Fim:
+        If Not rst Is Nothing Then
+            rst.Close()
+        End If
+        rst = Nothing
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 Erro:
