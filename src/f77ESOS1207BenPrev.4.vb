@@ -183,9 +183,9 @@ Partial Friend Class f77ESOS1207BenPrev
                             Exit Sub
                         End If
 
-                        If Not rsOcorrenciasItens.EOF Then
+                        VBLibrary.VB6ArrayMethods.Redim6(vOcorrenciasItens, 0, -1)
 
-                            VBLibrary.VB6ArrayMethods.Redim6(vOcorrenciasItens, 0, -1)
+                        If Not rsOcorrenciasItens.EOF Then
 
                             Do While Not rsOcorrenciasItens.EOF
 
@@ -201,6 +201,8 @@ Partial Friend Class f77ESOS1207BenPrev
 
                         End If
 
+                        rsOcorrenciasItens.Close()
+
                         vOcorrencias(VBLibrary.VB6ArrayMethods.UBound6(vOcorrencias, 1)).itens = VBLibrary.VB6Support.CloneArray6(vOcorrenciasItens, False)
 
                         rsFolha.MoveNext()
@@ -210,6 +212,8 @@ Partial Friend Class f77ESOS1207BenPrev
                     oEsocial.EvtBenPrRP.dmDev = vOcorrencias
 
                 End If
+
+                rsFolha.Close()
 
                 ' A missing output path stops the run at the first row; a missing directory is
                 ' created.
