@@ -18,7 +18,7 @@ Partial Friend Class f77ESOS1207BenPrev
         GridHeader.Redraw = False
 
 		If lstLista.Text = "" Then
-			Exit Sub
+			GoTo L0
 		End If
 		
 		Call sMontaGrid()
@@ -319,7 +319,7 @@ L1:
                     .Salva(2)
 
                     If .Retorno = 0 Then
-                        oAudit.CR_Registra("S-120 Benefícios Previdenciários Trabalhador - RPPS" & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /CPF: " & .cpfTrab)
+                        oAudit.CR_Registra("S-1207 Benefícios Previdenciários Trabalhador - RPPS" & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /CPF: " & .cpfTrab)
                         ' The grid is reloaded so it shows the saved values.
                         CmdBusca_Click()
                         CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.btSalva_Alterar)
