@@ -573,10 +573,11 @@ L1:
       pCompetencia = Strings.Left(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompetFiltro), 4) & _
                      Strings.Right(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompetFiltro), 2)
 
-      ' An invalid competence shows message 535, but sBuscaFolhas still runs afterwards.
+      ' An invalid competence shows message 535, and sBuscaFolhas does not run.
       If oLib.CR_fValidaCompetencia(pCompetencia) <> CRLib80.crEnumValCompetencia.crValCompOK Then
         X = oErr.CR_Msg(535, 16, "Crítica")
         txeCompetFiltro.SetFocus()
+        Exit Sub
       End If
       Call sBuscaFolhas()
     End If
