@@ -79,12 +79,6 @@ Partial Friend Class f77ESOS1207BenPrev
 			Exit Sub
 		End If
 
-		' When this returns True, generation is skipped entirely, but the summary with zero
-		' records is still written and shown.
-		If oModObj.CR_f77CtrGerEventoPrevio("S-1207") = True Then
-			GoTo ProximoContinuar
-		End If
-
 		If iNroArq <> Nothing Then
 			FileClose6(iNroArq)
 		End If
@@ -104,6 +98,12 @@ Partial Friend Class f77ESOS1207BenPrev
 			.CR_GravaTexto("----------------------------------------------------------------------------------------------------------------------------------------------------")
 			.CR_GravaTexto(" ")
 		End With
+
+		' When this returns True, generation is skipped entirely, but the summary with zero
+		' records is still written and shown.
+		If oModObj.CR_f77CtrGerEventoPrevio("S-1207") = True Then
+			GoTo ProximoContinuar
+		End If
 		
 		FolhaAberta = False
 		
@@ -576,6 +576,7 @@ Partial Friend Class f77ESOS1207BenPrev
 		End If
 		
 		i = 0
+		rssql01.Close()
 		rssql01 = HSIS.BDConexao.Execute(sSQL01 & sSQL02 & sSQL04 & sSQL23)
 		
 		Do While Not rssql01.EOF
@@ -798,6 +799,7 @@ Partial Friend Class f77ESOS1207BenPrev
 			rssql = HSIS.BDConexao.Execute(sSQL01 & sSQL02 & sSQL04 & sSQL06 & sSQL08 & sSQL23)
 			
 			If rssql.EOF Then
+				rssql.Close()
 				GoTo ProximoLoop
 			End If
 			
@@ -950,6 +952,7 @@ Partial Friend Class f77ESOS1207BenPrev
 					rsAux.MoveNext()
 				Loop 
 				
+				rsAux.Close()
 				With oEsoS1207BnPrvRec
 					' The payment is saved only when BuscaChave finds no existing row.
 					If Not .BuscaChave Then
@@ -1008,6 +1011,9 @@ Partial Friend Class f77ESOS1207BenPrev
 							' agreements and payment rows of this CPF and moves on to the next
 							' CPF.
 							If rsAux_2.EOF Then
+								rsAux_2.Close()
+								rsAcordo.Close()
+								rssql.Close()
 								GoTo ProximoLoop
 							End If
 							
@@ -1183,6 +1189,7 @@ Partial Friend Class f77ESOS1207BenPrev
 										rsAux.MoveNext()
 									Loop 
 									
+									rsAux.Close()
 									With oEsoS1207BnPrvRecPAnt
 										' Same rule for the prior-period payment: it is saved only
 										' when no row with this key exists.
@@ -1193,14 +1200,18 @@ Partial Friend Class f77ESOS1207BenPrev
 									
 									rsPerAnt.MoveNext()
 								Loop 
+								rsPerAnt.Close()
 								rsAux_2.MoveNext()
 							Loop 
+							rsAux_2.Close()
 						End If
 					End If
 					rsAcordo.MoveNext()
 				Loop 
+				rsAcordo.Close()
 				rssql.MoveNext()
 			Loop
+			rssql.Close()
 ' Every skipped CPF lands here, so progress and rssql01 always advance.
 ProximoLoop: 
 			
