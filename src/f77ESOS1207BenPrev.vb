@@ -120,6 +120,8 @@ Partial Friend Class f77ESOS1207BenPrev
 				End If
 			Next 
 		End If
+		prec.Close()
+		prec = Nothing
 	End Sub
 	
 	''' <summary>
