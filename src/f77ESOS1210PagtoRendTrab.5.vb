@@ -94,6 +94,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
             If oLib.CR_fValidaCompetencia(sPeriodoReferencia) <> 0 Then
                 oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
         End If
 
@@ -142,7 +143,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
         ' DataGeracao and HoraGeracao (hh:mm:ss) join every table written here, so this run cannot
         ' share a second with one that finished just before.
         dData = VB6Methods.Timer6()
-        Do While VB6Methods.Timer6() <= dData + 1
+        Do While VB6Methods.Timer6() <= dData + 1 And VB6Methods.Timer6() >= dData
         Loop
 
         ' Formatting and parsing again drops the time part, leaving today's date only.
@@ -514,6 +515,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                     sSQL = sSQL & " ORDER BY  pfiCPFNumeroDigito, fihDataPagto ASC"
                 End If
 
+                oRs.Close()
                 oRs = HSIS.BDConexao.Execute(sSQL)
 
                 Do While Not oRs.EOF
@@ -711,11 +713,11 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                     .matricula = F_LEGAIS.oCadPes.CR_pffESMatrESocialTx
                                 End If
                                 ' The eSocial matricula is kept only when tppESTipoVinculo is 1.
-                                If (oRs.Fields("tppESTipoVinculo").Value) <> 1 Then 'Empregado
+                                If If(IsDBNull(oRs.Fields("tppESTipoVinculo").Value), 0, oRs.Fields("tppESTipoVinculo").Value) <> 1 Then 'Empregado
                                     .matricula = ""
                                 End If
                                 .ESTipoCategoria = CShort("" & oRs.Fields("tppESTipoCategoria").Value)
-                                .ESTipoVinculo = CShort("" & oRs.Fields("tppESTipoVinculo").Value)
+                                .ESTipoVinculo = CShort(Val("" & oRs.Fields("tppESTipoVinculo").Value))
                                 .dtPgto = oRs.Fields("fihDataPagto").Value
                         End Select
                         ' The same object is reused for every row, so the optional fields are
@@ -728,6 +730,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                         .qtdiasFer = 0
                         .nrReqArqRes = ""
                         .indTpPgto = 0
+                        sCampoUsuario = ""
                         .indPgtoTt = 1 'Pagamento do mês todo (Homolgação)
                         .CodCategFer = ""
                         .dtIniGozFer = ""
@@ -936,6 +939,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                     ' the quantity according to the rubric flags. The remaining
                                     ' fields come from the rubric's eSocial setup, truncated to
                                     ' two decimals.
+                                    .qtdRubr = 0
                                     If (0 & oRsRubricas.Fields("rubESAlimFator").Value) = 1 Then
                                         .fatorRubr = dValorAux
                                         .vrUnit = oLib.CR_fTrunca(VB6Methods.Format6(oLib.CR_fFormataValor(oRsRubricas.Fields("rubESVlUnit").Value), "##0.0000", 0, 0), 2)
@@ -999,6 +1003,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                 End With
                                 oRsRubricas.MoveNext()
                             Loop
+                            oRsRubricas.Close()
                         Case 9
                             sTpFolha = CStr(oRs.Fields("fihTipoFolhaSecund").Value)
                             ' Kind 9 uses the header's own sheet keys and builds IRRF bases from
@@ -1182,6 +1187,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                     End With
                                 End If
                             End If
+                            oRs2.Close()
                     End Select
                     ' Percent done. Example: the 3rd of 40 rows gives 7.5, which CShort makes 8.
                     ' Skipped rows jump past this step.
@@ -1215,6 +1221,7 @@ Proximo_Reg:
                     oRs.MoveNext()
                 Loop
 Proximo_tp_Reg:
+                oRs.Close()
             End If
             saAux = saAux + 1
         Loop
