@@ -108,7 +108,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                     .LeProximo()
                 Loop
 
-                If X < 13 Then
+                If X < 13 And Me.GridHeader.Height / 230 > Me.GridHeader.Rows Then
                     ' This pads the grid to its visible height. A height of 2775 gives 2775 / 230
                     ' ≈ 12.07, stored as 12 rows.
                     Me.GridHeader.Rows = (Me.GridHeader.Height / 230) '12 pos = 2775/12 + aprox 1.5
@@ -193,7 +193,7 @@ Erro_CmdBusca_Click:
                         Case 2
                             vDenPgto = "2-Rescisão Com Vínculo (S-2299)"
                         Case 3
-                            vDenPgto = "2-Rescisão Sem Vínculo (S-2399)"
+                            vDenPgto = "3-Rescisão Sem Vínculo (S-2399)"
 
                         Case 5
                             vDenPgto = "5-Folha Pagto. RPPS (S-1202)"
@@ -364,14 +364,14 @@ Erro:
         Call VBLibrary.VB6Methods.DoEvents6()
         If Status = True Then
             With CRMATR1
+                vCPF = CR77Lib.oModObj.CR_f77BuscaCPF(.CR_oCodPessoa)
                 For i = 0 To Me.lstDados(1).ListCount - 1
-                    ' An entry whose last 10 characters equal the chosen person code counts as
-                    ' already listed, and nothing is added.
-                    If .CR_oCodPessoa = Val(Strings.Right(Me.lstDados(1).List(i), 10)) Then
+                    ' An entry whose trailing right-aligned CPF equals the chosen person's CPF
+                    ' counts as already listed, and nothing is added.
+                    If Strings.Right(Me.lstDados(1).List(i), 12) = CR77Lib.oLib.CR_fAjustaDireita(vCPF, 12, "") Then
                         Exit Sub
                     End If
                 Next i
-                vCPF = CR77Lib.oModObj.CR_f77BuscaCPF(.CR_oCodPessoa)
                 ' The 200 spaces keep the trailing 12-character right-aligned CPF apart from the
                 ' visible text.
                 Me.lstDados(1).AddItem(.CR_oMatricula & "  -  " & .CR_oNomePessoa & "  (Filial: " & .CR_oNroFilial & "  CPF: " & vCPF & ")" & Space(200) & CR77Lib.oLib.CR_fAjustaDireita(vCPF, 12, ""), -1)
