@@ -93,6 +93,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
 
         End If
 
+        oRs.Close()
         oRs = Nothing
 
 
@@ -309,6 +310,8 @@ TrataErro:
 
 FimSub:
         ' Both the normal path and the error path end here, so the pointer is always restored.
+        If Not oRs Is Nothing Then oRs.Close()
+        oRs = Nothing
         Me.MousePointer = 0
         Exit Sub
 
