@@ -211,15 +211,13 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
                 End If
 
                 .LeProximo()
-                ' When the event changes, row i is set to zero height. The grid first grows by one
-                ' row when i equals the current row count.
+                ' When the event changes, the grid grows by one row and that new last row is set
+                ' to zero height.
                 If lsNomeEvento <> .IdEvento Then
                     lsNomeEvento = .IdEvento
                     i = i + 1
-                    If i = GridHeader.Rows Then
-                        GridHeader.Rows = i + 1
-                    End If
-                    GridHeader.RowHeight(i) = 0
+                    GridHeader.Rows = GridHeader.Rows + 1
+                    GridHeader.RowHeight(GridHeader.Rows - 1) = 0
                 End If
 
             Loop
@@ -247,6 +245,7 @@ L1:
 
         ' After the message, execution resumes at L0 so the mouse pointer is reset.
         X = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "CmdBusca_Click", 0)
+        GridHeader.Redraw = True
         Resume L0
         Resume
     End Sub
