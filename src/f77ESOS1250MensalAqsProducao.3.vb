@@ -149,24 +149,6 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
                 ' TrataErro.
                 iRegistro_Processado = (iRegistro_Processado + 1)
 
-                sSQL = ""
-                ' The mark is written before the XML is generated, so it stays even when
-                ' generation or signing of this event fails below.
-                sSQL = sSQL & " UPDATE ESO_S1250_MENSAL_AQS_PRODUCAO SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Microsoft.VisualBasic.Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[S-1250]"
-                sSQL = sSQL & " AND idEvento = $[" & rs_Det1.Fields("idEvento").Value & "]"
-                '
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    iRetorno_Geracao = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' A fresh object per event keeps arrays from the previous event out of this file.
                 oEvtAqProd = New ns_evtAqProd.eSocial
                 oEvtAqProd.evtAqProd.id = If(IsDBNull(rs_Det1.Fields("idEvento").Value), "", rs_Det1.Fields("idEvento").Value)
@@ -233,6 +215,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
                         End If
 
                         Redim6(ideProdutor, 0, -1)
+                        Redim6(infoProcJ, 0, -1)
                         If Not rs_Det3.EOF Then
                             Do Until rs_Det3.EOF
                                 RedimPreserve6(ideProdutor, 0, UBound6(ideProdutor, 1) + 1)
@@ -308,7 +291,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
                                 sSQL = sSQL & " AND indAquisicao = %" & rs_Det2.Fields("indAquisicao").Value
                                 sSQL = sSQL & " AND tpInscProdutor = %" & rs_Det3.Fields("tpInscProdutor").Value
                                 sSQL = sSQL & " AND nrInscProdutor = $[" & rs_Det3.Fields("nrInscProdutor").Value & "]"
-                                sSQL = sSQL & " GROUP BY nrProcJud, codSuspProcJud, vrCPNRet, vrRatNRet, vrRatNRet"
+                                sSQL = sSQL & " GROUP BY nrProcJud, codSuspProcJud"
                                 '
                                 If oSQL.CR_Traduz(sSQL, False) Then
                                     rs_Det5 = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
@@ -360,8 +343,6 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
                                     Exit Sub
                                 End If
 
-                                Redim6(infoProcJ, 0, -1)
-
                                 If Not rs_Det6.EOF Then
                                     Do Until rs_Det6.EOF
                                         If Not IsDBNull(rs_Det6.Fields("JnrProcJud").Value) AndAlso rs_Det6.Fields("JnrProcJud").Value <> "" Then
@@ -374,8 +355,8 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
                                         End If
                                         rs_Det6.MoveNext()
                                     Loop
-                                    ' This runs once per producer with rows. The value left on the
-                                    ' tpAquis is therefore the one from the last such producer.
+                                    ' This runs once per producer with rows. The list gathers the
+                                    ' rows of every producer of this acquisition type read so far.
                                     tpAquis(UBound6(tpAquis, 1)).infoProcJ = CloneArray6(infoProcJ, False)
                                 End If
                                 'fim procestrural
@@ -397,7 +378,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
                 End If
 
                 ' The output folder is checked on every event. An empty parameter aborts
-                ' mid-batch, after this event's rows were already marked and without the final
+                ' mid-batch, before this event's rows are marked and without the final
                 ' message.
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
@@ -434,6 +415,23 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
                 ElseIf iRetorno_Assinatura <> 0 Then
                     bGeracaoOk = False
                     sMsgErro = sMsgErro & " " & rs_Det1.Fields("idEvento").Value & " - HASSINA " & iRetorno_Assinatura
+                Else
+                    sSQL = ""
+                    ' The mark is written only after this event's file was generated and signed.
+                    sSQL = sSQL & " UPDATE ESO_S1250_MENSAL_AQS_PRODUCAO SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Microsoft.VisualBasic.Mid(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND Evento = $[S-1250]"
+                    sSQL = sSQL & " AND idEvento = $[" & rs_Det1.Fields("idEvento").Value & "]"
+                    '
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        iRetorno_Geracao = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 rs_Det1.MoveNext()
@@ -461,7 +459,8 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
 
 TrataErro:
         ' Any runtime error ends the whole batch. Rows already marked exported stay marked, and
-        ' the progress window is not closed here.
+        ' the progress window is closed here.
+        oProgresso.CR_Termina()
         iRetorno_Geracao = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
 
     End Sub
