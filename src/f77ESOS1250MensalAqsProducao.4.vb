@@ -12,12 +12,13 @@ Partial Class f77ESOS1250MensalAqsProducao
         Dim sHoraMsg As String   'String
         Dim bGerado As Boolean   'Boolean
 
-        ' Busy-waits until Timer6 passes the start by more than one second before the stamp is
-        ' taken. Runs made one after another therefore never share the same date and hh:mm:ss
-        ' generation stamp.
+        ' Waits until Timer6 passes the start by more than one second, or wraps at midnight,
+        ' before the stamp is taken. Runs made one after another therefore never share the same
+        ' date and hh:mm:ss generation stamp.
         HoraInicial = VB6Methods.Timer6()
         Do
-        Loop Until VB6Methods.Timer6() > HoraInicial + 1
+            System.Threading.Thread.Sleep(50)
+        Loop Until VB6Methods.Timer6() > HoraInicial + 1 Or VB6Methods.Timer6() < HoraInicial
 
         ' Date and time are read once, outside the loop, so every S-3000 written in this run
         ' carries the same generation stamp.
@@ -358,9 +359,8 @@ TratErro:
 
             If GridHeader.Text = "" Then Exit Sub
 
-            ' Unlike cmdSelecionaTodos, which tests for "", this test treats a single space in
-            ' column 54 as a missing receipt.
-            If GridHeader.get_TextMatrix(GridHeader.RowSel, 8) <> "S" Or GridHeader.get_TextMatrix(GridHeader.RowSel, 54) = " " Then
+            ' This test treats an empty or blank column 54 as a missing receipt.
+            If GridHeader.get_TextMatrix(GridHeader.RowSel, 8) <> "S" Or Trim(GridHeader.get_TextMatrix(GridHeader.RowSel, 54)) = "" Then
                 VB6Methods.MsgBox6("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", MsgBoxStyle.Critical, "Crítica")
 
                 'Mantém todos desmarcados
@@ -551,6 +551,9 @@ TratErro:
         End If
 
 TrataSaida:
+        If Not rs Is Nothing Then
+            If rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
+        End If
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
