@@ -134,7 +134,7 @@ Option Explicit On
         ' Busy-waits at least one second before stamping the run. Date plus hh:mm:ss identifies a
         ' generation, so this keeps a run from sharing the stamp of one begun in the same second.
         dTempo = VBLibrary.VB6Methods.Timer6()
-        Do While VBLibrary.VB6Methods.Timer6() <= dTempo + 1
+        Do While VBLibrary.VB6Methods.Timer6() <= dTempo + 1 AndAlso VBLibrary.VB6Methods.Timer6() >= dTempo
         Loop
         ' Date and time are captured once, so every row of this run shares the same stamp.
         dDataGeracao = VBLibrary.VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0)
@@ -167,7 +167,7 @@ Option Explicit On
         iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
         If iFilialResp = 0 Then
             VBLibrary.VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo L4
         End If
 
         sCNPJPref = ""
@@ -388,6 +388,7 @@ L2:
                     oRs.MoveNext()
                 End While
             End If
+            oRs.Close()
             iLaco = iLaco + 1
             oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & oFilial.NroFilial
             oProgresso.CR_SetProgresso("Mensal Aqs. Produção (S-1250)...", iLaco * dPercent)
