@@ -189,11 +189,12 @@ Friend Class f77ESOS1299FechaEventosPeriodicos
 
         iContReg = CInt(sCompetAtu)
 
-        ' Waits until the timer is more than a second past the start. HoraGeracao keeps only whole
-        ' seconds, and date plus time is the key the list and the export use to find a generation,
-        ' so two runs must not share a second.
+        ' Waits until the timer is more than a second past the start, or has wrapped at midnight.
+        ' HoraGeracao keeps only whole seconds, and date plus time is the key the list and the
+        ' export use to find a generation, so two runs must not share a second.
         dTimer = VB6Methods.Timer6()
-        Do Until VB6Methods.Timer6() > dTimer + 1
+        Do Until VB6Methods.Timer6() > dTimer + 1 Or VB6Methods.Timer6() < dTimer
+            System.Threading.Thread.Sleep(50)
         Loop
 
         dtPeriodoApuracao = VB6Methods.Format6(VB.Today, "dd/mm/yyyy", 0, 0)
@@ -224,7 +225,7 @@ Friend Class f77ESOS1299FechaEventosPeriodicos
 
         If iFilialResp = 0 Then
             VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "Crítica")
-            Exit Sub
+            GoTo TerminaErro
         End If
 
         ' Company type 1 takes the full CGC and any other type the CPF. If the filial is not
@@ -614,23 +615,6 @@ TrataErro:
 
             lExportouEvento = True
 
-            sSql = ""
-            sSql = sSql & " UPDATE ESO_S1299_FECHAMENTO_EVENTO SET "
-            sSql = sSql & " Exportado = $[S] "
-            sSql = sSql & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-            sSql = sSql & " AND HoraGeracao = $[" & VB.Mid(lstLista.Text, 14, 8) & "]"
-            sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-            sSql = sSql & " AND Evento = $[S-1299]"
-            ' The update is limited to the idEvento of the row being exported.
-            sSql = sSql & " AND idEvento = $[" & R1("idEvento").Value & "]"
-
-            If oSQL.CR_Traduz(sSql, False) Then
-                Call HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-            Else
-                X = oErr.CR_ExibeErros(1019, (oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado), 16, "Método: MontaSet", 0)
-                Exit Sub
-            End If
-
             ilinha = 0
 
             objeSocial = New HGeraXML.ns_evtFechaEvPer.eSocial
@@ -706,6 +690,25 @@ TrataErro:
                 End If
             End If
 
+            If lExportouEvento Then
+                sSql = ""
+                sSql = sSql & " UPDATE ESO_S1299_FECHAMENTO_EVENTO SET "
+                sSql = sSql & " Exportado = $[S] "
+                sSql = sSql & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+                sSql = sSql & " AND HoraGeracao = $[" & VB.Mid(lstLista.Text, 14, 8) & "]"
+                sSql = sSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                sSql = sSql & " AND Evento = $[S-1299]"
+                ' The update is limited to the idEvento of the row being exported.
+                sSql = sSql & " AND idEvento = $[" & R1("idEvento").Value & "]"
+
+                If oSQL.CR_Traduz(sSql, False) Then
+                    Call HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                Else
+                    X = oErr.CR_ExibeErros(1019, (oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado), 16, "Método: MontaSet", 0)
+                    Exit Sub
+                End If
+            End If
+
         End If
 
         oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", 100)
@@ -737,7 +740,8 @@ TrataErro:
 
         dTimer = VB6Methods.Timer6()
         Do
-        Loop Until VB6Methods.Timer6() > dTimer + 1
+            System.Threading.Thread.Sleep(50)
+        Loop Until VB6Methods.Timer6() > dTimer + 1 Or VB6Methods.Timer6() < dTimer
 
         dtDataGeracao = VB6Methods.Format6(VB.Today, "dd/mm/yyyy", 0, 0)
         sHoraGeracao = VB6Methods.Format6(VB.TimeOfDay, "hh:mm:ss", 0, 0)
@@ -813,7 +817,7 @@ VerificaRetorno:
 
         For X = 1 To GridHeader.Rows - 1
             GridHeader.Row = X
-            If GridHeader.TextMatrix(GridHeader.Row, 8) <> "S" Or GridHeader.TextMatrix(GridHeader.Row, 22) = "" Then
+            If GridHeader.TextMatrix(GridHeader.Row, 8) <> "S" Or GridHeader.TextMatrix(GridHeader.Row, 36) = "" Then
                 If Not lEntrou Then
                     VB6Methods.MsgBox6("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "Crítica")
                     lEntrou = True
@@ -1499,7 +1503,7 @@ TerminaErro:
         Return sRetorno
 
 TrataErro:
-        sRetorno = False
+        sRetorno = "N"
         oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Parâmetro de Filial eSocial")
         Resume TerminaErro
 
