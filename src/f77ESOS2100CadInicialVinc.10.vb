@@ -112,6 +112,8 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 			sSql = sSql & " AND (sitDataFim >" & CR77Lib.oLib.CR_FormatData(pDataI, CR77LibLogin.HSIS.BDClasse)
 			sSql = sSql & " OR sitDataFim is Null)"
 			
+			rs.Close()
+			rs = Nothing
 			rs = CR77LibLogin.HSIS.BDConexao.Execute(sSql)
 			If Not rs.EOF Then
 				pDataAfastRetorno = rs.Fields("sitDatainicio").Value
@@ -172,7 +174,9 @@ vError:
                 ' Selects the first batch row.
                 lstLista.Selected(0) = True
             End If
+            rs.Close()
         End If
+        rs2.Close()
 
 
     End Sub
