@@ -185,6 +185,22 @@ Partial Class f77ESOS2100CadInicialVinc
             aoRES.CR_GravaTexto("----------------------------------------------------------------------------------------------------------------------------------------------------")
             aoRES.CR_GravaTexto(" ")
             aoRES = Nothing
+        ElseIf mTipoEvento = 8 Then
+            oResumo = Nothing
+            oResumo = New CRResMgr80.CRGerenciadorResumos()
+            aoRES = oResumo
+            aoRES.CR_DirTemp = HSIS.DiretorioTemp
+            aoRES.CR_NomeArquivo = "Log_S2300_"
+            aoRES.CR_Formato = 0
+            aoRES.CR_NroEstacao = HSIS.NroEstacao
+            aoRES.CR_Titulo = "Resumo de Geração do Evento S-2300"
+            aoRES.CR_GravaTexto(HSIS.CodEmpresa & " - " & HSIS.NomeEmpresa)
+            aoRES.CR_GravaTexto("Data Corrente: " & CStr(Today))
+            aoRES.CR_GravaTexto("Hora Corrente: " & CStr(TimeOfDay))
+            aoRES.CR_GravaTexto("Arquivo: " & HSIS.DiretorioTemp & "Log_S2300_" & VB.Right("0000" & CStr(HSIS.NroEstacao), 4) & ".txt")
+            aoRES.CR_GravaTexto("----------------------------------------------------------------------------------------------------------------------------------------------------")
+            aoRES.CR_GravaTexto(" ")
+            aoRES = Nothing
         End If
 
         ' These arrays are 1-based and slot 0 is unused. UBound6 therefore equals the number of
@@ -291,12 +307,13 @@ Partial Class f77ESOS2100CadInicialVinc
         End If
 
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
-        ' The loop spins until Timer6 passes dPosFim + 1. HoraChave, which has one-second
-        ' resolution, is therefore read at least a second after the click. Timer6 counts seconds
-        ' since midnight.
+        ' The loop waits until Timer6 passes dPosFim + 1, or wraps at midnight. HoraChave, which
+        ' has one-second resolution, is therefore read at least a second after the click. Timer6
+        ' counts seconds since midnight.
         dPosFim = Timer6()
 
-        Do While Timer6() <= dPosFim + 1
+        Do While Timer6() <= dPosFim + 1 And Timer6() >= dPosFim
+            System.Threading.Thread.Sleep(50)
         Loop
 
         ' DataChave and HoraChave stamp every worker and dependant record saved by this run.
@@ -367,7 +384,7 @@ Partial Class f77ESOS2100CadInicialVinc
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", _
                     MsgBoxStyle.Critical, "Crítica")
 
-            Exit Sub
+            GoTo Final
         End If
 
         ' From here on every exit goes through Final, which enables the button again. The earlier
@@ -696,6 +713,8 @@ Partial Class f77ESOS2100CadInicialVinc
                     ' Types 21-24 give "3" with the CAEPF. Any other value skips the worker, so no
                     ' event is saved.
                     sCodAntigo = CStr(oGRPS.ESTipoRecolhimento) & ""
+                    sTpInscrEmpregTomador = ""
+                    sNrInscEmpregTomador = ""
 
                     Select Case Val(sCodAntigo)
                         Case 1, 2, 8, 9, 10, 90, 91
@@ -1555,6 +1574,7 @@ ProxPessoa:
                     rsPessoa.MoveNext()
                 Loop
 ProxFilial:
+                rsPessoa.Close()
                 ' CShort uses banker's rounding. With 8 branches dPosIni is 12.5, so branch 1
                 ' shows 12 and branch 3 shows 38 (37.5 rounded to even).
                 iCtrFilial = iCtrFilial + 1
