@@ -305,6 +305,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
         With CR77Lib.oSQL
             If .CR_Traduz(Sql, False) Then
+                If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
                 rs = HSIS.BDConexao.Execute(.CR_SQLGerado, , 0)
             Else
                 oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: BuscaChave", 0)
@@ -328,6 +329,9 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
 TrataSaida:
         ' When translation fails before any query has run, rs is still Nothing here.
+        If Not rs Is Nothing Then
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        End If
         rs = Nothing
         Exit Function
 
