@@ -43,7 +43,7 @@ Partial Class f77ESOS2100CadInicialVinc
 
         GridHeader.Redraw = False
 
-        If lstLista.Text = "" Then Exit Sub
+        If lstLista.Text = "" Then GoTo SaidaSub
 
         Call sMontaGrid()
         iReg = 0
@@ -200,6 +200,8 @@ Partial Class f77ESOS2100CadInicialVinc
                             sEstadoCivil = "4 - Separado"
                         Case 5
                             sEstadoCivil = "5 - Viúvo"
+                        Case Else
+                            sEstadoCivil = ""
                     End Select
 
                     Select Case .grauInstrucao
@@ -231,6 +233,8 @@ Partial Class f77ESOS2100CadInicialVinc
                             sGrInstr = "11 - Mestrado completo"
                         Case 12
                             sGrInstr = "12 - Doutorado completo"
+                        Case Else
+                            sGrInstr = ""
                     End Select
 
                     Select Case .classTrabEstrang
