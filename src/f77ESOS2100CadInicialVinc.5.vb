@@ -125,26 +125,6 @@ ContinuaDeOndeParou:
         ' message.
         bDesconsideraErro = True
 
-        ' The row is marked exported before its XML is built or signed. A row whose file later
-        ' fails still counts as exported. When parameter 630 is "1", the next run does not select
-        ' it again.
-        sSQL = ""
-        sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
-        sSQL = sSQL & " Exportado = $[S] "
-        sSQL = sSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-        sSQL = sSQL & " AND HoraGeracao = $[" & VB.Mid(lstLista.Text, 14, 8) & "]"
-        sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-        sSQL = sSQL & " AND Evento = $[S-2200]"
-        sSQL = sSQL & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
-
-        If oSQL.CR_Traduz(sSQL, False) Then
-            HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-        Else
-            iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-            Exit Sub
-        End If
-
-
         ' A fresh eSocial object per row. Optional sections set to Nothing for one worker
         ' therefore never leak into the next worker's file.
         oESocial = New HGeraXML.ns_evtAdmissao.eSocial
@@ -326,6 +306,11 @@ ContinuaDeOndeParou:
         sSQL = sSQL & " AND CodEmpresa = $[" & oRs.Fields("CodEmpresa").Value & "]"
         sSQL = sSQL & " AND chvIdentificacao = $[" & oRs.Fields("chvIdentificacao").Value & "]"
         sSQL = sSQL & " ORDER BY NroDependente ASC "
+
+        If Not oRsDep Is Nothing Then
+            oRsDep.Close()
+        End If
+        oRsDep = Nothing
 
         If oSQL.CR_Traduz(sSQL, False) Then
             oRsDep = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
@@ -781,9 +766,16 @@ ContinuaDeOndeParou:
 
 
         ' Without the output folder of company parameter 4, the method stops here. At that point
-        ' the current row is already marked exported, and no later row is processed.
+        ' the current row is not marked exported, and no later row is processed.
         If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
             VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+            oProgresso.CR_Termina()
+            oRs.Close()
+            oRs = Nothing
+            If Not oRsDep Is Nothing Then
+                oRsDep.Close()
+            End If
+            oRsDep = Nothing
             Exit Sub
         Else
             ' The folder is created only if Dir6 finds no directory with that path.
@@ -800,6 +792,26 @@ ContinuaDeOndeParou:
             ' must therefore end with a path separator and match the name GerarArquivo writes.
             ' Signing runs only after the file was generated without error.
             iRetAssinaXML = oAssina.AssinarArquivo(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial & "S2200_" & If(IsDBNull(oRs.Fields("idEvento").Value), "", oRs.Fields("idEvento").Value) & ".xml", CR77LibWS_eSocial.vSerialCertificado, CR77LibWS_eSocial.vCaminhoCertificado)
+
+            ' The row is marked exported only after its XML was built and signed. When parameter
+            ' 630 is "1", the next run does not select it again.
+            If iRetAssinaXML = 0 Then
+                sSQL = ""
+                sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
+                sSQL = sSQL & " Exportado = $[S] "
+                sSQL = sSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+                sSQL = sSQL & " AND HoraGeracao = $[" & VB.Mid(lstLista.Text, 14, 8) & "]"
+                sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+                sSQL = sSQL & " AND Evento = $[S-2200]"
+                sSQL = sSQL & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
+
+                If oSQL.CR_Traduz(sSQL, False) Then
+                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                Else
+                    iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                    Exit Sub
+                End If
+            End If
         End If
 
 
@@ -871,8 +883,17 @@ ErrorHandler:
         If VB6Methods.MsgBox6(vHora, MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "Exportação XML") <> MsgBoxResult.Yes Then
             oProgresso.CR_Termina()
             VB6Methods.DoEvents6()
+            If Not oRs Is Nothing Then
+                oRs.Close()
+            End If
+            oRs = Nothing
+            If Not oRsDep Is Nothing Then
+                oRsDep.Close()
+            End If
+            oRsDep = Nothing
             Exit Sub
         End If
+        bExportouAlgum = False
         Resume NextEvento
         Resume
     End Sub
