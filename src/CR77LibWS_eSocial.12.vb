@@ -57,23 +57,6 @@ Partial Module CR77LibWS_eSocial
             vGerouXML = True
             vCont = 0
             Do While Not rSet.EOF
-                ' The row is marked exported before its XML is built. A record whose generation or
-                ' signing fails below stays marked.
-                vSql = ""
-                vSql = vSql & " UPDATE ESO_S2245_TREI_CAP SET "
-                vSql = vSql & " Exportado = $[S] "
-                vSql = vSql & " WHERE DataGeracao = @" & pDataGeracao
-                vSql = vSql & " AND HoraGeracao = $[" & pHoraGeracao & "]"
-                vSql = vSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                vSql = vSql & " AND Evento = $[S-2245]"
-                vSql = vSql & " AND idEvento = $[" & rSet.Fields("idEvento").Value & "]"
-                If oSQL.CR_Traduz(vSql) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    lRetGeraXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 objETreiCap = New HGeraXML.ns_evtTreiCap.eSocial
                 vCont = vCont + 1
                 ' idEvento is also the suffix of the file name that is signed below.
@@ -153,8 +136,8 @@ Partial Module CR77LibWS_eSocial
                 End If
                 objETreiCap.evtTreiCap.treicap.infoComplem.ideProfResp = vIdeProfResp
 
-                ' The path is checked only after this row was marked exported. An empty path exits
-                ' with that mark kept and no closing message.
+                ' The path is checked before this row is marked exported. An empty path exits with
+                ' the row unmarked and no closing message.
                 If gCaminhoGeraXMLeSocial = "" Then
                     VBLibrary.VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
                     Exit Sub
@@ -185,6 +168,22 @@ Partial Module CR77LibWS_eSocial
                     If lRetAssinaXML Then
                         vGerouXML = False
                         sMsgRet = sMsgRet & " " & rSet.Fields("idEvento").Value & " - HASSINA " & lRetAssinaXML
+                    Else
+                        ' The row is marked exported only after its XML was built and signed.
+                        vSql = ""
+                        vSql = vSql & " UPDATE ESO_S2245_TREI_CAP SET "
+                        vSql = vSql & " Exportado = $[S] "
+                        vSql = vSql & " WHERE DataGeracao = @" & pDataGeracao
+                        vSql = vSql & " AND HoraGeracao = $[" & pHoraGeracao & "]"
+                        vSql = vSql & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                        vSql = vSql & " AND Evento = $[S-2245]"
+                        vSql = vSql & " AND idEvento = $[" & rSet.Fields("idEvento").Value & "]"
+                        If oSQL.CR_Traduz(vSql) Then
+                            HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                        Else
+                            lRetGeraXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                            Exit Sub
+                        End If
                     End If
                 End If
                 rSet.MoveNext()

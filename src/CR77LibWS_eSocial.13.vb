@@ -7,8 +7,8 @@ Partial Module CR77LibWS_eSocial
     ''' Reads the S-2210 rows (ESO_ACID_TRABALHO) of the given generation date, time and company,
     ''' with their body parts (ESO_ACID_TRAB_PART_ATINGIDA) and causing agents
     ''' (ESO_ACID_TRAB_AG_CAUSADOR), and builds, writes and signs one XML file per CAT, as
-    ''' pGeraXML2230 does for the leaves. Each row is marked Exportado = 'S' before its XML is
-    ''' built; a row whose file or signature fails is only listed in the final message.
+    ''' pGeraXML2230 does for the leaves. Each row is marked Exportado = 'S' only after its XML
+    ''' is built and signed; a row whose file or signature fails is only listed in the final message.
     ''' </summary>
     Public Sub pGeraXML2210(ByVal pDataGeracao As String, _
                             ByVal pHoraGeracao As String, _
@@ -65,21 +65,6 @@ Partial Module CR77LibWS_eSocial
             lGerouTodosOsArquivos = True
             nCnt = 0
             Do While Not rsESocial.EOF
-
-                'Monta o Update para informar que já foi gerado
-                zSql = " UPDATE ESO_ACID_TRABALHO SET "
-                zSql += " Exportado = $[S] "
-                zSql += " WHERE DataGeracao = @" & pDataGeracao
-                zSql += " AND HoraGeracao = $[" & pHoraGeracao & "]"
-                zSql += " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                zSql += " AND Evento = $[S-2210]"
-                zSql += " AND idEvento = $[" & rsESocial.Fields("idEvento").Value & "]"
-                If oSQL.CR_Traduz(zSql, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    nRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: pGeraXML2210", 0)
-                    Exit Sub
-                End If
 
                 ' A new event object for every record, so no value carries over from the last one.
                 oESocial = New HGeraXML.ns_evtCAT.eSocial
@@ -246,6 +231,21 @@ Partial Module CR77LibWS_eSocial
                 ElseIf nRetornoAssinatura <> 0 Then
                     lGerouTodosOsArquivos = False
                     zMsg = zMsg & " " & rsESocial.Fields("idEvento").Value & " - HASSINA " & nRetornoAssinatura
+                Else
+                    'Monta o Update para informar que já foi gerado
+                    zSql = " UPDATE ESO_ACID_TRABALHO SET "
+                    zSql += " Exportado = $[S] "
+                    zSql += " WHERE DataGeracao = @" & pDataGeracao
+                    zSql += " AND HoraGeracao = $[" & pHoraGeracao & "]"
+                    zSql += " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    zSql += " AND Evento = $[S-2210]"
+                    zSql += " AND idEvento = $[" & rsESocial.Fields("idEvento").Value & "]"
+                    If oSQL.CR_Traduz(zSql, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        nRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: pGeraXML2210", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 rsESocial.MoveNext()

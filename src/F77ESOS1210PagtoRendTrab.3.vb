@@ -108,28 +108,10 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
             lbGeraLote = True
             liSeqLote = 0
 
-            ' Each row is marked Exportado = S before its XML is built. A later failure for this
-            ' event (generation, signing, the folder check or a runtime error) leaves the row
-            ' marked, and when parameter 630 is "1" it is not selected again.
+            ' Each row is marked Exportado = S only after its XML was built and signed. A failure
+            ' for this event (generation, signing, the folder check or a runtime error) leaves the
+            ' row unmarked, so when parameter 630 is "1" it is selected again.
             Do While Not tiRs.EOF
-                sSQL = ""
-                sSQL &= " UPDATE ESO_S1210_PAGTO_REND_TRAB SET "
-                sSQL &= " Exportado = $[S] "
-                sSQL &= " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-                sSQL &= " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSQL &= " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-                sSQL &= " AND Evento = $[S-1210]"
-                ' The update matches on idEvento within the chosen batch, so every row of the
-                ' batch sharing that idEvento is marked together.
-                sSQL &= " AND idEvento = $[" & tiRs.Fields("idEvento").Value & "]"
-
-                If CR77Lib.oSQL.CR_Traduz(sSQL, False) Then
-                    CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
-                Else
-                    liRetorno = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' A new event object per row keeps the previous event's blocks out of this file.
                 tiXMLeSocial = New HGeraXML.ns_evtPgtos.eSocial
 
@@ -722,7 +704,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                 End If
 
                 ' The output folder comes from company parameter 4. A blank value ends the whole
-                ' method, and this check runs after the current row was already marked exported.
+                ' method, and this check runs before the current row is marked exported.
                 If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
                     VBLibrary.VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
                     Exit Sub
@@ -760,6 +742,24 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                 ElseIf liOK <> 0 Then
                     lbGeraLote = False
                     lsRetorno &= " " & tiRs.Fields("idEvento").Value & " - HASSINA " & liOK
+                Else
+                    sSQL = ""
+                    sSQL &= " UPDATE ESO_S1210_PAGTO_REND_TRAB SET "
+                    sSQL &= " Exportado = $[S] "
+                    sSQL &= " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+                    sSQL &= " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSQL &= " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+                    sSQL &= " AND Evento = $[S-1210]"
+                    ' The update matches on idEvento within the chosen batch, so every row of the
+                    ' batch sharing that idEvento is marked together.
+                    sSQL &= " AND idEvento = $[" & tiRs.Fields("idEvento").Value & "]"
+
+                    If CR77Lib.oSQL.CR_Traduz(sSQL, False) Then
+                        CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
+                    Else
+                        liRetorno = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 tiRs.MoveNext()

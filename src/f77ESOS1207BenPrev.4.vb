@@ -84,25 +84,6 @@ Partial Friend Class f77ESOS1207BenPrev
             iContProgresso = 0
             Do While Not rsOcorrencias.EOF
 
-                ' Marks only this event's row. It is set before the file is built and is not
-                ' undone if generation or signing fails.
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S1207_BEN_PREV SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[S-1207]"
-                sSQL = sSQL & " AND idEvento = $[" & rsOcorrencias.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, Type.Missing, -1)
-                Else
-                    iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, _
-                                                    vbCritical, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' A fresh object per row keeps fields from the previous beneficiary out of this
                 ' file.
                 oEsocial = New HGeraXML.ns_evtBenPrRP.eSocial
@@ -248,6 +229,24 @@ Partial Friend Class f77ESOS1207BenPrev
                 ElseIf iRetAssina <> 0 Then
                     bXMLGerado = False
                     sMensAlerta = sMensAlerta & " " & rsOcorrencias.Fields("idEvento").Value & " - HASSINA " & iRetAssina
+                Else
+                    ' Marks only this event's row, and only after its file was built and signed.
+                    sSQL = ""
+                    sSQL = sSQL & " UPDATE ESO_S1207_BEN_PREV SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND Evento = $[S-1207]"
+                    sSQL = sSQL & " AND idEvento = $[" & rsOcorrencias.Fields("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, Type.Missing, -1)
+                    Else
+                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, _
+                                                        vbCritical, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 rsOcorrencias.MoveNext()

@@ -123,30 +123,6 @@ Partial Class f77ESOS2100CadInicialVinc
                 '///////////////////////////////////////////////////////////////////////////////
                 'ESO_CAD_TRABALHADOR  - atualiza colunas de exportação tabela origem ESO_CAD_TRABALHADOR
                 '-----------------------------------------------------------------------------------------------------
-                '1) Empregado Orientação nº 2 de Carga Evento (S)imultâneo (não funciona para parcial ,toda a carga deve ser efetuada)
-                'Atualiza a tabela de origem o campo exportação S=Eevento exportado conforme as condições a seguir:
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
-                sSQL = sSQL & " Exportado = $[S] "                                      'Evento Exportado
-                sSQL = sSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)     'Data da geração do arquivo magnético
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]" 'Hora da geração do arquivo magnético
-                sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"   'Cód da Empresa
-                sSQL = sSQL & " AND Evento = $[S-2300]"                                 'Indentificação do evento
-                'Chave da tabela origem (ESO_CAD_TRABALHADOR)
-                sSQL &= " AND idEvento = $[" & rsRecordSet.Fields("idEvento").Value & "]"
-                'Monta SQL para Atualização na Tabela Origem ESO_CAD_TRABALHADOR
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    ' The record is marked exported before its XML is built or signed. A later
-                    ' failure in generation, signing, the dependent query or the destination check
-                    ' still leaves it marked, and when the filial parameter is "1" the next run
-                    ' skips it.
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    ' Leaving here keeps the files of the earlier records. The current record is
-                    ' not yet marked, because its UPDATE failed to translate.
-                    Exit Sub
-                End If
                 '///////////////////////////////////////////////////////////
                 'ESO_CAD_TRABALHADOR
                 '///////////////////////////////////////////////////////////
@@ -326,12 +302,14 @@ Partial Class f77ESOS2100CadInicialVinc
                 ' them in that order.
                 sSQL &= " ORDER BY NroDependente ASC "
                 'Monta SQL para a Tabela de dependentes
+                If Not rsDep Is Nothing Then rsDep.Close()
+                rsDep = Nothing
                 If oSQL.CR_Traduz(sSQL, False) Then
                     rsDep = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
                 Else
                     iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    ' Leaving here happens after the current record was marked exported but before
-                    ' its file was built.
+                    ' Leaving here happens before the current record is marked exported and before
+                    ' its file is built.
                     Exit Sub
                 End If
                 ' Without dependents, the dependent array from a previous record is not attached
@@ -531,6 +509,11 @@ Partial Class f77ESOS2100CadInicialVinc
                 'VALIDAR SE O CAMINHO DESTINO FOI INFORMADO !!!!
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation + vbOKOnly, Nothing)
+                    oProgresso.CR_Termina()
+                    rsRecordSet.Close()
+                    rsRecordSet = Nothing
+                    If Not rsDep Is Nothing Then rsDep.Close()
+                    rsDep = Nothing
                     Exit Sub
                 Else
                     'VALIDAR SE A PASTA DESTINO EXISTE !!!!
@@ -572,6 +555,30 @@ Partial Class f77ESOS2100CadInicialVinc
                         ' A signing failure is reported as " idEvento - HASSINA code". It is only
                         ' possible when generation itself returned 0.
                         sMsgErro &= " " & rsRecordSet.Fields("idEvento").Value & " - HASSINA " & iRetAssinarXML
+                    Else
+                        '1) Empregado Orientação nº 2 de Carga Evento (S)imultâneo (não funciona para parcial ,toda a carga deve ser efetuada)
+                        'Atualiza a tabela de origem o campo exportação S=Eevento exportado conforme as condições a seguir:
+                        sSQL = ""
+                        sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
+                        sSQL = sSQL & " Exportado = $[S] "                                      'Evento Exportado
+                        sSQL = sSQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)     'Data da geração do arquivo magnético
+                        sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]" 'Hora da geração do arquivo magnético
+                        sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"   'Cód da Empresa
+                        sSQL = sSQL & " AND Evento = $[S-2300]"                                 'Indentificação do evento
+                        'Chave da tabela origem (ESO_CAD_TRABALHADOR)
+                        sSQL &= " AND idEvento = $[" & rsRecordSet.Fields("idEvento").Value & "]"
+                        'Monta SQL para Atualização na Tabela Origem ESO_CAD_TRABALHADOR
+                        If oSQL.CR_Traduz(sSQL, False) Then
+                            ' The record is marked exported only after its XML was built and
+                            ' signed. A failure leaves it unmarked, so when the filial parameter
+                            ' is "1" the next run selects it again.
+                            HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                        Else
+                            iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                            ' Leaving here keeps the files of the earlier records. The current record is
+                            ' not yet marked, because its UPDATE failed to translate.
+                            Exit Sub
+                        End If
                     End If
                 End If
                 'Próximo Registro

@@ -85,24 +85,6 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                 iCtaReg = 0
                 Do Until rsGeraXML.EOF
 
-                    ' The row is marked Exportado = 'S' before its XML is built. A later
-                    ' generation or signing failure leaves it marked and only adds it to mMsgErro.
-                    sSQL = ""
-                    sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
-                    sSQL = sSQL & " Exportado = $[S] "
-                    sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                    sSQL = sSQL & " AND Evento = $[S-2190]"
-                    sSQL = sSQL & " AND idEvento = $[" & rsGeraXML.Fields("idEvento").Value & "]"
-
-                    If oSQL.CR_Traduz(sSQL) Then
-                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                    Else
-                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, CRErro80.eTipoErro.Erro, "Método: MontaSet", 0)
-                        Exit Sub
-                    End If
-
                     eSocial1 = New HGeraXML.ns_evtAdmPrelim.eSocial
 
                     iCtaReg = iCtaReg + 1
@@ -120,11 +102,14 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                     eSocial1.evtAdmPrelim.infoRegPrelim.dtNascto = If(IsDBNull(rsGeraXML.Fields("dtNascto").Value), VB6VariantMethods.Empty6, ESO_Valida_Data(CStr(rsGeraXML.Fields("dtNascto").Value)))
                     eSocial1.evtAdmPrelim.infoRegPrelim.dtAdm = If(IsDBNull(rsGeraXML.Fields("DtAdmissao").Value), VB6VariantMethods.Empty6, ESO_Valida_Data(CStr(rsGeraXML.Fields("DtAdmissao").Value)))
 
-                    ' The path check runs inside the loop after the UPDATE. An empty path ends the
-                    ' export at the first row, which stays marked, and no summary message is
+                    ' The path check runs inside the loop before the UPDATE. An empty path ends the
+                    ' export at the first row, which stays unmarked, and no summary message is
                     ' shown.
                     If gCaminhoGeraXMLeSocial = "" Then
                         MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                        oProgresso.CR_Termina()
+                        rsGeraXML.Close()
+                        rsGeraXML = Nothing
                         Exit Sub
                     End If
 
@@ -153,6 +138,24 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                         If iRetAssina <> 0 Then
                             mTodosGerados = False
                             mMsgErro = mMsgErro & " " & rsGeraXML.Fields("idEvento").Value & " - HASSINA " & iRetAssina
+                        Else
+                            ' The row is marked Exportado = 'S' only after its XML was built and
+                            ' signed. A generation or signing failure leaves it unmarked.
+                            sSQL = ""
+                            sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
+                            sSQL = sSQL & " Exportado = $[S] "
+                            sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+                            sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                            sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                            sSQL = sSQL & " AND Evento = $[S-2190]"
+                            sSQL = sSQL & " AND idEvento = $[" & rsGeraXML.Fields("idEvento").Value & "]"
+
+                            If oSQL.CR_Traduz(sSQL) Then
+                                HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                            Else
+                                iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, CRErro80.eTipoErro.Erro, "Método: MontaSet", 0)
+                                Exit Sub
+                            End If
                         End If
                     End If
 
@@ -294,14 +297,14 @@ Trata_Erro:
         Dim mDataAtual As Date
         Dim mHoraAtual As String = ""
 
-        ' Busy-waits a little over one second so the hh:mm:ss stamp taken below cannot match a
-        ' batch stamped in the previous second. Every S-3000 record created by this click shares
-        ' that one date and time.
+        ' Waits a little over one second, or until Timer6 wraps at midnight, so the hh:mm:ss stamp
+        ' taken below cannot match a batch stamped in the previous second. Every S-3000 record
+        ' created by this click shares that one date and time.
         Dim dtTimer As Double = Timer6() ' Retorna em segundos o momento atual.
         Do
             ' Aguarda
-
-        Loop Until Timer6() > dtTimer + 1
+            System.Threading.Thread.Sleep(50)
+        Loop Until Timer6() > dtTimer + 1 Or Timer6() < dtTimer
 
 
         mDataAtual = Format6(Today, "dd/mm/yyyy")
