@@ -302,6 +302,7 @@ Partial Module CR77LibWS_eSocial
                         End If
 
                         DoEvents6()
+                        If Timer6() < z - 1 Then z = z - 86400
                         If Timer6() > z + 60 Then
                             If pExibe Then
                                 MsgBox("ATENÇÃO - Não foi possível gerar lote do arquivo " & (oNomeArquivoXML), vbInformation)
@@ -669,10 +670,10 @@ Partial Module CR77LibWS_eSocial
             End If
 
         Else
-            ' When the XML folder is missing, it is created and the routine ends. Nothing is
-            ' batched and the progress window is not closed.
+            ' When the XML folder is missing, it is created and the routine ends through L0,
+            ' where the progress window is closed. Nothing is batched.
             MkDir(gCaminhoGeraXMLeSocial)
-            Exit Sub
+            GoTo L0
         End If
 
         'Limpa os Lotes gerados sem itens e sem registro físico ligados a eles
@@ -687,6 +688,8 @@ Partial Module CR77LibWS_eSocial
         End If
 
 L0:
+        On Error Resume Next
+        If pExibe Then oProgresso.CR_Termina()
         Exit Sub
 
 L1:

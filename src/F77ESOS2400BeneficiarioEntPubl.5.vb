@@ -25,7 +25,7 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
 
 		'....aguarda 1 segundo...
 		Do
-		Loop Until Timer6() > vTimer1 + 1 / 1
+		Loop Until Timer6() > vTimer1 + 1 / 1 Or Timer6() < vTimer1
 
 		' Both stamps are taken after the wait, so the hh:mm:ss time is at least one second after
 		' the button press.

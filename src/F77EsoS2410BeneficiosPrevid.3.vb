@@ -308,7 +308,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
         dtLimExec = Timer6()
 
         Do
-            If Timer6() > dtLimExec + 1 Then
+            If Timer6() > dtLimExec + 1 Or Timer6() < dtLimExec Then
                 Exit Do
             End If
         Loop

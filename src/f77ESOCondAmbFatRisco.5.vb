@@ -186,7 +186,8 @@ Partial Friend Class f77ESOCondAmbFatRisco
 		End If
 		MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbHourglass
 		vTime = Timer6()
-		Do While Timer6() <= vTime + 1
+		Do While Timer6() <= vTime + 1 AndAlso Timer6() >= vTime
+			System.Threading.Thread.Sleep(10)
 		Loop
 		' Date and time are stamped once, so every record of this run shares the same generation
 		' key.

@@ -258,7 +258,7 @@ L0:
 		' Busy-waits just over one second. HoraGeracao has one-second resolution, so this keeps
 		' this batch from sharing a date and time with one generated in the previous second.
 		Do
-		Loop Until VB6Methods.Timer6() > (dScanTempo + 1) ' Loop de 1 segundo
+		Loop Until VB6Methods.Timer6() > (dScanTempo + 1) Or VB6Methods.Timer6() < dScanTempo ' Loop de 1 segundo
 		
 		' The date and time are read once, so all exclusion events from one click form a single
 		' batch.

@@ -173,7 +173,7 @@ Partial Friend Class f77ESOMonitSauTrab
 
         ' Spins for just over one second before the generation date and time are taken.
         dTimeFinal = Timer6()
-        Do While Timer6() <= dTimeFinal + 1 '1 segundo
+        Do While Timer6() <= dTimeFinal + 1 AndAlso Timer6() >= dTimeFinal '1 segundo
         Loop
 
         ' One date and time stamp is taken here and shared by every record of both events written

@@ -196,7 +196,7 @@ TrataErro:
 		' Waits just over one second before sHora is stamped, so two runs started back to back do
 		' not share the same DataGeracao/HoraGeracao pair.
 		Do
-			If VB6Methods.Timer6() > (Z + 1) Then
+			If VB6Methods.Timer6() > (Z + 1) Or VB6Methods.Timer6() < Z Then
 				Exit Do
 			End If
 		Loop 

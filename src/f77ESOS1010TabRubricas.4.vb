@@ -61,11 +61,11 @@ Partial Friend Class f77ESOS1010TabRubricas
         ' is built.
         If CR77Lib.oModObj.CR_f77CtrGerEventoPrevio("S-1010") = True Then GoTo NaoExisteEmpresa
 
-        ' Busy-waits until Timer6 is more than one second past Z, and the window is not repainted
-        ' meanwhile. Because the time captured below has one-second resolution, it always differs
-        ' from any time stamp taken before this wait on the same day.
+        ' Busy-waits until Timer6 is more than one second past Z, or wraps at midnight, and the
+        ' window is not repainted meanwhile. Because the time captured below has one-second
+        ' resolution, it always differs from any time stamp taken before this wait on the same day.
         Z = VB6Methods.Timer6()
-        Do Until VB6Methods.Timer6() > (Z + 1)
+        Do Until VB6Methods.Timer6() > (Z + 1) Or VB6Methods.Timer6() < Z
         Loop
 
         bSemAlteracao = True

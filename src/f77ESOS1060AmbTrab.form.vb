@@ -101,7 +101,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
 
         'cria gerenciador de progresso
         lfIntervalo = Timer6()
-        Do While Timer6() <= lfIntervalo + 1
+        Do While Timer6() <= lfIntervalo + 1 AndAlso Timer6() >= lfIntervalo
         Loop
 
         ' One date and time is taken for the whole run, so every record saved in this run shares

@@ -224,7 +224,8 @@ Partial Friend Class f77ESOS1200RemunRGPS
 
         ' Waits more than a second so that no two generations share the same date and time.
         CW = VBLibrary.VB6Methods.Timer6()
-        Do Until VBLibrary.VB6Methods.Timer6() > (CW + 1)
+        Do Until VBLibrary.VB6Methods.Timer6() > (CW + 1) Or VBLibrary.VB6Methods.Timer6() < CW
+            System.Threading.Thread.Sleep(10)
         Loop
 
         dDataGeracao = VBLibrary.VB6Methods.Format6(Today, "dd/mm/yyyy")

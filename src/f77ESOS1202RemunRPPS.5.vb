@@ -8,7 +8,7 @@ Partial Class f77ESOS1202RemunRPPS
         ' form stays unresponsive for that time.
         t = VBLibrary.VB6Methods.Timer6()
         Do
-        Loop While VBLibrary.VB6Methods.Timer6() <= t + 1
+        Loop While VBLibrary.VB6Methods.Timer6() <= t + 1 AndAlso VBLibrary.VB6Methods.Timer6() >= t
 
         ' Formatting and parsing back keeps only the date part. Every exclusion created by this
         ' click shares this date and the time below.

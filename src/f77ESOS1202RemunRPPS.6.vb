@@ -306,10 +306,10 @@ Partial Friend Class f77ESOS1202RemunRPPS
         dDtInic = VBLibrary.VB6Methods.Format6("01/" & VBLibrary.VB6Methods.Format6(iMesCompetInd, "0#") & "/" & iAnoCompetInd, "dd/mm/yyyy")
         iUltimoDia = oLib.CR_fUltimoDiaMes(iMesCompetInd, iAnoCompetInd)
         dDtFim = VBLibrary.VB6Methods.Format6(iUltimoDia & "/" & VBLibrary.VB6Methods.Format6(iMesCompetInd, "0#") & "/" & iAnoCompetInd, "dd/mm/yyyy")
-        ' Busy-waits until Timer6 is more than one second past CW before the generation date and
-        ' time are taken.
+        ' Busy-waits until Timer6 is more than one second past CW, or wraps at midnight, before
+        ' the generation date and time are taken.
         CW = VBLibrary.VB6Methods.Timer6()
-        Do Until VBLibrary.VB6Methods.Timer6() > (CW + 1)
+        Do Until VBLibrary.VB6Methods.Timer6() > (CW + 1) Or VBLibrary.VB6Methods.Timer6() < CW
         Loop
 
         ' Every record of this run carries this date and time.

@@ -13,7 +13,7 @@ Partial Class f77ESOS1207BenPrev
         Dim wAux As Short
         Dim wTimer As Double : wTimer = Timer6()
 
-        Do Until Timer6() > wTimer + 1
+        Do Until Timer6() > wTimer + 1 Or Timer6() < wTimer
         Loop
 
         Dim dataAtual As Date

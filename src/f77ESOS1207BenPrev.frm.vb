@@ -319,7 +319,7 @@ Partial Friend Class f77ESOS1207BenPrev
 		
 		dSegIni = Timer6()
 		Do While True
-			If Timer6() > dSegIni + 1 Then
+			If Timer6() > dSegIni + 1 Or Timer6() < dSegIni Then
 				Exit Do
 			End If
 		Loop 

@@ -15,7 +15,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
         Dim dTempo As Double
         dTempo = Timer6()
         Do
-        Loop Until Timer6() > dTempo + 1
+        Loop Until Timer6() > dTempo + 1 Or Timer6() < dTempo
 
         '---Início 11/11/2020
         Dim IdxLinhas As Short

@@ -382,12 +382,13 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
             mTipoAlteracao = iTipoAlteracao
 
-            ' Waits until Timer6 is more than one second past the start. HoraChave only has
-            ' one-second resolution. Without this wait, two passes could run within the same
-            ' second and stamp their records with the same DataChave/HoraChave generation key.
+            ' Waits until Timer6 is more than one second past the start, or wraps at midnight.
+            ' HoraChave only has one-second resolution. Without this wait, two passes could run
+            ' within the same second and stamp their records with the same DataChave/HoraChave
+            ' generation key.
             lIniciado = Timer6()
             Do
-            Loop Until Timer6() > lIniciado + 1
+            Loop Until Timer6() > lIniciado + 1 Or Timer6() < lIniciado
 
             ' DataChave and HoraChave are taken once per pass and stamped on every record of that
             ' pass.

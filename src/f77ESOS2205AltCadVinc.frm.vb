@@ -18,7 +18,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 		' stamp their deletion events with the same time.
 		Dim ti As Double = VB6Methods.Timer6()
 		Do 
-		Loop While VB6Methods.Timer6() <= ti + 1
+		Loop While VB6Methods.Timer6() <= ti + 1 AndAlso VB6Methods.Timer6() >= ti
 		
 		Dim iSel As Short
 		Dim dData As Date

@@ -20,7 +20,7 @@ Partial Friend Class f77ESOS2245TreiCap
 		' Busy-waits about one second on the UI thread before the generation time is read; that
 		' time is kept only to the second.
 		Dim dTimer As Double = Timer6()
-		Do While Timer6() <= dTimer + 1
+		Do While Timer6() <= dTimer + 1 AndAlso Timer6() >= dTimer
 			
 		Loop 
 		

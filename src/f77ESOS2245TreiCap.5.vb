@@ -224,11 +224,11 @@ Partial Friend Class f77ESOS2245TreiCap
 		
 		Dim nContagem As Double
 		
-		' This busy-waits until the timer is more than one second past its start value. Because
-		' HoraGeracao has one-second resolution, two runs started in the same second would
-		' otherwise share the same generation stamp.
+		' This busy-waits until the timer is more than one second past its start value, or wraps
+		' at midnight. Because HoraGeracao has one-second resolution, two runs started in the same
+		' second would otherwise share the same generation stamp.
 		nContagem = VB6Methods.Timer6()
-		Do Until VB6Methods.Timer6() > nContagem + 1
+		Do Until VB6Methods.Timer6() > nContagem + 1 Or VB6Methods.Timer6() < nContagem
 		Loop
 		
 		DataGeracao = VB6Methods.Format6(Today, "dd/mm/yyyy")

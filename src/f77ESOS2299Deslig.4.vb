@@ -8,12 +8,13 @@ Partial Class f77ESOS2299Deslig
 
         Dim tempo As Double
 
-        ' Spins until Timer6 is more than one second past its starting value, blocking the form
-        ' meanwhile; the date and time stamps below are read only after this wait.
+        ' Spins until Timer6 is more than one second past its starting value, or wraps at
+        ' midnight, blocking the form meanwhile; the date and time stamps below are read only
+        ' after this wait.
         tempo = Timer6
 
         Do
-        Loop Until Timer6 > tempo + 1
+        Loop Until Timer6 > tempo + 1 Or Timer6 < tempo
 
         Dim vDataGeracao As Date
         Dim vHoraGeracao As String = ""

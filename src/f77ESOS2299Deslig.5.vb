@@ -298,8 +298,8 @@ LbNxFol:
 repetir_Aguarde:
 
             ' This busy loop waits until Timer is more than one second past the value read just
-            ' before it.
-            If VB6Methods.Timer6() <= dAguarde + 1 Then GoTo repetir_Aguarde
+            ' before it, or wraps at midnight.
+            If VB6Methods.Timer6() <= dAguarde + 1 AndAlso VB6Methods.Timer6() >= dAguarde Then GoTo repetir_Aguarde
 
             ' Formatting and parsing keeps only the date part of the generation stamp.
             dtGeracao = CDate(VB6Methods.Format6(Today, "dd/mm/yyyy", 0, 0))

@@ -9,10 +9,10 @@ Partial Friend Class f77ESOS2399Deslig
         dTim1 = Timer6
         Dim sHora As String = "", dData As Date
 
-        ' Blocks the UI thread until Timer6 is more than one second past its starting value,
-        ' before the timestamp below is taken.
+        ' Blocks the UI thread until Timer6 is more than one second past its starting value, or
+        ' wraps at midnight, before the timestamp below is taken.
         Do
-        Loop Until Timer6 > (dTim1 + 1.0#)
+        Loop Until Timer6 > (dTim1 + 1.0#) Or Timer6 < dTim1
 
         ' Round-tripping through text leaves only the date in dData; every exclusion event from
         ' this click gets the same date and sHora.

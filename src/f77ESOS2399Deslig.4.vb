@@ -280,7 +280,7 @@ Partial Friend Class f77ESOS2399Deslig
         ' every record of this run.
         sngAux = Timer6()
         Do While True
-            If Timer6() > sngAux + 1 Then
+            If Timer6() > sngAux + 1 Or Timer6() < sngAux Then
                 Exit Do
             End If
         Loop

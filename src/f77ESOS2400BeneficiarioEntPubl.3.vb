@@ -298,7 +298,7 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
             ' This busy-waits a little over one second before DataChave and HoraChave are taken.
             ' Both are kept to the second, so pass 2 never shares a generation key with pass 1.
             Do
-                If VB6Methods.Timer6() > tTimer + 1 Then
+                If VB6Methods.Timer6() > tTimer + 1 Or VB6Methods.Timer6() < tTimer Then
                     Exit Do
                 End If
             Loop

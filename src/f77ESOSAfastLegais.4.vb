@@ -17,7 +17,7 @@ Partial Friend Class f77ESOSAfastLegais
         Dim hrGeracao As String = ""
         ' Pausa para gerar hora diferente para cada evento
         Do
-        Loop Until Timer6() > nStart + 1
+        Loop Until Timer6() > nStart + 1 Or Timer6() < nStart
         ' Formatting then converting back drops the time part, leaving only today's date.
         dtGeracao = CDate(Format6(VB.DateAndTime.Today, "dd/mm/yyyy", , ))
         hrGeracao = Format6(VB.DateAndTime.TimeOfDay, "hh:mm:ss", , )

@@ -227,7 +227,7 @@ Partial Class f77ESOSAfastLegais
         nTempo = Timer6()
         ' This waits about one second on the UI thread without DoEvents, so the form does not
         ' respond during the wait.
-        Do While Timer6() <= nTempo + 1
+        Do While Timer6() <= nTempo + 1 AndAlso Timer6() >= nTempo
         Loop
 
         ' Date and time are taken once, so every record of the run carries the same DataGeracao

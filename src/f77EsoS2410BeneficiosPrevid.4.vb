@@ -64,10 +64,10 @@ Partial Class f77EsoS2410BeneficiosPrevid
         Dim lDtSist As Date
         Dim lHrSist As String = ""
 
-        ' Spins until Timer6 has moved more than one second past the start, so the date and time
-        ' read below come at least a second after the click.
+        ' Spins until Timer6 has moved more than one second past the start, or wrapped at
+        ' midnight, so the date and time read below come at least a second after the click.
         lngTempo = VB6Methods.Timer6()
-        Do Until VB6Methods.Timer6() > lngTempo + 1
+        Do Until VB6Methods.Timer6() > lngTempo + 1 Or VB6Methods.Timer6() < lngTempo
         Loop
         ' The date and time are read once, so every exclusion event written in this click carries
         ' the same stamp.
