@@ -1559,7 +1559,7 @@ Partial Class f77ESOS2100CadInicialVinc
                                         .depFinsPrev = "S"
                                     End If
 
-                                    .incTrab = If(oDep.ESIncapFisicaMental = 1, "S", "N")
+                                    .incTrab = If(oDep.ESIncapFisicaMental = 1 Or oDep.ESIncapFisicaMental = 2 Or oDep.ESIncapFisicaMental = 3, "S", "N")
 
                                     .BuscaChave()
                                     .Salva(1)

@@ -61,7 +61,7 @@ Partial Friend Class f77ESOS2400BeneficiarioEntPubl
                             .depIRRF = "N"
                         End If
 
-                        .incFisMen = If(oDep.ESIncapFisicaMental = "1", "S", "N")
+                        .incFisMen = If(oDep.ESIncapFisicaMental = "1" Or oDep.ESIncapFisicaMental = "2" Or oDep.ESIncapFisicaMental = "3", "S", "N")
 
                         .depFinsPrev = "N"
                         If oDep.ESDepPrevid = 1 Then
