@@ -334,7 +334,7 @@ Partial Friend Class f77ESOS1250MensalAqsProducao
                                 sSQL = sSQL & " AND indAquisicao = %" & rs_Det2.Fields("indAquisicao").Value
                                 sSQL = sSQL & " AND tpInscProdutor = %" & rs_Det3.Fields("tpInscProdutor").Value
                                 sSQL = sSQL & " AND nrInscProdutor = $[" & rs_Det3.Fields("nrInscProdutor").Value & "]"
-                                sSQL = sSQL & " GROUP BY JnrProcJud, JcodSusp, jvrCPNRet, JvrRatNRet, JvrSenarNRet"
+                                sSQL = sSQL & " GROUP BY JnrProcJud, JcodSusp"
                                 '
                                 If oSQL.CR_Traduz(sSQL, False) Then
                                     rs_Det6 = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)

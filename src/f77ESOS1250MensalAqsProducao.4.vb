@@ -128,9 +128,9 @@ Partial Class f77ESOS1250MensalAqsProducao
             ' Rows with a blank column 1 hold no generation and are skipped without warning.
             If Trim(GridHeader.get_TextMatrix(GridHeader.Row, 1)) = "" Then Continue For
 
-            ' A row qualifies only if column 8 is "S" and column 54 is not empty. The warning is
+            ' A row qualifies only if column 8 is "S" and column 54 is not blank. The warning is
             ' shown at most once per click, however many rows fail.
-            If GridHeader.get_TextMatrix(GridHeader.Row, 8) <> "S" Or GridHeader.get_TextMatrix(GridHeader.Row, 54) = "" Then
+            If GridHeader.get_TextMatrix(GridHeader.Row, 8) <> "S" Or Trim(GridHeader.get_TextMatrix(GridHeader.Row, 54)) = "" Then
                 If Not bAlerta Then
                     VB6Methods.MsgBox6("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", MsgBoxStyle.Critical, "Crítica")
                     bAlerta = True
