@@ -210,7 +210,7 @@ Trata_Erro:
         End If
 
         If Me.grdDetEvento.Rows > 50 Then
-            Me.grdDetEvento.Rows = 50
+            Me.grdDetEvento.Rows = Math.Max(50, iLin)
         End If
 
 FechaTabela:

@@ -76,8 +76,8 @@ Partial Friend Class f77ESOPainelComunicacaoeSocial
                     rs.MoveNext()
 
                 End While
-                pTxt = lCont
             End If
+            pTxt = lCont
         End If
 
 Ending: 

@@ -335,8 +335,8 @@ goError:
                     objeto = fESOPainelComunicacaoResumo
                     VB6Methods.Load6(objeto)
                     fESOPainelComunicacaoResumo = objeto
-                    f77ESOPainelComunicacaoResumo.CR_IdEvento = sEvento2
-                    f77ESOPainelComunicacaoResumo.Show(0, Nothing)
+                    fESOPainelComunicacaoResumo.CR_IdEvento = sEvento2
+                    fESOPainelComunicacaoResumo.Show(0, Nothing)
                 End If
             End If
         End With
