@@ -126,7 +126,7 @@ Partial Friend Class f77ESOS1207BenPrev
 
                 ' With fewer than 30 records, blank rows are added to fill the grid height. These
                 ' rows carry no data, so handlers that read RowSel on them get empty cells.
-                If liQtde < 30 Then
+                If liQtde < 30 And GridHeader.Height / 230 > GridHeader.Rows Then
                     GridHeader.Rows = GridHeader.Height / 230
                 End If
 

@@ -242,7 +242,7 @@ Erro_CmdBusca_Click:
                     .LeProximo()
                 Loop
 
-                If X < 30 Then
+                If X < 30 And Me.GridDetalhe.Height / 230 > Me.GridDetalhe.Rows Then
                     ' Same padding as the header grid: a height of 7425 gives 7425 / 230 ≈ 32.3,
                     ' stored as 32 rows.
                     Me.GridDetalhe.Rows = (Me.GridDetalhe.Height / 230) '30 pos = 7425/30 + aprox 1.5

@@ -153,7 +153,7 @@ Partial Friend Class f77ESOS2399Deslig
                 ' With fewer than 30 records, the row count is taken from the grid height so the
                 ' grid fills its visible area. For example, a height of 4600 gives 4600 / 230 = 20
                 ' rows. The padding rows have an empty column 1.
-                If I < 30 Then
+                If I < 30 And GridHeader.Height / 230 > GridHeader.Rows Then
                     GridHeader.Rows = GridHeader.Height / 230
                 End If
                 ' Export is enabled only when at least one record was read.

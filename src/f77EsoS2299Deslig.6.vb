@@ -188,7 +188,7 @@ Erro_Rotina:
 
                 ' Pads the grid with blank rows to fill its height, e.g. a height of 4600 gives 20
                 ' rows.
-                If nCont < 30 Then
+                If nCont < 30 And GridHeader.Height / 230 > GridHeader.Rows Then
                     GridHeader.Rows = GridHeader.Height / 230
                 End If
 
