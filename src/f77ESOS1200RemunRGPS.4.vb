@@ -674,6 +674,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
                                         sSQL = sSQL & " AND ideEstabLotNrInsc = $[" & oRsSaudeColDetOper("ideEstabLotNrInsc").Value & "]"
                                         sSQL = sSQL & " AND ideEstabLotCodLotacao = $[" & oRsSaudeColDetOper("ideEstabLotCodLotacao").Value & "]"
                                         sSQL = sSQL & " AND cnpjOper = $[" & oRsSaudeColDetOper("cnpjOper").Value & "]"
+                                        sSQL = sSQL & " AND ideRecPgto = $[" & oRsSaudeColDetOper("ideRecPgto").Value & "]"
                                         sSQL = sSQL & " ORDER BY Competencia, cpfTrab, CodPessoa, ideRecPgto "
                                         If oSQL.CR_Traduz(sSQL, False) Then
                                             oRsSaudeColDetOperDetPlano = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)

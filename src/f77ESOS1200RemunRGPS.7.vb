@@ -56,11 +56,12 @@ Partial Friend Class f77ESOS1200RemunRGPS
             ' With exactly 6 characters, the first 4 plus the last 2 rebuild the same string, e.g.
             ' "123456" gives "1234" & "56".
             sCompet = VB.Left(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompetFiltro), 4) & VB.Right(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompetFiltro), 2)
-            ' A True result shows message 535 and returns focus to the filter field. sBuscaFolhas
-            ' still runs either way.
+            ' A True result shows message 535, returns focus to the filter field and stops, so
+            ' sBuscaFolhas runs only for a valid competence.
             If CR77Lib.oLib.CR_fValidaCompetencia(sCompet) Then
                 X = CR77Lib.oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
             sBuscaFolhas()
         End If
