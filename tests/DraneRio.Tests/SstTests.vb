@@ -546,6 +546,34 @@ Public Class SstTests
         Assert.Single(Directory.GetFiles(sPasta, "S2221_*.xml"))
     End Sub
 
+    ' In production an ASO is marked exported only once its file is signed: a refused signature
+    ' leaves both to the next export. Exams without a result indicator (null) don't stop the batch.
+    <Fact>
+    Public Sub S2220_Exportacao_EmProducaoMarcaSoOAssinado()
+        Dim iAmbiente As Integer
+        fMdi()
+        Dim sPasta As String = fPastaXml()
+        NaTela(Sub()
+                   Dim o As f77ESOMonitSauTrab = fAbreMonit()
+                   Try
+                       sGeraMonit(o, 0)
+                       HSIS.BDConexao.Execute("UPDATE ESO_MONIT_SAU_TRAB_EXAMES SET indResultado = NULL")
+                       iAmbiente = CR77LibWS_eSocial.gTipoAmbAtualeSocial
+                       CR77LibWS_eSocial.gTipoAmbAtualeSocial = 1
+                       CR77LibWS_eSocial.vSerialCertificado = "0A0B0C"
+                       o.cmdExportacao.PerformClick()
+                       Assert.Equal("0", Valor("SELECT COUNT(*) FROM ESO_MONIT_SAU_TRAB WHERE Exportado = 'S'"))
+                       CR77LibWS_eSocial.vSerialCertificado = ""
+                       o.cmdExportacao.PerformClick()
+                   Finally
+                       CR77LibWS_eSocial.gTipoAmbAtualeSocial = iAmbiente
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Equal("2", Valor("SELECT COUNT(*) FROM ESO_MONIT_SAU_TRAB WHERE Exportado = 'S'"))
+        Assert.All(Directory.GetFiles(sPasta, "S2220_*.xml"), Sub(f) Assert.Contains("<Signature", File.ReadAllText(f)))
+    End Sub
+
     ' The exams of the ASO on the grid's row, in their dialog.
     <Fact>
     Public Sub S2220_Exames()
