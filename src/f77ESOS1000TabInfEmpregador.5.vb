@@ -5,9 +5,9 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
     Inherits VBLibrary.VB6Form
 
     ''' <summary>
-    ''' Exports every S-1000 row of the batch selected in lstLista. Each row is marked as exported
-    ''' and written to its own XML file, which is then signed. Failures are collected and reported
-    ''' at the end.
+    ''' Exports every S-1000 row of the batch selected in lstLista. Each row is written to its own
+    ''' XML file, which is then signed, and the row is marked as exported only when both succeeded.
+    ''' Failures are collected and reported at the end.
     ''' </summary>
     Private Sub cmdExportacao_Click() Handles cmdExportacao.Click
         Dim vSoftHouse() As HGeraXML.ns_evtInfoEmpregador.TInfoEmpregadorSoftwareHouse
@@ -123,26 +123,6 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                 '
                 '*** Otimização - Início - acelerar o processo de geração de XML de eventos de tabela com XMLSpy
                 Do While Not rsTabelaeSocial.EOF
-
-                    sMsg = ""
-                    sMsg = sMsg & " UPDATE ESO_S1000_TAB_EMPREGADOR SET "
-                    sMsg = sMsg & " Exportado = $[S] "
-                    sMsg = sMsg & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-                    sMsg = sMsg & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                    sMsg = sMsg & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-                    ' The UPDATE is keyed by the batch date, time and company plus this row's
-                    ' idEvento. Only the current row is marked, and it is marked before its XML is
-                    ' built.
-                    sMsg = sMsg & " AND idEvento = $[" & rsTabelaeSocial("idEvento").Value & "]"
-
-                    If CR77Lib.oSQL.CR_Traduz(sMsg, False) Then ' O arquivo .oSQL será o componente de montagem do SQL, para o objeto. CR_Traduz é um método, para traduzir geral o SQL
-                        CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
-                    Else
-                        ' Leaving here skips the progress shutdown and the final message. Rows
-                        ' already marked and files already written by earlier iterations remain.
-                        iRetorno = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                        Exit Sub
-                    End If
 
                     ''//inicializamos o objeto vObj com um novo eSocial, isto servirá de base para o novo lote
                     vObj = New HGeraXML.ns_evtInfoEmpregador.eSocial() '//Agora não estamos mais gerando vários eventos em um único lote
@@ -634,6 +614,26 @@ Partial Friend Class f77ESOS1000TabInfEmpregador
                     ElseIf iRetAssina <> 0 Then
                         bExportadoOk = False
                         sHint = sHint & " " & rsTabelaeSocial("idEvento").Value & " - HASSINA " & iRetAssina
+                    Else
+                        sMsg = ""
+                        sMsg = sMsg & " UPDATE ESO_S1000_TAB_EMPREGADOR SET "
+                        sMsg = sMsg & " Exportado = $[S] "
+                        sMsg = sMsg & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+                        sMsg = sMsg & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                        sMsg = sMsg & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+                        ' The UPDATE is keyed by the batch date, time and company plus this row's
+                        ' idEvento. Only the current row is marked, and only after its XML was
+                        ' built and signed.
+                        sMsg = sMsg & " AND idEvento = $[" & rsTabelaeSocial("idEvento").Value & "]"
+
+                        If CR77Lib.oSQL.CR_Traduz(sMsg, False) Then ' O arquivo .oSQL será o componente de montagem do SQL, para o objeto. CR_Traduz é um método, para traduzir geral o SQL
+                            CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
+                        Else
+                            ' Leaving here skips the progress shutdown and the final message. Rows
+                            ' already marked and files already written by earlier iterations remain.
+                            iRetorno = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                            Exit Sub
+                        End If
                     End If
 
                     'Próximo Registro

@@ -6,9 +6,9 @@ Partial Class f77ESOS2205AltCadVinc
     ''' <summary>
     ''' Generates one signed S-2306 XML file for each ESO_CAD_TRABALHADOR row of the generation
     ''' picked in lstLista. Its text holds the date in the first 10 characters and the time in
-    ''' characters 14 to 21. Each row is marked Exportado = S before its XML is built. So a row
-    ''' whose generation or signing fails stays marked, and when parameter 630 is "1" it is not
-    ''' selected again. Optional groups depend on codCateg. natAtividade is sent only for 201, 202,
+    ''' characters 14 to 21. Each row is marked Exportado = S only after its XML was built and
+    ''' signed. A failed row stays unmarked, and when parameter 630 is "1" it is selected again.
+    ''' Optional groups depend on codCateg. natAtividade is sent only for 201, 202,
     ''' 401, 731, 734 and 738, and a zero value counts as absent. cargoFuncao is sent only for its
     ''' listed categories and only when CodCargo is filled. remuneracao is sent only for 721, 722,
     ''' 723, 771 and 305, and infoEstagiario only for 901. nrRecibo is sent only when indRetificacao
@@ -27,8 +27,8 @@ Partial Class f77ESOS2205AltCadVinc
         ' row. The signer receives the folder, then "S2306_", then idEvento and ".xml", joined
         ' directly. So the folder value must end with a path separator, and the file must be
         ' written under that name. An empty folder setting exits in the middle of the loop. The
-        ' current row is then already marked exported, and the progress window and final message
-        ' are skipped.
+        ' current row is then left unmarked, and the progress window and final message are
+        ' skipped.
         Dim oGeraXML As New HGeraXML.ClsGeraXML
         Dim oAssinaXML As New HAssinaXML.ClsAssinaXML
 
@@ -107,24 +107,6 @@ Partial Class f77ESOS2205AltCadVinc
 37000:      bGeraXML = True
 38000:      lContReg = 0
 40000:      Do While Not oRs.EOF
-
-                'VINCULO CADASTRAL
-42000:          sSQL = ""
-43000:          sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
-44000:          sSQL = sSQL & " Exportado = $[S] "
-45000:          sSQL = sSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
-46000:          sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-47000:          sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-48000:          sSQL = sSQL & " AND Evento = $[S-2306]"
-49000:          sSQL = sSQL & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
-
-51000:          If oSQL.CR_Traduz(sSQL, False) Then
-52000:              HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-53000:          Else
-54000:              iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf _
-                                          & oSQL.CR_SQLGerado, CR_Erro16, "Método: MontaSet", 0)
-55000:              Exit Sub
-56000:          End If
 
 58000:
 59000:          oVerXML = New HGeraXML.ns_evtTSVAltContr.eSocial
@@ -287,6 +269,24 @@ Partial Class f77ESOS2205AltCadVinc
 188000:         ElseIf iRetAss Then
 189000:             bGeraXML = False
 190000:             sMsgXML = sMsgXML & " " & oRs.Fields("idEvento").Value & " - HASSINA " & iRetAss
+                Else
+                    'VINCULO CADASTRAL
+42000:              sSQL = ""
+43000:              sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
+44000:              sSQL = sSQL & " Exportado = $[S] "
+45000:              sSQL = sSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
+46000:              sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+47000:              sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+48000:              sSQL = sSQL & " AND Evento = $[S-2306]"
+49000:              sSQL = sSQL & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
+
+51000:              If oSQL.CR_Traduz(sSQL, False) Then
+52000:                  HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+53000:              Else
+54000:                  iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf _
+                                              & oSQL.CR_SQLGerado, CR_Erro16, "Método: MontaSet", 0)
+55000:                  Exit Sub
+56000:              End If
 191000:         End If
 
 193000:         oRs.MoveNext()

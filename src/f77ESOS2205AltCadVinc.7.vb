@@ -130,38 +130,6 @@ Partial Friend Class f77ESOS2205AltCadVinc
 39000:
 			Do Until rs.EOF = True
 				
-41000:
-				' The row is marked exported before its XML is built or signed. A row whose
-				' generation fails, or a run that stops at the path check below, still leaves it
-				' marked, and with parameter 630 set to "1" a later run will skip it.
-				s = ""
-42000:
-				s = s & " UPDATE ESO_CAD_TRABALHADOR SET "
-43000:
-				s = s & " Exportado = $[S] "
-44000:
-				s = s & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-45000:
-				s = s & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-46000:
-				s = s & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-47000:
-				s = s & " AND Evento = $[S-2206]"
-48000:
-				s = s & " AND idEvento = $[" & rs.Fields.Item("idEvento").Value & "]"
-50000:
-				If oSQL.CR_Traduz(s, False) Then
-51000:
-					HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-52000:
-				Else
-53000:
-					iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical + vbOKOnly, "Método: MontaSet", 0)
-54000:
-					Exit Sub
-				End If
-				
-				
 				'Início dos parâmetros do Evento
 58000:
 				' A new object per row keeps groups set to Nothing for one worker from carrying
@@ -751,8 +719,8 @@ Partial Friend Class f77ESOS2205AltCadVinc
 				End If
 				
 343000:
-				' Checked per row, after that row was already marked exported. An empty path
-				' leaves at once, before this row's file is written and without the final message.
+				' Checked per row, before that row is marked exported. An empty path leaves at
+				' once, before this row's file is written and without the final message.
 				If gCaminhoGeraXMLeSocial = "" Then
 344000:
 					VBLibrary.VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
@@ -809,6 +777,37 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					bGeradoArquivo = False
 362000:
 					sErros = sErros & " " & rs.Fields.Item("idEvento").Value & " - HASSINA " & iRetAssinaXML
+				Else
+41000:
+					' The row is marked exported only after its XML was built and signed. A row whose
+					' generation or signing fails, or a run that stops at the path check above, leaves
+					' it unmarked, so with parameter 630 set to "1" a later run selects it again.
+					s = ""
+42000:
+					s = s & " UPDATE ESO_CAD_TRABALHADOR SET "
+43000:
+					s = s & " Exportado = $[S] "
+44000:
+					s = s & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+45000:
+					s = s & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+46000:
+					s = s & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+47000:
+					s = s & " AND Evento = $[S-2206]"
+48000:
+					s = s & " AND idEvento = $[" & rs.Fields.Item("idEvento").Value & "]"
+50000:
+					If oSQL.CR_Traduz(s, False) Then
+51000:
+						HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+52000:
+					Else
+53000:
+						iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical + vbOKOnly, "Método: MontaSet", 0)
+54000:
+						Exit Sub
+					End If
 363000:
 				End If
 				

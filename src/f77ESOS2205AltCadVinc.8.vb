@@ -10,8 +10,8 @@ Partial Class f77ESOS2205AltCadVinc
     ''' Exports the S-2205 events for the generation chosen in lstLista. It reads the first 10
     ''' characters of lstLista.Text as the date and the 8 characters from position 14 as the time,
     ''' so the 3 characters between them are skipped. It stops silently without the execution
-    ''' privilege. Each worker row is marked Exportado = 'S' before its XML is built, and that mark
-    ''' is not undone if the XML or the signing fails later.
+    ''' privilege. Each worker row is marked Exportado = 'S' only after its XML was built and
+    ''' signed, so a row whose XML or signing fails stays unmarked.
     ''' </summary>
     Private Sub pGeraXML2205()
 
@@ -133,23 +133,6 @@ Partial Class f77ESOS2205AltCadVinc
 37000:      iContRegistrosGerados = 0
 
 39000:      Do While Not oRs.EOF
-                '1 Update na Tabela de Controle indicando que o registro foi processado
-41000:          sSQL = ""
-42000:          sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
-43000:          sSQL = sSQL & " Exportado = $[S] "
-44000:          sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-45000:          sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-46000:          sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-47000:          sSQL = sSQL & " AND Evento = $[S-2205]"
-48000:          sSQL = sSQL & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
-
-50000:          If oSQL.CR_Traduz(sSQL, False) Then
-51000:              HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-52000:          Else
-53000:              iRetorno_HGerarXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-54000:              Exit Sub
-55000:          End If
-
 57000:          'MONTA O XML
 58000:          vControle = New HGeraXML.ns_evtAltCadastral.eSocial
 
@@ -408,6 +391,23 @@ Partial Class f77ESOS2205AltCadVinc
 281000:         ElseIf iRetorno_AssinaXML <> 0 Then
 282000:             bSucesso = False
 283000:             sMsgRegistroErro = sMsgRegistroErro & " " & oRs.Fields("idEvento").Value & " - HASSINA " & iRetorno_AssinaXML
+                Else
+                    '1 Update na Tabela de Controle indicando que o registro foi processado
+41000:              sSQL = ""
+42000:              sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
+43000:              sSQL = sSQL & " Exportado = $[S] "
+44000:              sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+45000:              sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+46000:              sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+47000:              sSQL = sSQL & " AND Evento = $[S-2205]"
+48000:              sSQL = sSQL & " AND idEvento = $[" & oRs.Fields("idEvento").Value & "]"
+
+50000:              If oSQL.CR_Traduz(sSQL, False) Then
+51000:                  HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+52000:              Else
+53000:                  iRetorno_HGerarXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+54000:                  Exit Sub
+55000:              End If
 284000:         End If
 286000:         oRs.MoveNext()
 288000:     Loop

@@ -145,26 +145,6 @@ Partial Friend Class f77ESOS2299Deslig
 
             Do While Not tRSS2299.EOF
 
-                ' Marks this event exported before its XML is built or signed. A row whose file
-                ' later fails still reads Exportado = 'S', and when the simples flag is "1" the
-                ' query above leaves it out of the next run.
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S2299_REMUN SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Microsoft.VisualBasic.Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[S-2299]"
-                ' idEvento limits the update to the event being built.
-                sSQL = sSQL & " AND idEvento = $[" & tRSS2299.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
-                Else
-                    iRetorno = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & Chr(13) & Chr(10) & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' A new eSocial object is made per event, so no group set for the previous event
                 ' is carried into this one.
                 xESocial = New HGeraXML.ns_evtDeslig.eSocial
@@ -1071,9 +1051,8 @@ Partial Friend Class f77ESOS2299Deslig
                 End If
 
 
-                ' The folder parameter is checked once per event, after that event was already
-                ' marked exported. An empty value leaves the method without closing the progress
-                ' window.
+                ' The folder parameter is checked once per event, before that event is marked
+                ' exported. An empty value leaves the method without closing the progress window.
                 If gCaminhoGeraXMLeSocial = "" Then
                     MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
                     Exit Sub
@@ -1116,6 +1095,26 @@ Partial Friend Class f77ESOS2299Deslig
                     If iRetAss <> 0 Then
                         bGerouArquivo = False
                         sMsgEvento = sMsgEvento & " " & tRSS2299.Fields("idEvento").Value & " - HASSINA " & iRetAss
+                    Else
+                        ' Marks this event exported only after its XML was built and signed. A row
+                        ' whose file fails keeps its earlier Exportado value, so when the simples flag
+                        ' is "1" the query above selects it again on the next run.
+                        sSQL = ""
+                        sSQL = sSQL & " UPDATE ESO_S2299_REMUN SET "
+                        sSQL = sSQL & " Exportado = $[S] "
+                        sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+                        sSQL = sSQL & " AND HoraGeracao = $[" & Microsoft.VisualBasic.Mid(lstLista.Text, 14, 8) & "]"
+                        sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                        sSQL = sSQL & " AND Evento = $[S-2299]"
+                        ' idEvento limits the update to the event being built.
+                        sSQL = sSQL & " AND idEvento = $[" & tRSS2299.Fields("idEvento").Value & "]"
+
+                        If oSQL.CR_Traduz(sSQL, False) Then
+                            HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado)
+                        Else
+                            iRetorno = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & Chr(13) & Chr(10) & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                            Exit Sub
+                        End If
                     End If
                 End If
 

@@ -9,9 +9,9 @@ Partial Friend Class f77ESOS2399Deslig
 
     ''' <summary>
     ''' Builds one government payroll XML file for each termination record of the generation batch
-    ''' picked in lstLista, signs each file and marks every record read as exported. A failure on
-    ''' one record does not stop the others; it turns the final message into a failure listing the
-    ''' event ids with the return codes.
+    ''' picked in lstLista, signs each file and marks as exported each record whose file was both
+    ''' generated and signed. A failure on one record does not stop the others; it turns the final
+    ''' message into a failure listing the event ids with the return codes.
     ''' </summary>
     Private Sub pGeraXML2399()
 
@@ -129,23 +129,6 @@ Partial Friend Class f77ESOS2399Deslig
             iProg = 0
 
             Do While rsCursor.EOF = False
-
-                '----- Atualiza o campo Exportar como S para considerar o registro exportado e não copiar novamente para o banco de eSocial no caso de retificação
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S2399_REMUN SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[S-2399]"
-                sSQL = sSQL & " AND idEvento = $[" & rsCursor.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    iRetorno = oErr.CR_ExibeErros(crErrSqlVencUpd, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, crCritico, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
 
                 ' The New inside the loop gives each record a fresh event object, so no block set
                 ' or cleared for the previous record carries over.
@@ -645,7 +628,7 @@ Partial Friend Class f77ESOS2399Deslig
 
                     'alterado em 31/03/2022, parametro movido para controle de empresa, referente ao chamado 39774
                     If gCaminhoGeraXMLeSocial = "" Then
-                        ' This leaves in the middle of the loop. The current record is already
+                        ' This leaves in the middle of the loop. The current record is not yet
                         ' marked, files already written stay, the progress window is not closed
                         ' and no final message is shown.
                         VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
@@ -683,6 +666,23 @@ Partial Friend Class f77ESOS2399Deslig
                     ElseIf iRetAssina <> 0 Then
                         bGerou = False
                         sMsg = sMsg & " " & rsCursor.Fields("idEvento").Value & " - HASSINA " & iRetAssina
+                    Else
+                        '----- Atualiza o campo Exportar como S para considerar o registro exportado e não copiar novamente para o banco de eSocial no caso de retificação
+                        sSQL = ""
+                        sSQL = sSQL & " UPDATE ESO_S2399_REMUN SET "
+                        sSQL = sSQL & " Exportado = $[S] "
+                        sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+                        sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                        sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                        sSQL = sSQL & " AND Evento = $[S-2399]"
+                        sSQL = sSQL & " AND idEvento = $[" & rsCursor.Fields("idEvento").Value & "]"
+
+                        If oSQL.CR_Traduz(sSQL, False) Then
+                            HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                        Else
+                            iRetorno = oErr.CR_ExibeErros(crErrSqlVencUpd, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, crCritico, "Método: MontaSet", 0)
+                            Exit Sub
+                        End If
                     End If
 
                 End With

@@ -94,30 +94,6 @@ Partial Module CR77LibWS_eSocial
             While rsRetorno.EOF <> True
 
                 '##########################################################################
-                ' Atualiza Tabela para Exportado
-                '##########################################################################
-                sSQL = ""
-                sSQL = sSQL & " UPDATE " & pTabela & " SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(pLista, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid$(pLista, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[" & pEvento & "]"
-                ' The same four batch filters as the SELECT, plus this row's idEvento, so only the
-                ' current record is updated and not the whole batch.
-                sSQL = sSQL & " AND idEvento = $[" & rsRetorno.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) = True Then
-                    ' Each row is marked Exported = S here, before its XML is built or signed. If
-                    ' generation or signing fails later, the row stays marked, and when parameter
-                    ' 630 is "1" it will not be selected again.
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    iResultado = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
-                '##########################################################################
                 '
                 ' Geração do Arquvo
                 '
@@ -129,8 +105,8 @@ Partial Module CR77LibWS_eSocial
                 oXML = pMontaXML(rsRetorno)
 
                 ' The output path from company parameter 4 is checked inside the loop. When it is
-                ' empty, the run stops at the first record, after that record has already been
-                ' marked exported.
+                ' empty, the run stops at the first record, before that record is marked
+                ' exported.
                 If gCaminhoGeraXMLeSocial = "" Then
                     VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
                     Exit Sub
@@ -169,6 +145,30 @@ Partial Module CR77LibWS_eSocial
                 ElseIf iResultadoAssinatura <> 0 Then
                     lRegStOK = False
                     tTexto = tTexto & " " & rsRetorno.Fields("idEvento").Value & " - HASSINA " & iResultadoAssinatura
+                Else
+                    '##########################################################################
+                    ' Atualiza Tabela para Exportado
+                    '##########################################################################
+                    sSQL = ""
+                    sSQL = sSQL & " UPDATE " & pTabela & " SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(pLista, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid$(pLista, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND Evento = $[" & pEvento & "]"
+                    ' The same four batch filters as the SELECT, plus this row's idEvento, so only the
+                    ' current record is updated and not the whole batch.
+                    sSQL = sSQL & " AND idEvento = $[" & rsRetorno.Fields("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(sSQL, False) = True Then
+                        ' Each row is marked Exported = S here, only after its XML was built and
+                        ' signed. If generation or signing fails, the row stays unmarked, and when
+                        ' parameter 630 is "1" it is selected again.
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        iResultado = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 rsRetorno.MoveNext()
