@@ -10,8 +10,6 @@ Partial Module CR77LibWS_eSocial
         Dim sSql As String = ""
         Dim oRs As ADODB.Recordset
         Dim sRet As String
-        Dim sErrSource As String
-        Dim sErrDesc As String
 
         On Error GoTo trataerro
 
@@ -37,10 +35,8 @@ Partial Module CR77LibWS_eSocial
 trataerro:
         ' Errors are re-raised as 29501 with this routine's name before the source, so no value is
         ' returned.
-        sErrSource = Err.Source
-        sErrDesc = Err.Description
         If oRs IsNot Nothing AndAlso oRs.State = ADODB.ObjectStateEnum.adStateOpen Then oRs.Close()
-        Err.Raise(29501, SUB_NAME & "." & sErrSource, sErrDesc)
+        Err.Raise(29501, SUB_NAME & "." & Err.Source, Err.Description)
 
 trata_final:
         BuscaSerialCertificado = sRet
