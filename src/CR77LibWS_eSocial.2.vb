@@ -372,13 +372,7 @@ Partial Module CR77LibWS_eSocial
 
                 ' When the work table exists, the order comes from the query instead: event id
                 ' descending, then operation ascending.
-                Dim oCmd As New ADODB.Command
-                oCmd.ActiveConnection = HSIS.BDConexao
-                oCmd.CommandText = "SELECT * FROM ESO_TEMP_GRUPO1 WHERE NroEstacao = ? AND CodEmpresa = ? ORDER BY idEvento DESC, Operacao ASC"
-                oCmd.CommandType = ADODB.CommandTypeEnum.adCmdText
-                oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Len(CStr(HSIS.NroEstacao)), CStr(HSIS.NroEstacao)))
-                oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(HSIS.CodEmpresa)), HSIS.CodEmpresa))
-                Dim oRS As ADODB.Recordset = oCmd.Execute()
+                Dim oRS As ADODB.Recordset = CR_f77Consulta("SELECT * FROM ESO_TEMP_GRUPO1 WHERE NroEstacao = ? AND CodEmpresa = ? ORDER BY idEvento DESC, Operacao ASC", HSIS.NroEstacao, HSIS.CodEmpresa)
 
                 If Not oRS.EOF Then
                     While Not oRS.EOF

@@ -461,11 +461,7 @@ Friend Class F77ESOS1295SolTotPagCont
 
         sSQL = sSQL & " AND CodEmpresa = ?"
 
-        Dim oCmd As New ADODB.Command
-        oCmd.ActiveConnection = HSIS.BDConexao
-        oCmd.CommandText = sSQL
-        oCmd.Parameters.Append(oCmd.CreateParameter("CodEmpresa", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, Len(HSIS.CodEmpresa) + 1, HSIS.CodEmpresa))
-        oCmd.Execute()
+        CR_f77Consulta(sSQL, HSIS.CodEmpresa)
 
         'Cria elentos de log
 
