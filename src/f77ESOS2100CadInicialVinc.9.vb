@@ -744,7 +744,7 @@ Partial Class f77ESOS2100CadInicialVinc
 
             Gridaux.Col = 95
             Gridaux.ColWidth(95) = 3000
-            Gridaux.ColAlignment(95) = 3
+            Gridaux.ColAlignment(95) = 2
             Gridaux.Text = "E-mail Alternativo"
 
         End If
