@@ -119,6 +119,9 @@ Friend Partial Class f77ESOS2100CadInicialVinc
         End If
 ' Every exit, including the error path, passes here so the mouse pointer is restored.
 L0:
+        If Not oRs Is Nothing Then
+            If oRs.State = ObjectStateEnum.adStateOpen Then oRs.Close()
+        End If
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 L1:
@@ -190,6 +193,9 @@ L1:
             Loop
         End If
 L0:
+        If Not oRs Is Nothing Then
+            If oRs.State = ObjectStateEnum.adStateOpen Then oRs.Close()
+        End If
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 L1:
