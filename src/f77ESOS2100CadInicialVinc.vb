@@ -221,7 +221,13 @@ TrataErro:
         Loop
 
 Trata_Saida:
-        ' Restores the cursor on both the normal and the error path.
+        ' Closes the recordset and restores the cursor on both the normal and the error path.
+        If Not adoTabela Is Nothing Then
+            adoTabela.Close()
+        End If
+
+        adoTabela = Nothing
+
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
@@ -278,6 +284,12 @@ Trata_Erro:
         Loop
 
 Trata_Saida:
+        If Not adoTabela Is Nothing Then
+            adoTabela.Close()
+        End If
+
+        adoTabela = Nothing
+
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
