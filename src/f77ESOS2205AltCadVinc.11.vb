@@ -38,7 +38,7 @@ Partial Class f77ESOS2205AltCadVinc
         Dim r As String = ""
         Dim s As ADODB.Recordset
         Dim t As Object = Nothing
-        On Error GoTo L0
+        On Error GoTo L1
         ' Outputs are reset first, so a failed query leaves them at 0 and empty.
         pCadCodRAIS = 0
         pCodGratif = ""
@@ -90,6 +90,15 @@ L0:
         End If
         s = Nothing
         r = ""
+        Exit Function
+L1:
+        CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Verifica Histórico Salarial")
+        pCadCodRAIS = 0
+        pCodGratif = ""
+        pDataRetorno = ""
+        pMotivoRetorno = ""
+        fGetDataAltHistCargoSalarioGratif = -1
+        Resume L0
     End Function
 
     ''' <summary>
