@@ -10,7 +10,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 	''' </summary>
 	Private Sub sCarregaListaAltContrComVinc()
 		On Error GoTo Err_Carrega
-		Dim rs As ADODB.Recordset
+		Dim rs As ADODB.Recordset = Nothing
 		Dim sSql As String = ""
         Dim iReg As Short
         Dim sCompet As String = ""
@@ -83,6 +83,10 @@ Partial Friend Class f77ESOS2205AltCadVinc
 		
 ' The error path also lands here, so the cursor is always reset.
 Fim_Carrega:
+		If Not rs Is Nothing Then
+			rs.Close()
+		End If
+		rs = Nothing
 		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 		Exit Sub
 Err_Carrega: 
@@ -96,7 +100,7 @@ Err_Carrega:
 	''' </summary>
 	Private Sub sCarregaListaAltContrSemVinc()
 		On Error GoTo Err_Carrega
-		Dim rs As ADODB.Recordset
+		Dim rs As ADODB.Recordset = Nothing
 		Dim sSql As String = ""
         Dim iReg As Short
         Dim sCompet As String = ""
@@ -154,6 +158,10 @@ Err_Carrega:
 		
 		
 Fim_Carrega:
+		If Not rs Is Nothing Then
+			rs.Close()
+		End If
+		rs = Nothing
 		Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 		Exit Sub
 Err_Carrega: 
