@@ -1150,7 +1150,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
                                 End If
 
                                 .foneAlternativoContato = ESO_Valida_Texto(ByVal6(F_LEGAIS.oCadPes.CR_PESTelCelular), 13)
-                                If .fonePrincipalContato <> .HfonePrincipalContato Then
+                                If .foneAlternativoContato <> .HfoneAlternativoContato Then
                                     mAltTrabalhadoresSalario = True
                                     iAlterado(94) = 1
                                 End If
@@ -2497,7 +2497,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
                                     Dependentes(oRs, bMudouDependente, bTemDependente, mAltTrabalhadoresSalario, sObservacoes, dDtRefer)
                                     .ChaveAlteracao = ""
 
-                                    For iIndice1 = 1 To 194
+                                    For iIndice1 = 1 To 205
                                         If mAltTrabalhadoresSalario = False Then
                                             .ChaveAlteracao = .ChaveAlteracao & 0
                                         Else
@@ -2589,6 +2589,8 @@ Goto_Proximo:
 
                 End If
 
+                oRs.Close()
+
                 ' lProc counts finished branches. Worked: with a step of 25, the third branch sets
                 ' the bar to 75.
                 lProc = lProc + 1
@@ -2670,6 +2672,9 @@ Goto_Proximo:
 ' Shared exit for the early checks, the normal end and the error handler. CR_Termina also runs
 ' when the progress window was never shown.
 sISSVida:
+        If Not oRs Is Nothing AndAlso oRs.State = ObjectStateEnum.adStateOpen Then
+            oRs.Close()
+        End If
         oProgresso.CR_Termina()
 
         cmdAtualizacao.Enabled = True
@@ -2678,13 +2683,15 @@ sISSVida:
 
 sErroUser:
         ' The title follows the pass in progress. When mTipoAlteracao holds no value from 1 to 3,
-        ' no error message is shown.
+        ' a general title is used.
         If mTipoAlteracao = 1 Then
             CR_fResultado = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Alteração de Dados Cadastrais do Trabalhador (S-2205)...", 0)
         ElseIf mTipoAlteracao = 2 Then
             CR_fResultado = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Alteração de Contrato de Trabalho (S-2206)...", 0)
         ElseIf mTipoAlteracao = 3 Then
             CR_fResultado = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Trabalhador Sem Vínculo - Alteração Contratual (S-2306)...", 0)
+        Else
+            CR_fResultado = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Alterações Cadastrais/Contratuais", 0)
         End If
 
         ' Clears the error and continues at the cleanup.
