@@ -154,6 +154,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
                         mCorRaca = "6 - Não Informado"
                 End Select
 
+                mEstadoCivil = ""
                 Select Case .EstadoCivil
                     Case 1
                         mEstadoCivil = "1 - Solteiro"
@@ -167,6 +168,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
                         mEstadoCivil = "5 - Viúvo"
                 End Select
 
+                mGrauInstrucao = ""
                 Select Case .grauInstrucao
                     Case 1
                         mGrauInstrucao = "01 - Analfabeto, inclusive o que, embora tenha "
@@ -341,6 +343,8 @@ LbFim:
         Exit Sub
 
 LbErro:
+        GridHeader.Redraw = True
+        CR77Lib.oProgresso.CR_Termina()
         ' The error is shown, then control resumes at LbFim so the mouse pointer is always reset.
         X = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "CmdBusca_Click", 0)
         Resume LbFim
