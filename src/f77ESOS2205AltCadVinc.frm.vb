@@ -164,7 +164,6 @@ Partial Friend Class f77ESOS2205AltCadVinc
                                     ' Same values as .tpInscricao and .nrInscricao, which were
                                     ' copied from oEsoS2100 just above.
                                     .idEvento = CR77Lib.oModObj.CR_f77GetIdEvento(oEsoS2100.tpInscricao, oEsoS2100.nrInscricao, "S-3000")
-                                    VB6Methods.MsgBox6("Foi gerado o evento de exclusão " & oExclEventos.idEvento & ", o procedimento de envio deve ser executado na tela do evento S-3000!", MsgBoxStyle.Information)
                                     .nrReciboRetorno = ""
                                     .Salva(1)
                                     iGerou = True
