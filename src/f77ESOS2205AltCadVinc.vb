@@ -74,6 +74,7 @@ Imports ADODB
                     lstLista.Selected(0) = True
                 End With
             End If
+            pRsRegras.Close()
         End With
     End Sub
     Private Sub sCarregaListaAltCad()
@@ -156,6 +157,9 @@ Imports ADODB
 ' Every exit, including the error path through Resume, passes here to restore the default mouse
 ' pointer.
 DADOS_Bye:
+        If Not pRs Is Nothing Then
+            If pRs.State = ObjectStateEnum.adStateOpen Then pRs.Close()
+        End If
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
