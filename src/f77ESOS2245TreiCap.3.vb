@@ -91,25 +91,6 @@ Partial Friend Class f77ESOS2245TreiCap
             iSeq = 0
             While Not rsResp.EOF
 
-                ' The row is flagged as exported before its XML is built, so a row whose
-                ' generation or signing fails below still stays flagged and is skipped by the next
-                ' run when parameter 630 is "1".
-                lsSQL = ""
-                lsSQL = lsSQL & " UPDATE ESO_S2245_TREI_CAP SET "
-                lsSQL = lsSQL & " Exportado = $[S] "
-                lsSQL = lsSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-                lsSQL = lsSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                lsSQL = lsSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                lsSQL = lsSQL & " AND Evento = $[S-2245]"
-                lsSQL = lsSQL & " AND idEvento = $[" & rsResp.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(lsSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 'Inicializar o objeto do evento  ns_evtTreiCap 
                 oEvt2245 = New HGeraXML.ns_evtTreiCap.eSocial
                 iSeq += 1
@@ -194,6 +175,7 @@ Partial Friend Class f77ESOS2245TreiCap
                         rsResp2.MoveNext()
                     End While
                 End If
+                rsResp2.Close()
 
                 oEvt2245.evtTreiCap.treiCap.infoComplem.ideProfResp = oProfResp
 
@@ -230,6 +212,24 @@ Partial Friend Class f77ESOS2245TreiCap
                 ElseIf iAssinaErro <> 0 Then
                     lTransXML = False
                     lTextoLog = lTextoLog & " " & rsResp.Fields("idEvento").Value & " - HASSINA " & iAssinaErro
+                Else
+                    ' The row is flagged as exported only after its XML is built and signed, so a
+                    ' row whose generation or signing fails is picked up again by the next run.
+                    lsSQL = ""
+                    lsSQL = lsSQL & " UPDATE ESO_S2245_TREI_CAP SET "
+                    lsSQL = lsSQL & " Exportado = $[S] "
+                    lsSQL = lsSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+                    lsSQL = lsSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    lsSQL = lsSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    lsSQL = lsSQL & " AND Evento = $[S-2245]"
+                    lsSQL = lsSQL & " AND idEvento = $[" & rsResp.Fields("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(lsSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                    Else
+                        iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 rsResp.MoveNext()
@@ -247,11 +247,12 @@ Partial Friend Class f77ESOS2245TreiCap
         ' empty batch also ends in the warning.
         If lTransXML Then
             VB6Methods.MsgBox6("Arquivos XML gerados com sucesso em " & gCaminhoGeraXMLeSocial & " ", vbInformation, Nothing)
-            oModObj.CR_f77CtrGerEventoSet("S-2220")
+            oModObj.CR_f77CtrGerEventoSet("S-2245")
         Else
             VB6Methods.MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & lTextoLog, vbExclamation, Nothing)
         End If
 
+        rsResp.Close()
         rsResp = Nothing
         rsResp2 = Nothing
         Exit Sub
