@@ -37,7 +37,6 @@ Friend Class f77ESOS2245TreiCapProf
     Public WriteOnly Property CR_HoraGeracao() As String
         Set(ByVal Value As String)
             mHoraGeracao = Value
-            mCodEmpresa = Value
         End Set
     End Property
     '
