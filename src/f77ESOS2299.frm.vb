@@ -421,53 +421,53 @@ Partial Class f77ESOS2299ImpressaoFecham
 11390:                              End If
 11395:                          End If
 
-11400:                          Select Case iRubESINSS
+11400:                          Select Case True
                                     ' Maps the rubric's incidence code to the vTotIncid column it
                                     ' accumulates in. The first Case that matches wins, so the
                                     ' order of these Cases decides the column. Rubrics with codes
                                     ' 91..98 and no suspension process arrive here as 11..18.
-                                    Case 11, 12, 21, 22 And (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
 11405:                                  iRubESINSSFN = 11
-                                    Case 11, 12, 21, 22 And pEvt.Fields("grauExp").Value = 2
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso pEvt.Fields("grauExp").Value = 2
 11410:                                  iRubESINSSFN = 12
-                                    Case 11, 12, 21, 22 And pEvt.Fields("grauExp").Value = 3
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso pEvt.Fields("grauExp").Value = 3
 11415:                                  iRubESINSSFN = 13
-                                    Case 11, 12, 21, 22 And pEvt.Fields("grauExp").Value = 4
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso pEvt.Fields("grauExp").Value = 4
 11420:                                  iRubESINSSFN = 14
-                                    Case 13, 14, 25, 26 And (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14 Or iRubESINSS = 25 Or iRubESINSS = 26) AndAlso (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
 11425:                                  iRubESINSSFN = 15
-                                    Case 13, 14 And pEvt.Fields("grauExp").Value = 2
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso pEvt.Fields("grauExp").Value = 2
 11430:                                  iRubESINSSFN = 16
-                                    Case 13, 14 And pEvt.Fields("grauExp").Value = 3
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso pEvt.Fields("grauExp").Value = 3
 11435:                                  iRubESINSSFN = 17
-                                    Case 13, 14 And pEvt.Fields("grauExp").Value = 4
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso pEvt.Fields("grauExp").Value = 4
 11440:                                  iRubESINSSFN = 18
                                     ' A rubric coded 95 or 96 with no suspension process becomes
                                     ' 15 or 16 and lands in column 19.
-                                    Case 15, 16
+                                    Case iRubESINSS = 15 Or iRubESINSS = 16
 11445:                                  iRubESINSSFN = 19
-                                    Case 51
+                                    Case iRubESINSS = 51
 11450:                                  iRubESINSSFN = 31
-                                    Case 21, 22
+                                    Case iRubESINSS = 21 Or iRubESINSS = 22
 11455:                                  iRubESINSSFN = 32
                                     ' Codes 91..94 can only reach this Case when
                                     ' fBuscaProcessoRubrica returned True. Without a process they
                                     ' were already turned into 11..14.
-                                    Case 91, 92, 93, 94 And (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
 11460:                                  iRubESINSSFN = 91
-                                    Case 91, 92, 93, 94 And pEvt.Fields("grauExp").Value = 2
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso pEvt.Fields("grauExp").Value = 2
 11465:                                  iRubESINSSFN = 92
-                                    Case 91, 92, 93, 94 And pEvt.Fields("grauExp").Value = 3
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso pEvt.Fields("grauExp").Value = 3
 11470:                                  iRubESINSSFN = 93
-                                    Case 91, 92, 93, 94 And pEvt.Fields("grauExp").Value = 4
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso pEvt.Fields("grauExp").Value = 4
 11475:                                  iRubESINSSFN = 94
-                                    Case 95, 96, 97, 98 And (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
 11480:                                  iRubESINSSFN = 95
-                                    Case 95, 96, 97, 98 And pEvt.Fields("grauExp").Value = 2
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso pEvt.Fields("grauExp").Value = 2
 11485:                                  iRubESINSSFN = 96
-                                    Case 95, 96, 97, 98 And pEvt.Fields("grauExp").Value = 3
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso pEvt.Fields("grauExp").Value = 3
 11490:                                  iRubESINSSFN = 97
-                                    Case 95, 96, 97, 98 And pEvt.Fields("grauExp").Value = 4
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso pEvt.Fields("grauExp").Value = 4
 11495:                                  iRubESINSSFN = 98
 11500:                          End Select
 
@@ -647,50 +647,50 @@ Partial Class f77ESOS2299ImpressaoFecham
 12220:                              End If
 12225:                          End If
 
-12230:                          Select Case iRubESINSS
+12230:                          Select Case True
                                     ' Same mapping as the own-registration block above. Both must
                                     ' stay identical, or records built from prior-period lines
                                     ' would total differently.
-                                    Case 11, 12, 21, 22 And (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
 12235:                                  iRubESINSSFN = 11
-                                    Case 11, 12, 21, 22 And pEvt.Fields("grauExp").Value = 2
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso pEvt.Fields("grauExp").Value = 2
 12240:                                  iRubESINSSFN = 12
-                                    Case 11, 12, 21, 22 And pEvt.Fields("grauExp").Value = 3
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso pEvt.Fields("grauExp").Value = 3
 12245:                                  iRubESINSSFN = 13
-                                    Case 11, 12, 21, 22 And pEvt.Fields("grauExp").Value = 4
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso pEvt.Fields("grauExp").Value = 4
 12250:                                  iRubESINSSFN = 14
-                                    Case 13, 14, 25, 26 And (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14 Or iRubESINSS = 25 Or iRubESINSS = 26) AndAlso (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
 12255:                                  iRubESINSSFN = 15
-                                    Case 13, 14 And pEvt.Fields("grauExp").Value = 2
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso pEvt.Fields("grauExp").Value = 2
 12260:                                  iRubESINSSFN = 16
-                                    Case 13, 14 And pEvt.Fields("grauExp").Value = 3
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso pEvt.Fields("grauExp").Value = 3
 12265:                                  iRubESINSSFN = 17
-                                    Case 13, 14 And pEvt.Fields("grauExp").Value = 4
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso pEvt.Fields("grauExp").Value = 4
 12270:                                  iRubESINSSFN = 18
-                                    Case 15, 16
+                                    Case iRubESINSS = 15 Or iRubESINSS = 16
 12275:                                  iRubESINSSFN = 19
-                                    Case 51
+                                    Case iRubESINSS = 51
 12280:                                  iRubESINSSFN = 31
-                                    Case 21, 22
+                                    Case iRubESINSS = 21 Or iRubESINSS = 22
 12285:                                  iRubESINSSFN = 32
                                     ' Codes 91..94 can only reach this Case when
                                     ' fBuscaProcessoRubrica returned True. Without a process they
                                     ' were already turned into 11..14.
-                                    Case 91, 92, 93, 94 And (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
 12290:                                  iRubESINSSFN = 91
-                                    Case 91, 92, 93, 94 And pEvt.Fields("grauExp").Value = 2
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso pEvt.Fields("grauExp").Value = 2
 12295:                                  iRubESINSSFN = 92
-                                    Case 91, 92, 93, 94 And pEvt.Fields("grauExp").Value = 3
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso pEvt.Fields("grauExp").Value = 3
 12300:                                  iRubESINSSFN = 93
-                                    Case 91, 92, 93, 94 And pEvt.Fields("grauExp").Value = 4
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso pEvt.Fields("grauExp").Value = 4
 12305:                                  iRubESINSSFN = 94
-                                    Case 95, 96, 97, 98 And (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso (pEvt.Fields("grauExp").Value = 0 Or pEvt.Fields("grauExp").Value = 1)
 12310:                                  iRubESINSSFN = 95
-                                    Case 95, 96, 97, 98 And pEvt.Fields("grauExp").Value = 2
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso pEvt.Fields("grauExp").Value = 2
 12315:                                  iRubESINSSFN = 96
-                                    Case 95, 96, 97, 98 And pEvt.Fields("grauExp").Value = 3
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso pEvt.Fields("grauExp").Value = 3
 12320:                                  iRubESINSSFN = 97
-                                    Case 95, 96, 97, 98 And pEvt.Fields("grauExp").Value = 4
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso pEvt.Fields("grauExp").Value = 4
 12325:                                  iRubESINSSFN = 98
 12330:                          End Select
 
@@ -987,7 +987,7 @@ L23:
 
     ''' <summary>
     ''' Returns True when the newest exported, receipted S-1010 rubric row with dtIniValidade up to
-    ''' the competence has any of slots CP0..CP16 with a process number and suspension code "90". It
+    ''' the competence is not a deletion and has any of slots CP0..CP16 with a process number and suspension code "90". It
     ''' returns False when there is no such row or no such slot. The answer is cached per rubric
     ''' code in vProcessoRub. The result is an Object holding a Boolean, which the caller stores in
     ''' a Boolean.
@@ -1049,11 +1049,12 @@ L23:
             ' No receipted row at all: cache and return False.
             fBuscaProcessoRubrica = False
             vProcessoRub(pCodRubrica) = 2
-            Exit Function
+            GoTo L1
 
         ElseIf (rs.Fields("Operacao").Value = "E" Or rs.Fields("Operacao").Value = "A") Then
             fBuscaProcessoRubrica = False
             vProcessoRub(pCodRubrica) = 2
+            If rs.Fields("Operacao").Value = "E" Then GoTo L1
         End If
 
         'Se não é recibo de exclusão e possui 1 ou mais processos com códigos de suspensão 90, então sai do mapa, inclusive alterações
