@@ -215,6 +215,10 @@ L1:
         End If
 
 L1:
+        If Not Rst Is Nothing Then
+            Rst.Close()
+        End If
+        Rst = Nothing
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 
         Exit Sub
