@@ -1327,7 +1327,7 @@ LbNxEvento_S2299:
                                         Else
                                             .fatorRubr = CR77Lib.oLib.CR_fTrunca(VB6Methods.Format6(CR77Lib.oLib.CR_fFormataValor("0"), "##0.0000", 0, 0), 2)
                                         End If
-                                        If Not IsDBNull(oRs1.Fields("rubESFator").Value) Then
+                                        If Not IsDBNull(oRs1.Fields("rubESVlUnit").Value) Then
                                             .vrUnit = CR77Lib.oLib.CR_fTrunca(VB6Methods.Format6(CR77Lib.oLib.CR_fFormataValor(oRs1.Fields("rubESVlUnit").Value), "##0.0000", 0, 0), 2)
                                         Else
                                             .vrUnit = CR77Lib.oLib.CR_fTrunca(VB6Methods.Format6(CR77Lib.oLib.CR_fFormataValor("0"), "##0.0000", 0, 0), 2)
@@ -1381,9 +1381,10 @@ LbNxEvento_S2299:
                             ' take place for this row.
                             If oRsRateio.EOF Then GoTo LbNxGrpsExisteMaisEm_RTL '...não existe rateio areal
 
-                            ' The GPS row is looked up only for the first filial/lotação pair
-                            ' returned. The same oRsGps is then used for every pair walked in the
-                            ' loop below.
+LbNxGrpsExisteMaisEm_RTL:
+                            Do Until oRsRateio.EOF
+                            ' The GPS row is looked up again for each filial/lotação pair
+                            ' walked in the loop.
                             If iMetodoRateio = 1 Then
                                 'Carrega dados de GPS (explode Lotação da Ficha X Tabela Lotação X )
 15190:                          sSql = "SELECT * FROM GPRS, FILIAL, GPS_MAPA"
@@ -1416,8 +1417,6 @@ LbNxEvento_S2299:
                                 End If
                             End If
 15255:
-LbNxGrpsExisteMaisEm_RTL:
-                            Do Until oRsRateio.EOF
                                 sSql = "SELECT * FROM RATEIO_LOTAC,RUBRICA"
                                 sSql = sSql & " WHERE rtlCodPessoa = " & oRs.Fields("fihCodPessoa").Value
                                 sSql = sSql & " AND rtlCodEmpresa = '" & oRs.Fields("fihCodEmpresa").Value & "'"
@@ -1464,7 +1463,7 @@ LbNxGrpsExisteMaisEm_RTL:
                                         .codRubr = oRs1.Fields("rtlCodigoRubrica").Value
                                         .ideTabRubr = "HUMARUBR"
                                         If CR77Lib.IsDBNullToDouble(oRs1.Fields("rubESRefDivCHDia").Value) = 1 Then
-                                            dBaseCalc = CR77Lib.oLib.CR_fFormataValor(oRs1.Fields("finValorReferencia").Value)
+                                            dBaseCalc = CR77Lib.oLib.CR_fFormataValor(oRs1.Fields("rtlValorReferencia").Value)
                                             dBaseCalc = CR77Lib.oLib.CR_fTrunca(VB6Methods.Format6(dBaseCalc / oRs.Fields("fihHorasDia").Value, "##0.00", 0, 0), 2)
                                         Else
                                             dBaseCalc = CR77Lib.oLib.CR_fTrunca(VB6Methods.Format6(CR77Lib.oLib.CR_fFormataValor(oRs1.Fields("rtlValorReferencia").Value), "##0.00", 0, 0), 2)
