@@ -168,6 +168,7 @@ Partial Friend Class f77ESOS2299Deslig
             If oLib.CR_fValidaCompetencia(sComp_2) <> crEnumValCompetencia.CR_CompetenciaValida Then
                 X = oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
             sBuscaFolhas()
         End If
@@ -194,6 +195,7 @@ Partial Friend Class f77ESOS2299Deslig
             If oLib.CR_fValidaCompetencia(sComp_2) <> crEnumValCompetencia.CR_CompetenciaValida Then
                 X = oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
             sBuscaFolhas()
         End If
