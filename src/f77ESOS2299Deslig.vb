@@ -79,6 +79,8 @@ Partial Class f77ESOS2299Deslig
             lstLista.Selected(0) = True
             Call CmdBusca_Click()
         End If
+        rs.Close()
+        rs = Nothing
 
     End Sub
 
