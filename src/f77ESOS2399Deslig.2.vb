@@ -187,7 +187,7 @@ Partial Friend Class f77ESOS2399Deslig
 
                     ' For categories 201, 202 and 721 the pensAlim flag is always set, even when
                     ' the field is null and the value stays empty.
-                    If rsCursor.Fields("CodCateg").Value = "201" Or rsCursor.Fields("CodCateg").Value = "202" Or rsCursor.Fields("CodCateg").Value = "721" Then
+                    If Not IsDBNull(rsCursor.Fields("CodCateg").Value) AndAlso (rsCursor.Fields("CodCateg").Value = "201" Or rsCursor.Fields("CodCateg").Value = "202" Or rsCursor.Fields("CodCateg").Value = "721") Then
                         .evtTSVTermino.infoTSVTermino.pensAlimSpecified = True
                         .evtTSVTermino.infoTSVTermino.pensAlim = If(IsDBNull(rsCursor.Fields("PensAlim").Value) = True, VB6VariantMethods.Empty6, rsCursor.Fields("PensAlim").Value)
                     Else
@@ -390,6 +390,7 @@ Partial Friend Class f77ESOS2399Deslig
 
                             End If
 
+                            If VB6ArrayMethods.UBound6(aIdeEstabLot, 1) >= 0 Then
                             'Begin---- 05/09/2023 Chamado: 84846
                             If Not IsDBNull(rsCursor.Fields("codCateg").Value) Then
                                 ' Exposure grade is sent only for categories 201, 202, 731, 734
@@ -428,6 +429,7 @@ Partial Friend Class f77ESOS2399Deslig
                                 End If
                             Else
                                 aIdeEstabLot(VB6ArrayMethods.UBound6(aIdeEstabLot, 1)).infoSimples = Nothing
+                            End If
                             End If
                             'End---- 05/09/2023 Chamado: 84846
 
