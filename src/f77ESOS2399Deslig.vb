@@ -79,6 +79,8 @@ Partial Friend Class f77ESOS2399Deslig
             lstLista.Selected(0) = True
             CmdBusca_Click()
         End If
+        rs.Close()
+        rs = Nothing
     End Sub
 
     ''' <summary>
