@@ -593,8 +593,9 @@ Trata_Erro:
             If oLib.CR_fValidaCompetencia(sCompet) <> 0 Then
                 X = oErr.CR_Msg(535, 16, "Crítica")
                 txeCompetFiltro.SetFocus()
+                Exit Sub
             End If
-            ' The sheets are searched even when competence validation has just shown message 535.
+            ' The sheets are searched only when competence validation succeeds.
             sBuscaFolhas()
         End If
 
