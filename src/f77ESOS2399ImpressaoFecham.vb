@@ -562,9 +562,13 @@ Friend Class f77ESOS2399ImpressaoFecham
 
                Loop
 
+               RstSE.Close()
+
 11735:          RstInc.MoveNext()
 
             Loop
+
+            RstInc.Close()
 
             'Terceiros
 11745:       sSql = "SELECT  * FROM ESO_S5001_BASETRAB"
@@ -644,11 +648,15 @@ Friend Class f77ESOS2399ImpressaoFecham
 11965:                         iTerc = 1
                            ElseIf RstBase.Fields("tpCREstab").Value = "1221-02" Then
 11975:                         iTerc = 2
+                           Else
+                              iTerc = 0
                            End If
 
-11985:                      RegInc(x).vCalcTerctpCR(iTerc) = RstBase.Fields("tpCREstab").Value
-11990:                      RegInc(x).vCalcTercvrCsSegTerc(iTerc) += oLib.CR_fFormataValor(RstBase.Fields("vrCSSegTerc").Value)
-11995:                      RegInc(x).vCalcTercvrDescTerc(iTerc) += oLib.CR_fFormataValor(RstBase.Fields("vrDescTerc").Value)
+                           If iTerc <> 0 Then
+11985:                         RegInc(x).vCalcTerctpCR(iTerc) = RstBase.Fields("tpCREstab").Value
+11990:                         RegInc(x).vCalcTercvrCsSegTerc(iTerc) += oLib.CR_fFormataValor(RstBase.Fields("vrCSSegTerc").Value)
+11995:                         RegInc(x).vCalcTercvrDescTerc(iTerc) += oLib.CR_fFormataValor(RstBase.Fields("vrDescTerc").Value)
+                           End If
 
                         End If
 
@@ -681,6 +689,8 @@ Friend Class f77ESOS2399ImpressaoFecham
                Loop
 
             End If
+
+            RstBase.Close()
 
 12075:       For x = 1 To UBound6(RegInc, 1)
 12080:          For iInd13 = 1 To 100
@@ -834,8 +844,8 @@ L22:
    Private Function fBuscaProcessoRubrica(ByVal pCodEmpresa As String, ByVal pNroFilial As Short, ByVal pPerComp As String, ByVal pCodRubrica As Short)
 
       ' Returns True when the latest exported S-1010 record with a receipt for the rubric, valid
-      ' from pPerComp or earlier, has any of process slots CP0–CP16 with a non-blank number and
-      ' suspension code "90". The answer is cached in vProcessoRub.
+      ' from pPerComp or earlier, is not an exclusion and has any of process slots CP0–CP16 with a
+      ' non-blank number and suspension code "90". The answer is cached in vProcessoRub.
       Dim sSql As String
       Dim Rst0 As ADODB.Recordset
 
@@ -878,6 +888,7 @@ L22:
       If Rst0.Fields("Operacao").Value = "E" Or Rst0.Fields("Operacao").Value = "A" Then
          fBuscaProcessoRubrica = False
          vProcessoRub(pCodRubrica) = 2
+         If Rst0.Fields("Operacao").Value = "E" Then GoTo L1
       End If
 
       ' Default before scanning the slots; a match below overwrites the cache with 1.
