@@ -63,6 +63,7 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
             End Select
 
         End If
+        rsTmp.Close()
 
     End Sub
     '------------------------------------------------------------------------------------------------
@@ -152,6 +153,8 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
         End If
 
 L0:
+        If Not rsTmp Is Nothing Then rsTmp.Close()
+        rsTmp = Nothing
         MousePointer = 0
         Exit Sub
 
