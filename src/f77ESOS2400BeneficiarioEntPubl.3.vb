@@ -5,6 +5,8 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
 
     Private Sub cmdAtualizacao_Click() Handles cmdAtualizacao.Click
 
+        Dim rs As ADODB.Recordset = Nothing
+
         On Error GoTo Erro
 
         ' Without change privilege the routine leaves before reading or writing anything.
@@ -45,7 +47,6 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
         Dim bDependAlterado As Boolean
 
 
-        Dim rs As ADODB.Recordset
         Dim iCont1 As Integer
         Dim i, iLacoDep As Short
         Dim vDataFinal As Object = Nothing
@@ -159,7 +160,7 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
         ' and every later parameter is read from that branch.
         If iFilialResp = 0 Then
             Call VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", vbCritical + vbOKOnly, "Crítica")
-            Exit Sub
+            GoTo Fim_Fecha_Arquivos
         End If
 
         '29/06/2022 - Passa a pegar a data de alteração a partir do Parâmetro de Empresa eSocial nro.4
@@ -952,6 +953,8 @@ Prox_Reg_CadBenef:
 
 
 Prox_Filial:
+                        rs.Close()
+                        rs = Nothing
                         iCont = iCont + 1
 
                         oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & oFilial.NroFilial
@@ -1044,6 +1047,10 @@ Prox_Filial:
     End If
 
 Fim_Fecha_Arquivos:
+    If Not rs Is Nothing Then
+        If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        rs = Nothing
+    End If
     oProgresso.CR_Termina()
 
     'liga botão para permitir clicar
