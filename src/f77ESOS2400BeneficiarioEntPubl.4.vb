@@ -97,13 +97,13 @@ Partial Friend Class f77ESOS2400BeneficiarioEntPubl
                             ' Only tpDep, nomeDep, dtNascto, cpfDep and depIRRF count as a change.
                             ' Differences in sexoDep, incFisMen or depFinsPrev leave
                             ' ChaveAlteracao empty.
-                            If .tpDep <> .HtpDep Then bAlteracaoDep = True
-                            If .nomeDep <> .HnomeDep Then bAlteracaoDep = True
-                            If .dtNascto <> .HdtNascto Then bAlteracaoDep = True
-                            If .cpfDep <> .HcpfDep Then bAlteracaoDep = True
-                            If .depIRRF <> .HdepIRRF Then bAlteracaoDep = True
+                            If .tpDep <> .HtpDep Then .ChaveAlteracao = "2"
+                            If .nomeDep <> .HnomeDep Then .ChaveAlteracao = "2"
+                            If .dtNascto <> .HdtNascto Then .ChaveAlteracao = "2"
+                            If .cpfDep <> .HcpfDep Then .ChaveAlteracao = "2"
+                            If .depIRRF <> .HdepIRRF Then .ChaveAlteracao = "2"
 
-                            If bAlteracaoDep = True Then .ChaveAlteracao = "2"
+                            If .ChaveAlteracao = "2" Then bAlteracaoDep = True
                         End If
 
                         .BuscaChave()
@@ -323,6 +323,8 @@ Sai_Rotina:
         Exit Sub
 
 Trata_Erro:
+        GridHeader.Redraw = True
+        oProgresso.CR_Termina()
         X = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "CmdBusca_Click", 0)
         Resume Sai_Rotina
         Resume
