@@ -504,7 +504,7 @@ Partial Friend Class f77ESOS2400BeneficiarioEntPubl
             .Col = 55
             .ColWidth(55) = 3000
             .set_ColAlignment(55, AlignmentSettings.flexAlignLeftBottom)
-            .Text = "Baixo Ext."
+            .Text = "Bairro Ext."
 
             .Col = 56
             .ColWidth(56) = 3000
