@@ -92,26 +92,6 @@ Partial Class f77ESOSAfastLegais
 
             Do While Not wrst.EOF = True
 
-                vSQLInt = ""
-
-                ' The record is marked exported before its XML is built or signed. A later
-                ' failure, or the early exit for a missing XML path, leaves it marked. When
-                ' parameter 630 is "1", such a record is not picked up again.
-                vSQLInt = vSQLInt & " UPDATE ESO_AFAST_TEMPORARIO SET "
-                vSQLInt = vSQLInt & " Exportado = $[S] "
-                vSQLInt = vSQLInt & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
-                vSQLInt = vSQLInt & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                vSQLInt = vSQLInt & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-                vSQLInt = vSQLInt & " AND Evento = $[S-2230]"
-                vSQLInt = vSQLInt & " AND idEvento = $[" & wrst.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(vSQLInt, vbFalse) = True Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    wStErr = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' A new structure for each record, so no value set for an earlier record carries
                 ' over.
                 wrst_eSocial_Cria_Estrut_Tipo_eSocial = New HGeraXML.ns_evtAfastTemp.eSocial
@@ -207,11 +187,10 @@ TAG_nisTrab_JaFeito:
 
 TAG_Status_JaFeito:
 
-                            ' This tests the infoMesmoMtv field itself, not the motive. Only "01"
-                            ' or "03" there sends tpAcidTransito. A null tpAcidenteTransito
+                            ' Only motives 01 and 03 send tpAcidTransito. A null tpAcidenteTransito
                             ' becomes 0.
-                            If Not IsDBNull(wrst.Fields("infoMesmoMtv").Value) Then
-                                If wrst.Fields("infoMesmoMtv").Value = "01" OrElse wrst.Fields("infoMesmoMtv").Value = "03" Then
+                            If Not IsDBNull(wrst.Fields("codMotAfastamento").Value) Then
+                                If wrst.Fields("codMotAfastamento").Value = "01" OrElse wrst.Fields("codMotAfastamento").Value = "03" Then
                                     .evtAfastTemp.infoAfastamento.iniAfastamento.tpAcidTransito = IIf(IsDBNull(wrst.Fields("tpAcidenteTransito").Value), 0, wrst.Fields("tpAcidenteTransito").Value)
                                 Else
                                     .evtAfastTemp.infoAfastamento.iniAfastamento.tpAcidTransito = Nothing
@@ -241,6 +220,7 @@ TAG_Status_JaFeito:
                             ' certificate data out of the next. It is attached only when
                             ' nomeMedico is filled and the motive is 01, 03 or 35.
                             ReDim vAloneLst300(0)
+                            vAloneLst300(0) = New HGeraXML.ns_evtAfastTemp.EvtAfastTempInfoAfastamentoIniAfastamentoInfoAtestado
 
                             If Not IsDBNull(wrst.Fields("nomeMedico").Value) Then
                                 If wrst.Fields("nomeMedico").Value <> "" Then
@@ -317,7 +297,7 @@ TAG_Status_JaFeito:
                                     Else
                                         .EvtAfastTemp.infoAfastamento.infoRetif.tpProcSpecified = False
                                     End If
-                                    .evtAfastTemp.infoAfastamento.infoRetif.tpProc = wrst.Fields("RetifTpProc").Value
+                                    .evtAfastTemp.infoAfastamento.infoRetif.tpProc = IIf(IsDBNull(wrst.Fields("RetifTpProc").Value), 0, wrst.Fields("RetifTpProc").Value)
                                     .EvtAfastTemp.infoAfastamento.infoRetif.nrProc = If(IsDBNull(wrst.Fields("RetifNrProc").Value), Nothing, If(wrst.Fields("RetifNrProc").Value = "", Nothing, wrst.Fields("RetifNrProc").Value))
                                 Else
                                     .evtAfastTemp.infoAfastamento.infoRetif = Nothing
@@ -345,7 +325,7 @@ TAG_Status_JaFeito:
                         .evtAfastTemp.infoAfastamento.fimAfastamento = Nothing
                     End If
 
-                    ' The path is checked for each record, after that record was already marked.
+                    ' The path is checked for each record, before that record is marked.
                     ' An empty path ends the export with no summary. MkDir creates only the last
                     ' folder level.
                     If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
@@ -391,6 +371,24 @@ TAG_Status_JaFeito:
                     ElseIf wStErr2 <> 0 Then
                         lGerouXML = False
                         wMsgErro = wMsgErro & " " & wrst.Fields("idEvento").Value & " - " & "HASSINA " & wStErr2
+                    Else
+                        vSQLInt = ""
+
+                        ' The record is marked exported only after its XML was built and signed.
+                        vSQLInt = vSQLInt & " UPDATE ESO_AFAST_TEMPORARIO SET "
+                        vSQLInt = vSQLInt & " Exportado = $[S] "
+                        vSQLInt = vSQLInt & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
+                        vSQLInt = vSQLInt & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                        vSQLInt = vSQLInt & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+                        vSQLInt = vSQLInt & " AND Evento = $[S-2230]"
+                        vSQLInt = vSQLInt & " AND idEvento = $[" & wrst.Fields("idEvento").Value & "]"
+
+                        If oSQL.CR_Traduz(vSQLInt, vbFalse) = True Then
+                            HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                        Else
+                            wStErr = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                            Exit Sub
+                        End If
                     End If
 
                 End With
