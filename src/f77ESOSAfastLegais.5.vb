@@ -259,7 +259,7 @@ Partial Class f77ESOSAfastLegais
         ' is not 1, becomes the inscription number of every record.
         If iFilialResp = 0 Then
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", vbCritical + vbOKOnly, "Crítica")
-            Exit Sub
+            GoTo Trata_Sai
         End If
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
@@ -791,7 +791,7 @@ Partial Class f77ESOSAfastLegais
                                             ' "-" in first position, it is left empty.
                                             iFilial = InStr(Trim(oSauCslt.Motivo), "-")
                                             If iFilial > 1 Then
-                                                .dscLesao = Mid(oSauCslt.Motivo, 1, iFilial - 1)
+                                                .dscLesao = Mid(Trim(oSauCslt.Motivo), 1, iFilial - 1)
                                             Else
                                                 .dscLesao = ""
                                             End If
@@ -1328,6 +1328,7 @@ Partial Class f77ESOSAfastLegais
 LoopProx:
                             rs.MoveNext()
                         Loop
+                        rs.Close()
 
                         iFilProc = iFilProc + 1
                         oProgresso.CR_iTituloProcesso = "Processando (" & dData1 & _
@@ -1427,12 +1428,15 @@ LoopProx:
 
         oResumo = Nothing
 Trata_Sai:
+        If Not rs Is Nothing Then
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+        End If
         cmdAtualizacao.Enabled = True
         oProgresso.CR_Termina()
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 Trata_erro:
-        ' An error raised before the first enabled pass, while iAcid is still 0, shows no message.
+        ' An error raised before the first enabled pass, while iAcid is still 0, shows a general message.
         ' The run still ends through Trata_Sai, which re-enables the button and restores the
         ' cursor. Erl gives the last numbered label reached.
         If iAcid = 1 Then
@@ -1443,6 +1447,8 @@ Trata_erro:
             oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Alteração do Motivo do Afastamento (S-2325) Lin.: " & Erl, 0)
         ElseIf iAcid = 4 Then
             oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Retorno do Afastamento (S-2330) Lin.: " & Erl, 0)
+        Else
+            oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Geração S-2210 / S-2230 Lin.: " & Erl, 0)
         End If
         Resume Trata_Sai
         Resume
