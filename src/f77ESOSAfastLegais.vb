@@ -119,6 +119,7 @@ Partial Friend Class f77ESOSAfastLegais
             lstLista.AddItem(rR.Fields("DataGeracao").Value & " - " & rR.Fields("HoraGeracao").Value & " - " & VBLibrary.VB6Methods.Format6(rR.Fields("NroFilial").Value, "000#"))
             lstLista.Selected(0) = True
         End If
+        rR.Close()
 
     End Sub
 
@@ -229,6 +230,9 @@ Partial Friend Class f77ESOSAfastLegais
 
 ' Both the normal path and the error path end here, so the mouse pointer is always restored.
 L0:
+        If Not rR Is Nothing Then
+            If rR.State <> ADODB.ObjectStateEnum.adStateClosed Then rR.Close()
+        End If
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
