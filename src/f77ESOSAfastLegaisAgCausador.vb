@@ -176,7 +176,7 @@ ProcExit:
 ErrorHandler:
         ' When CR_TrataErros returns 5, loading goes on at the next statement. Any other result
         ' stops loading and restores the pointer.
-        Select Case oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "CarregaDependentes")
+        Select Case oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "sMostraGrid")
             Case 5
                 Resume Next
             Case Else
