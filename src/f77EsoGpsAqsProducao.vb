@@ -683,6 +683,7 @@ TrataErro:
                 Resume Next
         End Select
 
+        grCot.Redraw = True
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
