@@ -530,12 +530,13 @@ Partial Friend Class f77EsoGpsAqsProducaoEdita
 					' and switches the toolbar to browse, and 1 or 2 show nothing here.
 					If .Retorno > 2 Then
 						CR77Lib.oErr.CR_Msg(.Retorno, 16, "Salva")
+						GoTo MS_Sai
 					ElseIf .Retorno = 0 Then 
 						CR77Lib.oAudit.CR_Registra("GPS/eSocial-Aquis.Produção/Manut./GPS: " & CStr(mCodGPS) & " Compet.: " & CStr(L_LIB.P_grpCompet) & " Inscr./Série/Nro.: " & .nrInscricao & "/" & txSerie.Text & "/" & txNumDocto.Text)
 						CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crTBBrowse)
 					End If
 					
-					' The S-1250 event is flagged as changed whatever Retorno was.
+					' The S-1250 event is flagged as changed unless Retorno was above 2.
 					CR77Lib.oModObj.CR_f77CtrGerEventoAlt("S-1250")
 					
 					' From here on, saving again on this form uses mode 2 instead of the new-entry
