@@ -75,6 +75,8 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
             lstLista.Selected(0) = True
             Call CmdBusca_Click()
         End If
+        RdoEvento.Close()
+        RdoEvento = Nothing
 
     End Sub
 
@@ -156,6 +158,10 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 		End If
 		
 SaidaFunc: 
+		If Not RdoLista Is Nothing Then
+			RdoLista.Close()
+		End If
+		RdoLista = Nothing
 		MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 		
 		Exit Sub
