@@ -73,6 +73,7 @@ Partial Class f77Gfip8
             'Buscando a Matriz/Tomador/Filial da Empresa Coligada
             If rsRegEmp.EOF Then
                 VB6Methods.MsgBox6("Parâmetros Global 77 inválido! Empresa/Filial inexistente (" & vParametro & ")", vbCritical + vbOKOnly, "Crítica")
+                rsRegEmp.Close()
                 fGeraReg00 = -1
                 Exit Function
             End If
@@ -91,6 +92,7 @@ Partial Class f77Gfip8
             vCidEmpresa = Trim("" & rsRegEmp.Fields("filEndCidade").Value)
             vUFEmpresa = Trim("" & rsRegEmp.Fields("filEndEstado").Value)
             vCepEmpresa = Trim("" & rsRegEmp.Fields("filEndCEP").Value)
+            rsRegEmp.Close()
         End If
 
         ' Fields that none of the branches below assign keep the blanks from the block above. This
