@@ -216,7 +216,7 @@ MyErro:
         TD_Sefip421.sfp21CompPerIn.Value = Space(6) 'PERIODO INICIAL
         TD_Sefip421.sfp21CompPerFim.Value = Space(6) 'PERIODO FINAL
 
-        TD_Sefip421.sfp21RecCompAntSeg.Value = String6(17, "0")
+        TD_Sefip421.sfp21RecCompAntSeg.Value = String6(15, "0")
         TD_Sefip421.sfp21RecCompAntOutr.Value = String6(15, "0")
         TD_Sefip421.sfp21ParcelFGTSCatA.Value = String6(15, "0")
         TD_Sefip421.sfp21ParcelFGTSCatB.Value = String6(15, "0")
