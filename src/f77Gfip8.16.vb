@@ -225,6 +225,8 @@ TrataEmp:
                     ' Once the list is exhausted, control falls through to the message.
                     For i = i + 1 To VB6ArrayMethods.UBound6(tbEmpUnif, 1)
                         EmpProc = tbEmpUnif(i)
+                        prSec.Close()
+                        prSec = Nothing
                         GoTo TrataEmp
                     Next i
                     
@@ -367,6 +369,8 @@ Trata_Erro:
 		ssql = ssql & " AND parFilConteudoParam ='" & Replace(pGrpFil, "'", "''") & "'"
 		' Ordered, so vtFilial holds branch numbers in ascending order.
 		ssql = ssql & " ORDER BY parFilNroFilial"
+		prSec.Close()
+		prSec = Nothing
 		prSec = HSIS.BDConexao.Execute(ssql)
 		
 		i = 0
@@ -538,6 +542,8 @@ TrataEmp:
                 ' parameters for this branch.
                 For i = i + 1 To VB6ArrayMethods.UBound6(tbEmpUnif, 1)
                     EmpProc = tbEmpUnif(i)
+                    prSec.Close()
+                    prSec = Nothing
                     GoTo TrataEmp
                 Next i
                 
