@@ -324,6 +324,7 @@ Trata_Erro:
 
         sSQL = sSQL & " AND grpCodGRPS = " & Me.gpaCodGrps
 
+        rsGPS.Close()
         rsGPS = HSIS.BDConexao.Execute(sSQL)
 
         If Not rsGPS.EOF Then
@@ -436,6 +437,7 @@ Trata_Erro:
         sSQL = "SELECT * FROM PARAMETRO_EMPRESA WHERE parEmpNroSequencial = 30"
         sSQL = sSQL & " AND parEmpConteudoParam='" & Replace(sCodEmpUnif, "'", "''") & "'"
 
+        rs.Close()
         rs = HSIS.BDConexao.Execute(sSQL)
 
         iNumEmp = 0
@@ -483,6 +485,7 @@ Trata_Erro:
 
         sSQL = sSQL & " ORDER BY parFilCodEmpresa, parFilNroFilial"
 
+        rs.Close()
         rs = HSIS.BDConexao.Execute(sSQL)
 
         If Not rs.EOF Then
