@@ -400,7 +400,7 @@ L1:
         ' keeps whatever value it already holds.
         If chkRec13Sal.Value = 0 Then
             Select Case txCodRec.Text
-                Case "145", "307", "327", "345", "640", "350", "660"
+                Case "145", "307", "327", "345", "640", "650", "660"
                 Case Else
                     ' Format6 gives 13 integer digits, a point and 2 decimals; joining Left 13
                     ' and Right 2 drops the point, so 1234.5 becomes "0000000001234.50" and
