@@ -172,12 +172,14 @@ Partial Class f77Gfip8
                                     vrOcorrencia = "Resc.Causa I1,I2,I3,I4,I5 ou L -Rec. via GRFC"
                                 End If
                             End If
-                            ' Runs for every I, L or J cause after the indicator is set. It logs
-                            ' whatever vrOcorrencia holds at this point.
-                            wRet = fGravaOccor(3)
-                            If wRet = -1 Then
-                                fGeraReg32I = -1
-                                GoTo fim
+                            ' Runs for I and L causes after the indicator is set. It logs
+                            ' the message set above; cause J logs no occurrence.
+                            If Trim("" & dsetpff.Fields("pffFGTSCausaResc").Value) <> "J" Then
+                                wRet = fGravaOccor(3)
+                                If wRet = -1 Then
+                                    fGeraReg32I = -1
+                                    GoTo fim
+                                End If
                             End If
                         Else
                             ' Other cause codes are sent with a blank FGTS indicator and no
@@ -277,6 +279,7 @@ Partial Class f77Gfip8
         Vsql = Vsql & " Or hmvTipoMovimentacao ='IS' OR hmvTipoMovimentacao ='TS')"
         Vsql = Vsql & " ORDER BY hmvDataMovimentacao ASC"
 
+        rs.Close()
         rs = CR77LibLogin.HSIS.BDConexao.Execute(Vsql)
         ' Only the earliest exit movement is sent. When it has a code, leaves are processed next.
         ' A null code logs an occurrence and falls through to leaves as well.
@@ -348,6 +351,7 @@ FimMovEmpreg:
                 Vsql = Vsql & " AND hafTipoAfastamento<'50'"
                 Vsql = Vsql & " ORDER BY hafDataInicioAfast ASC"
             End If
+            rs.Close()
             rs = CR77LibLogin.HSIS.BDConexao.Execute(Vsql)
             Do While rs.EOF = False
                 ' Dates are compared as yyyy/mm/dd text, so text order equals date order. The
@@ -378,6 +382,7 @@ FimMovEmpreg:
                                 Vsql = Vsql & " AND hafDataInicioAfast < " & CR77Lib.oLib.CR_FormatData(CStr(rs.Fields("hafDataInicioAfast").Value), CR77LibLogin.HSIS.BDClasse)
                                 Vsql = Vsql & " AND hafDataRetorno =" & CR77Lib.oLib.CR_FormatData(CStr(VB6VariantMethods.DateAdd6("d", -1, rs.Fields("hafDataInicioAfast").Value)), CR77LibLogin.HSIS.BDClasse)
                                 Vsql = Vsql & " ORDER BY hafDataInicioAfast DESC"
+                                If Not rs1 Is Nothing Then rs1.Close()
                                 rs1 = CR77LibLogin.HSIS.BDConexao.Execute(Vsql)
                                 If rs1.EOF = False Then
                                     decplic = VB6VariantMethods.DateAdd6("d", -1, rs1.Fields("hafDataInicioAfast").Value)
@@ -441,6 +446,7 @@ FimMovEmpreg:
                             Vsql = Vsql & " AND hafDataInicioAfast < " & CR77Lib.oLib.CR_FormatData(CStr(rs.Fields("hafDataInicioAfast").Value), CR77LibLogin.HSIS.BDClasse)
                             Vsql = Vsql & " AND hafDataRetorno =" & CR77Lib.oLib.CR_FormatData(CStr(VB6VariantMethods.DateAdd6("d", -1, rs.Fields("hafDataInicioAfast").Value)), CR77LibLogin.HSIS.BDClasse)
                             Vsql = Vsql & " ORDER BY hafDataInicioAfast DESC"
+                            If Not rs1 Is Nothing Then rs1.Close()
                             rs1 = CR77LibLogin.HSIS.BDConexao.Execute(Vsql)
                             If rs1.EOF = False Then
                                 decplic = VB6VariantMethods.DateAdd6("d", -1, rs1.Fields("hafDataInicioAfast").Value)
@@ -516,6 +522,7 @@ FimMovEmpreg:
                         Vsql = Vsql & " AND hafDataInicioAfast < " & CR77Lib.oLib.CR_FormatData(CStr(rs.Fields("hafDataInicioAfast").Value), CR77LibLogin.HSIS.BDClasse)
                         Vsql = Vsql & " AND hafDataRetorno =" & CR77Lib.oLib.CR_FormatData(CStr(VB6VariantMethods.DateAdd6("d", -1, rs.Fields("hafDataInicioAfast").Value)), CR77LibLogin.HSIS.BDClasse)
                         Vsql = Vsql & " ORDER BY hafDataInicioAfast DESC"
+                        If Not rs1 Is Nothing Then rs1.Close()
                         rs1 = CR77LibLogin.HSIS.BDConexao.Execute(Vsql)
                         If rs1.EOF = False Then
                             decplic = VB6VariantMethods.DateAdd6("d", -1, rs1.Fields("hafDataInicioAfast").Value)
@@ -613,6 +620,10 @@ fim:
             rs.Close()
         End If
         rs = Nothing
+        If Not rs1 Is Nothing Then
+            rs1.Close()
+        End If
+        rs1 = Nothing
         Vsql = ""
 
         Exit Function
