@@ -268,7 +268,7 @@ L0: If Not dsetRes Is Nothing Then
         Exit Function
 
 L1: oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Busca Data Pagamento Resc. Compl.")
-        fBuscaPagResc = ""
+        pDataPagamento = ""
         Resume L0
     End Function
 
