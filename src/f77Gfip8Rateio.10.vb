@@ -432,7 +432,7 @@ Partial Friend Class f77Gfip8Rateio
 						S = fGetVlrCompl13()
 						If S = -1 Then
 							fGeraReg30 = -1
-							Resume L206
+							Exit Function
 						End If
 						If txCodRec.Text = "650" Then
 							.sfp30BaseCalc13.Value = Strings.Left(Format6(BaseCalc13, "0000000000000.00"), 13) & Strings.Right(Format6(BaseCalc13, "0000000000000.00"), 2)
@@ -447,7 +447,7 @@ Partial Friend Class f77Gfip8Rateio
 						S = fGetVlr13Prev()
 						If S = -1 Then
 							fGeraReg30 = -1
-							Resume L206
+							Exit Function
 						End If
 						.sfp30Rem13SalPrevSoc.Value = Strings.Left(Format6(Rem13PrevSoc, "0000000000000.00"), 13) & Strings.Right(Format6(Rem13PrevSoc, "0000000000000.00"), 2)
 					Else
