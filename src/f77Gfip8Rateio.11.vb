@@ -268,7 +268,7 @@ Grava13:            ' Antes de gravar o registro 13I, vamos alimentar o objeto o
                         ' OBSERVAÇÕES IMPORTANTES: abaixo está sendo incluido a rua, numero e o complemento no endereço de lograd.
                         '                         esta montagem foi feita porque estes dados estavam vindo em um novo campo e esta
                         '                         versão do sistema não possuia este campo, apenas os campos rua, numero e complem.
-                        sRua = Strings.Left(CR77Lib.oLib.CR_fEliminaAcentos(CR77Lib.oModObj.CR_fGetCodPteCarac("TPLOGRAD", "" & dsetrmo.Fields("PESESEndTpLogradouro").Value, 0) & " " & dsetrmo.Fields("pesEndRua").Value & " " & dsetrmo.Fields("pesEndNumero").Value & " " & dsetrmo.Fields("pesEndComplem").Value, True), 50)
+                        sRua = CR77Lib.oLib.CR_fEliminaAcentos(CR77Lib.oModObj.CR_fGetCodPteCarac("TPLOGRAD", "" & dsetrmo.Fields("PESESEndTpLogradouro").Value, 0) & " " & dsetrmo.Fields("pesEndRua").Value & " " & dsetrmo.Fields("pesEndNumero").Value & " " & dsetrmo.Fields("pesEndComplem").Value, True)
                         If VBLibrary.VB6Methods.Len6(sRua) > 50 Then
                             .EndLograd = Strings.Left(sRua, 50)
                             vrOcorrencia = "Ender. (rua + nro. + complem.) excede 48 posições"
