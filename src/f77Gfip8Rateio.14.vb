@@ -349,6 +349,7 @@ L1:
         sSql = sSql & " AND parFilConteudoParam ='" & VB.Replace(pGrpFil, "'", "''") & "'"
         sSql = sSql & " ORDER BY parFilNroFilial"
 
+        oRs.Close()
         oRs = HSIS.BDConexao.Execute(sSql)
 
         Dim iCont As Short = 0
