@@ -76,6 +76,8 @@ Partial Friend Class f77Gfip8Rateio
 		' Concatenating with "" turns a null name into an empty string before cleaning.
 		TD_Sefip413.sfp13NoFun.Value = fElimMaiEsp("" & dsetrml.Fields("rmlNomeColab").Value)
 		
+		TD_Sefip413.sfp13CdEmp.Value = Space(14)
+		TD_Sefip413.sfp13CdFun.Value = Space(11)
 		If Not dsetpff.EOF Then
 			If Not IsDbnull(dsetpff.Fields("pffFGTSContaVinc").Value) Then
 				TD_Sefip413.sfp13CdEmp.Value = Format6(cod_empcef, "00000000000000")
@@ -84,8 +86,6 @@ Partial Friend Class f77Gfip8Rateio
 				TD_Sefip413.sfp13CdEmp.Value = Space(14)
 				TD_Sefip413.sfp13CdFun.Value = Space(11)
 			End If
-			TD_Sefip413.sfp13CdEmp.Value = Space(14)
-			TD_Sefip413.sfp13CdFun.Value = Space(11)
 		End If
 		
 		TD_Sefip413.sfp13Fill2.Value = Space(94)
