@@ -257,6 +257,8 @@ Partial Class f77Gfip8Rateio
             SQL = SQL & " AND (hmvTipoMovimentacao ='CS' OR hmvTipoMovimentacao ='FS'"
             SQL = SQL & " Or hmvTipoMovimentacao ='IS' OR hmvTipoMovimentacao ='TS')"
             SQL = SQL & " ORDER BY hmvDataMovimentacao ASC"
+            If Not Rst Is Nothing Then Rst.Close()
+            Rst = Nothing
             Rst = CR77LibLogin.ZENTATRA.BDConexao.Execute(SQL)
 
             ' Only the earliest exit movement in the period is used. Any non-null code is written
@@ -318,6 +320,8 @@ Prox1:
                     SQL = SQL & " ORDER BY hafDataInicioAfast ASC"
                 End If
 
+                If Not Rst Is Nothing Then Rst.Close()
+                Rst = Nothing
                 Rst = CR77LibLogin.ZENTATRA.BDConexao.Execute(SQL)
 
                 While Not Rst.EOF
@@ -580,6 +584,8 @@ Prox1:
                         End If
                     End If
 ProxReg:
+                    If Not RstAfast Is Nothing Then RstAfast.Close()
+                    RstAfast = Nothing
                     Rst.MoveNext()
                 End While
             Next
@@ -591,6 +597,8 @@ Final:
         ' set.
         If Not Rst Is Nothing Then Rst.Close()
         Rst = Nothing
+        If Not RstAfast Is Nothing Then RstAfast.Close()
+        RstAfast = Nothing
         SQL = ""
 
         Exit Function
