@@ -282,7 +282,7 @@ TrataSair:
 
 TrataErro:
         CR77Lib.oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "Busca Data Pagamento Resc. Compl.")
-        fBuscaPagResc = ""
+        pDataPagamento = ""
 
         Resume TrataSair
 
