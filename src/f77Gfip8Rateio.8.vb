@@ -113,6 +113,7 @@ Partial Friend Class f77Gfip8Rateio
       rs = HSIS.BDConexao.Execute(strSQL, , 0)
       If rs.EOF Then
         MsgBox6("Parâmetros Global 77 inválido! Empresa/Filial inexistente (" & Cnx & ")", MsgBoxStyle.Critical, "Crítica")
+        rs.Close()
         Return -1
       End If
       'monta e grava registro 00
@@ -136,6 +137,7 @@ Partial Friend Class f77Gfip8Rateio
       sCidade = Trim("" & rs.Fields("filEndCidade").Value)
       sEstado = Trim("" & rs.Fields("filEndEstado").Value)
       sCEP = Trim("" & rs.Fields("filEndCEP").Value)
+      rs.Close()
 
     End If
 
