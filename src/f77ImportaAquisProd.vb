@@ -118,8 +118,7 @@ Friend Class f77ImportaAquisProd
                 aCampo = Split(sLinha, ";")
 
                 ' A complete line has 23 fields, so Split gives an upper bound of 22. A line with
-                ' more fields is logged and skips the remaining checks. A shorter one is logged
-                ' and still goes on to the field reads below.
+                ' more or fewer fields is logged and skips the remaining checks.
                 If UBound(aCampo) <> 22 Then 'Se o registro não possuir todos os campos obrigatórios
                     If Not lCriaLog Then
                         oDb.CR_GravaTexto("Linha Processada: " & iLinha)
@@ -127,9 +126,7 @@ Friend Class f77ImportaAquisProd
                     End If
                     oDb.CR_GravaTexto("Erro: Estrutura do arquivo incorreta")
                     lErro = True
-                    If UBound(aCampo) > 22 Then
-                        GoTo proximo
-                    End If
+                    GoTo proximo
                 End If
 
                 With tDadosImp
@@ -738,6 +735,8 @@ L1:
                 sSql = sSql & " AND espSerie = '" & fSqlTexto(.C008) & "'"
                 sSql = sSql & " AND espNumDocto = '" & fSqlTexto(.C009) & "'"
 
+                If Not (rs Is Nothing) Then rs.Close()
+                rs = Nothing
                 rs = HSIS.BDConexao.Execute(sSql, , 0)
                 If rs.EOF Then
                     sSql = "INSERT INTO ESO_GPS_AQS_PRODUCAO "
@@ -969,7 +968,7 @@ L1:
         Loop
         oProgresso.CR_Termina()
 
-        MsgBox("Importação Realizada Com Sucesso!")
+        If Not lErro Then MsgBox("Importação Realizada Com Sucesso!")
         GoTo L4
 ' An empty file writes nothing to the table; it is only logged and reported as an error.
 ARQ_VAZIO:
