@@ -51,6 +51,7 @@ Partial Class f77ParametroFilESocialCertificado
             ' The serial runs from after "NS=" to the end of the message.
             vSerialCert = Mid(vMensagem, InStr(vMensagem, "NS=") + 3, VB.VB6Methods.Len6(vMensagem) - (InStr(vMensagem, "NS=") + 2))
             If VB.VB6Methods.CDate6(vDataCert) < Today Then
+                vSerialCert = ""
                 VB.VB6Methods.MsgBox6("Validade do Certificado Digital inválida!", MsgBoxStyle.Exclamation, Nothing)
                 Exit Sub
             End If
@@ -81,9 +82,9 @@ Erro_Rotina:
                 End If
                 ' Enables certificate search and clears the fields so a new certificate can be
                 ' chosen.
-                CRTBAR1.CR_SetBarra("2022000")
                 Command1.Enabled = True
                 LimpaTela()
+                CRTBAR1.CR_SetBarra("2022000")
                 txtRazao.SetFocus()
                 MousePointer = VB.VBRUN.MousePointerConstants.vbHourglass
                 VB.VB6Methods.DoEvents6()
@@ -108,9 +109,9 @@ Erro_Rotina:
                 Me.Close()
                 Exit Sub
             Case "CANCELA"
-                CRTBAR1.CR_SetBarra("1222200")
                 L_LIB.P_ModoOperacao = 0
                 LimpaTela()
+                CRTBAR1.CR_SetBarra("1222200")
                 Exit Sub
         End Select
         MousePointer = VB.VBRUN.MousePointerConstants.vbDefault
@@ -144,6 +145,7 @@ LB_FIM:
         CR77LibLogin.HSIS.BDConexao.Execute(sSQL)
         Exit Sub
 Erro_Rotina:
+        Err.Raise(Err.Number, Err.Source, Err.Description)
         Exit Sub
     End Sub
 
@@ -188,9 +190,12 @@ Erro_Rotina:
             sSQL = sSQL & " WHERE CodEmpresa = '" & Replace(pEmpresa, "'", "''") & "'"
             sSQL = sSQL & " AND NroFilial = " & pFilial
         End If
+        rs.Close()
         CR77LibLogin.HSIS.BDConexao.Execute(sSQL)
         Exit Sub
 Erro_Rotina:
+        If Not rs Is Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+        Err.Raise(Err.Number, Err.Source, Err.Description)
         Exit Sub
     End Sub
 
@@ -216,6 +221,7 @@ Erro_Rotina:
 ' A successful run also falls through to this label. An error, such as a null field, stops the
 ' fill part way with no message.
 Erro_Rotina:
+        If Not rsCert Is Nothing AndAlso rsCert.State = ADODB.ObjectStateEnum.adStateOpen Then rsCert.Close()
     End Sub
 
     Private Sub Form_Load() Handles Me.Load
