@@ -412,7 +412,7 @@ TrataErro:
     ''' which tells the caller to store them.
     ''' </summary>
     Private Sub Form_Unload(ByRef Cancel As Short) Handles MyBase.Unload
-        If lfCancela Then
+        If lfCancela Or Trim$(txNroParam.Text) = "" Then
             L_LIB.P_CodRetorno = 0
         Else
 
