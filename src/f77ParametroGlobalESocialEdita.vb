@@ -189,11 +189,10 @@ LAnaliseErro:
     End Sub
     Private Sub Form_Unload(ByRef Cancel As Short) Handles MyBase.Unload
 
-        ' lfCancela decides the result: when set, the caller gets P_CodRetorno = 0 and no values;
-        ' otherwise the three fields are copied into the P_GloES globals with P_CodRetorno = -1.
-        If lfCancela Then
+        ' lfCancela or a non-numeric number decides the result: then the caller gets P_CodRetorno = 0
+        ' and no values; otherwise the three fields are copied into the P_GloES globals with P_CodRetorno = -1.
+        If lfCancela Or Not IsNumeric6(Me.txNroParam.Text) Then
             P_CodRetorno = 0
-            f77ParametroEmpresaESocialEdita = Nothing
         Else
 
             ' txNroParam allows at most 4 characters, so a numeric entry is at most 9999 and fits
