@@ -151,7 +151,8 @@ Friend Class o77CadBenefPrevid
 		End If
 		
 Sai: 
-		' This is reached on the error path too, so the recordset reference is always released.
+		' This is reached on the error path too, so the recordset is always closed and released.
+		If Not rs Is Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
 		rs = Nothing
 		
 		Exit Function
@@ -565,6 +566,7 @@ trata_erro:
 		BuscaChave = True
 		
 Sai: 
+		If Not rs Is Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
 		rs = Nothing
 		
 		Exit Function
@@ -779,6 +781,7 @@ MontaSQL:
 				mCnx.Execute(.CR_SQLGerado, , -1)
 			Else
 				oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
