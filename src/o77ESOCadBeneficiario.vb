@@ -2795,6 +2795,7 @@ L2:
         rsA = mCnx.Execute(.CR_SQLGerado, , 0)
       Else
         vErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+        mRetorno = 2
         Exit Sub
       End If
     End With
@@ -2815,6 +2816,7 @@ L2:
         Else
           vErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
           mRetorno = 2
+          sFechaRs(rsA)
           Exit Sub
         End If
       End With
@@ -2833,6 +2835,7 @@ L2:
         Else
           vErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
           mRetorno = 2
+          sFechaRs(rsA)
           Exit Sub
         End If
       End With
@@ -2841,11 +2844,13 @@ L2:
 
     Loop
 
+    sFechaRs(rsA)
     mRetorno = 0
 
     Exit Sub
 L0:
     vErr = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc", 0)
+    sFechaRs(rsA)
     mRetorno = 2
 
   End Sub
@@ -3539,6 +3544,7 @@ L1:
           mCnx.Execute(.CR_SQLGerado)
         Else
           vErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+          mRetorno = 2
           Exit Sub
         End If
       End With
@@ -3561,6 +3567,7 @@ L1:
         mCnx.Execute(.CR_SQLGerado)
       Else
         vErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+        mRetorno = 2
         Exit Sub
       End If
     End With
@@ -3974,6 +3981,7 @@ L0:
         rs = mCnx.Execute(.CR_SQLGerado, , 0)
       Else
         vErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
+        mRetorno = 2
         Exit Sub
       End If
     End With
@@ -3994,6 +4002,7 @@ L0:
         Else
           vErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
           mRetorno = 2
+          sFechaRs(rs)
           Exit Sub
         End If
       End With
@@ -4012,6 +4021,7 @@ L0:
         Else
           vErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
           mRetorno = 2
+          sFechaRs(rs)
           Exit Sub
         End If
       End With
@@ -4020,11 +4030,13 @@ L0:
 
     Loop
 
+    sFechaRs(rs)
     mRetorno = 0
     Exit Sub
 
 L0:
     vErr = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+    sFechaRs(rs)
     mRetorno = 2
 
   End Sub
@@ -4052,6 +4064,17 @@ L0:
       End If
     End If
 
+  End Sub
+  '
+  ' *********************************************************************************
+  '   Procedimento.: sFechaRs              (Private)
+  '   Parametros...: pRs (ADODB.Recordset - Por Valor)
+  '   Descricao....: Fecha o recordset se estiver aberto
+  ' *********************************************************************************
+  '
+  Private Sub sFechaRs(ByVal pRs As ADODB.Recordset)
+    If pRs Is Nothing Then Exit Sub
+    If pRs.State = ADODB.ObjectStateEnum.adStateOpen Then pRs.Close()
   End Sub
 #Region "IDisposable Support"
   Sub New()
