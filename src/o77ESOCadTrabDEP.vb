@@ -496,6 +496,9 @@ ErrorHandler:
 		mBuscaChave = True
 
 Saida:
+		If Not uSet Is Nothing Then
+			If uSet.State <> 0 Then uSet.Close()
+		End If
 		uSet = Nothing
 		Exit Function
 
@@ -638,6 +641,7 @@ ExecutaSQL:
 			If .CR_Traduz(uwsqlTxt, False) = False Then
 				uwMsgErr = .CR_MsgErro & vbNewLine & .CR_SQLGerado
 				lErrLib = CR77Lib.oErr.CR_ExibeErros(1019, uwMsgErr, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 
