@@ -38,6 +38,9 @@ Partial Friend Class o77ESOCadTrabalhador
 
         ' The previous recordset reference is dropped before the new query, so nothing from an
         ' earlier search can be read after this point.
+        If Not mDset Is Nothing Then
+            If mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
+        End If
         mDset = Nothing
         mDset = New ADODB.Recordset
 
