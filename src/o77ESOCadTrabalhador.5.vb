@@ -1196,14 +1196,14 @@ Erro_BuscaRetificacao:
             mvarSQL &= " AND HoraGeracao =$[" & mvarRecordsetTEMPO.Fields("HoraGeracao").Value & "]"
             mvarSQL = mvarSQL & " AND CodEmpresa =$[" & Me.mCodEmpresa & "]"
             mvarSQL = mvarSQL & " AND NroFilial = %" & CStr(mNroFilial)
-            mvarSQL = mvarSQL & " AND chvIdentificacao =$[" & Me.mChvIdentificacao & "]"
+            mvarSQL = mvarSQL & " AND chvIdentificacao =$[" & mvarRecordsetTEMPO.Fields("chvIdentificacao").Value & "]"
             With CR77Lib.oSQL
                 If .CR_Traduz(mvarSQL, False) Then
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = enumRetorno.Interromper
-                    Exit Sub
+                    GoTo Fim_ExcluiVinc
                 End If
             End With
             mvarSQL = "DELETE FROM ESO_CAD_TRABALHADOR_DEP"
@@ -1212,24 +1212,29 @@ Erro_BuscaRetificacao:
             mvarSQL &= " AND HoraGeracao =$[" & mvarRecordsetTEMPO.Fields("HoraGeracao").Value & "]"
             mvarSQL = mvarSQL & " AND CodEmpresa =$[" & Me.mCodEmpresa & "]"
             mvarSQL = mvarSQL & " AND NroFilial = %" & CStr(mNroFilial)
-            mvarSQL = mvarSQL & " AND chvIdentificacao =$[" & Me.mChvIdentificacao & "]"
+            mvarSQL = mvarSQL & " AND chvIdentificacao =$[" & mvarRecordsetTEMPO.Fields("chvIdentificacao").Value & "]"
             With CR77Lib.oSQL
                 If .CR_Traduz(mvarSQL, False) Then
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = enumRetorno.Interromper
-                    Exit Sub
+                    GoTo Fim_ExcluiVinc
                 End If
             End With
             mvarRecordsetTEMPO.MoveNext()
         End While
         mRetorno = enumRetorno.Normal
+Fim_ExcluiVinc:
+        On Error Resume Next
+        If Not mvarRecordsetTEMPO Is Nothing Then mvarRecordsetTEMPO.Close()
+        mvarRecordsetTEMPO = Nothing
         Exit Sub
 '------------------------------------------------------------------------------------------------------------
 Erro_ExcluiVinc:
         Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc", 0)
         mRetorno = enumRetorno.Interromper
+        Resume Fim_ExcluiVinc
     End Sub
 
     Public Property nrReciboRetorno As String
