@@ -1024,6 +1024,7 @@ MontaSQL:
 				mCnx.Execute(oSQL.CR_SQLGerado, rdo)
 			Else
 				wRet = CR77Lib.oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			oSQL = Nothing
@@ -1068,6 +1069,7 @@ MontaSQL:
 				mCnx.Execute(oSQL.CR_SQLGerado, rdo)
 			Else
 				wRet = CR77Lib.oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			oSQL = Nothing
@@ -1207,6 +1209,7 @@ MontaSQL:
 			mCnx.Execute(oSQL.CR_SQLGerado, rdo)
 		Else
 			wRet = CR77Lib.oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		oSQL = Nothing
