@@ -441,6 +441,7 @@ Trata_Erro:
 			Else
 				
 				oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
+				mRetorno = 2
 				
 				Exit Sub
 				
@@ -467,6 +468,7 @@ Trata_Erro:
 					
 					oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
 					mRetorno = 2
+					xDsetAux.Close()
 					
 					Exit Sub
 					
@@ -491,6 +493,7 @@ Trata_Erro:
 					
 					oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui", 0)
 					mRetorno = 2
+					xDsetAux.Close()
 					
 					Exit Sub
 					
@@ -500,6 +503,7 @@ Trata_Erro:
 			xDsetAux.MoveNext()
 		End While 
 		
+		xDsetAux.Close()
 		mRetorno = 0
 		
 		Exit Sub
@@ -507,6 +511,9 @@ Trata_Erro:
 Trata_Erro: 
 		oErr.CR_ExibeErros((Err.Number), (Err.Description), 16, "Método: Exclui", 0)
 		mRetorno = 2
+		If Not xDsetAux Is Nothing Then
+			If xDsetAux.State = ObjectStateEnum.adStateOpen Then xDsetAux.Close()
+		End If
 	End Sub
 	' LeProximo
 	'   Efetua Leitura do Próximo Registro de Acordo com o Filtro Definido
