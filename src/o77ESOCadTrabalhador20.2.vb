@@ -244,6 +244,7 @@ GarrariaErro:
                 mCursorExclusao = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -262,7 +263,7 @@ GarrariaErro:
                 Else
                     Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                     mRetorno = 2
-                    Exit Sub
+                    GoTo GarrariaSaida
                 End If
             End With
 
@@ -280,7 +281,7 @@ GarrariaErro:
                     Else
                         Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
                         mRetorno = 2
-                        Exit Sub
+                        GoTo GarrariaSaida
                     End If
                 End With
             End If
@@ -290,12 +291,17 @@ GarrariaErro:
         mRetorno = 0
 
 GarrariaSaida:
+        If Not mCursorExclusao Is Nothing Then
+            If mCursorExclusao.State <> ADODB.ObjectStateEnum.adStateClosed Then mCursorExclusao.Close()
+            mCursorExclusao = Nothing
+        End If
         Exit Sub
 
 GarrariaErro:
 
         Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc", 0)
         mRetorno = 2
+        Resume GarrariaSaida
 
     End Sub
     Public Property nrReciboRetorno() As String
@@ -391,6 +397,9 @@ GarrariaErro:
         End If
 
         'Limpar o registro (liberar da memória)
+        If Not mDset Is Nothing Then
+            If mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        End If
         mDset = Nothing
 
         mDset = New ADODB.Recordset
@@ -453,6 +462,9 @@ GarrariaErro:
         End If
 
         'Limpar o registro (liberar da memória)
+        If Not mDset Is Nothing Then
+            If mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        End If
         mDset = Nothing
 
         mDset = New ADODB.Recordset
