@@ -21,7 +21,7 @@ Partial Class o77ESOCadTrabalhador20
         ' Rewind so the first row is read wherever the cursor was left. No other row is read.
         ' mDset is the object's own recordset, so its cursor stays on the first row for any later
         ' use.
-        mDset.MoveFirst()
+        If Not (mDset.BOF And mDset.EOF) Then mDset.MoveFirst()
 
         ' Past the end after rewinding means there is no row to read. Report 1 and leave every
         ' field with its earlier value.
