@@ -330,6 +330,7 @@ L0:
 			mDset = mCnx.Execute(CR77Lib.oSQL.CR_SQLGerado, , 0)
 		Else 
 			CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: Exclui", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		
@@ -347,6 +348,7 @@ L0:
 			Else 
 				CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: Exclui", 0)
 				mRetorno = 2
+				mDset.Close()
 				Exit Sub
 			End If
 			mSQL = "DELETE FROM ESO_CAD_TRABALHADOR_DEP" 
@@ -362,11 +364,13 @@ L0:
 			Else 
 				CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbNewLine & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: Exclui", 0)
 				mRetorno = 2
+				mDset.Close()
 				Exit Sub
 			End If
 			mDset.MoveNext()
 			
 		Loop 
+		mDset.Close()
 		
 		mRetorno = 0
 		Exit Sub
@@ -374,6 +378,9 @@ L0:
 		CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
 		
 		mRetorno = 2
+		If Not mDset Is Nothing Then
+			If mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+		End If
 		
 	End Sub
 	
