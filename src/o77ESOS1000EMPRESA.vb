@@ -810,6 +810,9 @@ ErrorHandler:
 ' This label is also the normal exit: success falls through here so DSet is released.
 ErrorHandler: 
 		
+		If Not DSet Is Nothing Then
+			If DSet.State = ADODB.ObjectStateEnum.adStateOpen Then DSet.Close()
+		End If
 		DSet = Nothing
 		
 		Exit Function
@@ -1112,6 +1115,7 @@ Repetir:
 				Call mCnx.Execute(.CR_SQLGerado)
 			Else
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
