@@ -134,6 +134,7 @@ Friend Class o77ESOS1005Estabel
 
         If mDset.EOF = False Then
             Call sMoveDados()
+            BuscaRegHistorico = True
         End If
 
 Erro_Fim:
@@ -1125,6 +1126,7 @@ Monta_SQL:
                 Call mCnx.Execute(.CR_SQLGerado)
             Else
                 vErro = CR77Lib.oErr.CR_ExibeErros(1019, (.CR_MsgErro) & vbNewLine & (.CR_SQLGerado), 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1487,7 +1489,7 @@ Erro_Inicio:
                 Else
                     Call CR77Lib.oErr.CR_ExibeErros(1019, (.CR_MsgErro) & vbNewLine & (.CR_SQLGerado), 16, "Método: Exclui", 0)
                     mRetorno = 2
-                    Exit Sub
+                    GoTo Erro_Fim
                 End If
             End With
             vRS.MoveNext()
@@ -1495,11 +1497,15 @@ Erro_Inicio:
         mRetorno = 0
 
 Erro_Fim:
+        On Error Resume Next
+        If Not vRS Is Nothing Then vRS.Close()
+        vRS = Nothing
         Exit Sub
 
 Erro_Inicio:
         Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
         mRetorno = 2
+        Resume Erro_Fim
     End Sub
 
     Public Sub LeProximo()
