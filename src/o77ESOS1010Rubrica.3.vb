@@ -738,6 +738,7 @@ Monta_SQL:
                 ' When translation fails, the statement is not executed. Error 1019 is shown with
                 ' the translator's message and the generated text on separate lines.
                 Dim vErro As Short = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
