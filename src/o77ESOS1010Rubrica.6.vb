@@ -471,6 +471,7 @@ Partial Friend Class o77ESOS1010Rubrica
                         mCnx.Execute(.CR_SQLGerado)
                     Else
                         nErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                        mRetorno = 2
                         Exit Sub
                     End If
                 Else
@@ -479,6 +480,7 @@ Partial Friend Class o77ESOS1010Rubrica
                         SqlDr = SqlDr & .CR_SQLGerado
                     Else
                         nErr = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                        mRetorno = 2
                         Exit Sub
                     End If
                 End If
@@ -500,12 +502,13 @@ Partial Friend Class o77ESOS1010Rubrica
 
                 SqlDr = SqlDr & ";"
                 If mTipoBanco = EnumTipoBanco.Oracle Then SqlDr = SqlDr & "End;"
-                mCnx.Execute(SqlDr)
+                mSQL = SqlDr
 
                 SqlDr = ""
                 If mTipoBanco = EnumTipoBanco.Oracle Then SqlDr = "Begin "
 
                 mControleQuebra = 0
+                mCnx.Execute(mSQL)
                 mRetorno = 0
 
             End If
