@@ -352,6 +352,7 @@ Friend Class o77ESOS1020Lotacao
 Saida:
         ' The recordset is released, so a LeProximo after this method reports end of data with
         ' Retorno 1.
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         Exit Function
 Err_:
@@ -871,6 +872,7 @@ Err_:
 
         End If
 Saida:
+        If Not lDsetH Is Nothing AndAlso lDsetH.State = ADODB.ObjectStateEnum.adStateOpen Then lDsetH.Close()
         lDsetH = Nothing
         Exit Function
 Err_:
@@ -1728,6 +1730,7 @@ Err_:
         ' Set only after the query has run, whether or not a row was found.
         mBuscaChave = True
 Saida:
+        If Not lDset Is Nothing AndAlso lDset.State = ADODB.ObjectStateEnum.adStateOpen Then lDset.Close()
         lDset = Nothing
         Exit Function
 Err_:
@@ -2001,6 +2004,7 @@ Monta_:
                 mCnx.Execute(.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
