@@ -708,6 +708,9 @@ TrataErro:
         mBuscaChave = True
 
 Final:
+        If Not loObj Is Nothing Then
+            If loObj.State = ADODB.ObjectStateEnum.adStateOpen Then loObj.Close()
+        End If
         loObj = Nothing
         Exit Function
 
@@ -876,7 +879,11 @@ MontaComando:
             lcSql = lcSql & "acumCargo = %" & CStr(macumCargo) & ","
             lcSql = lcSql & "contagemEsp = %" & CStr(mcontagemEsp) & ","
             lcSql = lcSql & "sitCargo = %" & CStr(msitCargo) & ","
-            lcSql = lcSql & " dtLei = @" & mdtLei & ","
+            If Trim(mdtLei) = "" Then
+                lcSql = lcSql & " dtLei = NULL,"
+            Else
+                lcSql = lcSql & " dtLei = @" & mdtLei & ","
+            End If
             lcSql = lcSql & "dtIniNovaValidadeAlt = $[" & mdtIniNovaValidadeAlt & "],"
             lcSql = lcSql & "dtFimNovaValidadeAlt = $[" & mdtFimNovaValidadeAlt & "],"
             lcSql = lcSql & "ChaveAlteracao =$[" & mChaveAlteracao & "],"
@@ -902,6 +909,7 @@ MontaComando:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
             '---------------------------------
@@ -1067,6 +1075,7 @@ MontaComando:
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
                 ' Database types other than 1 and 2 get no batching. Each insert is run at once
@@ -1080,6 +1089,7 @@ MontaComando:
                     SqlDr += .CR_SQLGerado
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End If
@@ -1109,16 +1119,17 @@ MontaComando:
 
         ' The whole batch goes to the database in one Execute. If it fails, TrataErro reports it
         ' and mRetorno becomes 2.
-        mCnx.Execute(SqlDr)
+        lcSql = SqlDr
 
-        ' The buffer and counter are reset only after a flush; the next batch starts fresh, with
-        ' the "Begin " prefix again for type 1.
+        ' The buffer and counter are reset before the flush, so a failed batch is not sent again;
+        ' the next batch starts fresh, with the "Begin " prefix again for type 1.
         SqlDr = ""
         If mTipoBanco = 1 Then
             SqlDr = "Begin "
         End If
 
         mControleQuebra = 0
+        mCnx.Execute(lcSql)
 
         mRetorno = 0
 
@@ -1578,6 +1589,9 @@ TrataErro:
         End If
 
 Final:
+        If Not loObj Is Nothing Then
+            If loObj.State = ADODB.ObjectStateEnum.adStateOpen Then loObj.Close()
+        End If
         loObj = Nothing
         Exit Function
 
