@@ -1210,6 +1210,7 @@ HRetry:
             mCnx.Execute(oSQL.CR_SQLGerado)
         Else
             oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
 
@@ -1427,6 +1428,7 @@ HRetry:
                 mCnx.Execute(oSQL.CR_SQLGerado)
             Else
                 mRetry = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
             mRetorno = 0
@@ -1436,6 +1438,7 @@ HRetry:
                 SqlDr = SqlDr & oSQL.CR_SQLGerado
             Else
                 mRetry = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
 
@@ -1765,9 +1768,8 @@ Erro_BuscaRegHistorico:
             mnrInscricao = mDset.Fields("nrInscricao").Value
         End If
 
-        ' Unlike the other three validity dates, a stored dash is kept here; only the setter turns
-        ' it into empty.
-        If IsDBNull(mDset.Fields("dtIniValidade").Value) Then
+        ' A stored dash reads back as empty, matching the setter.
+        If IsDBNull(mDset.Fields("dtIniValidade").Value) OrElse Trim(mDset.Fields("dtIniValidade").Value) = "-" Then
             mdtIniValidade = ""
         Else
             mdtIniValidade = mDset.Fields("dtIniValidade").Value
