@@ -592,6 +592,7 @@ Erro_MontaSet:
         mBuscaChave = True
         '
 Sai_BuscaChave:
+        If Not lDset Is Nothing AndAlso lDset.State = ADODB.ObjectStateEnum.adStateOpen Then lDset.Close()
         lDset = Nothing
         Exit Function
         '
@@ -783,6 +784,7 @@ Erro_BuscaChave:
         End If
 
 Sai_BuscaChaveHistorico:
+        If Not lDset Is Nothing AndAlso lDset.State = ADODB.ObjectStateEnum.adStateOpen Then lDset.Close()
         lDset = Nothing
         Exit Function
         '
@@ -988,6 +990,7 @@ Monta_Salva:
             mCnx.Execute(oSQL.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
         Else
             Call CR77Lib.oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
         mRetorno = 0
