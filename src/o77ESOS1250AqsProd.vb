@@ -869,6 +869,7 @@ TrataErro:
                 Else
                     Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
                     '
+                    mRetorno = 2
                     Exit Sub
                     '
                 End If
@@ -876,6 +877,7 @@ TrataErro:
             mDset.MoveNext()
         End While
 
+        mRetorno = 0
         Exit Sub
         '
 TrataErro:
@@ -1012,6 +1014,7 @@ TrataErro:
                 Else
                     Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
                     '
+                    mRetorno = 2
                     Exit Sub
                     '
                 End If
@@ -1077,6 +1080,7 @@ TrataErro:
                 Else
                     Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
                     '
+                    mRetorno = 2
                     Exit Sub
                     '
                 End If
@@ -1086,6 +1090,7 @@ TrataErro:
             '
         End While
         '
+        mRetorno = 0
         Exit Sub
         '
 TrataErro:
@@ -1154,6 +1159,9 @@ TrataErro:
         mBuscaChave = True
         '
 Fim:
+        If Not rsTMP Is Nothing Then
+            If rsTMP.State <> ADODB.ObjectStateEnum.adStateClosed Then rsTMP.Close()
+        End If
         rsTMP = Nothing
         '
         Exit Function
@@ -1346,6 +1354,7 @@ Grava:
                 '
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, vbCritical, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
                 '
             End If
@@ -1832,6 +1841,9 @@ TrataErro:
         End If
         '
 Fim:
+        If Not rsTMP Is Nothing Then
+            If rsTMP.State <> ADODB.ObjectStateEnum.adStateClosed Then rsTMP.Close()
+        End If
         rsTMP = Nothing
         '
         Exit Function
