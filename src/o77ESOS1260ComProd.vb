@@ -544,6 +544,7 @@ On Error GoTo SetTotal_Erro
 	    	mCnx.Execute(oSQL_R.CR_SQLGerado, , -1)
     	Else
 			Call CR77Lib.oErr.CR_ExibeErros(1019, oSQL_R.CR_MsgErro & vbCrLf & oSQL_R.CR_SQLGerado, 16, "Método: MontaSet", 0)
+			mRetorno = 2
 	Exit Sub
 	    End If
 	    oSQL_R = Nothing
@@ -595,12 +596,14 @@ On Error GoTo SetTotal_Erro
             mCnx.Execute(oSQL_R.CR_SQLGerado, , -1)
         Else
             Call CR77Lib.oErr.CR_ExibeErros(1019, oSQL_R.CR_MsgErro & vbCrLf & oSQL_R.CR_SQLGerado, 16, "Método: MontaSet", 0)
+            mRetorno = 2
             Exit Sub
         End If
         oSQL_R = Nothing
         mDset.MoveNext()
     Loop
 
+mRetorno = 0
 Exit Sub
 
 SetTotal_Erro:
@@ -664,17 +667,20 @@ On Error GoTo SetTotalProd_Erro
         c_SQL = c_SQL & " AND InscricaoEmp =$[" & mDset("InscricaoEmp").Value & "]"
         c_SQL = c_SQL & " AND indComercializacao = %" & mDset("indComercializacao").Value
         c_SQL = c_SQL & " AND InscricaoProd =$[" & mDset("InscricaoProd").Value & "]"
+        c_SQL = c_SQL & " AND perApuracao =$[" & mDset("perApuracao").Value & "]"
         c_SQL = c_SQL & " AND InscricaoAdquirente =$[" & mDset("InscricaoAdquirente").Value & "]"
         Dim oSQL_R As CRSql80.CRSql = CR77Lib.oSQL
         If oSQL_R.CR_Traduz(c_SQL, False) Then
             mCnx.Execute(oSQL_R.CR_SQLGerado, , -1)
         Else
             Call CR77Lib.oErr.CR_ExibeErros(1019, oSQL_R.CR_MsgErro & vbCrLf & oSQL_R.CR_SQLGerado, 16, "Método: MontaSet", 0)
+            mRetorno = 2
             Exit Sub
         End If
         oSQL_R = Nothing
         mDset.MoveNext()
     Loop
+mRetorno = 0
 Exit Sub
 
 SetTotalProd_Erro:
@@ -727,6 +733,7 @@ Public Function BuscaChave() As Boolean
 	End If
 	mBuscaChave = True
 BuscaChave_Fim:
+	If Not lDset Is Nothing AndAlso lDset.State = ADODB.ObjectStateEnum.adStateOpen Then lDset.Close()
 	lDset = Nothing
 	Exit Function
 
@@ -960,6 +967,7 @@ Salva_Monta:
 		mCnx.Execute(oSQL.CR_SQLGerado, , -1)
 	Else
 		Call CR77Lib.oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+		mRetorno = 2
 		Exit Sub
 	End If
 	oSQL = Nothing
