@@ -512,6 +512,7 @@ Friend Class o77ESOS2245TreiCap
         '
         ' Inicializa objeto DataSet
         '
+        If Not mDset Is Nothing AndAlso mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
         '
@@ -627,6 +628,7 @@ MontaSet_Erro:
         End If
         mBuscaChave = True
 BuscaChave_Sair:
+        If Not Db Is Nothing AndAlso Db.State <> ObjectStateEnum.adStateClosed Then Db.Close()
         Db = Nothing
         Exit Function
 BuscaChave_Err:
@@ -816,6 +818,7 @@ Salva_Monta:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1201,6 +1204,7 @@ Delete_Err:
             BuscaRetificacao = False
         End If
 BuscaChaveR_Sair:
+        If Not Db Is Nothing AndAlso Db.State <> ObjectStateEnum.adStateClosed Then Db.Close()
         Db = Nothing
         Exit Function
 BuscaChave_Err:
@@ -1239,6 +1243,7 @@ BuscaChave_Err:
                 Db = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1261,6 +1266,8 @@ BuscaChave_Err:
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
+                    Db.Close()
                     Exit Sub
                 End If
             End With
@@ -1282,12 +1289,15 @@ BuscaChave_Err:
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                    mRetorno = 2
+                    Db.Close()
                     Exit Sub
                 End If
             End With
 
             Db.MoveNext()
         End While
+        Db.Close()
 
         mRetorno = 0
 
