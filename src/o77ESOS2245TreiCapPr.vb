@@ -325,6 +325,7 @@ Friend Class o77ESOS2245TreiCapPr
 			Exit Sub
 		End If
 		
+		If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		
@@ -447,6 +448,7 @@ Trata_Erro:
 		mBuscaChave = True
 		
 BuscaChave_Fim: 
+		If Not rsBusca Is Nothing AndAlso rsBusca.State <> ADODB.ObjectStateEnum.adStateClosed Then rsBusca.Close()
 		rsBusca = Nothing
 		Exit Function
 		
@@ -609,6 +611,7 @@ Salva_Modo2:
 			mCnx.Execute(oSQL.CR_SQLGerado)
 		Else
 			I = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		
