@@ -1099,7 +1099,7 @@ Grava:
 
         Else
             xRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
-
+            mRetorno = 2
             Exit Sub
         End If
         mRetorno = 0
