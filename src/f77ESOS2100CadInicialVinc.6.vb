@@ -26,9 +26,7 @@ Partial Class f77ESOS2100CadInicialVinc
         Dim rsDep As ADODB.Recordset
         Dim iRet As Short                                                           'Retorno de funções
         Dim sConteudoParamFilial$ = ""
-        ' A Short holds at most 32767. A batch with more records raises an overflow, which ends
-        ' the run at TrataErro.
-        Dim lNumContagem As Short                                                   'Número de registros processados
+        Dim lNumContagem As Integer                                                 'Número de registros processados
         Dim eSocial As HGeraXML.ns_evtTSVInicio.eSocial                         'Tipo principal do evento a ser gerado
         ' One address instance of each kind is reused for every record. Its branch reassigns all
         ' of its fields, and the file is written before the next record overwrites them.
@@ -280,12 +278,12 @@ Partial Class f77ESOS2100CadInicialVinc
                         eSocial.evtTSVInicio.trabalhador.trabEstrangeiro = Nothing
                 End Select
                 ' The physical deficiency flag is read from the motor deficiency column.
-                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.defFisica = If(rsRecordSet.Fields("defMotoraInfoDefic").Value = "S", "S", "N")
-                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.defVisual = If(rsRecordSet.Fields("defVisualInfoDefic").Value = "S", "S", "N")
-                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.defAuditiva = If(rsRecordSet.Fields("defAuditivaInfoDefic").Value = "S", "S", "N")
-                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.defMental = If(rsRecordSet.Fields("defMentalInfoDefic").Value = "S", "S", "N")
-                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.defIntelectual = If(rsRecordSet.Fields("defIntelectualInfoDefic").Value = "S", "S", "N")
-                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.reabReadap = If(rsRecordSet.Fields("reabilitacaoInfoDefic").Value = "S", "S", "N")
+                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.defFisica = If("" & rsRecordSet.Fields("defMotoraInfoDefic").Value = "S", "S", "N")
+                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.defVisual = If("" & rsRecordSet.Fields("defVisualInfoDefic").Value = "S", "S", "N")
+                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.defAuditiva = If("" & rsRecordSet.Fields("defAuditivaInfoDefic").Value = "S", "S", "N")
+                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.defMental = If("" & rsRecordSet.Fields("defMentalInfoDefic").Value = "S", "S", "N")
+                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.defIntelectual = If("" & rsRecordSet.Fields("defIntelectualInfoDefic").Value = "S", "S", "N")
+                eSocial.evtTSVInicio.trabalhador.infoDeficiencia.reabReadap = If("" & rsRecordSet.Fields("reabilitacaoInfoDefic").Value = "S", "S", "N")
                 eSocial.evtTSVInicio.trabalhador.infoDeficiencia.observacao = If(IsDBNull(rsRecordSet.Fields("ObservacaoInfoDefic").Value), Empty6, If(rsRecordSet.Fields("ObservacaoInfoDefic").Value = "", Empty6, rsRecordSet.Fields("ObservacaoInfoDefic").Value))
                 '///////////////////////////////////////////////////////////////////////////////////////////////////////////////////////////////
                 'ESO_CAD_TRABALHADOR - Empregado Orientação nº12 de Dados do Dependente do Trabalhador
@@ -310,6 +308,7 @@ Partial Class f77ESOS2100CadInicialVinc
                     iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
                     ' Leaving here happens before the current record is marked exported and before
                     ' its file is built.
+                    rsRecordSet.Close()
                     Exit Sub
                 End If
                 ' Without dependents, the dependent array from a previous record is not attached
@@ -323,9 +322,9 @@ Partial Class f77ESOS2100CadInicialVinc
                         vTipoDependente(UBound6(vTipoDependente, 1)).nmDep = If(IsDBNull(rsDep.Fields("nomeDep").Value), "", rsDep.Fields("nomeDep").Value)
                         vTipoDependente(UBound6(vTipoDependente, 1)).dtNascto = If(IsDBNull(rsDep.Fields("dtNascto").Value), Empty6, ESO_Valida_Data(rsDep.Fields("dtNascto").Value))
                         vTipoDependente(UBound6(vTipoDependente, 1)).cpfDep = If(IsDBNull(rsDep.Fields("cpfDep").Value), Empty6, If(rsDep.Fields("cpfDep").Value = "", Empty6, rsDep.Fields("cpfDep").Value))
-                        vTipoDependente(UBound6(vTipoDependente, 1)).depIRRF = If(rsDep.Fields("depIRRF").Value = "S", "S", "N")
-                        vTipoDependente(UBound6(vTipoDependente, 1)).depSF = If(rsDep.Fields("depSF").Value = "S", "S", "N")
-                        vTipoDependente(UBound6(vTipoDependente, 1)).incTrab = If(rsDep.Fields("incTrab").Value = "S", "S", "N")
+                        vTipoDependente(UBound6(vTipoDependente, 1)).depIRRF = If("" & rsDep.Fields("depIRRF").Value = "S", "S", "N")
+                        vTipoDependente(UBound6(vTipoDependente, 1)).depSF = If("" & rsDep.Fields("depSF").Value = "S", "S", "N")
+                        vTipoDependente(UBound6(vTipoDependente, 1)).incTrab = If("" & rsDep.Fields("incTrab").Value = "S", "S", "N")
                         rsDep.MoveNext()
                     Loop
                     eSocial.evtTSVInicio.trabalhador.dependente = vTipoDependente
@@ -422,7 +421,7 @@ Partial Class f77ESOS2100CadInicialVinc
                     eSocial.evtTSVInicio.infoTSVInicio.infoComplementares.infoEstagiario.natEstagio = If(IsDBNull(rsRecordSet.Fields("natEstagioTSVES").Value), "", rsRecordSet.Fields("natEstagioTSVES").Value)
                     ' Val keeps only the leading numeric part of the internship level, so "3"
                     ' gives 3 and non-numeric text gives 0.
-                    eSocial.evtTSVInicio.infoTSVInicio.infoComplementares.infoEstagiario.nivEstagio = Val(rsRecordSet.Fields("nivEstagioTSVES").Value)
+                    eSocial.evtTSVInicio.infoTSVInicio.infoComplementares.infoEstagiario.nivEstagio = Val("" & rsRecordSet.Fields("nivEstagioTSVES").Value)
                     eSocial.evtTSVInicio.infoTSVInicio.infoComplementares.infoEstagiario.areaAtuacao = If(IsDBNull(rsRecordSet.Fields("areaAtuacaoTSVES").Value), Empty6, If(rsRecordSet.Fields("areaAtuacaoTSVES").Value = "", Empty6, rsRecordSet.Fields("areaAtuacaoTSVES").Value))
                     eSocial.evtTSVInicio.infoTSVInicio.infoComplementares.infoEstagiario.nrApol = If(IsDBNull(rsRecordSet.Fields("nrApoliceTSVES").Value), Empty6, If(rsRecordSet.Fields("nrApoliceTSVES").Value = "", Empty6, rsRecordSet.Fields("nrApoliceTSVES").Value))
                     ' The grant value is flagged as specified only when it is non-null and
@@ -577,6 +576,8 @@ Partial Class f77ESOS2100CadInicialVinc
                             iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
                             ' Leaving here keeps the files of the earlier records. The current record is
                             ' not yet marked, because its UPDATE failed to translate.
+                            rsRecordSet.Close()
+                            rsDep.Close()
                             Exit Sub
                         End If
                     End If
@@ -616,6 +617,9 @@ TrataErro:
         ' Erl() gives the last line label reached before the error. That label is the only
         ' location shown in the message.
         iRet = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        oProgresso.CR_Termina()
+        If Not rsRecordSet Is Nothing Then rsRecordSet.Close()
+        If Not rsDep Is Nothing Then rsDep.Close()
         Exit Sub
         Resume
     End Sub
