@@ -20,7 +20,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
         Dim iRetorno As Short
         Dim oGeraXML As New HGeraXML.ClsGeraXML
-        Dim iCtaReg As Short
+        Dim iCtaReg As Integer
         Dim mTodosGerados As Boolean
         Dim mMsgErro As String = ""
 
@@ -196,6 +196,8 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 Trata_Erro:
 
         iRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, CRErro80.eTipoErro.Erro, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        oProgresso.CR_Termina()
+        If Not rsGeraXML Is Nothing Then rsGeraXML.Close()
 
     End Sub
 
@@ -262,6 +264,12 @@ Trata_Erro:
 
 ' Normal flow also falls into this label, so the recordset is closed on both paths.
 Trata_Erro:
+        If Err.Number <> 0 Then
+            oErr.CR_ExibeErros(Err.Number, Err.Description, CRErro80.eTipoErro.Erro, "Verifica Histórico Salarial", 0)
+            pCadCodRAIS = 0
+            pDataRetorno = ""
+            pMotivoRetorno = ""
+        End If
         If Not rsHist Is Nothing Then
             rsHist.Close()
         End If
