@@ -249,6 +249,7 @@ Partial Class f77ESOS2205AltCadVinc
 169000:
 171000:         If gCaminhoGeraXMLeSocial = "" Then
 172000:             VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                    oRs.Close()
 173000:             Exit Sub
 174000:         Else
 175000:             If VB6Methods.Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then MkDir(gCaminhoGeraXMLeSocial)
@@ -285,6 +286,8 @@ Partial Class f77ESOS2205AltCadVinc
 53000:              Else
 54000:                  iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf _
                                               & oSQL.CR_SQLGerado, CR_Erro16, "Método: MontaSet", 0)
+                        oProgresso.CR_Termina()
+                        oRs.Close()
 55000:                  Exit Sub
 56000:              End If
 191000:         End If
@@ -304,19 +307,22 @@ Partial Class f77ESOS2205AltCadVinc
 207000:     VB6Methods.MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sMsgXML, MsgBoxStyle.Exclamation)
 208000: End If
 
+        oRs.Close()
         oRs = Nothing
 
         ' Keeps the normal path from falling into the error handler.
         Exit Sub
 LocalErr:
 
-        ' This only reports the error with the label reached. Rows already marked Exportado = S
-        ' are not reverted, and the progress window is not ended here.
+        ' This reports the error with the label reached. Rows already marked Exportado = S
+        ' are not reverted.
         iRetorno = oErr.CR_ExibeErros(Err.Number,
                                     Err.Description,
                                     CR_Erro16,
                                     "Exportação XML ambiente eSocial Lin.: " & Erl(),
                                     0)
+        oProgresso.CR_Termina()
+        If Not oRs Is Nothing AndAlso oRs.State = ADODB.ObjectStateEnum.adStateOpen Then oRs.Close()
         Exit Sub
         Resume
     End Sub
