@@ -724,6 +724,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 				If gCaminhoGeraXMLeSocial = "" Then
 344000:
 					VBLibrary.VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+					rs.Close()
 345000:
 					Exit Sub
 				End If
@@ -805,6 +806,8 @@ Partial Friend Class f77ESOS2205AltCadVinc
 					Else
 53000:
 						iErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical + vbOKOnly, "Método: MontaSet", 0)
+						oProgresso.CR_Termina()
+						rs.Close()
 54000:
 						Exit Sub
 					End If
@@ -844,6 +847,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 		End If
 		
 382000:
+		rs.Close()
 		rs = Nothing
 383000:
 		'Termina geração do evento
@@ -856,6 +860,8 @@ ErrorHandler:
 		' Erl() reports the last numeric label passed before the error, which is why every step
 		' carries a label. The message shows that label, not a source line.
 		iErro = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical + vbOKOnly, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+		oProgresso.CR_Termina()
+		If Not rs Is Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
 		
 	End Sub
 End Class
