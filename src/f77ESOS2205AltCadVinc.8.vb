@@ -269,7 +269,7 @@ Partial Class f77ESOS2205AltCadVinc
 173000:             vEnderecoEXT.nrLograd = If(Not IsDBNull(oRs.Fields("nrLogradouroEndExt").Value), If(oRs.Fields("nrLogradouroEndExt").Value = "", "S/N", oRs.Fields("nrLogradouroEndExt").Value), "S/N")
 175000:             vEnderecoEXT.complemento = If(IsDBNull(oRs.Fields("complementoEndExt").Value), Empty6, If(oRs.Fields("complementoEndExt").Value = "", Empty6, oRs.Fields("complementoEndExt").Value))
 176000:             vEnderecoEXT.bairro = If(IsDBNull(oRs.Fields("bairroEndExt").Value), Empty6, If(oRs.Fields("bairroEndExt").Value = "", Empty6, oRs.Fields("bairroEndExt").Value))
-177000:             vEnderecoEXT.nmCid = If(IsDBNull(oRs.Fields("nomeCidadeEndExt").Value), 0, oRs.Fields("nomeCidadeEndExt").Value)
+177000:             vEnderecoEXT.nmCid = If(IsDBNull(oRs.Fields("nomeCidadeEndExt").Value), "", oRs.Fields("nomeCidadeEndExt").Value)
 178000:             vEnderecoEXT.codPostal = If(IsDBNull(oRs.Fields("codPostalEndExt").Value), Empty6, If(oRs.Fields("codPostalEndExt").Value = "", Empty6, oRs.Fields("codPostalEndExt").Value))
 179000:             vControle.evtAltCadastral.alteracao.dadosTrabalhador.endereco.Item = vEnderecoEXT
 180000:         Else
@@ -319,6 +319,8 @@ Partial Class f77ESOS2205AltCadVinc
 225000:             oRsDep = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
 226000:         Else
 227000:             iRetorno_HGerarXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                    oProgresso.CR_Termina()
+                    oRs.Close()
 228000:             Exit Sub
 229000:         End If
 
@@ -339,6 +341,7 @@ Partial Class f77ESOS2205AltCadVinc
 244000:             Loop
 245000:             vControle.evtAltCadastral.alteracao.dadosTrabalhador.dependente = vDependente
 246000:         End If
+                oRsDep.Close()
 
 248000:         ' Aposentadoria
 249000:         If Not IsDBNull(oRs.Fields("trabAposentado").Value) AndAlso oRs.Fields("trabAposentado").Value = "S" Then
@@ -359,6 +362,7 @@ Partial Class f77ESOS2205AltCadVinc
 
 264000:         If gCaminhoGeraXMLeSocial = "" Then
 265000:             MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
+                    oRs.Close()
 266000:             Exit Sub
 267000:         Else
 268000:             If Dir6(gCaminhoGeraXMLeSocial, vbDirectory) = "" Then
@@ -406,6 +410,8 @@ Partial Class f77ESOS2205AltCadVinc
 51000:                  HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
 52000:              Else
 53000:                  iRetorno_HGerarXML = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+                        oProgresso.CR_Termina()
+                        oRs.Close()
 54000:                  Exit Sub
 55000:              End If
 284000:         End If
@@ -426,8 +432,9 @@ Partial Class f77ESOS2205AltCadVinc
 300000:     MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sMsgRegistroErro, vbExclamation, Nothing)
 301000: End If
 
-        ' Reached only on normal completion. The early Exit Sub paths and the error path leave
-        ' these references as they are.
+        ' Reached only on normal completion. The early Exit Sub paths and the error path close
+        ' the recordsets themselves.
+        oRs.Close()
         oRs = Nothing
         oRsDep = Nothing
 
@@ -438,6 +445,9 @@ TrataErro:
         ' means GerarArquivo raised. An error on an unnumbered line reports the label just before
         ' it, so labels must stay unique for the reported line to be meaningful.
         iRetorno_HGerarXML = oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        oProgresso.CR_Termina()
+        If Not oRsDep Is Nothing AndAlso oRsDep.State = ADODB.ObjectStateEnum.adStateOpen Then oRsDep.Close()
+        If Not oRs Is Nothing AndAlso oRs.State = ADODB.ObjectStateEnum.adStateOpen Then oRs.Close()
         Exit Sub
         Resume
 
