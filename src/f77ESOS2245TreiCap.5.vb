@@ -274,7 +274,7 @@ Partial Friend Class f77ESOS2245TreiCap
 		With oFilial
 			If iFilialResp = 0 Then
 				VB6Methods.MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-				Exit Sub
+				GoTo Sai
 			End If
 			
 			
@@ -928,6 +928,7 @@ proximo:
 						
 					Loop
 proximaFilial:
+					rsTab.Close()
 					ContProc = ContProc + 1
 					
 					oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & oFilial.NroFilial
@@ -979,6 +980,7 @@ L6:
 ' restores the pointer.
 Sai:
 		
+		If Not rsTab Is Nothing AndAlso rsTab.State <> ADODB.ObjectStateEnum.adStateClosed Then rsTab.Close()
 		cmdAtualizacao.Enabled = True
 		
 		Call oProgresso.CR_Termina()
