@@ -414,7 +414,7 @@ Partial Friend Class f77ESOS2399Deslig
         ' the new one. It then jumps to Fim_MudanCPF and none of the payroll processing below
         ' runs.
         If chkVerifMudancaCPF.Value = 1 Then
-            sSql = "SELECT mteCodPessoa, pffEScpfAntMdCpf, pffESmatricAntMdCpf, pffESdtAltCPFMdCpf, pffESobservacaoMdCpf"
+            sSql = "SELECT mteCodPessoa, pffEScpfAntMdCpf, pffESmatricAntMdCpf, pffESdtAltCPFMdCpf, pffESobservacaoMdCpf, tppESTipoCategoria, tppESTipoVinculo"
             sSql = sSql & " FROM MATRICULA_EXTERNA, PESSOA_FIS_FUNC, PESSOA_PESS, TIPO_PESSOA"
             sSql = sSql & " WHERE mteCodPessoa=pffCodPessoa"
             sSql = sSql & " AND pffCodPessoa=pesCodPessoa"
@@ -1060,6 +1060,7 @@ Prox_Desl:
                 sSql = sSql & " AND rtlCaracFolha = " & oRs.Fields("fihCaracFolha").Value
 
                 oRsRat = HSIS.BDConexao.Execute(sSql)
+Prx_Prx0:
                 If oRsRat.EOF = False Then
                     If iMetodoRateio = 1 Then
                         sSql = "SELECT * FROM GPRS, FILIAL, GPS_MAPA"
@@ -1154,11 +1155,11 @@ Prx_Prx1:
                         .codRubr = oRs1.Fields("rtlCodigoRubrica").Value
                         .ideTabRubr = "HUMARUBR"
                         If IsDBNullToDouble(oRs1.Fields("rubESRefDivCHDia").Value) = 1 Then
-                            sngAuxVlrRef = oLib.CR_fFormataValor(oRs1.Fields("finValorReferencia").Value)
+                            sngAuxVlrRef = oLib.CR_fFormataValor(oRs1.Fields("rtlValorReferencia").Value)
                             sngAuxVlrRef = oLib.CR_fTrunca(Format6(sngAuxVlrRef / _
                                 oRs.Fields("fihHorasDia").Value, "##0.00"), 2)
                         Else
-                            sngAuxVlrRef = oLib.CR_fTrunca(Format6(oLib.CR_fFormataValor(oRs1.Fields("finValorReferencia").Value), "##0.00"), 2)
+                            sngAuxVlrRef = oLib.CR_fTrunca(Format6(oLib.CR_fFormataValor(oRs1.Fields("rtlValorReferencia").Value), "##0.00"), 2)
                         End If
 
                         If IsDBNullToDouble(oRs1.Fields("rubESAlimFator").Value) = 1 Then
@@ -1178,7 +1179,7 @@ Prx_Prx1:
                             ' lotação instead of replaced. vrRec starts at 0 for each header row.
                             oEsoS2399RemRec.vrRec = _
                                 oEsoS2399RemRec.vrRec + _
-                                oLib.CR_fTrunca(Format6(oLib.CR_fFormataValor(oRs1.Fields("finValorMonetario").Value), "##0.0000"), 2)
+                                oLib.CR_fTrunca(Format6(oLib.CR_fFormataValor(oRs1.Fields("rtlValorMonetario").Value), "##0.0000"), 2)
                         Else
                             .SalvaDireto(1)
                         End If
@@ -1186,9 +1187,10 @@ Prx_Prx1:
                     oRs1.MoveNext()
                 Loop
                 oRsRat.MoveNext()
+                GoTo Prx_Prx0
 Prx_Prx2:
-                ' This loop is built with labels: Prx_Prx1 writes the items for the current
-                ' lotação and Prx_Prx2 repeats while rows remain.
+                ' This loop is built with labels: Prx_Prx0 looks up each lotação, Prx_Prx1 writes
+                ' the items for the current lotação and Prx_Prx2 repeats while rows remain.
                 If oRsRat.EOF = False Then GoTo Prx_Prx1
 
                 With oEsoS2399RemRecIt
@@ -1367,8 +1369,10 @@ Prx_Prx2:
                         oRsPS.MoveNext()
                     Loop
                 End If
+                oRsPS.Close()
                 oRsPrs.MoveNext()
             Loop
+            oRsPrs.Close()
 ' Skipped rows also land here, so progress counts every header row.
 Prox_Desl2:
             iProc = iProc + 1
