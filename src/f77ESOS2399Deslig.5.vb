@@ -60,6 +60,7 @@ Partial Friend Class f77ESOS2399Deslig
                     ' rather than the previous row's text.
                     lsCategTrab = ""
                     lsTipoVinculo = ""
+                    lsMotivoDeslig = ""
                     lspensaoAlim = ""
                     ' Only entries 1 to 10 of the lookup tables are searched, so entry 0 is never
                     ' matched.
