@@ -109,6 +109,7 @@ Partial Module CR77LibWS_eSocial
                 ' exported.
                 If gCaminhoGeraXMLeSocial = "" Then
                     VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
+                    Call rsRetorno.Close()
                     Exit Sub
                 End If
 
@@ -167,6 +168,7 @@ Partial Module CR77LibWS_eSocial
                         HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
                     Else
                         iResultado = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Call rsRetorno.Close()
                         Exit Sub
                     End If
                 End If
@@ -197,6 +199,7 @@ Partial Module CR77LibWS_eSocial
 ERR_OBTER:
         ' Any runtime error ends the whole batch here. Rows already updated keep Exported = S.
         iResultado = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        If Not rsRetorno Is Nothing Then rsRetorno.Close()
     End Sub
 
     ' The event's id, ideEvento and ideEmpregador: the same columns in every benefit table and the
