@@ -196,7 +196,7 @@ Partial Module CR77LibWS_eSocial
         If pMsgFim Then
             If vGerouXML Then
                 VBLibrary.VB6Methods.MsgBox6("Arquivos XML gerados com sucesso em " & gCaminhoGeraXMLeSocial & " ", MsgBoxStyle.Information, Nothing)
-                oModObj.CR_f77CtrGerEventoSet("S-2220")
+                oModObj.CR_f77CtrGerEventoSet("S-2245")
             Else
                 VBLibrary.VB6Methods.MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sMsgRet, MsgBoxStyle.Exclamation, Nothing)
             End If
