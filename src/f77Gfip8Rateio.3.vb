@@ -20,7 +20,7 @@ Partial Friend Class f77Gfip8Rateio
         ' not touched, so it keeps its previous value.
         If chkRec13Sal.Value = 0 Then
             Select Case txCodRec.Text
-                Case "145", "307", "327", "345", "640", "350", "660"
+                Case "145", "307", "327", "345", "640", "650", "660"
                     TxExclusaoSub1 = True
                 Case Else
                     TxExclusaoSub1 = False

@@ -157,12 +157,13 @@ Partial Class f77Gfip8Rateio
                                         vrOcorrencia = "Resc.Causa I1,I2,I3,I4,I5 ou L -Rec. via GRFC"
                                     End If
                                 End If
-                                ' The occurrence is logged for every cause in this group,
-                                ' whichever branch was taken above.
-                                IdRetTag = fGravaOccor(3)
-                                If IdRetTag = -1 Then
-                                    fGeraReg32I = -1
-                                    GoTo Final
+                                ' The occurrence is logged for the I and L causes; cause J logs none.
+                                If Trim("" & dsetpff.Fields("pffFGTSCausaResc").Value) <> "J" Then
+                                    IdRetTag = fGravaOccor(3)
+                                    If IdRetTag = -1 Then
+                                        fGeraReg32I = -1
+                                        GoTo Final
+                                    End If
                                 End If
                             Else
                                 TD_Sefip432.sfp32IdRecFGTS.Value = Space(1)
