@@ -180,7 +180,7 @@ ProcExit:
         Exit Sub
 
 ErrorHandler:
-        Select Case oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "CarregaPartesAtingidas")
+        Select Case oErr.CR_TrataErros(Err.Number, ErrorToString(), 0, "sMostraGrid")
             Case 5
                 Resume Next
             Case Else
