@@ -1194,6 +1194,7 @@ MontaSQL:
          Else
             CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva")
             ' "Erro ao traduzir SQL..."
+            mRetorno = 2
             Exit Sub
          End If
       End With

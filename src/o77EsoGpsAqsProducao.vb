@@ -639,6 +639,7 @@ sSQL = sSQL & " AND espNumDocto =$[" & mespNumDocto & "]"
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With

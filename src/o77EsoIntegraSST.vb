@@ -404,6 +404,7 @@ montaSQL:
 				mCnx.Execute(.CR_SQLGerado)
 			Else
 				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With

@@ -681,6 +681,7 @@ Montar:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With

@@ -1136,6 +1136,7 @@ MontaComando:
 				mCnx.Execute(.CR_SQLGerado, , -1)
 			Else
 				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva")
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With

@@ -878,6 +878,7 @@ TrataInicio:
 			Else
 				'UPGRADE_WARNING: O objeto oErr é desconhecido(a) e pode ser obrigatório(a). Clique aqui para obter mais informações.
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With

@@ -787,6 +787,7 @@ MontaSQL:
 			Call mCnx.Execute(oSQL.CR_SQLGerado)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 		' Retorno normal da funcao

@@ -732,6 +732,7 @@ MontaSQL:
         With CR77Lib.oSQL
             If .CR_Traduz(SQL, False) = False Then
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             Else
                 mCnx.Execute(.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
