@@ -199,14 +199,14 @@ Partial Friend Class f77ESOS2299Deslig
                 xESocial.EvtDeslig.infoDeslig.pensAlim = If(IsDBNull(tRSS2299.Fields("idPensaoAlim").Value), 0, tRSS2299.Fields("idPensaoAlim").Value)
                 ' idPensaoAlim 1 sends only percAliment, 2 only vrAlim, and 3 both; any other
                 ' value sends neither.
-                If tRSS2299.Fields("idPensaoAlim").Value = 1 Or tRSS2299.Fields("idPensaoAlim").Value = 3 Then
+                If xESocial.EvtDeslig.infoDeslig.pensAlim = 1 Or xESocial.EvtDeslig.infoDeslig.pensAlim = 3 Then
                     xESocial.EvtDeslig.infoDeslig.percAlimentSpecified = True
 
                     xESocial.EvtDeslig.infoDeslig.percAliment = If(IsDBNull(tRSS2299.Fields("percAliment").Value), 0, ESO_Valida_Valor(tRSS2299.Fields("percAliment").Value, 2))
                 Else
                     xESocial.EvtDeslig.infoDeslig.percAlimentSpecified = False
                 End If
-                If tRSS2299.Fields("idPensaoAlim").Value = 2 Or tRSS2299.Fields("idPensaoAlim").Value = 3 Then
+                If xESocial.EvtDeslig.infoDeslig.pensAlim = 2 Or xESocial.EvtDeslig.infoDeslig.pensAlim = 3 Then
                     xESocial.EvtDeslig.infoDeslig.vrAlimSpecified = True
 
                     xESocial.EvtDeslig.infoDeslig.vrAlim = If(IsDBNull(tRSS2299.Fields("vrPensaoAlim").Value), 0, ESO_Valida_Valor(tRSS2299.Fields("vrPensaoAlim").Value, 2))
@@ -390,7 +390,7 @@ Partial Friend Class f77ESOS2299Deslig
                         sSQL = ""
                         ' Each distinct combination of establishment, codLotacao, grauExp and
                         ' indSimples becomes one ideEstabLot entry. The detail rows under it are
-                        ' then read by establishment and codLotacao only.
+                        ' then read by the same four values.
                         sSQL = sSQL & " SELECT DISTINCT ideEstabLotTpInsc, ideEstabLotNrInsc, ideEstabLotCodLotacao, grauExp, Indsimples "
                         sSQL = sSQL & " FROM ESO_S2299_REMUN_REC_ITENS "
                         sSQL = sSQL & " WHERE DataGeracao = @" & tRSS2299_REC.Fields("DataGeracao").Value
@@ -430,6 +430,8 @@ Partial Friend Class f77ESOS2299Deslig
                                 sSQL = sSQL & " AND ideEstabLotTpInsc = %" & tRSS2299_REC_ITENS.Fields("ideEstabLotTpInsc").Value
                                 sSQL = sSQL & " AND ideEstabLotNrInsc = $[" & tRSS2299_REC_ITENS.Fields("ideEstabLotNrInsc").Value & "]"
                                 sSQL = sSQL & " AND ideEstabLotCodLotacao = $[" & tRSS2299_REC_ITENS.Fields("ideEstabLotCodLotacao").Value & "]"
+                                sSQL = sSQL & If(IsDBNull(tRSS2299_REC_ITENS.Fields("grauExp").Value), " AND grauExp Is Null", " AND grauExp = %" & tRSS2299_REC_ITENS.Fields("grauExp").Value)
+                                sSQL = sSQL & If(IsDBNull(tRSS2299_REC_ITENS.Fields("indSimples").Value), " AND indSimples Is Null", " AND indSimples = %" & tRSS2299_REC_ITENS.Fields("indSimples").Value)
                                 ' This order fixes the order of detVerbas in the file.
                                 sSQL = sSQL & " ORDER BY Competencia, chvIdentificacao, CodRubr "
 
@@ -606,8 +608,8 @@ Partial Friend Class f77ESOS2299Deslig
 
                             ' Health plan operators are attached to the last ideEstabLot entry
                             ' built for this demonstrative, not to a chosen establishment, and
-                            ' only when operator rows exist.
-                            aIdeEstabLot(UBound6(aIdeEstabLot, 1)).infoSaudeColet = CloneArray6(aTSaudeColDetOper, False)
+                            ' only when operator rows and such an entry exist.
+                            If UBound6(aIdeEstabLot, 1) >= 0 Then aIdeEstabLot(UBound6(aIdeEstabLot, 1)).infoSaudeColet = CloneArray6(aTSaudeColDetOper, False)
 
                         End If
 
@@ -1144,10 +1146,11 @@ Partial Friend Class f77ESOS2299Deslig
         Exit Sub
 
 ' Any runtime error inside the loop lands here and ends the method. Events marked exported before
-' the error stay marked, and neither the progress window nor the summary message is handled on
-' this path.
+' the error stay marked; the progress window is closed, but no summary message is shown on this
+' path.
 TrataErro:
 
         iRetorno = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial" & " Lin.: " & Erl(), 0)
+        oProgresso.CR_Termina()
     End Sub
 End Class
