@@ -467,28 +467,28 @@ Friend Class f77ESOS1200ImpressaoFecham
                                 ' Picks the vTotIncid slot for this item. In a Select Case the
                                 ' first matching Case wins, so reordering these lines changes
                                 ' which slot an item lands in.
-                                Select Case iRubESINSS
+                                Select Case True
                                         'Base normal
-                                    Case 11, 12, 21, 22 And (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 11
-                                    Case 11, 12, 21, 22 And RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 12
-                                    Case 11, 12, 21, 22 And RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 13
-                                    Case 11, 12, 21, 22 And RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 14
-                                    Case 13, 14, 25, 26 And (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 15
-                                    Case 13, 14 And RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 16
-                                    Case 13, 14 And RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 17
-                                    Case 13, 14 And RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 18
-                                    Case 15, 16 : iRubESINSSFN = 19   'Empregado doméstico
-                                    Case 51 : iRubESINSSFN = 31
-                                    Case 21, 22 : iRubESINSSFN = 32
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 11
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 12
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 13
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 14
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14 Or iRubESINSS = 25 Or iRubESINSS = 26) AndAlso (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 15
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 16
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 17
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 18
+                                    Case iRubESINSS = 15 Or iRubESINSS = 16 : iRubESINSSFN = 19   'Empregado doméstico
+                                    Case iRubESINSS = 51 : iRubESINSSFN = 31
+                                    Case iRubESINSS = 21 Or iRubESINSS = 22 : iRubESINSSFN = 32
                                         'Base dif
-                                    Case 91, 92, 93, 94 And (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 91
-                                    Case 91, 92, 93, 94 And RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 92
-                                    Case 91, 92, 93, 94 And RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 93
-                                    Case 91, 92, 93, 94 And RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 94
-                                    Case 95, 96, 97, 98 And (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 95
-                                    Case 95, 96, 97, 98 And RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 96
-                                    Case 95, 96, 97, 98 And RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 97
-                                    Case 95, 96, 97, 98 And RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 98
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 91
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 92
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 93
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 94
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 95
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 96
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 97
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 98
                                 End Select
 
                                 If iRubESINSSFN <> 0 Then
@@ -685,28 +685,28 @@ Friend Class f77ESOS1200ImpressaoFecham
                                     End If
                                 End If
 
-                                Select Case iRubESINSS
+                                Select Case True
                                         'Base normal
-                                    Case 11, 12, 21, 22 And (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 11
-                                    Case 11, 12, 21, 22 And RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 12
-                                    Case 11, 12, 21, 22 And RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 13
-                                    Case 11, 12, 21, 22 And RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 14
-                                    Case 13, 14, 25, 26 And (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 15
-                                    Case 13, 14 And RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 16
-                                    Case 13, 14 And RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 17
-                                    Case 13, 14 And RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 18
-                                    Case 15, 16 : iRubESINSSFN = 19   'Empregado doméstico
-                                    Case 51 : iRubESINSSFN = 31
-                                    Case 21, 22 : iRubESINSSFN = 32
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 11
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 12
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 13
+                                    Case (iRubESINSS = 11 Or iRubESINSS = 12 Or iRubESINSS = 21 Or iRubESINSS = 22) AndAlso RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 14
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14 Or iRubESINSS = 25 Or iRubESINSS = 26) AndAlso (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 15
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 16
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 17
+                                    Case (iRubESINSS = 13 Or iRubESINSS = 14) AndAlso RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 18
+                                    Case iRubESINSS = 15 Or iRubESINSS = 16 : iRubESINSSFN = 19   'Empregado doméstico
+                                    Case iRubESINSS = 51 : iRubESINSSFN = 31
+                                    Case iRubESINSS = 21 Or iRubESINSS = 22 : iRubESINSSFN = 32
                                         'Base dif
-                                    Case 91, 92, 93, 94 And (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 91
-                                    Case 91, 92, 93, 94 And RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 92
-                                    Case 91, 92, 93, 94 And RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 93
-                                    Case 91, 92, 93, 94 And RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 94
-                                    Case 95, 96, 97, 98 And (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 95
-                                    Case 95, 96, 97, 98 And RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 96
-                                    Case 95, 96, 97, 98 And RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 97
-                                    Case 95, 96, 97, 98 And RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 98
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 91
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 92
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 93
+                                    Case (iRubESINSS = 91 Or iRubESINSS = 92 Or iRubESINSS = 93 Or iRubESINSS = 94) AndAlso RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 94
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso (RstItens1.Fields("grauExp").Value = 0 Or RstItens1.Fields("grauExp").Value = 1) : iRubESINSSFN = 95
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso RstItens1.Fields("grauExp").Value = 2 : iRubESINSSFN = 96
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso RstItens1.Fields("grauExp").Value = 3 : iRubESINSSFN = 97
+                                    Case (iRubESINSS = 95 Or iRubESINSS = 96 Or iRubESINSS = 97 Or iRubESINSS = 98) AndAlso RstItens1.Fields("grauExp").Value = 4 : iRubESINSSFN = 98
                                 End Select
 
                                 If iRubESINSSFN <> 0 Then
@@ -1091,7 +1091,7 @@ L2:
         If Rst.EOF Then
             fBuscaProcessoRubrica = False
             vProcessoRub(pCodRubrica) = 2
-            Exit Function
+            GoTo L1
         End If
 
         If Rst.Fields("Operacao").Value = "E" Or Rst.Fields("Operacao").Value = "A" Then

@@ -882,7 +882,7 @@ L22:
       If Rst0.EOF Then
          fBuscaProcessoRubrica = False
          vProcessoRub(pCodRubrica) = 2
-         Exit Function
+         GoTo L1
       End If
 
       If Rst0.Fields("Operacao").Value = "E" Or Rst0.Fields("Operacao").Value = "A" Then
