@@ -158,40 +158,40 @@ Partial Friend Class f77ESOS2205AltCadVinc
                         Else
                             'Verifica se houve alteração na ficha do dependente
                             If .tpDep <> .HtpDep Then 'CAMPO NÃO OBRIGATORIO DO SOCIAL
-                                bAlteracaoDep = True
+                                .ChaveAlteracao = "2"
                             End If
                             'Verifca se houve mudanção no nome do dependente
                             If .nomeDep <> .HnomeDep Then 'CAMPO NÃO OBRIGATORIO DO SOCIAL
-                                bAlteracaoDep = True
+                                .ChaveAlteracao = "2"
                             End If
                             'Verifica se houve mudança na data de nascimento
                             If .dtNascto <> .HdtNascto Then
-                                bAlteracaoDep = True
+                                .ChaveAlteracao = "2"
                             End If
                             'Verifica se houve alteração no cpf do dependente
                             If .cpfDep <> .HcpfDep Then                     'CAMPO NÃO OBRIGATORIO DO SOCIAL
-                                bAlteracaoDep = True
+                                .ChaveAlteracao = "2"
                             End If
                             'IRRF 
                             If .depIRRF <> .HdepIRRF Then
-                                bAlteracaoDep = True
+                                .ChaveAlteracao = "2"
                             End If
                             'SF
                             If .depSF <> .HdepSF Then
-                                bAlteracaoDep = True
+                                .ChaveAlteracao = "2"
                             End If
                             'PREVID
                             If .depFinsPrev <> .HdepFinsPrev And .HdepFinsPrev <> "" Then
-                                bAlteracaoDep = True
+                                .ChaveAlteracao = "2"
                             End If
                             'SEXO
                             If .sexoDep <> .HsexoDep Then
-                                bAlteracaoDep = True
+                                .ChaveAlteracao = "2"
                             End If
 
 
-                            If bAlteracaoDep Then
-                                .ChaveAlteracao = "2"
+                            If .ChaveAlteracao = "2" Then
+                                bAlteracaoDep = True
                             End If
                         End If ' SE NÃO ACHOU O VÍNCULO ANTERIOR
 
