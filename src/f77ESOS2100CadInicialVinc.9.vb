@@ -619,7 +619,7 @@ Partial Class f77ESOS2100CadInicialVinc
             Gridaux.Col = 77
             Gridaux.ColWidth(77) = 3000
             Gridaux.ColAlignment(77) = 2
-            Gridaux.Text = "Baixo Ext."
+            Gridaux.Text = "Bairro Ext."
 
             '-----------------------------------------------------------------------------------------
 

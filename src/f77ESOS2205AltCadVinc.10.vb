@@ -401,7 +401,7 @@ Partial Class f77ESOS2205AltCadVinc
                 .Col = 77
                 .ColWidth(77) = 3000
                 .ColAlignment(77) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignCenterCenter
-                .Text = "Baixo Ext."
+                .Text = "Bairro Ext."
                 .Col = 78
                 .ColWidth(78) = 3000
                 .ColAlignment(78) = VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignCenterCenter
