@@ -287,12 +287,12 @@ ContinuaDeOndeParou:
         End If
 
         'infoDeficiencia
-        oESocial.evtAdmissao.trabalhador.infoDeficiencia.defFisica = If(oRs.Fields("defMotoraInfoDefic").Value = "S", "S", "N")
-        oESocial.evtAdmissao.trabalhador.infoDeficiencia.defVisual = If(oRs.Fields("defVisualInfoDefic").Value = "S", "S", "N")
-        oESocial.evtAdmissao.trabalhador.infoDeficiencia.defAuditiva = If(oRs.Fields("defAuditivaInfoDefic").Value = "S", "S", "N")
-        oESocial.evtAdmissao.trabalhador.infoDeficiencia.defMental = If(oRs.Fields("defMentalInfoDefic").Value = "S", "S", "N")
-        oESocial.evtAdmissao.trabalhador.infoDeficiencia.defIntelectual = If(oRs.Fields("defIntelectualInfoDefic").Value = "S", "S", "N")
-        oESocial.evtAdmissao.trabalhador.infoDeficiencia.reabReadap = If(oRs.Fields("reabilitacaoInfoDefic").Value = "S", "S", "N")
+        oESocial.evtAdmissao.trabalhador.infoDeficiencia.defFisica = If("" & oRs.Fields("defMotoraInfoDefic").Value = "S", "S", "N")
+        oESocial.evtAdmissao.trabalhador.infoDeficiencia.defVisual = If("" & oRs.Fields("defVisualInfoDefic").Value = "S", "S", "N")
+        oESocial.evtAdmissao.trabalhador.infoDeficiencia.defAuditiva = If("" & oRs.Fields("defAuditivaInfoDefic").Value = "S", "S", "N")
+        oESocial.evtAdmissao.trabalhador.infoDeficiencia.defMental = If("" & oRs.Fields("defMentalInfoDefic").Value = "S", "S", "N")
+        oESocial.evtAdmissao.trabalhador.infoDeficiencia.defIntelectual = If("" & oRs.Fields("defIntelectualInfoDefic").Value = "S", "S", "N")
+        oESocial.evtAdmissao.trabalhador.infoDeficiencia.reabReadap = If("" & oRs.Fields("reabilitacaoInfoDefic").Value = "S", "S", "N")
         oESocial.evtAdmissao.trabalhador.infoDeficiencia.infoCota = If(oRs.Fields("infoCota").Value = "S", "S", "N")
         oESocial.evtAdmissao.trabalhador.infoDeficiencia.observacao = If(IsDBNull(oRs.Fields("ObservacaoInfoDefic").Value), VB6VariantMethods.Empty6, If(oRs.Fields("ObservacaoInfoDefic").Value = "", VB6VariantMethods.Empty6, oRs.Fields("ObservacaoInfoDefic").Value))
 
@@ -332,9 +332,9 @@ ContinuaDeOndeParou:
                 hDep(VB6ArrayMethods.UBound6(hDep, 1)).nmDep = If(IsDBNull(oRsDep.Fields("nomeDep").Value), "", oRsDep.Fields("nomeDep").Value)
                 hDep(VB6ArrayMethods.UBound6(hDep, 1)).dtNascto = If(IsDBNull(oRsDep.Fields("dtNascto").Value), VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(oRsDep.Fields("dtNascto").Value))
                 hDep(VB6ArrayMethods.UBound6(hDep, 1)).cpfDep = If(IsDBNull(oRsDep.Fields("cpfDep").Value), VB6VariantMethods.Empty6, If(oRsDep.Fields("cpfDep").Value = "", VB6VariantMethods.Empty6, oRsDep.Fields("cpfDep").Value))
-                hDep(VB6ArrayMethods.UBound6(hDep, 1)).depIRRF = If(oRsDep.Fields("depIRRF").Value = "S", "S", "N")
-                hDep(VB6ArrayMethods.UBound6(hDep, 1)).depSF = If(oRsDep.Fields("depSF").Value = "S", "S", "N")
-                hDep(VB6ArrayMethods.UBound6(hDep, 1)).incTrab = If(oRsDep.Fields("incTrab").Value = "S", "S", "N")
+                hDep(VB6ArrayMethods.UBound6(hDep, 1)).depIRRF = If("" & oRsDep.Fields("depIRRF").Value = "S", "S", "N")
+                hDep(VB6ArrayMethods.UBound6(hDep, 1)).depSF = If("" & oRsDep.Fields("depSF").Value = "S", "S", "N")
+                hDep(VB6ArrayMethods.UBound6(hDep, 1)).incTrab = If("" & oRsDep.Fields("incTrab").Value = "S", "S", "N")
                 oRsDep.MoveNext()
             Loop
 

@@ -248,7 +248,7 @@ Partial Class f77ESOS2100CadInicialVinc
                     endEX.nrLograd = If(IsDBNull(rsRecordSet.Fields("nrLogradouroEndExt").Value), "S/N", If(rsRecordSet.Fields("nrLogradouroEndExt").Value = "", "S/N", rsRecordSet.Fields("nrLogradouroEndExt").Value))
                     endEX.complemento = If(IsDBNull(rsRecordSet.Fields("complementoEndExt").Value), Empty6, If(rsRecordSet.Fields("complementoEndExt").Value = "", Empty6, rsRecordSet.Fields("complementoEndExt").Value))
                     endEX.bairro = If(IsDBNull(rsRecordSet.Fields("bairroEndExt").Value), Empty6, If(rsRecordSet.Fields("bairroEndExt").Value = "", Empty6, rsRecordSet.Fields("bairroEndExt").Value))
-                    endEX.nmCid = If(IsDBNull(rsRecordSet.Fields("nomeCidadeEndExt").Value), 0, rsRecordSet.Fields("nomeCidadeEndExt").Value)
+                    endEX.nmCid = If(IsDBNull(rsRecordSet.Fields("nomeCidadeEndExt").Value), "", rsRecordSet.Fields("nomeCidadeEndExt").Value)
                     endEX.codPostal = If(IsDBNull(rsRecordSet.Fields("codPostalEndExt").Value), Empty6, If(rsRecordSet.Fields("codPostalEndExt").Value = "", Empty6, rsRecordSet.Fields("codPostalEndExt").Value))
                     eSocial.evtTSVInicio.trabalhador.endereco.Item = endEX
                 Else

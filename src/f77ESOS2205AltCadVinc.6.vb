@@ -185,7 +185,7 @@ Partial Class f77ESOS2205AltCadVinc
 
 111000:         If Not IsDBNull(oRs.Fields("codCateg").Value) AndAlso oRs.Fields("codCateg").Value = "901" Then
 112000:             oVerXML.evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoEstagiario.natEstagio = If(IsDBNull(oRs.Fields("natEstagioTSVES").Value), "", oRs.Fields("natEstagioTSVES").Value)
-113000:             oVerXML.evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoEstagiario.nivEstagio = Val(oRs.Fields("nivEstagioTSVES").Value)
+113000:             oVerXML.evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoEstagiario.nivEstagio = Val("" & oRs.Fields("nivEstagioTSVES").Value)
 114000:             oVerXML.evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoEstagiario.areaAtuacao = If(IsDBNull(oRs.Fields("areaAtuacaoTSVES").Value), VB6VariantMethods.Empty6, If(oRs.Fields("areaAtuacaoTSVES").Value = "", VB6VariantMethods.Empty6, oRs.Fields("areaAtuacaoTSVES").Value))
 115000:             oVerXML.evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoEstagiario.nrApol = If(IsDBNull(oRs.Fields("nrApoliceTSVES").Value), VB6VariantMethods.Empty6, If(oRs.Fields("nrApoliceTSVES").Value = "", VB6VariantMethods.Empty6, oRs.Fields("nrApoliceTSVES").Value))
 

@@ -296,12 +296,12 @@ Partial Class f77ESOS2205AltCadVinc
 205000:         End If
 
                 'Info Deficiente
-207000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.defFisica = If(oRs.Fields("defMotoraInfoDefic").Value = "S", "S", "N")
-208000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.defVisual = If(oRs.Fields("defVisualInfoDefic").Value = "S", "S", "N")
-209000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.defAuditiva = If(oRs.Fields("defAuditivaInfoDefic").Value = "S", "S", "N")
-210000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.defMental = If(oRs.Fields("defMentalInfoDefic").Value = "S", "S", "N")
-211000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.defIntelectual = If(oRs.Fields("defIntelectualInfoDefic").Value = "S", "S", "N")
-212000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.reabReadap = If(oRs.Fields("reabilitacaoInfoDefic").Value = "S", "S", "N")
+207000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.defFisica = If("" & oRs.Fields("defMotoraInfoDefic").Value = "S", "S", "N")
+208000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.defVisual = If("" & oRs.Fields("defVisualInfoDefic").Value = "S", "S", "N")
+209000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.defAuditiva = If("" & oRs.Fields("defAuditivaInfoDefic").Value = "S", "S", "N")
+210000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.defMental = If("" & oRs.Fields("defMentalInfoDefic").Value = "S", "S", "N")
+211000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.defIntelectual = If("" & oRs.Fields("defIntelectualInfoDefic").Value = "S", "S", "N")
+212000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.reabReadap = If("" & oRs.Fields("reabilitacaoInfoDefic").Value = "S", "S", "N")
 213000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.infoCota = If(oRs.Fields("infoCota").Value = "S", "S", "N")
 214000:         vControle.evtAltCadastral.alteracao.dadosTrabalhador.infoDeficiencia.observacao = If(IsDBNull(oRs.Fields("ObservacaoInfoDefic").Value), Empty6, If(oRs.Fields("ObservacaoInfoDefic").Value = "", Empty6, oRs.Fields("ObservacaoInfoDefic").Value))
 
@@ -332,11 +332,11 @@ Partial Class f77ESOS2205AltCadVinc
 236000:                 vDependente(UBound6(vDependente, 1)).nmDep = If(IsDBNull(oRsDep.Fields("nomeDep").Value), "", oRsDep.Fields("nomeDep").Value)
 237000:                 vDependente(UBound6(vDependente, 1)).dtNascto = If(IsDBNull(oRsDep.Fields("dtNascto").Value), Empty6, ESO_Valida_Data(oRsDep.Fields("dtNascto").Value))
 238000:                 vDependente(UBound6(vDependente, 1)).cpfDep = If(IsDBNull(oRsDep.Fields("cpfDep").Value), Empty6, If(oRsDep.Fields("cpfDep").Value = "", Empty6, oRsDep.Fields("cpfDep").Value))
-239000:                 vDependente(UBound6(vDependente, 1)).depIRRF = If(oRsDep.Fields("depIRRF").Value = "S", "S", "N")
-240000:                 vDependente(UBound6(vDependente, 1)).depSF = If(oRsDep.Fields("depSF").Value = "S", "S", "N")
+239000:                 vDependente(UBound6(vDependente, 1)).depIRRF = If("" & oRsDep.Fields("depIRRF").Value = "S", "S", "N")
+240000:                 vDependente(UBound6(vDependente, 1)).depSF = If("" & oRsDep.Fields("depSF").Value = "S", "S", "N")
 
 241000:                 ' DADOS OBRIGATORIOS NO ESOCIAL
-242000:                 vDependente(UBound6(vDependente, 1)).incTrab = If(oRsDep.Fields("incTrab").Value = "S", "S", "N")
+242000:                 vDependente(UBound6(vDependente, 1)).incTrab = If("" & oRsDep.Fields("incTrab").Value = "S", "S", "N")
 243000:                 oRsDep.MoveNext()
 244000:             Loop
 245000:             vControle.evtAltCadastral.alteracao.dadosTrabalhador.dependente = vDependente

@@ -267,7 +267,7 @@ ERR_OBTER:
             sXMLEnderecoExterior.nrLograd = (If(IsDBNull(rsRetorno.Fields("nrLogradouroEndExt").Value), "", rsRetorno.Fields("nrLogradouroEndExt").Value))
             sXMLEnderecoExterior.complemento = (If(IsDBNull(rsRetorno.Fields("complementoEndExt").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("complementoEndExt").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("complementoEndExt").Value)))
             sXMLEnderecoExterior.bairro = (If(IsDBNull(rsRetorno.Fields("bairroEndExt").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("bairroEndExt").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("bairroEndExt").Value)))
-            sXMLEnderecoExterior.nmCid = (If(IsDBNull(rsRetorno.Fields("nomeCidadeEndExt").Value), 0, rsRetorno.Fields("nomeCidadeEndExt").Value))
+            sXMLEnderecoExterior.nmCid = (If(IsDBNull(rsRetorno.Fields("nomeCidadeEndExt").Value), "", rsRetorno.Fields("nomeCidadeEndExt").Value))
             sXMLEnderecoExterior.codPostal = (If(IsDBNull(rsRetorno.Fields("codPostalEndExt").Value), VB6VariantMethods.Empty6, If(rsRetorno.Fields("codPostalEndExt").Value = "", VB6VariantMethods.Empty6, rsRetorno.Fields("codPostalEndExt").Value)))
 
             Return sXMLEnderecoExterior
