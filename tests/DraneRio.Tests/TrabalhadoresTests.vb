@@ -316,6 +316,18 @@ Public Class TrabalhadoresTests
     End Sub
 
     <Fact>
+    Public Sub S2205_SoOCelular_GeraAlteracao()
+        Dim f As f77ESOS2100CadInicialVinc = Admissoes()
+        NaTela(Sub() f.Close())
+        Sql("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S', nrReciboRetorno = CONCAT('1.1.', cpfTrab)")
+        Sql("UPDATE PESSOA_PESS SET pesTelCelular = '11988887777' WHERE pesCodPessoa = 92001")
+        Alteracoes()
+
+        ' The alternative phone is compared with its own earlier value.
+        Assert.Equal("MARIA DA SILVA/S-2205", Valor("SELECT GROUP_CONCAT(nomeTrab, '/', Evento) FROM ESO_CAD_TRABALHADOR WHERE Evento <> 'S-2200' AND " & Meus))
+    End Sub
+
+    <Fact>
     Public Sub S2205_SemEventoAnterior_NaoGera()
         ' No S-2200 was sent for the workers: nothing to alter.
         Dim g As f77ESOS2205AltCadVinc = Alteracoes()
@@ -587,6 +599,23 @@ Public Class TrabalhadoresTests
         Assert.Equal("MARIA DA SILVA/1.1.0000000000000000088/S", Valor("SELECT GROUP_CONCAT(nomeTrab, '/', nrRecibo, '/', Exportado) FROM ESO_S2399_REMUN WHERE " & Meus))
         Assert.Equal("92001/101/2000.0000", Valor("SELECT GROUP_CONCAT(chvIdentificacao, '/', codRubr, '/', vrRubr) FROM ESO_S2399_REMUN_REC_ITENS WHERE " & Meus))
         Assert.Contains("<codRubr>101</codRubr>", File.ReadAllText(Directory.GetFiles(mPasta, "S2399_ID*.xml").Single()))
+    End Sub
+
+    ' A termination without pay items goes out all the same, with no ideEstabLot.
+    <Fact>
+    Public Sub S2399_SemItens_Exporta()
+        SemVinculo()
+        Folha()
+        Sql("INSERT INTO ESO_CAD_TRABALHADOR (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, cpfTrab, chvIdentificacao, Evento, nrReciboRetorno) VALUES ('2024-03-31', '10:00:00', '" & mEmp & "', 1, '52998224725', '92001_1', 'S-2300', '1.1.2300')")
+        Dim f As f77ESOS2399Deslig = Desligamentos(22)
+        Sql("DELETE FROM ESO_S2399_REMUN_REC_ITENS WHERE " & Meus)
+        NaTela(Sub()
+                   ListaDesligamentos(f)
+                   Chama(f, "cmdExportacao_Click")
+               End Sub)
+
+        Assert.Equal("S", Valor("SELECT GROUP_CONCAT(Exportado) FROM ESO_S2399_REMUN WHERE " & Meus))
+        Assert.DoesNotContain("<ideEstabLot>", File.ReadAllText(Directory.GetFiles(mPasta, "S2399_ID*.xml").Single()))
     End Sub
 
     <Fact>
