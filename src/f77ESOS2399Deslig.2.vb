@@ -631,8 +631,9 @@ Partial Friend Class f77ESOS2399Deslig
                     'alterado em 31/03/2022, parametro movido para controle de empresa, referente ao chamado 39774
                     If gCaminhoGeraXMLeSocial = "" Then
                         ' This leaves in the middle of the loop. The current record is not yet
-                        ' marked, files already written stay, the progress window is not closed
-                        ' and no final message is shown.
+                        ' marked, files already written stay, the progress window is closed and
+                        ' no final message is shown.
+                        oProgresso.CR_Termina()
                         VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
                         Exit Sub
                     End If
