@@ -1202,6 +1202,7 @@ TrataErro:
 
 Saida:
         ' Releases the local recordset on every exit path, including after an error.
+        sFechaSet(RsDados)
         RsDados = Nothing
 
         Exit Function
@@ -1292,6 +1293,7 @@ TrataErro:
 
 
 Saida:
+        sFechaSet(RsDados)
         RsDados = Nothing
 
         Exit Function
@@ -1353,6 +1355,7 @@ TrataErro:
                 wvar = oErr.CR_ExibeErros(1019, (.CR_MsgErro & vbNewLine) & .CR_SQLGerado,
                                          vbOKOnly + vbCritical,
                                          "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
 
@@ -1384,6 +1387,8 @@ TrataErro:
                                              "Método: ExcluiVinc", 0)
                     ' This method opens no transaction of its own, so rows already deleted are not
                     ' restored when it stops here.
+                    mRetorno = 2
+                    sFechaSet(TSet)
                     Exit Sub
                 End If
             End With
@@ -1408,6 +1413,8 @@ TrataErro:
                     wvar = oErr.CR_ExibeErros(1019, (.CR_MsgErro & vbNewLine) & .CR_SQLGerado,
                                              vbOKOnly + vbCritical,
                                              "Método: ExcluiVinc", 0)
+                    mRetorno = 2
+                    sFechaSet(TSet)
                     Exit Sub
                 End If
             End With
@@ -1430,6 +1437,8 @@ TrataErro:
                     wvar = oErr.CR_ExibeErros(1019, (.CR_MsgErro & vbNewLine) & .CR_SQLGerado,
                                              vbOKOnly + vbCritical,
                                              "Método: ExcluiVinc", 0)
+                    mRetorno = 2
+                    sFechaSet(TSet)
                     Exit Sub
                 End If
             End With
@@ -1437,6 +1446,7 @@ TrataErro:
             ' Any error inside the loop jumps to TrataErro, leaving earlier deletes done.
             TSet.MoveNext()
         End While
+        sFechaSet(TSet)
 
         ' 0 is also the result when no unsent record matched.
         mRetorno = 0
@@ -1447,6 +1457,7 @@ TrataErro:
                                  vbOKOnly + vbCritical,
                                  "Método: ExcluiVinc", 0)
         mRetorno = 2
+        sFechaSet(TSet)
 
     End Sub
 
@@ -1878,6 +1889,7 @@ MontaInstrucao:
                 Erro = oErr.CR_ExibeErros(1019, (.CR_MsgErro & vbNewLine) & .CR_SQLGerado,
                                          vbOKOnly + vbCritical,
                                          "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -2461,6 +2473,16 @@ TrataErro:
 
     End Sub
 
+    ''' <summary>
+    ''' Closes a local recordset when it is still open.
+    ''' </summary>
+    Private Sub sFechaSet(ByVal pSet As ADODB.Recordset)
+        On Error Resume Next
+        If Not pSet Is Nothing Then
+            If pSet.State <> ADODB.ObjectStateEnum.adStateClosed Then pSet.Close()
+        End If
+    End Sub
+
     '============== Rotinas que implementam os métodos publicos expostos da classe
 
 
@@ -2511,6 +2533,7 @@ TrataErro:
                 wvar = oErr.CR_ExibeErros(1019, (.CR_MsgErro & vbNewLine) & .CR_SQLGerado,
                                          vbOKOnly + vbCritical,
                                          "Método: Exclui", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -2539,6 +2562,7 @@ TrataErro:
                     mRetorno = 2
                     ' Rows deleted in earlier passes are not restored, because this method opens
                     ' no transaction of its own.
+                    sFechaSet(TSet)
                     Exit Sub
                 End If
             End With
@@ -2562,6 +2586,7 @@ TrataErro:
                                              vbOKOnly + vbCritical,
                                              "Método: Exclui", 0)
                     mRetorno = 2
+                    sFechaSet(TSet)
                     Exit Sub
                 End If
             End With
@@ -2585,12 +2610,14 @@ TrataErro:
                                              vbOKOnly + vbCritical,
                                              "Método: Exclui", 0)
                     mRetorno = 2
+                    sFechaSet(TSet)
                     Exit Sub
                 End If
             End With
 
             TSet.MoveNext()
         End While
+        sFechaSet(TSet)
 
         ' 0 is also the result when no unsent record matched.
         mRetorno = 0
@@ -2601,6 +2628,7 @@ TrataErro:
                                  vbOKOnly + vbCritical,
                                  "Método: Exclui", 0)
         mRetorno = 2
+        sFechaSet(TSet)
 
     End Sub
 
@@ -2714,7 +2742,7 @@ TrataErro:
     End Sub
 
     ''' <summary>
-    ''' Only this object's references are dropped. Nothing in this class closes the recordset or the
+    ''' Only this object's references are dropped. Nothing in this class closes mDset or the
     ''' connection, which belongs to whoever assigned BDConexao.
     ''' </summary>
     Private Sub Class_Terminate_VB6()
