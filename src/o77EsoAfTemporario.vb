@@ -450,6 +450,7 @@ Class o77EsoAfTemporario
                     Else
                         BuscaRetificacao = False
                     End If
+                    .Close()
                 End With
             Else
                 oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16,
@@ -757,6 +758,7 @@ BuscaRetificacao_Fim:
             Exit Sub
         End If
 
+        Call sFechaDset()
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -844,6 +846,7 @@ MontaSet_Erro:
                         mChaveExiste = True
                         BuscaChave = True
                     End If
+                    .Close()
                 End With
             Else
                 oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16,
@@ -1221,6 +1224,7 @@ Salva_Monta:
             Else
                 oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16,
                     "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1705,8 +1709,14 @@ Exclui_Erro:
     Private Sub Class_Initialize_VB6()
 
     End Sub
+    Private Sub sFechaDset()
+        If Not mDset Is Nothing Then
+            If mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
+        End If
+    End Sub
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        Call sFechaDset()
         mDset = Nothing
         mCnx = Nothing
     End Sub
