@@ -573,6 +573,7 @@ Friend Class o77EsoAfTemporario23
             Exit Sub
         End If
         'inicializa o Recordset
+        If Not mDset Is Nothing AndAlso mDset.State = ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         mDset = New Recordset
 
@@ -684,6 +685,7 @@ MontaSet_Error:
         mBuscaChave = True
 
 BuscaChave_Exit:
+        If Not mDssBusca Is Nothing AndAlso mDssBusca.State = ObjectStateEnum.adStateOpen Then mDssBusca.Close()
         mDssBusca = Nothing
         Exit Function
 
@@ -737,6 +739,7 @@ BuscaChave_Err:
         End If
 
 BuscaChave_Exit:
+        If Not mDssBusca Is Nothing AndAlso mDssBusca.State = ObjectStateEnum.adStateOpen Then mDssBusca.Close()
         mDssBusca = Nothing
         Exit Function
 
@@ -786,6 +789,7 @@ ErrorHandler:
         End If
 
 BuscaChave_Exit:
+        If Not mDssBusca Is Nothing AndAlso mDssBusca.State = ObjectStateEnum.adStateOpen Then mDssBusca.Close()
         mDssBusca = Nothing
         Exit Function
 
@@ -1169,6 +1173,7 @@ Salva_Monta:
                 mCnx.Execute(.CR_SQLGerado, , -1)
             Else
                 sErrMsg = CR77Lib.oErr.CR_ExibeErros(1019, (.CR_MsgErro & vbNewLine & .CR_SQLGerado), MsgBoxStyle.Critical, ("Método: " & "Salva"), 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
