@@ -567,6 +567,7 @@ TrataErro:
 
 bc_final:
 
+        If Not vSet Is Nothing AndAlso vSet.State = ADODB.ObjectStateEnum.adStateOpen Then vSet.Close()
         vSet = Nothing
 
         BuscaChave = Ret
@@ -628,6 +629,7 @@ TrataErro:
 
 bc_final:
 
+        If Not vSet Is Nothing AndAlso vSet.State = ADODB.ObjectStateEnum.adStateOpen Then vSet.Close()
         vSet = Nothing
 
         Exit Function
@@ -680,6 +682,7 @@ TrataErro:
 
 bc_final:
 
+        If Not vSet Is Nothing AndAlso vSet.State = ADODB.ObjectStateEnum.adStateOpen Then vSet.Close()
         vSet = Nothing
 
         Exit Function
@@ -918,6 +921,7 @@ S_2000:
                 Call mCnx.Execute(.CR_SQLGerado)
             Else
                 vRetorno = oErr.CR_ExibeErros(1019, .CR_MsgErro + vbCrLf + .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1290,6 +1294,7 @@ TrataErro:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         mCnx = Nothing
     End Sub
