@@ -667,6 +667,7 @@ Atualiza:
 			mCnx.Execute(en_SQL.CR_SQLGerado, , -1)
 		Else
 			tmpErro = oErr.CR_ExibeErros(1019, en_SQL.CR_MsgErro & vbNewLine & en_SQL.CR_SQLGerado, 16, "Método: Salva", 0)
+			mRetorno = 2 '   Erro
 			Exit Sub
 		End If
 		
