@@ -555,6 +555,8 @@ Trata_Erro:
         ' Reached only when the query completed.
         mBuscaChave = True
 Trata_SaiFc:
+		On Error Resume Next
+		If Not R Is Nothing Then R.Close()
 		R = Nothing
 		Exit Function
 Trata_Erro: 
@@ -722,6 +724,7 @@ Trata_Repete:
 		With CR77Lib.oSQL
 			If Not .CR_Traduz(vinstr, False) Then 
 				CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			Else 
 				Call mCnx.Execute(.CR_SQLGerado)
@@ -882,6 +885,12 @@ Trata_Erro:
             mChaveAlteracao = ""
         Else
             mChaveAlteracao = mDset.Fields("ChaveAlteracao").Value
+        End If
+
+        If IsDBNull(mDset.Fields("tpAval").Value) Then
+            mtpAval = 0
+        Else
+            mtpAval = mDset.Fields("tpAval").Value
         End If
 
         If IsDBNull(mDset.Fields("unMed").Value) Then
