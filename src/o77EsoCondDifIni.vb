@@ -554,6 +554,9 @@ Public Sub MontaSet()
 		Exit Sub
 	End If
 	
+	If Not mDset Is Nothing Then
+		If mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
+	End If
 	mDset = Nothing
 	mDset = New Recordset
 	
@@ -668,6 +671,9 @@ Public Function BuscaChave() As Boolean
 	mBuscaChave = True
 	
 SaidaBuscaChave: 
+	If Not mDset Is Nothing Then
+		If mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
+	End If
 	mDset = Nothing
 	
 	Exit Function
@@ -734,6 +740,9 @@ Public Function BuscaChaveInteira() As Boolean
 	mBuscaChave = True
 	
 SaidaBuscaChave: 
+	If Not mDset Is Nothing Then
+		If mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
+	End If
 	mDset = Nothing
 	
 	Exit Function
@@ -968,6 +977,7 @@ MontaComando:
 			mCnx.Execute(.CR_SQLGerado)
 		Else
 			Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 	End With
@@ -1020,6 +1030,7 @@ Public Sub SalvaGeral()
 			mCnx.Execute(.CR_SQLGerado)
 		Else
 			Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: SalvaGeral", 0)
+			mRetorno = 2
 			Exit Sub
 		End If
 	End With
@@ -1411,10 +1422,13 @@ Private Sub Class_Initialize_VB6()
 End Sub
 
 ''' <summary>
-''' Only drops the references; neither the recordset nor the connection is closed here.
+''' Closes the open recordset and drops the references; the connection is not closed here.
 ''' </summary>
 Private Sub Class_Terminate_VB6()
 	On Error Resume Next
+	If Not mDset Is Nothing Then
+		If mDset.State <> ObjectStateEnum.adStateClosed Then mDset.Close()
+	End If
 	mDset = Nothing
 	mCnx = Nothing
 End Sub
