@@ -420,6 +420,7 @@ Friend Class o77EsoCondDifTer
             mRetorno = 2
             Exit Sub
         End If
+        If Not mDset Is Nothing AndAlso (mDset.State And ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
         lComando = "SELECT * FROM ESO_COND_DIF_TERMINO"
@@ -524,6 +525,7 @@ TrataErro:
         End If
         mBuscaChave = True
 SaidadaSub:
+        If Not lSet Is Nothing AndAlso (lSet.State And ObjectStateEnum.adStateOpen) <> 0 Then lSet.Close()
         lSet = Nothing
         Exit Function
 TrataErro:
@@ -587,6 +589,7 @@ TrataErro:
         End If
         mBuscaChave = True
 SaidadaSub:
+        If Not lSet Is Nothing AndAlso (lSet.State And ObjectStateEnum.adStateOpen) <> 0 Then lSet.Close()
         lSet = Nothing
         Exit Function
 TrataErro:
@@ -783,6 +786,7 @@ MontaComando:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
 
             End If
@@ -1085,6 +1089,7 @@ TrataErro:
 
     Private Sub Class_Terminate_VB6()
         On Error Resume Next
+        If Not mDset Is Nothing AndAlso (mDset.State And ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
         mDset = Nothing
         mCnx = Nothing
     End Sub
