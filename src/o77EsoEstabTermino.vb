@@ -457,6 +457,7 @@ Friend Class o77EsoEstabTermino
         End If
 
         ' Replaces any previous set, so LeProximo afterwards walks this new result.
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -593,6 +594,7 @@ Err_Sub:
         mBuscaChave = True
 
 Exit_Function:
+        If Not mRs Is Nothing AndAlso mRs.State = ADODB.ObjectStateEnum.adStateOpen Then mRs.Close()
         mRs = Nothing
         Exit Function
 
@@ -668,6 +670,7 @@ Err_Sub:
         mBuscaChave = True
 
 Exit_Function:
+        If Not mRs Is Nothing AndAlso mRs.State = ADODB.ObjectStateEnum.adStateOpen Then mRs.Close()
         mRs = Nothing
         Exit Function
 
@@ -911,6 +914,7 @@ Monta_SQL:
             Else
 
                 CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
 
