@@ -341,6 +341,7 @@ Class o77EsoExameToxTrab
         End If
 
 Saida:
+        If Not rset Is Nothing AndAlso rset.State <> ADODB.ObjectStateEnum.adStateClosed Then rset.Close()
         rset = Nothing
         Exit Function
 TrataErro:
@@ -511,6 +512,7 @@ TrataErro:
             Exit Sub
         End If
 
+        If Not mDset Is Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
 
@@ -634,6 +636,7 @@ TrataErro:
         mBuscaChave = True
 
 fim:
+        If Not rset Is Nothing AndAlso rset.State <> ADODB.ObjectStateEnum.adStateClosed Then rset.Close()
         rset = Nothing
         Exit Function
 
@@ -865,6 +868,7 @@ Grava:
                                         .CR_MsgErro & vbNewLine &
                                         .CR_SQLGerado, 16,
                                         "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1259,6 +1263,7 @@ TrataErro:
                                         .CR_MsgErro & vbNewLine &
                                         .CR_SQLGerado, 16,
                                         "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1332,6 +1337,10 @@ TrataErro:
         End If
 
         mDset.MoveNext()
+        If Err.Number <> 0 Then
+            mRetorno = 2
+            Exit Sub
+        End If
 
         If mDset.EOF Then
             mRetorno = 1
