@@ -108,6 +108,7 @@ Class o77EsoIntegraSSTLog
       mRetorno = sOCRRetorno.crFALHOU
       Exit Sub
     End If
+    If Not mDset Is Nothing AndAlso (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
     mDset = Nothing
     mDset = New ADODB.Recordset
     ssql = "SELECT * FROM ESO_INTEGRA_SST_LOG"
@@ -185,6 +186,8 @@ trata_erro:
     End If
     mBuscaChave = True
 sai_funcao:
+    On Error Resume Next
+    If Not Rst Is Nothing AndAlso (Rst.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then Rst.Close()
     Rst = Nothing
     BuscaChave = nExiste
     Exit Function
@@ -255,6 +258,7 @@ monta_sql:
     With CR77Lib.oSQL
       If Not .CR_Traduz(ssql, False) Then
         vErro = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva", 0)
+        mRetorno = sOCRRetorno.crFALHOU
         Exit Sub
       Else
         mCnx.Execute(.CR_SQLGerado)
@@ -358,7 +362,12 @@ trata_erro:
       mRetorno = sOCRRetorno.crSEMDADOS
       Exit Sub
     End If
+    Err.Clear()
     mDset.MoveNext()
+    If Err.Number <> 0 Then
+      mRetorno = sOCRRetorno.crFALHOU
+      Exit Sub
+    End If
     If mDset.EOF Then
       mRetorno = sOCRRetorno.crSEMDADOS
       Exit Sub
@@ -371,6 +380,7 @@ trata_erro:
 
   Private Sub Class_Terminate_VB6()
     On Error Resume Next
+    If Not mDset Is Nothing AndAlso (mDset.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mDset.Close()
     mDset = Nothing : mCnx = Nothing
   End Sub
 #Region "IDisposable Support"
