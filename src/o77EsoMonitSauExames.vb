@@ -384,6 +384,7 @@ Public Function BuscaChave() As Boolean
    mBuscaChave = True
    
 Exit_Function:
+   If Not wRs Is Nothing AndAlso wRs.State = ADODB.ObjectStateEnum.adStateOpen Then wRs.Close()
    wRs = Nothing
    
    Exit Function
@@ -527,6 +528,7 @@ Monta_SQL:
    With oSQL
       If .CR_Traduz(sSQL, False) = False Then
          Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+         mRetorno = 2
          Exit Sub
       Else
          Call mCnx.Execute(.CR_SQLGerado, , -1)
