@@ -565,8 +565,8 @@ TrataErro:
             Exit Sub
         End If
 
+        Call sFechaRs(mDset)
         mDset = Nothing
-        mDset = New ADODB.Recordset
 
         sSQL = "SELECT * FROM ESO_MONIT_SAU_TRAB"
         sSQL = sSQL & " WHERE "
@@ -665,6 +665,7 @@ TrataErro:
         mBuscaChave = True
 
 TrataRetorno:
+        Call sFechaRs(rs)
         rs = Nothing
         Exit Function
 
@@ -883,6 +884,7 @@ MontaSQL:
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, _
                                                "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1188,7 +1190,7 @@ TrataErro:
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, _
                                                    "Método: Exclui", 0)
                     mRetorno = 2
-
+                    Call sFechaRs(rs)
                     Exit Sub
                 End If
             End With
@@ -1209,7 +1211,7 @@ TrataErro:
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, _
                                                    "Método: Exclui", 0)
                     mRetorno = 2
-
+                    Call sFechaRs(rs)
                     Exit Sub
                 End If
             End With
@@ -1217,13 +1219,14 @@ TrataErro:
         End While
 
         mRetorno = 0
-
+        Call sFechaRs(rs)
         Exit Sub
 
 TrataErro:
         Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, _
                                            "Método: Exclui", 0)
         mRetorno = 2
+        Call sFechaRs(rs)
 
     End Sub
     Public Sub ExcluiVinc()
@@ -1248,6 +1251,7 @@ TrataErro:
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, _
                                                "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
@@ -1269,6 +1273,7 @@ TrataErro:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, _
                                                    "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1288,6 +1293,7 @@ TrataErro:
                 Else
                     Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, _
                                                    "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1323,6 +1329,13 @@ TrataErro:
 
         sMoveDados()
 
+    End Sub
+    '--------------------------------------------------------------------------------------------------
+    Private Sub sFechaRs(ByRef rs As ADODB.Recordset)
+        On Error Resume Next
+        If Not rs Is Nothing Then
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+        End If
     End Sub
     '--------------------------------------------------------------------------------------------------
     Private Sub Class_Initialize_VB6()
