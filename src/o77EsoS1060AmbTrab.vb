@@ -936,6 +936,7 @@ L1:
 				mCnx.Execute(.CR_SQLGerado, , -1)
 			Else
 				lRet = CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: " & "Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
