@@ -302,6 +302,7 @@ Friend Class o77EsoS1207BnPrvRecPAnt
 		End If
 
 		'desaloca recordset
+		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 
@@ -410,6 +411,7 @@ TrataErro:
 		mBuscaChave = True
 
 SaiBusca:
+		If Not mDaset Is Nothing AndAlso mDaset.State = ADODB.ObjectStateEnum.adStateOpen Then mDaset.Close()
 		mDaset = Nothing
 		Exit Function
 TrataErro:
@@ -584,6 +586,7 @@ MontaSQL:
 			mCnx.Execute(oCRSql.CR_SQLGerado)
 		Else
 			Call oErr.CR_ExibeErros(1019, oCRSql.CR_MsgErro & Chr(13) & Chr(10) & oCRSql.CR_SQLGerado, 16, "Método: Salva", eDebugLevel.edlDebugNever)
+			mRetorno = 2
 			Exit Sub
 		End If
 
