@@ -747,6 +747,7 @@ Salva_Monta:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
