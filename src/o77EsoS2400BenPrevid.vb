@@ -598,6 +598,10 @@ Friend Class o77EsoS2400BenPrevid
         End If
 
 VerifExistenciaRecAnterior_Exit:
+        On Error Resume Next
+        If Not lDSet Is Nothing Then
+            If lDSet.State = ADODB.ObjectStateEnum.adStateOpen Then lDSet.Close()
+        End If
         lDSet = Nothing
 
         Exit Function
@@ -1285,7 +1289,8 @@ VerifExistenciaRecAnteerior_Error:
                 mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 lAcao = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
-                GoTo ExcluiVinc_Exit
+                mRetorno = 2
+                Exit Sub
             End If
         End With
 
@@ -1556,6 +1561,10 @@ MontaSet_Error:
         mBuscaChave = True
 
 BuscaChave_Exit:
+        On Error Resume Next
+        If Not lDSet Is Nothing Then
+            If lDSet.State = ADODB.ObjectStateEnum.adStateOpen Then lDSet.Close()
+        End If
         lDSet = Nothing
 
         Exit Function
@@ -1893,6 +1902,7 @@ Salva_MontaSQL:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 lAcao = oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
