@@ -460,7 +460,7 @@ MontaComando:
             wSQL = wSQL & "$[" & mrheCRM & "],"
             wSQL = wSQL & "$[" & mrheCodSeqlExame & "],"
             wSQL = wSQL & "$[" & mrheNmMedico & "],"
-            wSQL = wSQL & "%" & mrheIndRecusa & ")"
+            wSQL = wSQL & "$[" & mrheIndRecusa & "])"
 
         Else
 
@@ -494,6 +494,7 @@ MontaComando:
                 mCnx.Execute(.CR_SQLGerado)
             Else
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & Chr(13) & Chr(10) & .CR_SQLGerado, 16, "Método: Salva", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With
