@@ -687,13 +687,15 @@ TrataErro:
 
         ' A missing connection is not checked before this call. The call fails into TrataErro, and
         ' the function returns False as if the key were absent.
-        If mvarCn.Execute(WHAT, , 0).EOF Then
+        Dim rsChave As ADODB.Recordset = mvarCn.Execute(WHAT, , 0)
+        If rsChave.EOF Then
             mvarChaveExiste = False
             BuscaChave = False
         Else
             mvarChaveExiste = True
             BuscaChave = True
         End If
+        rsChave.Close()
         ' mvarBuscaChave is set only after the query succeeds, and TrataErro puts it back to
         ' False.
         mvarBuscaChave = True
