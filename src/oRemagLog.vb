@@ -300,6 +300,7 @@ Friend Class oRemagLog
 			Exit Sub
 		End If
 		
+		If mvarDset IsNot Nothing AndAlso mvarDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mvarDset.Close()
 		mvarDset = Nothing
 		' This empty recordset is replaced by the one Execute returns.
 		mvarDset = New ADODB.Recordset
@@ -358,6 +359,7 @@ TrataErro:
 			
 		End If
 ErrorHandler: 
+		If rsLog IsNot Nothing AndAlso rsLog.State <> ADODB.ObjectStateEnum.adStateClosed Then rsLog.Close()
 		rsLog = Nothing
 		Exit Function
 TrataErro: 
@@ -375,9 +377,12 @@ TrataErro:
 		On Error GoTo TrataErro
 		
 		Dim sSql As String
+		Dim bTrans As Boolean
 		
 		sSql = "DELETE FROM REMAG_LOG WHERE rmlCodPessoa = " & CStr(mrmlCodPessoa)
 		sSql = sSql & " AND rmlDataCompet = " & CStr(mrmlDataCompet)
+		mvarCn.BeginTrans()
+		bTrans = True
 		mvarCn.Execute(sSql)
 		
 		' The column list and the VALUES list below must stay in the same order. Adding a field
@@ -457,13 +462,19 @@ TrataErro:
 		sSql = sSql & "'" & Replace(mrmlCodCBO, "'", "''") & "')"
 		
 		mvarCn.Execute(sSql)
+		mvarCn.CommitTrans()
+		bTrans = False
 		mvarRetorno = 0
 ErrorHandler: 
+		If bTrans Then
+			bTrans = False
+			mvarCn.RollbackTrans()
+		End If
 		Exit Sub
 TrataErro: 
 		' The statement text is appended to the error message so the failing values can be seen.
 		CR77Lib.oErr.CR_TrataErros(Err.Number, Err.Description & "Sql.: " & sSql, 0, "Método: Salva")
-		' Retorno 2 can follow a successful DELETE, so the earlier row may already be gone.
+		' Retorno 2 rolls back the DELETE together with the INSERT, so the earlier row is kept.
 		mvarRetorno = 2
 		Resume ErrorHandler
 		
@@ -659,8 +670,8 @@ TrataErro:
 	End Sub
 	
 	''' <summary>
-	''' Advances the recordset opened by MontaSet and loads the next row. On Error Resume Next skips
-	''' a failing MoveNext without setting Retorno 2.
+	''' Advances the recordset opened by MontaSet and loads the next row. A failing MoveNext is
+	''' reported and sets Retorno 2.
 	''' </summary>
 	Public Sub LeProximo()
 		On Error Resume Next
@@ -669,6 +680,11 @@ TrataErro:
 			Exit Sub
 		End If
 		mvarDset.MoveNext()
+		If Err.Number <> 0 Then
+			CR77Lib.oErr.CR_TrataErros(Err.Number, Err.Description, 0, "Método: LeProximo")
+			mvarRetorno = 2
+			Exit Sub
+		End If
 		' At EOF the properties keep the last row read.
 		If mvarDset.EOF Then
 			mvarRetorno = 1
@@ -683,6 +699,7 @@ TrataErro:
 	
 	Private Sub Class_Terminate_VB6()
 		On Error Resume Next
+		If mvarDset IsNot Nothing AndAlso mvarDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mvarDset.Close()
 		mvarDset = Nothing
 	End Sub
 	
@@ -712,7 +729,7 @@ TrataErro:
 	End Sub
 	
 	Public Sub Dispose() Implements System.IDisposable.Dispose
-		' Only the recordset reference is dropped. The connection is left open for its owner.
+		' Only the recordset is closed and dropped. The connection is left open for its owner.
 		Dispose(False)
 		System.GC.SuppressFinalize(Me)
 	End Sub

@@ -4,7 +4,7 @@ Imports MySqlConnector
 ' is a MySqlConnector connection string. Execute runs a statement (or a batch of statements split by
 ' ";") and returns its rows in a Recordset that is read into memory at once, so several recordsets
 ' can be open on one connection; a statement that returns no rows gives a closed Recordset. Every
-' statement runs in autocommit.
+' statement runs in autocommit, except between BeginTrans and CommitTrans or RollbackTrans.
 Namespace ADODB
 
     Public Class Connection
@@ -52,6 +52,18 @@ Namespace ADODB
             Dim lCmd As New MySqlCommand(CommandText, mCnx)
             Return Executa(lCmd, RecordsAffected)
         End Function
+
+        Public Sub BeginTrans()
+            Execute("START TRANSACTION")
+        End Sub
+
+        Public Sub CommitTrans()
+            Execute("COMMIT")
+        End Sub
+
+        Public Sub RollbackTrans()
+            Execute("ROLLBACK")
+        End Sub
 
         Friend ReadOnly Property Cnx() As MySqlConnection
             Get
