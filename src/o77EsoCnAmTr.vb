@@ -537,6 +537,7 @@ TrataErro:
       mBuscaChave = True
       '
 Final:
+      If lSet IsNot Nothing AndAlso lSet.State <> ADODB.ObjectStateEnum.adStateClosed Then lSet.Close()
       lSet = Nothing
       Exit Function
       '
@@ -569,6 +570,7 @@ TrataErro:
          Else
             CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
             ' "Erro ao traduzir SQL..."
+            mRetorno = 2
             GoTo Final
          End If
       End With
@@ -593,7 +595,7 @@ TrataErro:
                CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
                ' "Erro ao traduzir SQL..."
                mRetorno = 2
-               Exit Sub
+               GoTo Final
             End If
          End With
          '
@@ -612,7 +614,7 @@ TrataErro:
                CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
                ' "Erro ao traduzir SQL..."
                mRetorno = 2
-               Exit Sub
+               GoTo Final
             End If
          End With
          '
@@ -631,7 +633,7 @@ TrataErro:
                CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
                ' "Erro ao traduzir SQL..."
                mRetorno = 2
-               Exit Sub
+               GoTo Final
             End If
          End With
          '
@@ -651,7 +653,7 @@ TrataErro:
                CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
                ' "Erro ao traduzir SQL..."
                mRetorno = 2
-               Exit Sub
+               GoTo Final
             End If
 			End With
 			'
@@ -671,7 +673,7 @@ TrataErro:
 					CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
 					' "Erro ao traduzir SQL..."
 					mRetorno = 2
-					Exit Sub
+					GoTo Final
 				End If
 			End With
          '
@@ -691,21 +693,24 @@ TrataErro:
                CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
                ' "Erro ao traduzir SQL..."
                mRetorno = 2
-               Exit Sub
+               GoTo Final
             End If
          End With
 			'
 			lSet.MoveNext()
 			'
 		End While
+      mRetorno = 0
       '
 Final:
-      mRetorno = 0
+      If lSet IsNot Nothing AndAlso lSet.State <> ADODB.ObjectStateEnum.adStateClosed Then lSet.Close()
+      lSet = Nothing
       Exit Sub
       '
 TrataErro:
       CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui")
       mRetorno = 2
+      Resume Final
 		'
    End Sub
 
@@ -814,10 +819,12 @@ TrataErro:
 						lSet2.MoveNext()
 						'
 					End While
+					If lSet2 IsNot Nothing AndAlso lSet2.State <> ADODB.ObjectStateEnum.adStateClosed Then lSet2.Close()
 					lSet1.MoveNext()
 					'
 				End While
 				'
+				If lSet1 IsNot Nothing AndAlso lSet1.State <> ADODB.ObjectStateEnum.adStateClosed Then lSet1.Close()
 				lSQL = "SELECT * FROM ESO_COND_AMB_TRAB_RISCO"
 				lSQL = lSQL & " WHERE "
 				lSQL = lSQL & " DataGeracao = @" & lSet.Fields("DataGeracao").Value
@@ -887,6 +894,7 @@ TrataErro:
 						lSet2.MoveNext()
 						'
 					End While
+					If lSet2 IsNot Nothing AndAlso lSet2.State <> ADODB.ObjectStateEnum.adStateClosed Then lSet2.Close()
 					'
 					lSet1.MoveNext()
 					'
@@ -908,6 +916,9 @@ TrataErro:
 		End If
 		'
 Final:
+		If lSet IsNot Nothing AndAlso lSet.State <> ADODB.ObjectStateEnum.adStateClosed Then lSet.Close()
+		If lSet1 IsNot Nothing AndAlso lSet1.State <> ADODB.ObjectStateEnum.adStateClosed Then lSet1.Close()
+		If lSet2 IsNot Nothing AndAlso lSet2.State <> ADODB.ObjectStateEnum.adStateClosed Then lSet2.Close()
 		lSet = Nothing
 		lSet1 = Nothing
 		Exit Function
@@ -1464,7 +1475,7 @@ TrataErro:
 					CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
 					' "Erro ao traduzir SQL..."
 					mRetorno = 2
-					Exit Sub
+					GoTo Final
 				End If
 			End With
 			'
@@ -1483,7 +1494,7 @@ TrataErro:
 					CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
 					' "Erro ao traduzir SQL..."
 					mRetorno = 2
-					Exit Sub
+					GoTo Final
 				End If
 			End With
 			'
@@ -1502,7 +1513,7 @@ TrataErro:
                CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
                ' "Erro ao traduzir SQL..."
                mRetorno = 2
-               Exit Sub
+               GoTo Final
             End If
 			End With
 			'
@@ -1521,7 +1532,7 @@ TrataErro:
                CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
                ' "Erro ao traduzir SQL..."
                mRetorno = 2
-               Exit Sub
+               GoTo Final
             End If
 			End With
 			'
@@ -1540,7 +1551,7 @@ TrataErro:
                CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
                ' "Erro ao traduzir SQL..."
                mRetorno = 2
-               Exit Sub
+               GoTo Final
             End If
 			End With
 			'
@@ -1559,7 +1570,7 @@ TrataErro:
                CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Exclui")
                ' "Erro ao traduzir SQL..."
                mRetorno = 2
-					Exit Sub
+					GoTo Final
             End If
 			End With
 			'
@@ -1569,11 +1580,14 @@ TrataErro:
       '
 		mRetorno = 0
 Final:
+		If lSet IsNot Nothing AndAlso lSet.State <> ADODB.ObjectStateEnum.adStateClosed Then lSet.Close()
+		lSet = Nothing
 		Exit Sub
       '
 TrataErro:
       CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui")
       mRetorno = 2
+      Resume Final
 
    End Sub
 
