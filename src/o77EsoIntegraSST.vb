@@ -216,6 +216,7 @@ Friend Class o77EsoIntegraSST
 			mRetorno = 2
 			Exit Sub
 		End If
+		If mDset IsNot Nothing AndAlso mDset.State <> ADODB.ObjectStateEnum.adStateClosed Then mDset.Close()
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		'Monta o SQL e Busca a pessoa
@@ -296,9 +297,10 @@ fimSub:
 			BuscaChave = True
 		End If
 		mBuscaChave = True
-' Both success and the error handler reach this point, so the local recordset reference is dropped
-' on every path.
+' Both success and the error handler reach this point, so the local recordset is closed and its
+' reference dropped on every path.
 fimOK: 
+		If oDSet IsNot Nothing AndAlso oDSet.State <> ADODB.ObjectStateEnum.adStateClosed Then oDSet.Close()
 		oDSet = Nothing
 		Exit Function
 		'---------------------------------------------------------------------
@@ -558,14 +560,16 @@ fimSub:
 		mRetorno = 2
 	End Sub
 	Public Sub LeProximo()
-		' Errors are ignored here. mRetorno reports only 1 at the end of the set, or whatever
-		' sMoveDados sets.
+		' A failed move sets mRetorno to 2. Otherwise mRetorno reports 1 at the end of the set, or
+		' whatever sMoveDados sets.
 		On Error Resume Next
 		If mDset Is Nothing Then
 			mRetorno = 1
 		Else
 			mDset.MoveNext()
-			If mDset.EOF Then
+			If Err.Number <> 0 Then
+				mRetorno = 2
+			ElseIf mDset.EOF Then
 				mRetorno = 1
 			Else
 				sMoveDados()
