@@ -427,6 +427,7 @@ Friend Class o77EsoS1200RemRecItPAnt
         End If
         ' Any earlier result set is dropped, so a LeProximo loop over it cannot continue after
         ' this call.
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         mDset = New ADODB.Recordset
         lSql = "SELECT * FROM ESO_S1200_REMUN_REC_ITENS_PA"
@@ -523,6 +524,7 @@ TrataErro:
         ' Only reached when the query ran and its result was read.
         mBuscaChave = True
 Retornar: 
+        If Not lDset Is Nothing AndAlso lDset.State = ADODB.ObjectStateEnum.adStateOpen Then lDset.Close()
         lDset = Nothing
         Exit Function
 TrataErro: 
@@ -816,6 +818,7 @@ Montar:
                     mCnx.Execute(.CR_SQLGerado)
                 Else
                     oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: Salva ESO_S1200_REMUN_REC_ITENS_PA", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -839,6 +842,7 @@ TrataErro:
         ' On a retry for type 2, a statement whose translation succeeded before the failure may be
         ' queued a second time.
         If oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva ESO_S1200_REMUN_REC_ITENS_PA" & " Lin.: " & Erl(), 0) = vbRetry Then
+            If pModo = 9 Then Resume
             Resume Montar
         End If
         mRetorno = 2
