@@ -1098,6 +1098,7 @@ MontaComando:
 			Else
 				mSQLCmd = mSQLCmd & "dtFimQuar = @" & mdtFimQuar & ","
 			End If
+			mSQLCmd = mSQLCmd & "idConsig =$[" & midConsig & "],"
 			mSQLCmd = mSQLCmd & "insConsig =$[" & minsConsig & "],"
 			mSQLCmd = mSQLCmd & "nrContr =$[" & mnrContr & "],"
 			mSQLCmd = mSQLCmd & "insConsig0 =$[" & minsConsig0 & "],"
@@ -1910,6 +1911,27 @@ TrataErro:
 					Exit Sub
 				End If
 			End With
+			
+			' excluindo os filhos de outras remunerações, períodos anteriores e plano de saúde (os mesmos de ExcluiVinc)
+			For Each lTabela As String In New String() {"ESO_S2299_REMUN_OUTR_REM_MV", "ESO_S2299_REMUN_REC_PA", "ESO_S2299_REMUN_REC_ITENS_PA", "ESO_S2299_REMUN_REC_PLSAUOP", "ESO_S2299_REMUN_REC_PLSAUOPDP"}
+				mSQLCmd = "DELETE FROM " & lTabela
+				mSQLCmd = mSQLCmd & " WHERE "
+				
+				mSQLCmd = mSQLCmd & " DataGeracao = @" & mDSetSon.Fields("DataGeracao").Value
+				mSQLCmd = mSQLCmd & " AND HoraGeracao =$[" & mDSetSon.Fields("HoraGeracao").Value & "]"
+				mSQLCmd = mSQLCmd & " AND CodEmpresa =$[" & mDSetSon.Fields("CodEmpresa").Value & "]"
+				mSQLCmd = mSQLCmd & " AND Competencia = %" & mDSetSon.Fields("Competencia").Value
+				mSQLCmd = mSQLCmd & " AND chvIdentificacao =$[" & mDSetSon.Fields("chvIdentificacao").Value & "]"
+				
+				With oSQL
+					If .CR_Traduz(mSQLCmd) Then
+						mCnx.Execute(.CR_SQLGerado, , -1)
+					Else
+						Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc")
+						Exit Sub
+					End If
+				End With
+			Next
 			
 			mDSetSon.MoveNext()
 		Loop 
