@@ -503,6 +503,7 @@ Friend Class o77EsoS2410BenPrevid
         End If
 
         'UPGRADE_NOTE: O objeto mDset não pode ser destruído até que seja coletado pelo coletor de lixo. Clique para obter mais informações: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
 
         mDset = New ADODB.Recordset
@@ -650,6 +651,7 @@ MontaSet_Error:
 
 VerifExistenciaRecAnterior_Exit:
         'UPGRADE_NOTE: O objeto wDset não pode ser destruído até que seja coletado pelo coletor de lixo. Clique para obter mais informações: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
+        If Not wDset Is Nothing AndAlso wDset.State = ADODB.ObjectStateEnum.adStateOpen Then wDset.Close()
         wDset = Nothing
 
         Exit Function
@@ -715,6 +717,7 @@ VerifExistenciaRecAnterior_Error:
         mBuscaChave = True
 BuscaChave_Exit:
         'UPGRADE_NOTE: Object mDset may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
 
         Exit Function
@@ -1352,7 +1355,8 @@ Exclui_Error:
                 mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
-                GoTo ExcluiVinc_Exit
+                mRetorno = 2 'Executou com erro
+                Exit Sub
             End If
 
         End With
@@ -1401,6 +1405,7 @@ ExcluiVinc_Error:
         On Error Resume Next
 
         'UPGRADE_NOTE: O objeto mDset não pode ser destruído até que seja coletado pelo coletor de lixo. Clique para obter mais informações: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
+        If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
         mDset = Nothing
         'UPGRADE_NOTE: O objeto mCnx não pode ser destruído até que seja coletado pelo coletor de lixo. Clique para obter mais informações: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
         mCnx = Nothing
