@@ -68,7 +68,7 @@ Class o77EsoS2416BenPrevid
 		Call Class_Initialize_VB6()
 	End Sub
 	''' <summary>
-	''' Only releases the references held by this object; nothing else is freed.
+	''' Closes the open result set and releases the references held by this object.
 	''' </summary>
 	Public Sub Dispose() Implements IDisposable.Dispose
 		Call Dispose(True)
@@ -497,6 +497,7 @@ default_error_handler:
 			Exit Sub
 		End If
 		' Objeto dataset para armazenar o resultado do select
+		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
 		mDset = Nothing
 		mDset = New ADODB.Recordset
 		' Monta o select com a tabela ESO_S2416_BENEF_PREVID
@@ -596,6 +597,7 @@ default_error_handler:
 		' Reached only when the query ran, so a translation failure keeps mBuscaChave False.
 		mBuscaChave = True
 ExitProc:
+		If Not oRs Is Nothing AndAlso oRs.State = ADODB.ObjectStateEnum.adStateOpen Then oRs.Close()
 		oRs = Nothing
 		Exit Function
 default_error_handler:
@@ -1085,7 +1087,8 @@ default_error_handler:
 			Call mCnx.Execute(oSQL.CR_SQLGerado, , 0)
 		Else
 			Call oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
-			GoTo ExitProc
+			mRetorno = 2
+			Exit Sub
 		End If
 ExitProc:
 		' Retorno normal da funcao
@@ -1126,9 +1129,10 @@ default_error_handler:
 		'Retorno:     Nada
 		On Error Resume Next
 		' Destruir o objeto
+		If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
 		mDset = Nothing
-		' Only the references are dropped; neither the recordset nor the caller's connection is
-		' closed here.
+		' The recordset is closed; only the reference to the caller's connection is dropped, and
+		' that connection is not closed here.
 		mCnx = Nothing
 	End Sub
 End Class
