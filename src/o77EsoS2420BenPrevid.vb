@@ -559,6 +559,7 @@ ErrorHandler:
         ' mBuscaChave False, and Salva then refuses to save.
         mBuscaChave = True
 ErrorHandlerExit:
+        If Not oDSet Is Nothing AndAlso oDSet.State = ADODB.ObjectStateEnum.adStateOpen Then oDSet.Close()
         oDSet = Nothing
         Exit Function
 ErrorHandler:
@@ -1028,13 +1029,14 @@ ErrorHandler:
         With CR77Lib.oSQL
             If .CR_Traduz(SQL, False) = False Then
                 Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                mRetorno = 2
                 GoTo ErrorHandlerExit
             Else
                 mCnx.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdText + ADODB.ExecuteOptionEnum.adOptionUnspecified)
             End If
         End With
-ErrorHandlerExit:
         mRetorno = 0
+ErrorHandlerExit:
         Exit Sub
 ErrorHandler: 
 		Call oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc", 0)
