@@ -1146,8 +1146,8 @@ TrataErro:
 	'--------------------------------------------------------------------------------------
 	'
 	Public Sub Exclui()
-		' Deletes unsent rows of one generation together with their REC and REC_ITENS rows. Rows
-		' whose Exportado is "S" or "E" are never touched.
+		' Deletes unsent rows of one generation together with their rows in the six detail tables.
+		' Rows whose Exportado is "S" or "E" are never touched.
 		On Error GoTo TrataErro
 
 		Dim sSQL As String
@@ -1248,6 +1248,26 @@ TrataErro:
 					Exit Sub
 				End If
 			End With
+			'
+			' the other child tables that ExcluiVinc also deletes
+			For Each lTabela As String In New String() {"ESO_S2399_REMUN_PROC_JUDICIAL", "ESO_S2399_REMUN_OUTR_REM_MV", "ESO_S2399_REMUN_REC_PLSAUOP", "ESO_S2399_REMUN_REC_PLSAUOPDP"}
+				sSQL = "DELETE FROM " & lTabela
+				sSQL = sSQL & " WHERE "
+				sSQL = sSQL & " DataGeracao = @" & lDset("DataGeracao").Value
+				sSQL = sSQL & " AND HoraGeracao =$[" & lDset("HoraGeracao").Value & "]"
+				sSQL = sSQL & " AND CodEmpresa =$[" & lDset("CodEmpresa").Value & "]"
+				sSQL = sSQL & " AND Competencia = %" & lDset("Competencia").Value
+				sSQL = sSQL & " AND chvIdentificacao =$[" & lDset("chvIdentificacao").Value & "]"
+				With CR77Lib.oSQL
+					If .CR_Traduz(sSQL, False) = True Then
+						Call mCnx.Execute(.CR_SQLGerado, , ADODB.CommandTypeEnum.adCmdUnspecified)
+					Else
+						Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+						mRetorno = 2
+						Exit Sub
+					End If
+				End With
+			Next
 			'
 			lDset.MoveNext()
 
