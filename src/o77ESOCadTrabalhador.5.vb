@@ -1185,6 +1185,7 @@ Erro_BuscaRetificacao:
                 mvarRecordsetTEMPO = mCnx.Execute(.CR_SQLGerado, , 0)
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+                mRetorno = enumRetorno.Interromper
                 Exit Sub
             End If
         End With

@@ -1469,6 +1469,7 @@ Erro_Inicio:
                 vRS = mCnx.Execute(.CR_SQLGerado, , 0) '//*** Consulta Filhos??
             Else
                 Call CR77Lib.oErr.CR_ExibeErros(1019, (.CR_MsgErro) & vbNewLine & (.CR_SQLGerado), 16, "Método: Exclui", 0)
+                mRetorno = 2
                 Exit Sub
             End If
         End With

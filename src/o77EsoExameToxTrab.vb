@@ -1288,6 +1288,7 @@ TrataErro:
                                             .CR_MsgErro & vbNewLine &
                                             .CR_SQLGerado, 16,
                                             "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With
@@ -1310,6 +1311,7 @@ TrataErro:
                                             .CR_MsgErro & vbNewLine &
                                             .CR_SQLGerado, 16,
                                             "Método: ExcluiVinc", 0)
+                    mRetorno = 2
                     Exit Sub
                 End If
             End With

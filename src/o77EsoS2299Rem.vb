@@ -1830,6 +1830,7 @@ TrataErro:
 				mDSetSon = mCnx.Execute(.CR_SQLGerado, , 0)
 			Else
 				Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc")
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
@@ -1851,6 +1852,7 @@ TrataErro:
 					mCnx.Execute(.CR_SQLGerado, , -1)
 				Else
 					Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc")
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -1870,6 +1872,7 @@ TrataErro:
 					mCnx.Execute(.CR_SQLGerado, , -1)
 				Else
 					Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc")
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -1889,6 +1892,7 @@ TrataErro:
 					mCnx.Execute(.CR_SQLGerado, , -1)
 				Else
 					Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc")
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -1908,6 +1912,7 @@ TrataErro:
 					mCnx.Execute(.CR_SQLGerado, , -1)
 				Else
 					Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc")
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -1928,6 +1933,7 @@ TrataErro:
 						mCnx.Execute(.CR_SQLGerado, , -1)
 					Else
 						Call oErr.CR_ExibeErros(1019, .CR_MsgErro & vbCrLf & .CR_SQLGerado, 16, "Método: ExcluiVinc")
+						mRetorno = 2
 						Exit Sub
 					End If
 				End With

@@ -1178,6 +1178,7 @@ TrataErro:
 			Else
 				'UPGRADE_WARNING: O objeto oErr é desconhecido(a) e pode ser obrigatório(a). Clique aqui para obter mais informações.
 				Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 		End With
@@ -1203,6 +1204,7 @@ TrataErro:
 				Else
 					'UPGRADE_WARNING: O objeto oErr é desconhecido(a) e pode ser obrigatório(a). Clique aqui para obter mais informações.
 					Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -1224,6 +1226,7 @@ TrataErro:
 				Else
 					'UPGRADE_WARNING: O objeto oErr é desconhecido(a) e pode ser obrigatório(a). Clique aqui para obter mais informações.
 					Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
@@ -1245,6 +1248,7 @@ TrataErro:
 				Else
 					'UPGRADE_WARNING: O objeto oErr é desconhecido(a) e pode ser obrigatório(a). Clique aqui para obter mais informações.
 					Call CR77Lib.oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
+					mRetorno = 2
 					Exit Sub
 				End If
 			End With
