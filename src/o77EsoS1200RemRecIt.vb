@@ -864,6 +864,7 @@ SalvaDireto_Error:
         RRC = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Salva ESO_S1200_REMUN_REC_ITENS" & " Lin.: " & VB.Erl, 0)
         Select Case RRC
             Case = vbRetry
+                If pModo = 9 Then Resume
                 Resume SalvaDireto_Grava
         End Select
 
