@@ -750,6 +750,7 @@ Public Class SstTests
                        NoDialogo(Of f77ESOCondAmbFatRiscoRiscos)(Sub() o.cmdFatRisco.PerformClick(),
                                                                 Sub(f)
                                                                     Assert.Equal("RUIDO CONTINUO", f.grCot.get_TextMatrix(1, 2))
+                                                                    Assert.Equal("1-Critério quantitativo", f.grCot.get_TextMatrix(1, 5))
                                                                     ClicaLinha(f.grCot, 1)
                                                                     NoDialogo(Of f77ESOCondAmbFatRiscoEpi)(Sub() f.cmdEpi.PerformClick(),
                                                                                                           Sub(e)
