@@ -104,7 +104,7 @@ Partial Module CR77LibWS_eSocial
         oFilial.BDClasse = HSIS.BDClasse
         oFilial.CodEmpresa = HSIS.CodEmpresa
         oFilial.NroFilial = iFilialResp
-        oFilial.Habilitado = 9
+        oFilial.Habilitado = eStatus.Todos
         With oFilial
             .TotalSet = False
             .MontaSet()

@@ -100,7 +100,7 @@ Partial Module CR77LibWS_eSocial
         oFilial.BDClasse = HSIS.BDClasse
         oFilial.CodEmpresa = HSIS.CodEmpresa
         oFilial.NroFilial = iFilialResp
-        oFilial.Habilitado = 9
+        oFilial.Habilitado = eStatus.Todos
         oFilial.TotalSet = False
         oFilial.MontaSet()
 

@@ -354,7 +354,7 @@ Friend Class F77ESOS1295SolTotPagCont
 
         oFilial.NroFilial = iFilialResp
 
-        oFilial.Habilitado = 9
+        oFilial.Habilitado = eStatus.Todos
 
         oFilial.TotalSet = False
 
@@ -415,7 +415,7 @@ Friend Class F77ESOS1295SolTotPagCont
 
         oFilial.CodEmpresa = HSIS.CodEmpresa
 
-        oFilial.Habilitado = 9
+        oFilial.Habilitado = eStatus.Todos
 
         oFilial.TotalSet = True
 
@@ -442,7 +442,7 @@ Friend Class F77ESOS1295SolTotPagCont
         ' The set is opened again because the count loop read it to the end.
         oFilial.CodEmpresa = HSIS.CodEmpresa
 
-        oFilial.Habilitado = 9
+        oFilial.Habilitado = eStatus.Todos
 
         oFilial.TotalSet = True
 

@@ -223,7 +223,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
 		'     Verificando a existência da filial responsável
 		oFilial.CodEmpresa = HSIS.CodEmpresa
 		oFilial.NroFilial = iFilialResp
-		oFilial.Habilitado = 9
+		oFilial.Habilitado = eStatus.Todos
 		oFilial.TotalSet = False
 		oFilial.MontaSet()
 		' The inscription number is the CGC when the company type is 1, otherwise the CPF. If the
@@ -283,7 +283,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
 			nRet = .CR_SetProgresso("", 0)
 		End With
 		oFilial.CodEmpresa = HSIS.CodEmpresa
-		oFilial.Habilitado = 9
+		oFilial.Habilitado = eStatus.Todos
 		oFilial.TotalSet = True
 		oFilial.MontaSet()
 		nTotEmpr = 0
@@ -299,7 +299,7 @@ Partial Friend Class f77ESOCondAmbFatRisco
 		End If
 		RegSelect = 0
 		oFilial.CodEmpresa = HSIS.CodEmpresa
-		oFilial.Habilitado = 9
+		oFilial.Habilitado = eStatus.Todos
 		oFilial.TotalSet = True
 		oFilial.MontaSet()
 		While oFilial.Retorno = 0

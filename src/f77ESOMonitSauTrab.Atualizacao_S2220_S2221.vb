@@ -212,7 +212,7 @@ Partial Friend Class f77ESOMonitSauTrab
 
         oFilial.CodEmpresa = HSIS.CodEmpresa
         oFilial.NroFilial = iFilialResp
-        oFilial.Habilitado = 9
+        oFilial.Habilitado = eStatus.Todos
 
 
         oFilial.TotalSet = False
@@ -293,7 +293,7 @@ Partial Friend Class f77ESOMonitSauTrab
             End If
 
             oFilial.CodEmpresa = HSIS.CodEmpresa
-            oFilial.Habilitado = 9
+            oFilial.Habilitado = eStatus.Todos
 
             ' This first scan only counts the enabled branches, to size the progress steps.
             oFilial.TotalSet = True
@@ -317,7 +317,7 @@ Partial Friend Class f77ESOMonitSauTrab
             ReDim bPesLido(UBound6(sCodPtcTmp, 1))
 
             oFilial.CodEmpresa = HSIS.CodEmpresa
-            oFilial.Habilitado = 9
+            oFilial.Habilitado = eStatus.Todos
 
             oFilial.TotalSet = True
             ' The set is opened again because the counting loop has already read it to the end.

@@ -240,7 +240,7 @@ TrataErro:
 		End If
 		oFilial.CodEmpresa = HSIS.CodEmpresa
 		oFilial.NroFilial = iFilialResp
-		oFilial.Habilitado = 9
+		oFilial.Habilitado = eStatus.Todos
 		oFilial.TotalSet = False 
 		oFilial.MontaSet()
 		
@@ -262,7 +262,7 @@ TrataErro:
 		End If
 		oFilial.CodEmpresa = HSIS.CodEmpresa
 		oFilial.NroFilial = iFilialResp
-		oFilial.Habilitado = 9
+		oFilial.Habilitado = eStatus.Todos
 		oFilial.TotalSet = False 
 		oFilial.MontaSet()
 		

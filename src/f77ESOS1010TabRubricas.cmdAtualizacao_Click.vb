@@ -113,7 +113,7 @@ Partial Friend Class f77ESOS1010TabRubricas
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
             .NroFilial = iFilialResp
-            .Habilitado = 9 ' (Todos)
+            .Habilitado = eStatus.Todos ' (Todos)
             .TotalSet = False
             .MontaSet()
             ' If the responsible branch is not found, sNrInscr stays empty. A company type of 1
@@ -171,7 +171,7 @@ Partial Friend Class f77ESOS1010TabRubricas
             ' it with LeProximo, so every record MontaSet returns is processed.
             .CodEmpresa = HSIS.CodEmpresa
             .NroFilial = iFilialResp
-            .Habilitado = 9 ' (Todos)
+            .Habilitado = eStatus.Todos ' (Todos)
             .TotalSet = False
             .MontaSet()
 

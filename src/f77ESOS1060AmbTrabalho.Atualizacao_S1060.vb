@@ -141,7 +141,7 @@ Partial Friend Class f77ESOS1060AmbTrabalho
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
             .NroFilial = iFilialResp
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = False
             Call .MontaSet()
             If .Retorno = 0 Then

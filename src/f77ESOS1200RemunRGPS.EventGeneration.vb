@@ -250,7 +250,7 @@ Partial Friend Class f77ESOS1200RemunRGPS
 
         oFilial.CodEmpresa = HSIS.CodEmpresa
         oFilial.NroFilial = iFilialResp
-        oFilial.Habilitado = 9
+        oFilial.Habilitado = eStatus.Todos
         oFilial.TotalSet = False
         oFilial.MontaSet()
         If oFilial.Retorno = 0 Then

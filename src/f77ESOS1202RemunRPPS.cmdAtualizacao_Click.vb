@@ -338,7 +338,7 @@ Partial Friend Class f77ESOS1202RemunRPPS
 
         oFilial.CodEmpresa = HSIS.CodEmpresa
         oFilial.NroFilial = iFilialResp
-        oFilial.Habilitado = 9
+        oFilial.Habilitado = eStatus.Todos
         oFilial.TotalSet = False
         oFilial.MontaSet()
         If oFilial.Retorno = 0 Then

@@ -350,7 +350,7 @@ Partial Friend Class f77ESOS1207BenPrev
 		'Atribui ponteiros ao objeto FILIAL
 		oFilial.CodEmpresa = HSIS.CodEmpresa
 		oFilial.NroFilial = iFilialResp
-		oFilial.Habilitado = 9 ' Habilitado e Desabilitado
+		oFilial.Habilitado = eStatus.Todos ' Habilitado e Desabilitado
 		oFilial.TotalSet = False
 		
 		'Realiza a selecao de filial

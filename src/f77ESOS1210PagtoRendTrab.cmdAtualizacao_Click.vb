@@ -172,7 +172,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
             .NroFilial = iFilialResp
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = False
             .MontaSet()
             If .Retorno = 0 Then

@@ -174,7 +174,7 @@ Option Explicit On
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
             .NroFilial = iFilialResp
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = False
             .MontaSet()
             If .Retorno Then
@@ -218,7 +218,7 @@ Option Explicit On
         'Verifica a quantidade de Filiais
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = True
             .MontaSet()
             iQtde = 0
@@ -249,7 +249,7 @@ Option Explicit On
         ' The counting pass left oFilial at the end of its set, so the branch set is opened again
         ' before generating.
         oFilial.CodEmpresa = HSIS.CodEmpresa
-        oFilial.Habilitado = 9
+        oFilial.Habilitado = eStatus.Todos
         oFilial.TotalSet = True
         oFilial.MontaSet()
 

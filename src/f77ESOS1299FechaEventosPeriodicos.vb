@@ -233,7 +233,7 @@ Friend Class f77ESOS1299FechaEventosPeriodicos
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
             .NroFilial = iFilialResp
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = False
             Call .MontaSet()
 
@@ -273,12 +273,12 @@ Friend Class f77ESOS1299FechaEventosPeriodicos
         End If
 
 
-        ' Enabled filiais (Habilitado = 9) are counted only to size the progress step, so 4
+        ' All filiais (Habilitado = eStatus.Todos) are counted only to size the progress step, so 4
         ' filiais give dContador = 25. With none, dContador stays 0 and the bar shows 0 until the
         ' final 100.
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = True
             Call .MontaSet()
             iNroGeracoesTotal = 0
@@ -295,7 +295,7 @@ Friend Class f77ESOS1299FechaEventosPeriodicos
             ' The set is reopened because the count loop read it to its end; oFilial.CodEmpresa is
             ' read from it below.
             .CodEmpresa = HSIS.CodEmpresa
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = True
             Call .MontaSet()
         End With

@@ -394,7 +394,7 @@ Partial Class f77ESOS2100CadInicialVinc
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
             .NroFilial = iFilialResp
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = False
             .MontaSet()
             If .Retorno = 0 Then
@@ -510,7 +510,7 @@ Partial Class f77ESOS2100CadInicialVinc
         ' 12.5 each. With none, dPosIni stays 0 and the loop below does not run.
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = True
             .MontaSet()
             iTotFiliais = 0
@@ -528,7 +528,7 @@ Partial Class f77ESOS2100CadInicialVinc
         lNroLinArqIdent = 0
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = True
             .MontaSet()
             Do While .Retorno = 0

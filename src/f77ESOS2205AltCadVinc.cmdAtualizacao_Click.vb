@@ -304,7 +304,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
         oFilial.CodEmpresa = HSIS.CodEmpresa
         oFilial.NroFilial = iFilialResp
-        oFilial.Habilitado = 9
+        oFilial.Habilitado = eStatus.Todos
         oFilial.TotalSet = False
         oFilial.MontaSet()
 
@@ -406,7 +406,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
             dDtRefer = Format6(Format6(iUltDiaMes, "0#", 0, 0) & "/" & Format6(iMes, "0#", 0, 0) & "/" & iAno, "dd/mm/yyyy", 0, 0)
 
             oFilial.CodEmpresa = HSIS.CodEmpresa
-            oFilial.Habilitado = 9
+            oFilial.Habilitado = eStatus.Todos
             oFilial.TotalSet = True
             oFilial.MontaSet()
 
@@ -429,7 +429,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
             ' The set is opened again because the count above read it to the end.
             oFilial.CodEmpresa = HSIS.CodEmpresa
-            oFilial.Habilitado = 9
+            oFilial.Habilitado = eStatus.Todos
             oFilial.TotalSet = True
             oFilial.MontaSet()
 

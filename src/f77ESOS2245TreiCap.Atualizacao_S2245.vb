@@ -280,7 +280,7 @@ Partial Friend Class f77ESOS2245TreiCap
 			
 			.CodEmpresa = HSIS.CodEmpresa
 			.NroFilial = iFilialResp
-			.Habilitado = 9
+			.Habilitado = eStatus.Todos
 			
 			.TotalSet = False
 			Call .MontaSet()
@@ -356,7 +356,7 @@ Partial Friend Class f77ESOS2245TreiCap
 			
 			With oFilial
 				.CodEmpresa = HSIS.CodEmpresa
-				.Habilitado = 9
+				.Habilitado = eStatus.Todos
 				.TotalSet = True
 				.MontaSet()
 				
@@ -377,7 +377,7 @@ Partial Friend Class f77ESOS2245TreiCap
 				
 				' The branch cursor is restarted here for the pass that actually generates events.
 				.CodEmpresa = HSIS.CodEmpresa
-				.Habilitado = 9
+				.Habilitado = eStatus.Todos
 				.TotalSet = True
 				.MontaSet()
 				'' NroBas 1 - Treinamentos

@@ -328,7 +328,7 @@ repetir_Aguarde:
             With oFilial
                 .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
                 .NroFilial = iFilialResp
-                .Habilitado = 9
+                .Habilitado = eStatus.Todos
                 .TotalSet = False
                 .MontaSet()
                 If .Retorno = 0 Then

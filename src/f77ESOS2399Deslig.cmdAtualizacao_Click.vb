@@ -306,7 +306,7 @@ Partial Friend Class f77ESOS2399Deslig
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
             .NroFilial = iFilialResp
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = False
             .MontaSet()
             If .Retorno = 0 Then

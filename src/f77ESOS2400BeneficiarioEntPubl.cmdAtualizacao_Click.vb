@@ -207,7 +207,7 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
         With oFilial
             .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
             .NroFilial = iFilialResp
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = False
             .MontaSet()
             If .Retorno = 0 Then
@@ -322,7 +322,7 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
             '
             With oFilial
                 .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
-                .Habilitado = 9
+                .Habilitado = eStatus.Todos
                 .TotalSet = True
                 .MontaSet()
 
@@ -346,7 +346,7 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
                 ' the end.
                 With oFilial
                     .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
-                    .Habilitado = 9
+                    .Habilitado = eStatus.Todos
                     .TotalSet = True
                     .MontaSet()
                     Do While .Retorno = 0

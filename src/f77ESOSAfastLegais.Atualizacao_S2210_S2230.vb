@@ -264,7 +264,7 @@ Partial Class f77ESOSAfastLegais
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
             .NroFilial = iFilialResp
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = False
             .MontaSet()
             If .Retorno = CRRetorno_NORMAL Then
@@ -370,7 +370,7 @@ Partial Class f77ESOSAfastLegais
                 ' counts branches for the progress step.
                 With oFilial
                     .CodEmpresa = HSIS.CodEmpresa
-                    .Habilitado = 9
+                    .Habilitado = eStatus.Todos
                     .TotalSet = True
                     .MontaSet()
 
@@ -391,7 +391,7 @@ Partial Class f77ESOSAfastLegais
 
                     iCont = 0
                     .CodEmpresa = HSIS.CodEmpresa
-                    .Habilitado = 9
+                    .Habilitado = eStatus.Todos
                     .TotalSet = True
                     .MontaSet()
 

@@ -229,7 +229,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
             .NroFilial = CType(iFilialResp, Short)
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = False
             .MontaSet()
             If .Retorno = 0 Then
@@ -322,7 +322,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
         ' are written.
         With oFilial
             .CodEmpresa = HSIS.CodEmpresa
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = True
             .MontaSet()
             iNumStatus = 0
@@ -340,7 +340,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
             ' early exit below relies on.
             iContReg = 0
             .CodEmpresa = HSIS.CodEmpresa
-            .Habilitado = 9
+            .Habilitado = eStatus.Todos
             .TotalSet = True
             .MontaSet()
             Do While .Retorno = 0

@@ -4,7 +4,7 @@ Option Explicit On
 ''' <summary>
 ''' Branches of a company (table FILIAL, columns fil*). MontaSet reads branch NroFilial of
 ''' CodEmpresa, or with TotalSet all the company's branches in number order; LeProximo moves to
-''' the next one. Habilitado filters on filHabilitado (0, or NULL, is an active branch); 9 takes
+''' the next one. Habilitado filters on filHabilitado (0, or NULL, is an active branch); eStatus.Todos (9) takes
 ''' every branch. Retorno: 0 a row is current, 1 no (more) rows, 2 error.
 ''' </summary>
 Class o76Filial
@@ -127,7 +127,7 @@ Class o76Filial
         End If
         If mHabilitado = 0 Then
             uwsqlTxt = uwsqlTxt & " AND (filHabilitado = 0 OR filHabilitado IS NULL)"
-        ElseIf mHabilitado <> 9 Then
+        ElseIf mHabilitado <> eStatus.Todos Then
             uwsqlTxt = uwsqlTxt & " AND filHabilitado = %" & CStr(mHabilitado)
         End If
         uwsqlTxt = uwsqlTxt & " ORDER BY filNroFilial ASC"
@@ -204,7 +204,7 @@ ErrorHandler:
         mDset = Nothing
         mTipoBanco = -1
         mCodEmpresa = ""
-        mHabilitado = 9
+        mHabilitado = eStatus.Todos
         mRetorno = 1
         sMoveDados()
     End Sub
