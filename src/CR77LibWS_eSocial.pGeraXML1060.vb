@@ -224,7 +224,7 @@ Partial Module CR77LibWS_eSocial
             Loop
         End If
         ' Progress is forced to 100 at the end, whatever the rounding of vConta * vPerc reached.
-        CR77Lib.oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", CShort(100))
+        CR77Lib.oProgresso.CR_SetProgresso("Gerando envio do Evento ao Ambiente do eSocial...", 100)
         CR77Lib.oProgresso.CR_Termina()
         VBLibrary.VB6Methods.DoEvents6()
         ' With no rows, vSucesso stays False, so the failure message appears with an empty list.

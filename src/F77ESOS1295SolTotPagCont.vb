@@ -1697,7 +1697,7 @@ Trata_Erro:
 
             If Me.txeCompet.Text <> "" Then
 
-                txeCompet.Text = (Strings.Left(CStr(CRBiblioteca.GetTextBoxValue(txeCompet)), 4) + CStr(13))
+                txeCompet.Text = (Strings.Left(CStr(CRBiblioteca.GetTextBoxValue(txeCompet)), 4) + "13")
 
             End If
 

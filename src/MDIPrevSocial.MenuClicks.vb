@@ -65,7 +65,7 @@ Private Sub mnuArqOpc_Click(ByRef Index As Short)
 				
 				FMDI.mnuArqOpc(3).Tag = "B"
 				picSelEmp.Visible = False
-				Toolbar.Buttons(CStr("EMPRESA")).Enabled = False
+				Toolbar.Buttons("EMPRESA").Enabled = False
 				
 				stBar_Panel3.Text = "BLOQUEADO"
 				fModuloBloqueado = True

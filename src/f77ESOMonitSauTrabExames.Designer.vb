@@ -124,7 +124,7 @@ Partial Class f77ESOMonitSauTrabExames
         Me.grCot.GridColorFixed = System.Drawing.Color.Empty
         Me.grCot.GridLines = VBLibrary.MSFlexGridLib.GridLineSettings.flexGridNone
         Me.grCot.GridLinesFixed = VBLibrary.MSFlexGridLib.GridLineSettings.flexGridNone
-        Me.grCot.GridLineWidth = CShort(0)
+        Me.grCot.GridLineWidth = 0
         Me.grCot.HighLight = VBLibrary.MSFlexGridLib.HighLightSettings.flexHighlightNever
         Me.grCot.Location = New System.Drawing.Point(7, 112)
         Me.grCot.Name = "grCot"

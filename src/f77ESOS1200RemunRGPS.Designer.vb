@@ -200,7 +200,7 @@ Partial Class f77ESOS1200RemunRGPS
         Me.SSTab1.ShowToolTips = True
         Me.SSTab1.Size = New System.Drawing.Size(810, 506)
         Me.SSTab1.SizeMode = System.Windows.Forms.TabSizeMode.FillToRight
-        Me.SSTab1.Tab = CShort(0)
+        Me.SSTab1.Tab = 0
         Me.SSTab1.TabCaptionAlignment = System.Drawing.StringAlignment.Center
         Me.SSTab1.TabIndex = 7
         Me.SSTab1.TabMaxWidth = 0.0!
@@ -376,7 +376,7 @@ Partial Class f77ESOS1200RemunRGPS
         Me.GridHeader.GridColorFixed = System.Drawing.Color.Empty
         Me.GridHeader.GridLines = VBLibrary.MSFlexGridLib.GridLineSettings.flexGridNone
         Me.GridHeader.GridLinesFixed = VBLibrary.MSFlexGridLib.GridLineSettings.flexGridNone
-        Me.GridHeader.GridLineWidth = CShort(0)
+        Me.GridHeader.GridLineWidth = 0
         Me.GridHeader.HighLight = VBLibrary.MSFlexGridLib.HighLightSettings.flexHighlightNever
         Me.GridHeader.Location = New System.Drawing.Point(8, 8)
         Me.GridHeader.Name = "GridHeader"
@@ -576,7 +576,7 @@ Partial Class f77ESOS1200RemunRGPS
         Me.SSTab2.ShowToolTips = True
         Me.SSTab2.Size = New System.Drawing.Size(554, 226)
         Me.SSTab2.SizeMode = System.Windows.Forms.TabSizeMode.FillToRight
-        Me.SSTab2.Tab = CShort(0)
+        Me.SSTab2.Tab = 0
         Me.SSTab2.TabCaptionAlignment = System.Drawing.StringAlignment.Center
         Me.SSTab2.TabIndex = 14
         Me.SSTab2.TabMaxWidth = 0.0!
@@ -811,7 +811,7 @@ Partial Class f77ESOS1200RemunRGPS
         Me.grCot.GridColorFixed = System.Drawing.Color.Empty
         Me.grCot.GridLines = VBLibrary.MSFlexGridLib.GridLineSettings.flexGridNone
         Me.grCot.GridLinesFixed = VBLibrary.MSFlexGridLib.GridLineSettings.flexGridNone
-        Me.grCot.GridLineWidth = CShort(0)
+        Me.grCot.GridLineWidth = 0
         Me.grCot.HighLight = VBLibrary.MSFlexGridLib.HighLightSettings.flexHighlightNever
         Me.grCot.Location = New System.Drawing.Point(10, 8)
         Me.grCot.Name = "grCot"

@@ -296,7 +296,7 @@ Err_Busca:
                 ' 31/03/2024 to "202403". Month 13 is sent as yyyy13.
                 tSel = tSel & " AND Competencia = " & Year(pUltMesComp) & Format6(Month(pUltMesComp), "0#", 0, 0)
             Else
-                tSel = tSel & " AND Competencia = " & VB.Left(GetTextBoxValue(txeCompet), 4) & CStr(13)
+                tSel = tSel & " AND Competencia = " & VB.Left(GetTextBoxValue(txeCompet), 4) & "13"
             End If
             '
             sMontaGrid()
@@ -311,7 +311,7 @@ Err_Busca:
             If CShort(VB.Right(GetTextBoxValue(txeCompet), 2)) <> 13 Then
                 tSQL = tSQL & " AND Competencia = " & Year(pUltMesComp) & Format6(Month(pUltMesComp), "0#", 0, 0)
             Else
-                tSQL = tSQL & " AND Competencia = " & VB.Left(GetTextBoxValue(txeCompet), 4) & CStr(13)
+                tSQL = tSQL & " AND Competencia = " & VB.Left(GetTextBoxValue(txeCompet), 4) & "13"
             End If
             '
             tSQL = tSQL & " AND tpAmb = " & gTipoAmbAtualeSocial

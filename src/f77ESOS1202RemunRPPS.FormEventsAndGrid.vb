@@ -665,7 +665,7 @@ L1:
             If txeCompet.Text <> "" Then 'Verifica se tem Competencia preenchida para Atualizar a Tela
                 ' Annual apuração uses month 13: the first four characters (the year) are kept and
                 ' 13 replaces the month.
-                txeCompet.Text = Strings.Left(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet), 4) & CStr(13) 'Tipo Apuração Anual
+                txeCompet.Text = Strings.Left(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet), 4) & "13" 'Tipo Apuração Anual
             End If
             sCarregaLista()
         ElseIf Index = 2 Then
@@ -681,7 +681,7 @@ L1:
     Private Sub txeCompet_Change() Handles txeCompet.Change
         ' A competence ending in 13 is treated as annual and anything else as monthly.
         ' sCarregaLista runs on every change, including partial typing.
-        If Strings.Right(txeCompet.Text, 2) = CStr(13) Then
+        If Strings.Right(txeCompet.Text, 2) = "13" Then
             opTpApur(3).Value = True
         Else
             opTpApur(2).Value = True

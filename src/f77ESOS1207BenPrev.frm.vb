@@ -216,7 +216,7 @@ Partial Friend Class f77ESOS1207BenPrev
 				' The payroll status is read under key 61 or 62, from "6" & iEmpTpFol. Only rows
 				' whose status is not 2 are checked, and column 6 must start with "1" to count as
 				' closed.
-				If oModObj.CR_f77GetFolhaProcesso(Val(CStr(6) & CStr(iEmpTpFol)), "000", VB.Left(Me.grCot.Text, 2) & VB.Right(Me.grCot.Text, 2)) <> 2 Then
+				If oModObj.CR_f77GetFolhaProcesso(Val("6" & CStr(iEmpTpFol)), "000", VB.Left(Me.grCot.Text, 2) & VB.Right(Me.grCot.Text, 2)) <> 2 Then
 					Me.grCot.Col = 6
 					If VB.Left(Me.grCot.Text, 1) = "1" Then
 						If FolhaAberta = False Then
@@ -270,7 +270,7 @@ Partial Friend Class f77ESOS1207BenPrev
 				
 				'Não permite Gerar o Evento S-1207 para uma Matriz/Estabelecimento que NÃO está
 				'assinalada como "Integra o eSocial" no Cadastro de Folhas
-				If oModObj.CR_f77GetFolhaProcesso(Val(CStr(6) & CStr(iEmpTpFol)), "000", vtCodFolha(iCont)) = 2 Then
+				If oModObj.CR_f77GetFolhaProcesso(Val("6" & CStr(iEmpTpFol)), "000", vtCodFolha(iCont)) = 2 Then
 					Me.grCot.Col = 0
 					I_NomeCodFolha = Me.grCot.Text
 					Me.grCot.Col = 1
@@ -288,7 +288,7 @@ Partial Friend Class f77ESOS1207BenPrev
 				If grCot.Text <> "" Then
 					iPosPonto = InStr(grCot.Text, ".")
 					I_NomeCodFolha = VB.Left(grCot.Text, iPosPonto - 1) & VB.Right(grCot.Text, 2)
-					If oModObj.CR_f77GetFolhaProcesso(Val(CStr(6) & CStr(iEmpTpFol)), "000", I_NomeCodFolha) = 1 Then
+					If oModObj.CR_f77GetFolhaProcesso(Val("6" & CStr(iEmpTpFol)), "000", I_NomeCodFolha) = 1 Then
 						Me.grCot.Col = 0
 						I_NomeCodFolha = Me.grCot.Text
 						Me.grCot.Col = 1
@@ -632,7 +632,7 @@ Partial Friend Class f77ESOS1207BenPrev
 							.matricula = oModObj.CR_f77GetMatrESocial(ByVal6(F_LEGAIS.oCadPes.CR_EEMCodPessoa))
 							If oTpPess.ESTipoVinculo <> 1 Then
 								If I_TpMatrESocial = 1 Then
-									.matricula = CStr(0)
+									.matricula = "0"
 								Else
 									.matricula = ""
 								End If
@@ -649,8 +649,8 @@ Partial Friend Class f77ESOS1207BenPrev
 						sCodPessoaParam = Split6(Trim(sCodPessoasFFPeloCPF), ",")
 						sCodPessoa_1 = 0
 						.CodPessoa = 0
-						.chvIdentificacao = CStr(0)
-						.matricula = CStr(0)
+						.chvIdentificacao = "0"
+						.matricula = "0"
 						.ESTipoCategoria = 0
 						.ESTipoVinculo = 0
 					End If
@@ -660,8 +660,8 @@ Partial Friend Class f77ESOS1207BenPrev
 					.nomeTrab = ""
 					sCodPessoa_1 = 0
 					.CodPessoa = 0
-					.chvIdentificacao = CStr(0)
-					.matricula = CStr(0)
+					.chvIdentificacao = "0"
+					.matricula = "0"
 					.ESTipoCategoria = 0
 					.ESTipoVinculo = 0
 					GoTo ProximoLoop
@@ -846,7 +846,7 @@ Partial Friend Class f77ESOS1207BenPrev
 						' first person, not tppESTipoVinculo of this row.
 						If oTpPess.ESTipoVinculo <> 1 Then
 							If I_TpMatrESocial = 1 Then
-								.MatrESocial = CStr(0)
+								.MatrESocial = "0"
 							Else
 								.MatrESocial = ""
 							End If
@@ -1089,7 +1089,7 @@ Partial Friend Class f77ESOS1207BenPrev
 											.MatrESocial = oModObj.CR_f77GetMatrESocial(rsPerAnt.Fields("fihCodPessoa").Value)
 											If oTpPess.ESTipoVinculo <> 1 Then
 												If I_TpMatrESocial = 1 Then
-													.MatrESocial = CStr(0)
+													.MatrESocial = "0"
 												Else
 													.MatrESocial = ""
 												End If

@@ -1113,7 +1113,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                                         .chvIdentificacao = oEsoS1210RendTrabPag.chvIdentificacao
                                                         .chvSegmento = oEsoS1210RendTrabPag.chvSegmento
                                                         .codCategAnt = sCodCateg
-                                                        .perRef = CStr(0)
+                                                        .perRef = "0"
                                                         .tpBcIRRF = iIRRF
                                                         ' Rounds to two decimals by formatting and parsing
                                                         ' again in the current culture.
@@ -1178,7 +1178,7 @@ Partial Friend Class f77ESOS1210PagtoRendTrab
                                         .chvIdentificacao = oEsoS1210RendTrabPag.chvIdentificacao
                                         .chvSegmento = oEsoS1210RendTrabPag.chvSegmento
                                         .codCategAnt = sCodCateg
-                                        .perRef = CStr(0)
+                                        .perRef = "0"
                                         .tpBcIRRF = iIRRF
                                         .vrBcIRRF = CDbl(VB6Methods.Format6(dValorIRRF, "#,##0.00", 0, 0))
                                         If Not .BuscaChave() Then

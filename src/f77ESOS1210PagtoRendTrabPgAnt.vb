@@ -291,13 +291,13 @@ L1:
         ' The array has bounds 0 to 10. Only slots 1 to 4 are filled here.
         ReDim vtESTipoInscricao(10)
 
-        vtESTipoInscricao(1).CodTipo = CStr(1)
+        vtESTipoInscricao(1).CodTipo = "1"
         vtESTipoInscricao(1).DenTipo = "1-CNPJ"
-        vtESTipoInscricao(2).CodTipo = CStr(2)
+        vtESTipoInscricao(2).CodTipo = "2"
         vtESTipoInscricao(2).DenTipo = "2-CPF"
-        vtESTipoInscricao(3).CodTipo = CStr(3)
+        vtESTipoInscricao(3).CodTipo = "3"
         vtESTipoInscricao(3).DenTipo = "3-CAEPF"
-        vtESTipoInscricao(4).CodTipo = CStr(4)
+        vtESTipoInscricao(4).CodTipo = "4"
         vtESTipoInscricao(4).DenTipo = "4-CNO"
 
         With grCot

@@ -175,7 +175,7 @@ L1:
                 If CShort(Strings.Right(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet), 2)) <> 13 Then
                     SQL = SQL & " AND Competencia = " & CStr(Year(DataAux)) & VB6Methods.Format6(Month(DataAux), "0#", 0, 0)
                 Else
-                    SQL = SQL & " AND Competencia = " & Strings.Left(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet), 4) & CStr(13)
+                    SQL = SQL & " AND Competencia = " & Strings.Left(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet), 4) & "13"
                 End If
 
                 sMontaGrid()
@@ -192,7 +192,7 @@ L1:
                 If CShort(Strings.Right(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet), 2)) <> 13 Then
                     SQL = SQL & " AND Competencia = " & CStr(Year(DataAux)) & VB6Methods.Format6(Month(DataAux), "0#", 0, 0)
                 Else
-                    SQL = SQL & " AND Competencia = " & Strings.Left(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet), 4) & CStr(13)
+                    SQL = SQL & " AND Competencia = " & Strings.Left(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet), 4) & "13"
                 End If
 
                 SQL = SQL & " AND tpAmb = " & gTipoAmbAtualeSocial

@@ -86,7 +86,7 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
 
         ' The tab, export button and exclusion flag are reset before validation, so a rejected
         ' competence still leaves them reset.
-        Me.SSTab1.Tab = CShort(0)
+        Me.SSTab1.Tab = 0
 
         cmdExportacao.Enabled = False
         iExclGeracao = False

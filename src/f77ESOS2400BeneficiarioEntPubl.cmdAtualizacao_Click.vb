@@ -179,7 +179,7 @@ Partial Class f77ESOS2400BeneficiarioEntPubl
                 ' formatted dd/mm/yyyy.
                 iAno = CShort(Strings.Left(vDataFinal, 4))
                 iMes = CShort(Strings.Right(vDataFinal, 2))
-                iDia = CShort("01")
+                iDia = 1
 
                 vDataFinal = VB6Methods.Format6(iDia, "0#") & "/" & VB6Methods.Format6(iMes, "0#") & "/" & iAno
 

@@ -305,7 +305,7 @@ Partial Class f77EsoS2410BeneficiosPrevid
         Me.GridHeader.GridColorFixed = System.Drawing.Color.Empty
         Me.GridHeader.GridLines = VBLibrary.MSFlexGridLib.GridLineSettings.flexGridNone
         Me.GridHeader.GridLinesFixed = VBLibrary.MSFlexGridLib.GridLineSettings.flexGridNone
-        Me.GridHeader.GridLineWidth = CShort(0)
+        Me.GridHeader.GridLineWidth = 0
         Me.GridHeader.HighLight = VBLibrary.MSFlexGridLib.HighLightSettings.flexHighlightNever
         Me.GridHeader.Location = New System.Drawing.Point(8, 8)
         Me.GridHeader.Name = "GridHeader"

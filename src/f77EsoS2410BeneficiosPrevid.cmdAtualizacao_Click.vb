@@ -214,7 +214,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                 vVoltaX = oParFil.FilConteudoParam
                 iAno = CShort(VB.Left(vVoltaX, 4))
                 iMes = CShort(VB.Right(vVoltaX, 2))
-                iDia = CShort("01")
+                iDia = 1
                 vVoltaX = Format6(Format6(iDia, "0#", 0, 0) & "/" & Format6(iMes, "0#", 0, 0) & "/" & iAno, "dd/mm/yyyy", 0, 0)
             Else
                 MsgBox6("Informe o parametro de Filial nº 4", MsgBoxStyle.Information, Nothing)

@@ -89,10 +89,10 @@ Partial Friend Class f77Gfip8
 			If Not IsDBNull(dsetpff.Fields("pffCodCargo").Value) Then
 				CodPessoa = CStr(dsetpff.Fields("pffCodCargo").Value)
 			Else
-				CodPessoa = CStr(0)
+				CodPessoa = "0"
 			End If
 		Else
-			CodPessoa = CStr(0)
+			CodPessoa = "0"
 		End If
 		sCBO = oModObj.CR_f76GetCodCBO(sCodEmp, CodPessoa, "0")
 		

@@ -27,10 +27,10 @@ Friend Class f77ParametroFilialESocialLista
 		
         grCot.Row = 0 
         grCot.Col = 0 
-        grCot.Text = CStr("#") 
+        grCot.Text = "#" 
 		
         grCot.Col = 1 
-        grCot.Text = CStr("Nome do Parâmetro") 
+        grCot.Text = "Nome do Parâmetro" 
 		
 		'Número do Parâmetro
         vtNrPrFil(1) = "1" 

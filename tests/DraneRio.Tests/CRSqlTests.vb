@@ -39,7 +39,7 @@ Public Class CRSqlTests
     <Fact>
     Public Sub Decimal_VirgulaDaCulturaViraPonto()
         Dim lValor As Double = 1234.56
-        Dim lSQL As String = "VALUES (#" & lValor & ",%" & CShort(7) & ",%" & "" & ")"
+        Dim lSQL As String = "VALUES (#" & lValor & ",%" & 7 & ",%" & "" & ")"
         Assert.Equal("VALUES (1234.56,7,NULL)", Traduz(lSQL))
     End Sub
 
