@@ -470,9 +470,9 @@ L1:
                 CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbLimpar)
                 Exit Sub
             End If
-            ' The panel receives the column 37 value as CR_IdEvento and is shown modeless (style
-            ' 0).
-            .Col = 37
+            ' The panel receives the column 18 value (the event id) as CR_IdEvento and is shown
+            ' modeless (style 0).
+            .Col = 18
             f77ESOPainelComunicacaoResumo.CR_IdEvento = Trim(.Text)
             .Col = 0
             f77ESOPainelComunicacaoResumo.Show(0, Nothing)
