@@ -90,7 +90,7 @@ Partial Module CR77LibWS_eSocial
                 Else
                     objETreiCap.evtTreiCap.ideVinculo.CodCateg = Nothing
                 End If
-                objETreiCap.evtTreiCap.treicap.codTreiCap = IIf(IsDBNull(rSet.Fields("codTreiCap").Value), "", ESO_Valida_Texto(CStr(VBLibrary.VB6SpecialMethods.ByVal6(rSet.Fields("codTreiCap").Value)), 4))
+                objETreiCap.evtTreiCap.treicap.codTreiCap = If(IsDBNull(rSet.Fields("codTreiCap").Value), "", ESO_Valida_Texto(CStr(VBLibrary.VB6SpecialMethods.ByVal6(rSet.Fields("codTreiCap").Value)), 4))
                 ' Observacao1 to Observacao3 are appended only when Observacao itself is
                 ' non-empty. If the first part is empty, the whole observation is Empty6.
                 objETreiCap.evtTreiCap.treicap.obsTreiCap = If(IsDBNull(rSet.Fields("Observacao").Value), VBLibrary.VB6VariantMethods.Empty6, IIf(rSet.Fields("Observacao").Value = "", VBLibrary.VB6VariantMethods.Empty6, ESO_Valida_Texto("" & rSet.Fields("Observacao").Value & "" & rSet.Fields("Observacao1").Value & "" & rSet.Fields("Observacao2").Value & "" & rSet.Fields("Observacao3").Value, 999)))

@@ -35,7 +35,7 @@ Partial Friend Class f77ESOS2245TreiCap
 
             For i = 1 To GridHeader.Rows - 1
                 GridHeader.Row = i
-                GridHeader.Col = 42
+                GridHeader.Col = 49
                 cTpProc = GridHeader.Text
                 GridHeader.Col = 17
                 '** Verifica se foi enviado ao Sistema Esocial **

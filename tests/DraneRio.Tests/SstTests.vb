@@ -889,6 +889,48 @@ Public Class SstTests
         Assert.Contains("<Signature", sXml)
     End Sub
 
+    ' A training without a course code is still exported.
+    <Fact>
+    Public Sub S2245_ExportacaoSemCodigo()
+        fMdi()
+        Dim sPasta As String = fPastaXml()
+        NaTela(Sub()
+                   Dim o As f77ESOS2245TreiCap = fAbreTrei()
+                   Try
+                       sGeraTrei(o)
+                       HSIS.BDConexao.Execute("UPDATE ESO_S2245_TREI_CAP SET codTreiCap = NULL WHERE " & fGeracao(o.lstLista.Text))
+                       o.cmdExportacao.PerformClick()
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+        Assert.Single(Directory.GetFiles(sPasta, "S2245_*.xml"))
+    End Sub
+
+    ' Seleciona Todos marks a row sent to eSocial (with a return receipt).
+    <Fact>
+    Public Sub S2245_SelecionaTodos()
+        fMdi()
+        NaTela(Sub()
+                   Dim o As f77ESOS2245TreiCap = fAbreTrei()
+                   Try
+                       sGeraTrei(o)
+                       HSIS.BDConexao.Execute("UPDATE ESO_S2245_TREI_CAP SET Exportado = 'S', nrReciboRetorno = '1.2.0000000000000002245' WHERE " & fGeracao(o.lstLista.Text))
+                       o.lstLista.ListIndex = -1
+                       o.lstLista.ListIndex = 0
+                       Dim iLinha As Integer = Linha(o.GridHeader, 9, "93002")
+                       ClicaLinha(o.GridHeader, iLinha)
+                       o.cmdExcluiEvento.PerformClick()
+                       o.cmdSelecionaTodos.PerformClick()
+                       o.GridHeader.Row = iLinha
+                       o.GridHeader.Col = 0
+                       Assert.Same(o.picOk.Picture, o.GridHeader.CellPicture)
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
     ' The professionals of the training on the grid's row, in their dialog.
     <Fact>
     Public Sub S2245_Profissionais()
