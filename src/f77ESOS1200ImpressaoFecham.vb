@@ -1048,9 +1048,9 @@ L2:
 
     End Sub
     ''' <summary>
-    ''' Returns True when the newest exported, receipted S-1010 row for the rubric is not an
-    ''' exclusion and has a filled process number with suspension code "90" in any of slots CP0 to
-    ''' CP16.
+    ''' Returns True when the newest exported, receipted S-1010 row for the rubric is neither an
+    ''' exclusion nor an alteration and has a filled process number with suspension code "90" in
+    ''' any of slots CP0 to CP16.
     ''' </summary>
     Private Function fBuscaProcessoRubrica(ByVal pCodEmpresa As String, ByVal pNroFilial As Short, ByVal pPerComp As String, ByVal pCodRubrica As Short) As Object
 
@@ -1097,7 +1097,7 @@ L2:
         If Rst.Fields("Operacao").Value = "E" Or Rst.Fields("Operacao").Value = "A" Then
             fBuscaProcessoRubrica = False
             vProcessoRub(pCodRubrica) = 2
-            If Rst.Fields("Operacao").Value = "E" Then GoTo L1
+            GoTo L1
         End If
 
         ' Defaults to False and caches it. Only a match below turns the result into True.
