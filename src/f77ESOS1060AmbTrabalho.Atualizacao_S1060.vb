@@ -275,10 +275,10 @@ Partial Friend Class f77ESOS1060AmbTrabalho
                         If IsNumeric6(Strings.Left(.dtFimValidade, 4)) = False Then .dtFimValidade = ""
 
                         'Verifica a data de alteração
-                        If Format6(oEsoSLCRisco.DataRegistro, "yyyy/mm/dd", 0, 0) > Format6(dtIniValidade, "yyyy/mm/dd", 0, 0) Then
-                            ' This record's start was already set above, so the advanced month
-                            ' only affects rows processed later in this run.
-                            dtIniValidade = Year(oEsoSLCRisco.DataRegistro) & "-" & Format6(Month(oEsoSLCRisco.DataRegistro), "0#", 0, 0)
+                        If Format6(oEsoSLCRisco.DataRegistro, "yyyy/mm/dd", 0, 0) > Format6(.dtIniValidade, "yyyy/mm/dd", 0, 0) Then
+                            ' A row registered after this record's start moves the start to its
+                            ' registration month. Later rows keep the obligation start.
+                            .dtIniValidade = Year(oEsoSLCRisco.DataRegistro) & "-" & Format6(Month(oEsoSLCRisco.DataRegistro), "0#", 0, 0)
                         End If
 
                         'TIPO DE INSCRIÇÃO DO AMBIENTE

@@ -440,6 +440,28 @@ Public Class TabelasTests
                End Sub)
     End Sub
 
+    ' S-1060 of January 2024 (the obligation start): the environment registered in March starts
+    ' in March; the next one, registered in January, keeps the obligation start.
+    <Fact>
+    Public Sub S1060_GeracaoInicioValidade()
+        fMdi()
+        NaTela(Sub()
+                   HSIS.BDConexao.Execute("INSERT IGNORE INTO LOTACAO (lotCodEmpresa, lotCodLotacao, lotDenominacao, lotHabilitado) VALUES ('0001', 'L71', 'ESCRITORIO CENTRAL', 0), ('0001', 'L72', 'OFICINA', 0)")
+                   HSIS.BDConexao.Execute("DELETE FROM SAU_LOT_CARGO_RISCO WHERE lcrCodEmpresa = '0001' AND lcrCodLotacao IN ('L71', 'L72')")
+                   HSIS.BDConexao.Execute("INSERT INTO SAU_LOT_CARGO_RISCO (lcrCodEmpresa, lcrNroFilial, lcrCodLotacao, lcrCodCargo, lcrCodGrupoRisco, lcrCodRisco, lcrDataRegistro, lcrCodFtRiscoAmb, lcrDscFatRisc) VALUES " &
+                                          "('0001', 1, 'L71', 'C1', 1, 1, '2024-03-15', '09.01.001', 'AUSENCIA DE RISCO'), ('0001', 1, 'L72', 'C1', 2, 5, '2024-01-15', '02.01.001', 'RUIDO CONTINUO')")
+                   Dim o As f77ESOS1060AmbTrabalho = fAbre1060(False)
+                   Try
+                       o.txeCompet.Text = "202401"
+                       o.cmdAtualizacao.PerformClick()
+                       Assert.Equal("2024-01", Valor("SELECT dtIniValidade FROM ESO_S1060_TAB_AMB_TRABALHO WHERE CodAmbiente = '0001L72' AND Operacao = 'I'"))
+                       Assert.Equal("2024-03", Valor("SELECT dtIniValidade FROM ESO_S1060_TAB_AMB_TRABALHO WHERE CodAmbiente = '0001L71' AND Operacao = 'I'"))
+                   Finally
+                       o.Close()
+                   End Try
+               End Sub)
+    End Sub
+
     ' With company parameter 10 (automatic XML of the events) the generation is left to the SST
     ' integration screen, opened on the S-1060 events; nothing is generated here.
     <Fact>
