@@ -74,11 +74,9 @@ Friend Class f77ParametroEmpresaESocialEdita
         Select Case button.Key
             Case "SAI"
 
-                ' In include mode, "SAI" counts as a cancel. In edit mode it leaves lfCancela
-                ' False, so Form_Unload copies the fields back just like "SALVA" does.
-                If P_ModoOperacao = 1 Then  ' 0 = edição/1=Inclusão
-                    lfCancela = True
-                End If
+                ' "SAI" counts as a cancel in both modes: only "SALVA", after its checks, has
+                ' Form_Unload copy the fields back.
+                lfCancela = True
                 Me.Close()
                 Exit Sub
             Case "SALVA"
@@ -252,8 +250,8 @@ Trata_Erro:
         If lfCancela Then
             P_CodRetorno = 0
         Else
-            ' Runs whenever the form closes without lfCancela set. That includes "SAI" in edit
-            ' mode, so edit-mode exits always write the fields back and return -1.
+            ' Runs whenever the form closes without lfCancela set, that is through "SALVA" after
+            ' its checks: the fields are written back and -1 is returned.
             P_EmpESNroSeql = CShort(txNroParam.Text)
             P_EmpESNomeParam = txDenom.Text
             P_EmpESContParam = txContParam.Text

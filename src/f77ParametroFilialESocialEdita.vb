@@ -98,12 +98,9 @@ Partial Class f77ParametroFilialESocialEdita
         Select Case Button.Key
             Case "SAI"
 
-                ' Only insert mode marks a plain exit as cancelled. In edit mode (P_ModoOperacao =
-                ' 0), lfCancela stays False, so leaving through SAI still writes the fields back
-                ' with P_CodRetorno = -1.
-                If L_LIB.P_ModoOperacao = 1 Then
-                    lfCancela = True
-                End If
+                ' A plain exit is a cancel in both modes, so leaving through SAI writes nothing
+                ' back: only SALVA, after pCriticaParametros, does.
+                lfCancela = True
 
                 Me.Close()
                 Exit Sub

@@ -43,11 +43,8 @@ Partial Class f77ParametroGlobalESocialEdita
 
         Select Case Button.Key
             Case "SAI"
-                ' Only insert mode (P_ModoOperacao = 1) treats SAI as a cancel; in any other mode
-                ' lfCancela stays False, and Form_Unload hands the fields back as if saved.
-                If P_ModoOperacao = 1 Then
-                    lfCancela = True
-                End If
+                ' SAI is a cancel in both modes: only SALVA, after its checks, hands the fields back.
+                lfCancela = True
                 Me.Close()
             ' SALVA writes nothing itself; it only validates and closes, and Form_Unload passes
             ' the values to the caller.

@@ -101,7 +101,8 @@ Public Class ParametrosTests
     End Sub
 
     ' Global parameters from the menu: the list shows the stored rows; a new number 9 with "X" is
-    ' refused by the dialog, with "S" it is saved; then deleted from the list.
+    ' refused by the dialog, with "S" it is saved; an edit left with Sair keeps it; then deleted
+    ' from the list.
     <Fact>
     Public Sub ParametroGlobalIncluidoEExcluidoPelaTela()
         Dim f As MDIPrevSocial = Mdi()
@@ -123,6 +124,16 @@ Public Class ParametrosTests
                            Clica(d.CRTBAR1, "SALVA")
                        End Sub)
                        Clica(oLista.CRTBAR1, "INCLUI")
+                       Falhou()
+                       Assert.Equal("S", Valor("SELECT GloConteudoParam FROM ESO_PARAMETRO_GLOBAL WHERE GloNroSequencial = 9"))
+
+                       ' Edited to "X" and left with Sair, not Salvar: nothing is stored.
+                       ClicaLinha(oLista.grCot, Linha(oLista.grCot, "9"))
+                       NoDialogo(Of f77ParametroGlobalESocialEdita)(oLista, Sub(d)
+                           d.txContParam.Text = "X"
+                           Clica(d.CRTBAR1, "SAI")
+                       End Sub)
+                       Clica(oLista.CRTBAR1, "EDITA")
                        Falhou()
                        Assert.Equal("S", Valor("SELECT GloConteudoParam FROM ESO_PARAMETRO_GLOBAL WHERE GloNroSequencial = 9"))
 
