@@ -135,6 +135,10 @@ Partial Friend Class f77ESOMonitSauTrab
 				sSqlX = sSqlX & " WHERE DataGeracao = @" & oRs.Fields("DataGeracao").Value
 				sSqlX = sSqlX & " AND HoraGeracao = $[" & oRs.Fields("HoraGeracao").Value & "]"
 				sSqlX = sSqlX & " AND CodEmpresa = $[" & oRs.Fields("CodEmpresa").Value & "]"
+				sSqlX = sSqlX & " AND NroFilial = %" & oRs.Fields("NroFilial").Value
+				sSqlX = sSqlX & " AND chvIdentificacao = $[" & oRs.Fields("chvIdentificacao").Value & "]"
+				sSqlX = sSqlX & " AND dtASO = @" & oRs.Fields("dtASO").Value
+				sSqlX = sSqlX & " AND tpASO = %" & oRs.Fields("tpASO").Value
 				pFechaRs(rsExames)
 				If CR77Lib.oSQL.CR_Traduz(sSqlX, False) Then
 					rsExames = CR77LibLogin.ZENTATRA.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , 0)
