@@ -563,7 +563,7 @@ trata_erro:
 		' The lookup finished, so Salva may now pick insert or update.
 		mBuscaChave = True
 		
-		BuscaChave = True
+		BuscaChave = mChaveExiste
 		
 Sai: 
 		If Not rs Is Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
