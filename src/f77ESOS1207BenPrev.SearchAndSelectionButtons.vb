@@ -291,8 +291,7 @@ L1:
                 CRTBAR1.CR_SetBarra("2222200")
             Case "SALVA"
 
-                ' Saving an edit is gated on the inclusion privilege, not the alteration one.
-                If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.Inclusao, 0) Then
+                If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.Alteracao, 0) Then
                     Exit Sub
                 End If
 
