@@ -176,6 +176,31 @@ Module Sessao
         If Not txt.ReadOnly Then txt.Text = pTexto
     End Sub
 
+    ' Answers the next save dialog with pArquivo: Mono's dialog lists the folder on a thread, so it
+    ' is answered once it has shown for a while.
+    Private mArquivo As String
+    Private mVistas As Integer
+    Public WithEvents tmrArquivo As System.Windows.Forms.Timer
+
+    Public Sub RespondeArquivo(ByVal pArquivo As String)
+        mArquivo = pArquivo
+        mVistas = 0
+        tmrArquivo = New System.Windows.Forms.Timer
+        tmrArquivo.Interval = 50
+        tmrArquivo.Start()
+    End Sub
+
+    Private Sub tmrArquivo_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrArquivo.Tick
+        Dim d As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal AndAlso x.GetType().FullName.Contains("CommonDialog"))
+        If d Is Nothing Then Exit Sub
+        mVistas += 1
+        If mVistas < 10 Then Exit Sub
+        tmrArquivo.Stop()
+        Dim cbNome As ComboBox = d.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.StartsWith("("))
+        cbNome.Text = mArquivo
+        d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+    End Sub
+
 End Module
 
 ''' <summary>
