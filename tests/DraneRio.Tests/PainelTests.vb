@@ -395,11 +395,6 @@ Public Class PainelTests
 
     ' ---- As the user clicks ----
 
-    ' Raises a control's event (OnClick, OnDoubleClick) as a user's click does.
-    Private Shared Sub Dispara(ByVal oControle As Control, ByVal sEvento As String)
-        GetType(Control).GetMethod(sEvento, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oControle, New Object() {EventArgs.Empty})
-    End Sub
-
     Private Shared Sub ClicaLinha(ByVal oGrade As VBLibrary.VB6MSFlexGrid, ByVal iLinha As Integer)
         oGrade.Row = iLinha
         Dispara(oGrade, "OnClick")

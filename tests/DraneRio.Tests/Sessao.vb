@@ -176,6 +176,11 @@ Module Sessao
         If Not txt.ReadOnly Then txt.Text = pTexto
     End Sub
 
+    ' Raises a control's event (OnClick, OnDoubleClick) as a user's click does.
+    Public Sub Dispara(ByVal oControle As Control, ByVal sEvento As String)
+        GetType(Control).GetMethod(sEvento, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oControle, New Object() {EventArgs.Empty})
+    End Sub
+
     ' Answers the next save dialog with pArquivo: Mono's dialog lists the folder on a thread, so it
     ' is answered once it has shown for a while.
     Private mArquivo As String
